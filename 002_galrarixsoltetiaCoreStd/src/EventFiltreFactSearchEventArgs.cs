@@ -1,0 +1,24 @@
+using System;
+
+namespace galrarix.soltetia.CoreStd
+{
+    /// <summary>
+    /// Carries the invoice filter to search with. The reference is stored as given, so later
+    /// changes to it are visible here.
+    /// </summary>
+    public class EventFiltreFactSearchEventArgs : EventArgs
+    {
+        private FactEntete2018Filtre m_FiltreFactureRecherchee;
+        public EventFiltreFactSearchEventArgs(FactEntete2018Filtre _f)
+        {
+            m_FiltreFactureRecherchee = _f;
+        }
+        public FactEntete2018Filtre FiltreFactureRecherchee
+        {
+            get
+            {
+                return m_FiltreFactureRecherchee;
+            }
+        }
+    }
+}

@@ -1,0 +1,121 @@
+using System;
+using System.Collections.Generic;
+
+namespace galrarix.soltetia.CoreStd
+{
+    /// <summary>
+    /// List of invoice headers with lookup by id and selection with a filter.
+    /// </summary>
+    public class FactEntete2018List : List<FactEntete2018>
+    {
+        public FactEntete2018List() : base() { }
+
+        public FactEntete2018List(IEnumerable<FactEntete2018> collection) : base(collection) { }
+
+        #region GETBY
+#pragma warning disable S4136 // Method overloads should be grouped together
+        /// <summary>
+        /// Returns the first header with this id, or null when none matches.
+        /// </summary>
+        public FactEntete2018 GetById(int id) => Find(it => it.Id == id);
+#pragma warning restore S4136 // Method overloads should be grouped together
+
+        /// <summary>
+        /// A null filter gives an empty list. Only the criteria tested below are applied. List,
+        /// type, count and unpaid-only criteria are not used here.
+        /// </summary>
+        public FactEntete2018List GetByFiltre(FactEntete2018Filtre f)
+        {
+            FactEntete2018List v = new FactEntete2018List();
+            if (f != null)
+            {
+#pragma warning disable CC0021 // Use nameof
+                                    try
+                {
+                    // When none of these criteria is set, the list itself is returned, not a copy.
+                    if ((f.HasRestrictionByIdEntete()) || (f.HasRestrictionByIdClientFacturer())
+                        || (f.HasRestrictionByIdAgenceVendeur())
+                        || (f.HasRestrictionByNumFacture())
+                        || (f.HasRestrictionByStatut())
+                        || (f.HasRestrictionByIdMasterEvt())
+                        ||(f.HasRestrictionByPeriodeCreation()))
+                    {
+                        // Each criterion is tested on its own, and every criterion that matches
+                        // adds the header to the result.
+                        foreach (var by in this)
+                        {
+                            if (f.HasRestrictionByIdEntete())
+                            {
+                                if (by.Id == f.IdEntete)
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByIdClientFacturer())
+                            {
+                                if ((by.IdClientFacturer == f.IdClientFacturer))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByIdAgenceVendeur())
+                            {
+                                if ((by.IdAgenceVendeur == f.IdAgenceVendeur))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByIdMasterEvt())
+                            {
+                                if ((by.IdMasterEvt == f.IdMasterEvt))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByNumFacture())
+                            {
+                                if (by.NumFacture == f.NumFacture)
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByStatut())
+                            {
+                                if ((by.Statut == f.Statut))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByPeriodeCreation())
+                            {
+                                // Lifted comparison with nullable bounds: both bounds are
+                                // inclusive, so a date equal to either bound matches.
+                                if ((by.DateCreation >= f.DateDebutPeriode) && (by.DateCreation <= f.DateFinPeriode))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                            if (f.HasRestrictionByPeriodeEcheance())
+                            {
+                                if ((by.DateEcheance >= f.DateDebutPeriode) && (by.DateEcheance <= f.DateFinPeriode))
+                                {
+                                    v.Add(by);
+                                }
+                            }
+                        }
+                    }
+                    else
+                    {
+                        return this;
+                    }
+                }
+                catch (Exception)
+                {
+                }
+#pragma warning restore CC0021 // Use nameof
+            }
+            return v;
+        }
+        #endregion
+    }
+}

@@ -1,0 +1,13 @@
+namespace galrarix.soltetia.CoreStd
+{
+    /// <summary>
+    /// Menu operations on a rental, stored as numbers.
+    /// </summary>
+    public enum OperationMenuEnum : short
+    {
+        UpdateLocation=1,
+        CreateLocationLiee=2,
+        IsoleLocationLiee=3,
+        CloturerLocation=4
+    }
+}

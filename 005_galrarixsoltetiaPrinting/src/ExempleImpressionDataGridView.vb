@@ -1,0 +1,7 @@
+Public Class ExempleImpressionDataGridView
+	Public Sub New()
+
+
+	End Sub
+
+End Class

@@ -1,0 +1,37 @@
+using galrarix.soltetia.CoreStd;
+using mdDataStd = galrarix.soltetia.Data;
+
+namespace galrarix.soltetia.ServiceStd
+{
+	/// <summary>
+	/// Explicit interface implementation over ArrhesData; results and failures come straight from
+	/// the data layer without change.
+	/// </summary>
+	public class ServiceArrhes : IServiceArrhes
+	{
+		int IServiceArrhes.InsertArrhes(Arrhes _Arrhes)
+		{
+			return mdDataStd.ArrhesData.Insert(_Arrhes);
+		}
+		galrarix.soltetia.CoreStd.ArrhesList IServiceArrhes.GetArrhesList()
+		{
+			return mdDataStd.ArrhesData.GetArrhesList();
+		}
+		galrarix.soltetia.CoreStd.Arrhes IServiceArrhes.GetArrhesByIdArrhes(int _idArrhes)
+		{
+			return mdDataStd.ArrhesData.GetArrhesByIdArrhes(_idArrhes);
+		}
+		int IServiceArrhes.UpdateArrhes(Arrhes _Arrhes)
+		{
+			return mdDataStd.ArrhesData.Update(_Arrhes);
+		}
+		int IServiceArrhes.DeleteArrhes(Arrhes _Arrhes)
+		{
+			return mdDataStd.ArrhesData.Delete(_Arrhes);
+		}
+		int IServiceArrhes.GetMaxId()
+		{
+			return mdDataStd.ArrhesData.GetMaxId();
+		}
+	}
+}

@@ -1,0 +1,200 @@
+using galrarix.soltetia.CoreStd;
+using MySql.Data.MySqlClient;
+using System;
+using System.Net;
+using System.Net.NetworkInformation;
+using System.Data.Common;
+
+namespace galrarix.soltetia.ServiceStd
+{
+    /// <summary>
+    /// gestion vps helper
+    /// </summary>
+    public class VPShelper
+    {
+
+        ConnexionHelper m_ConnexionHelper = new ConnexionHelper();
+        private IServiceInstaller svcInstaller;
+        public VPShelper()
+        {
+            svcInstaller = ServiceFactory.CreateServiceInstaller();
+        }
+
+
+        /// <summary>
+        /// Fonction de selection du serveur VPS aué avec l'emplacement et la pussiance du serveur
+        /// </summary>
+        public short GetVPSConnectionStringHost(short _idEmplacementServeur, short _idPuissanceServeur)
+        {
+            short nrets = 0;
+            switch ((VPSEmplacementServeurEnum)_idEmplacementServeur)
+            {
+                case VPSEmplacementServeurEnum.Mondial:
+                    switch ((VPSPuissanceEnum)_idPuissanceServeur)
+                    {
+                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 1; break;
+                        case VPSPuissanceEnum.Puissance_elevee: nrets = 2; break;
+                        case VPSPuissanceEnum.puissance_standart: nrets = 3; break;
+                        case VPSPuissanceEnum.puissance_mini: nrets = 4; break;
+                    }
+                    break;
+                case VPSEmplacementServeurEnum.Europe:
+                    switch ((VPSPuissanceEnum)_idPuissanceServeur)
+                    {
+                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 5; break;
+                        case VPSPuissanceEnum.Puissance_elevee: nrets = 6; break;
+                        case VPSPuissanceEnum.puissance_standart: nrets = 7; break;
+                        case VPSPuissanceEnum.puissance_mini: nrets = 8; break;
+                    }
+                    break;
+                case VPSEmplacementServeurEnum.France:
+                    switch ((VPSPuissanceEnum)_idPuissanceServeur)
+                    {
+                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 9; break;
+                        case VPSPuissanceEnum.Puissance_elevee: nrets = 10; break;
+                        case VPSPuissanceEnum.puissance_standart: nrets = 11; break;
+                        case VPSPuissanceEnum.puissance_mini: nrets = 12; break;
+                    }
+                    break;
+                case VPSEmplacementServeurEnum.Suisse:
+                    switch ((VPSPuissanceEnum)_idPuissanceServeur)
+                    {
+                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 13; break;
+                        case VPSPuissanceEnum.Puissance_elevee: nrets = 14; break;
+                        case VPSPuissanceEnum.puissance_standart: nrets = 15; break;
+                        case VPSPuissanceEnum.puissance_mini: nrets = 16; break;
+                    }
+                    break;
+
+            }
+            return nrets;
+        }
+
+
+
+        /// <summary>
+        /// méthode de vérification de la connexion au test internet via des http
+        /// </summary>
+        /// <returns>vrai si connecté</returns>
+        public bool CheckForInternetConnection()
+        {
+
+            if (m_ConnexionHelper == null) m_ConnexionHelper = new ConnexionHelper();
+            return m_ConnexionHelper.CheckForInternetConnection();
+        }
+
+
+        /// <summary>
+        /// fonction de test d'existance d'un hote par un ping avec 5 essais
+        /// </summary>
+        public bool TestHostConnectionByPing(string _HostUrl)
+        {
+            try
+            {
+                Ping p = new Ping();
+                _HostUrl = _HostUrl.Trim();
+                PingReply reply;
+
+                for (int i = 1; i <= 5; i++)
+                {
+                    reply = p.Send(_HostUrl, 1500);
+                    if (reply.Status == IPStatus.Success) return true;
+                }
+                return false;
+            }
+            catch (Exception )
+            {
+                return false;
+            }
+        }
+
+
+
+        /// <summary>
+        /// fonction de test d'existance reelle reelle (ie d'une bonne adresse user et password) d'une base de donné
+        /// </summary>
+        /// <param name="_connstring">chaine de connection</param>
+        public bool TestOuvertureReelleBddConnection(string _connstring)
+        {
+            try
+            {
+                MySqlConnection connection = new MySqlConnection(_connstring);
+                connection.Open();
+                if (connection.State == System.Data.ConnectionState.Open)
+                {
+                    connection.Close();
+                    return true;
+                }
+                else return false;
+            }
+            catch (MySqlException)
+            {
+                return false;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+            finally
+            {
+
+            }
+        }
+
+
+
+        /// <summary>
+        /// test si au moins un serveur master writable est toujours accessible
+        /// </summary>
+        public bool TestConnectionMasterHostToujoursOK()
+        {
+            try
+            {
+                if (svcInstaller.TestSiAuMoinsUnMasterHostWrittableEstAccessible())
+                {
+                    return true;
+                }
+                else return false;
+            }
+            catch (MySqlException)
+            {
+                return false;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+
+        }
+
+
+
+
+
+
+
+        /// <summary>
+        /// fonction d'ouverture d'un http moyennant une durée timeout auto annulable
+        /// </summary>
+        public bool OuvreConnectionAvecTimoutSecurity(HttpWebRequest _request, string _ipHost, int _dureeTimeOut)
+        {
+            try
+            {
+                _request = (HttpWebRequest)WebRequest.Create("http://" + _ipHost);
+                _request.Timeout = _dureeTimeOut;
+                HttpWebResponse response = null;
+                response = (HttpWebResponse)_request.GetResponse();
+                return true;
+            }
+            catch (System.TimeoutException ex)
+            {
+                throw ex;
+            }
+
+        }
+
+
+
+
+    }
+}

@@ -1,0 +1,50 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CboAgence
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl remplace la méthode Dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.cbo = New System.Windows.Forms.ComboBox()
+        Me.SuspendLayout()
+        '
+        'cbo
+        '
+        Me.cbo.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cbo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbo.FormattingEnabled = True
+        Me.cbo.Location = New System.Drawing.Point(0, 0)
+        Me.cbo.Name = "cbo"
+        Me.cbo.Size = New System.Drawing.Size(227, 21)
+        Me.cbo.TabIndex = 0
+        '
+        'CboAgence
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.cbo)
+        Me.Name = "CboAgence"
+        Me.Size = New System.Drawing.Size(227, 23)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Public WithEvents cbo As System.Windows.Forms.ComboBox
+
+End Class

@@ -1,0 +1,5 @@
+Imports System.Resources
+
+Partial Public Class CboRapportTypeWpf
+    Inherits System.Windows.Controls.UserControl
+End Class

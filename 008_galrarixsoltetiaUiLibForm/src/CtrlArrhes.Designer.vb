@@ -1,0 +1,188 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CtrlArrhes
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl remplace la méthode Dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents ChkArrhes As System.Windows.Forms.CheckBox
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.lblIdArrhes = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.txtRemarque = New System.Windows.Forms.TextBox()
+        Me.ChkArrhes = New System.Windows.Forms.CheckBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.txtMontant = New System.Windows.Forms.TextBox()
+        Me.txtIdArrhes = New System.Windows.Forms.TextBox()
+        Me.CboTypeArrhes1 = New galrarix.soltetia.UiLibForm.CboTypeCaution()
+        Me.CtrlDateTimePiker1 = New galrarix.soltetia.UiLibForm.CtrlDateTimePiker()
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'ErrorProvider1
+        '
+        Me.ErrorProvider1.ContainerControl = Me
+        '
+        'lblIdArrhes
+        '
+        Me.lblIdArrhes.AutoSize = True
+        Me.lblIdArrhes.Location = New System.Drawing.Point(14, 17)
+        Me.lblIdArrhes.Name = "lblIdArrhes"
+        Me.lblIdArrhes.Size = New System.Drawing.Size(48, 13)
+        Me.lblIdArrhes.TabIndex = 0
+        Me.lblIdArrhes.Text = "Id arrhes"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(14, 171)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(56, 13)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = "Remarque"
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(14, 49)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(46, 13)
+        Me.Label4.TabIndex = 3
+        Me.Label4.Text = "Montant"
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(14, 79)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(83, 13)
+        Me.Label5.TabIndex = 4
+        Me.Label5.Text = "Type versement"
+        '
+        'txtRemarque
+        '
+        Me.txtRemarque.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.txtRemarque.Location = New System.Drawing.Point(105, 168)
+        Me.txtRemarque.MaxLength = 4000
+        Me.txtRemarque.Multiline = True
+        Me.txtRemarque.Name = "txtRemarque"
+        Me.txtRemarque.Size = New System.Drawing.Size(225, 95)
+        Me.txtRemarque.TabIndex = 4
+        '
+        'ChkArrhes
+        '
+        Me.ChkArrhes.AutoSize = True
+        Me.ChkArrhes.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ChkArrhes.Location = New System.Drawing.Point(14, 110)
+        Me.ChkArrhes.Name = "ChkArrhes"
+        Me.ChkArrhes.Size = New System.Drawing.Size(104, 17)
+        Me.ChkArrhes.TabIndex = 2
+        Me.ChkArrhes.Text = "Arrhes rendue    "
+        Me.ChkArrhes.UseVisualStyleBackColor = True
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(14, 140)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(60, 13)
+        Me.Label3.TabIndex = 9
+        Me.Label3.Text = "Date rendu"
+        '
+        'txtMontant
+        '
+        Me.txtMontant.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtMontant.Location = New System.Drawing.Point(105, 45)
+        Me.txtMontant.MaxLength = 10
+        Me.txtMontant.Name = "txtMontant"
+        Me.txtMontant.Size = New System.Drawing.Size(94, 20)
+        Me.txtMontant.TabIndex = 0
+        '
+        'txtIdArrhes
+        '
+        Me.txtIdArrhes.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtIdArrhes.Location = New System.Drawing.Point(105, 14)
+        Me.txtIdArrhes.Name = "txtIdArrhes"
+        Me.txtIdArrhes.Size = New System.Drawing.Size(94, 20)
+        Me.txtIdArrhes.TabIndex = 11
+        '
+        'CboTypeArrhes1
+        '
+        Me.CboTypeArrhes1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CboTypeArrhes1.Location = New System.Drawing.Point(105, 75)
+        Me.CboTypeArrhes1.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
+        Me.CboTypeArrhes1.Name = "CboTypeArrhes1"
+        Me.CboTypeArrhes1.ShowElementAucun = True
+        Me.CboTypeArrhes1.Size = New System.Drawing.Size(225, 23)
+        Me.CboTypeArrhes1.TabIndex = 1
+        '
+        'CtrlDateTimePiker1
+        '
+        Me.CtrlDateTimePiker1.DTP_DateWidth = 0
+        Me.CtrlDateTimePiker1.DTP_TimeWidth = 0
+        Me.CtrlDateTimePiker1.Location = New System.Drawing.Point(105, 135)
+        Me.CtrlDateTimePiker1.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
+        Me.CtrlDateTimePiker1.ModeDateSeule = False
+        Me.CtrlDateTimePiker1.ModeHeureSeul = False
+        Me.CtrlDateTimePiker1.Name = "CtrlDateTimePiker1"
+        Me.CtrlDateTimePiker1.ShowUpDownDate = False
+        Me.CtrlDateTimePiker1.ShowUpDownTime = True
+        Me.CtrlDateTimePiker1.Size = New System.Drawing.Size(237, 22)
+        Me.CtrlDateTimePiker1.TabIndex = 3
+        Me.CtrlDateTimePiker1.TypeFormatDate = Nothing
+        Me.CtrlDateTimePiker1.TypeFormatTime = Nothing
+        '
+        'CtrlArrhes
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.CtrlDateTimePiker1)
+        Me.Controls.Add(Me.txtIdArrhes)
+        Me.Controls.Add(Me.txtMontant)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.ChkArrhes)
+        Me.Controls.Add(Me.txtRemarque)
+        Me.Controls.Add(Me.CboTypeArrhes1)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.lblIdArrhes)
+        Me.Name = "CtrlArrhes"
+        Me.Size = New System.Drawing.Size(352, 274)
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents txtRemarque As System.Windows.Forms.TextBox
+    Friend WithEvents CboTypeArrhes1 As CboTypeCaution
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents lblIdArrhes As System.Windows.Forms.Label
+    Public WithEvents txtIdArrhes As System.Windows.Forms.TextBox
+    Friend WithEvents txtMontant As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents CtrlDateTimePiker1 As CtrlDateTimePiker
+End Class

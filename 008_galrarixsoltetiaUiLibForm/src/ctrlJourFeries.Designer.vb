@@ -1,0 +1,122 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CtrlJourFeries
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim dataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim dataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.btnSupprimer = New System.Windows.Forms.Button()
+        Me.btnModifier = New System.Windows.Forms.Button()
+        Me.btnAjouter = New System.Windows.Forms.Button()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'DataGridView1
+        '
+        Me.DataGridView1.AllowUserToAddRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.AllowUserToOrderColumns = True
+        Me.DataGridView1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        dataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        dataGridViewCellStyle1.BackColor = System.Drawing.Color.DarkOrange
+        dataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        dataGridViewCellStyle1.ForeColor = System.Drawing.SystemColors.WindowText
+        dataGridViewCellStyle1.SelectionBackColor = System.Drawing.SystemColors.GradientActiveCaption
+        dataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        dataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridView1.ColumnHeadersDefaultCellStyle = dataGridViewCellStyle1
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        dataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        dataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
+        dataGridViewCellStyle2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        dataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText
+        dataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.GreenYellow
+        dataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Maroon
+        dataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView1.DefaultCellStyle = dataGridViewCellStyle2
+        Me.DataGridView1.Location = New System.Drawing.Point(20, 12)
+        Me.DataGridView1.Name = "DataGridView1"
+        Me.DataGridView1.ReadOnly = True
+        Me.DataGridView1.RowHeadersVisible = False
+        Me.DataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DataGridView1.Size = New System.Drawing.Size(445, 296)
+        Me.DataGridView1.TabIndex = 0
+        '
+        'btnSupprimer
+        '
+        Me.btnSupprimer.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSupprimer.Image = My.Resources.Resources.cancel_16
+        Me.btnSupprimer.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnSupprimer.Location = New System.Drawing.Point(473, 84)
+        Me.btnSupprimer.Name = "btnSupprimer"
+        Me.btnSupprimer.Size = New System.Drawing.Size(101, 23)
+        Me.btnSupprimer.TabIndex = 3
+        Me.btnSupprimer.Text = "Supprimer"
+        Me.btnSupprimer.UseVisualStyleBackColor = True
+        '
+        'btnModifier
+        '
+        Me.btnModifier.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnModifier.Image = My.Resources.Resources.iconCrayon_16
+        Me.btnModifier.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnModifier.Location = New System.Drawing.Point(473, 55)
+        Me.btnModifier.Name = "btnModifier"
+        Me.btnModifier.Size = New System.Drawing.Size(101, 23)
+        Me.btnModifier.TabIndex = 2
+        Me.btnModifier.Text = "Modifier"
+        Me.btnModifier.UseVisualStyleBackColor = True
+        '
+        'btnAjouter
+        '
+        Me.btnAjouter.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAjouter.Image = My.Resources.Resources.add_16
+        Me.btnAjouter.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnAjouter.Location = New System.Drawing.Point(471, 26)
+        Me.btnAjouter.Name = "btnAjouter"
+        Me.btnAjouter.Size = New System.Drawing.Size(103, 23)
+        Me.btnAjouter.TabIndex = 1
+        Me.btnAjouter.Text = "Ajouter"
+        Me.btnAjouter.UseVisualStyleBackColor = True
+        '
+        'CtrlJourFeries
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.btnSupprimer)
+        Me.Controls.Add(Me.btnModifier)
+        Me.Controls.Add(Me.btnAjouter)
+        Me.Controls.Add(Me.DataGridView1)
+        Me.Name = "CtrlJourFeries"
+        Me.Size = New System.Drawing.Size(577, 324)
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents btnAjouter As System.Windows.Forms.Button
+    Friend WithEvents btnModifier As System.Windows.Forms.Button
+    Friend WithEvents btnSupprimer As System.Windows.Forms.Button
+
+End Class
