@@ -24,14 +24,14 @@ using System.Net.Security;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
-using Microsoft.Reporting.WebDesign;
-using Microsoft.Reporting.WinForms;
 
 using PdfSharp;
 using PdfSharp.Drawing;
 using PdfSharp.Pdf;
 
 using galrarix.soltetia.CoreStd;
+namespace galrarix.soltetia.CoreStd
+{
 /// <summary>
 /// Earnest-money record. DateRenduArrhes defaults to DateTime.MinValue until set, so check
 /// ArrhesRendu before reading the date.
@@ -127,8 +127,6 @@ public class Arrhes
 		}
 } // END Class Arrhes
 
-namespace galrarix.soltetia.CoreStd
-{
 /// <summary>
 /// List of Arrhes records; keeps List behaviour and adds only a lookup by id.
 /// </summary>

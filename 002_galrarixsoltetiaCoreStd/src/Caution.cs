@@ -24,8 +24,6 @@ using System.Net.Security;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
-using Microsoft.Reporting.WebDesign;
-using Microsoft.Reporting.WinForms;
 
 using PdfSharp;
 using PdfSharp.Drawing;

@@ -23,8 +23,6 @@ using System.Net.Security;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
-using Microsoft.Reporting.WebDesign;
-using Microsoft.Reporting.WinForms;
 
 using PdfSharp;
 using PdfSharp.Drawing;

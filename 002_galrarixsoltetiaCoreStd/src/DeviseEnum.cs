@@ -6,21 +6,21 @@ namespace galrarix.soltetia.CoreStd
     /// </summary>
     public enum DeviseEnum: short
     {
-        euro = 1,
-        franc_suisse = 2,
-        franc_pacific_cfp = 3,
-        franc_pacific_xpf = 4,
-        dinar_tunisien = 5,
-        livre_turque = 6,
-        couronne_suedoise = 7,
-        couronne_novegienne = 8,
-        dirham_marocain = 9,
-        maldive_rufiyaa = 10,
-        roupie_ile_maurice = 11,
-        gourde_haitienne = 12,
-        dollar_canada = 13,
-        dollar_usa = 14,
-        franc_cfa = 15,
-        franc = 16
+        Euro = 1,
+        CHF = 2,
+        CFP = 3,
+        XPS = 4,
+        TND = 5,
+        TRY = 6,
+        SEK = 7,
+        NOK = 8,
+        MAD = 9,
+        MVR = 10,
+        MUR = 11,
+        HTG = 12,
+        CAD = 13,
+        USD = 14,
+        CFA = 15,
+        FRANC = 16
     }
 }

@@ -1,7 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using galrarix.soltetia.DbStd;
 using Newtonsoft.Json;
-using galrarix.soltetia.LoggerLib;
 using System.Diagnostics;
 
 namespace galrarix.soltetia.CoreStd {

@@ -1,9 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using galrarix.soltetia.DbStd;
 using Newtonsoft.Json;
-using galrarix.soltetia.LoggerLib;
 
 namespace galrarix.soltetia.CoreStd {
     public class LienItemAccessoireChantierEventList : List<LienItemAccessoireChantierEvent> {

@@ -183,7 +183,7 @@ namespace galrarix.soltetia.CoreStd
 			m_HeureFinLoc = new DateTime(DateTime.Now.Date.Year, DateTime.Now.Date.Month, DateTime.Now.Date.Day, 18, 0, 0);
 			// The sorting mode is kept as a short, so the enum value is cast on the way in and
 			// must be cast back when read.
-			m_ModeClassementItem = (short)ParametrageGeneral.ModeClassementItemEnum.ParDefaut;
+			m_ModeClassementItem = (short)ModeClassementItemEnum.ParOrdreAffichageClassique;
 		}
 		#endregion
     

@@ -7,23 +7,23 @@ namespace galrarix.soltetia.CoreStd
     public enum RechercheResultTypeEnum : short
     {
         //item
-        item=10,
-        item_2018 = 11,
-        item_matTP = 12,
-        item_generic = 13,
-        item_bienimmo = 14,
-        item_personne = 15,
+        Item=10,
+        ItemForm = 11,
+        Materiel = 12,
+        ItemGenerique = 13,
+        BienImmobilier = 14,
+        Personne = 15,
         //evt
-        evt=2,
-        evt_loc=21,
-        evt_livr=22,
-        evt_alarme = 23,
+        Evenement=2,
+        Location=21,
+        Livraison=22,
+        Panne = 23,
         //client
-        client=30,
+        Client=30,
         //facturation
-        facturation_facture=40,
-        facturation_acompte = 41,
-        facturation_avoir=42,
-        facturation_article=43
+        Facture=40,
+        FactureAcompte = 41,
+        FactureAvoir=42,
+        ArticleComtable=43
     }
 }

@@ -74,7 +74,7 @@ namespace galrarix.soltetia.DataStd
             finally
             {
                 // The connection is closed whether the read succeeded or threw.
-                conn = ConnectManager.FermeConnection(conn);
+                ConnectManager.FermeConnection(conn);
             }
             return bc;
         }
@@ -140,7 +140,7 @@ namespace galrarix.soltetia.DataStd
                 }
                 finally
                 {
-                    conn = ConnectManager.FermeConnection(conn);
+                    ConnectManager.FermeConnection(conn);
                 }
             }
             return bc;
@@ -215,7 +215,7 @@ namespace galrarix.soltetia.DataStd
             }
             finally
             {
-                conn = ConnectManager.FermeConnection(conn);
+                ConnectManager.FermeConnection(conn);
             }
         }
 

@@ -211,20 +211,20 @@ namespace galrarix.soltetia.DataStd
                         // value.
                         switch (rechResult.Item.IdItemGroup)
                         {
-                            case Constants.ID_ITEM_GROUP_VEHICULE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemVehicule;
+                            case (short)ItemGroupTypeEnum.MaterielTP:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Materiel;
                                 break;
-                            case Constants.ID_ITEM_GROUP_CONSOMMABLE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemConsommable;
+                            case (short)ItemGroupTypeEnum.Generic:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.ItemGenerique;
                                 break;
-                            case Constants.ID_ITEM_GROUP_MOBILIER:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemMobilier;
+                            case (short)ItemGroupTypeEnum.BienImmobilier:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.BienImmobilier;
                                 break;
-                            case Constants.ID_ITEM_GROUP_TECH:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemTech;
+                            case (short)ItemGroupTypeEnum.Personne:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Personne;
                                 break;
-                            case Constants.ID_ITEM_GROUP_SITE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemSite;
+                            case (short)ItemGroupTypeEnum.Item2018:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.ItemForm;
                                 break;
                         }
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
@@ -293,20 +293,20 @@ namespace galrarix.soltetia.DataStd
 
                         switch (rechResult.Item.IdItemGroup)
                         {
-                            case Constants.ID_ITEM_GROUP_VEHICULE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemVehicule;
+                            case (short)ItemGroupTypeEnum.MaterielTP:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Materiel;
                                 break;
-                            case Constants.ID_ITEM_GROUP_CONSOMMABLE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemConsommable;
+                            case (short)ItemGroupTypeEnum.Generic:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.ItemGenerique;
                                 break;
-                            case Constants.ID_ITEM_GROUP_MOBILIER:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemMobilier;
+                            case (short)ItemGroupTypeEnum.BienImmobilier:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.BienImmobilier;
                                 break;
-                            case Constants.ID_ITEM_GROUP_TECH:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemTech;
+                            case (short)ItemGroupTypeEnum.Personne:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Personne;
                                 break;
-                            case Constants.ID_ITEM_GROUP_SITE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheItemSite;
+                            case (short)ItemGroupTypeEnum.Item2018:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.ItemForm;
                                 break;
                         }
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
@@ -411,7 +411,7 @@ namespace galrarix.soltetia.DataStd
                 // The event type condition is inlined as a number from a constant, not a
                 // parameter, so only rental events are returned by the id search.
                 ConnectManager.WHERE_OR_Condition(sqlRequeteEvenement,
-                    "( `ID_EVT` = @ID_EVT AND `ID_TYPE_EVT` = " + Constants.EVT_TYPE_LOCATION.ToString() + ")");
+                    "( `ID_EVT` = @ID_EVT AND `ID_TYPE_EVT` = " + ((short)EvenementTypeEnum.Location).ToString() + ")");
             }
             //-------------------------------------------
             if (_filtre.HasRestrictionByMotCle())
@@ -420,7 +420,7 @@ namespace galrarix.soltetia.DataStd
                 // by OR; without it a keyword would also match maintenance and technical events.
                 string tempStr = " (( ";
                 tempStr += "  UPPER(`LIBELLE`) Like UPPER(CONCAT('%', @MOT_CLE, '%')) ";
-                tempStr += " ) AND `ID_TYPE_EVT` = " + Constants.EVT_TYPE_LOCATION.ToString() + ")";
+                tempStr += " ) AND `ID_TYPE_EVT` = " + ((short)EvenementTypeEnum.Location).ToString() + ")";
                 ConnectManager.WHERE_OR_Condition(sqlRequeteEvenement, tempStr);
             }
             //-------------------------------------------
@@ -484,14 +484,14 @@ namespace galrarix.soltetia.DataStd
                         //3- Evenements "Technique"	    
                         switch (rechResult.Evt.IdTypeEvenement)
                         {
-                            case Constants.EVT_TYPE_LOCATION:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementLocation;
+                            case (short)EvenementTypeEnum.Location:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Location;
                                 break;
-                            case Constants.EVT_TYPE_MAINTENANCE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementMaintenance;
+                            case (short)EvenementTypeEnum.Livraison:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Livraison;
                                 break;
-                            case Constants.EVT_TYPE_TECH:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementTechnic;
+                            case (short)EvenementTypeEnum.Alarme:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Panne;
                                 break;
                         }
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
@@ -579,14 +579,14 @@ namespace galrarix.soltetia.DataStd
                         //3- Evenements "Technique"	    
                         switch (rechResult.Evt.IdTypeEvenement)
                         {
-                            case Constants.EVT_TYPE_LOCATION:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementLocation;
+                            case (short)EvenementTypeEnum.Location:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Location;
                                 break;
-                            case Constants.EVT_TYPE_MAINTENANCE:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementMaintenance;
+                            case (short)EvenementTypeEnum.Livraison:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Livraison;
                                 break;
-                            case Constants.EVT_TYPE_TECH:
-                                rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheEvenementTechnic;
+                            case (short)EvenementTypeEnum.Alarme:
+                                rechResult.TypeResult = (short)RechercheResultTypeEnum.Panne;
                                 break;
                         }
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
@@ -767,7 +767,7 @@ namespace galrarix.soltetia.DataStd
 
                         // Every client row gets the same result type; the client type column does
                         // not change the label.
-                        rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheClient;
+                        rechResult.TypeResult = (short)RechercheResultTypeEnum.Client;
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
 
                         string tempStr = string.Empty;
@@ -842,7 +842,7 @@ namespace galrarix.soltetia.DataStd
                         rechResult.Item = null;
                         rechResult.Evt = null;
 
-                        rechResult.TypeResult = RechercheResultTypeEnum.TypeEnum_RechercheClient;
+                        rechResult.TypeResult = (short)RechercheResultTypeEnum.Client;
                         rechResult.StrTypeResult = RechercheResultTypeEnumTools.GetLibelle(rechResult.TypeResult);
 
                         string tempStr = string.Empty;

@@ -1,7 +1,7 @@
 using System;
 using System.Diagnostics;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Alarm tied to an event by IdEvt; it inherits all event fields and adds its own key, trigger

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Marked serializable so the list can go through binary serialization; every Chantier it holds

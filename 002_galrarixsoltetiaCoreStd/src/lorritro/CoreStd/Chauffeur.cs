@@ -1,6 +1,6 @@
 using System;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Driver with an id and a display label.

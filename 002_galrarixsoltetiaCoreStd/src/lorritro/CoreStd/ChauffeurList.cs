@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     public class ChauffeurList : System.Collections.Generic.List<Chauffeur>
     {

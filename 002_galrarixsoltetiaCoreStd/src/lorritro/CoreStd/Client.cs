@@ -3,7 +3,7 @@ using System.Diagnostics;
 using System.Net.Mail;
 using Newtonsoft.Json;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Customer record; the address object is created up front, so Adresse is not null unless a

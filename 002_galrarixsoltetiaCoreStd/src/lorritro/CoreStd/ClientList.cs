@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     public class ClientList : System.Collections.Generic.List<Client>
     {

@@ -2,7 +2,7 @@ using System;
 using System.Diagnostics;
 
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Customer type as a pair of id and label, built by ClientTypeEnumTools for lists and combos.

@@ -1,6 +1,6 @@
 using System;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Static helpers that map ClientTypeEnum values to labels and to ClientType objects; the

@@ -1,6 +1,6 @@
 using System.Diagnostics;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Connection settings kept as separate strings, port included, to build a connection string

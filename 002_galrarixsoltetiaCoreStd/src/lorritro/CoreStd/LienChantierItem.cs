@@ -1,6 +1,6 @@
 using System.Diagnostics;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     /// <summary>
     /// Link row tying one item to one worksite, each side held by id only.

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-namespace lorritro.CoreStd
+namespace galrarix.soltetia.CoreStd
 {
     public class LienChantierItemList : System.Collections.Generic.List<LienChantierItem>
     {

@@ -1,0 +1,58 @@
+using System.Collections.Generic;
+using System.Linq;
+using galrarix.soltetia.CoreStd;
+using galrarix.soltetia.DataStd;
+using Xunit;
+
+namespace galrarix.soltetia.Tests
+{
+    public class CoreStdRulesTests
+    {
+        [Fact]
+        public void DeviseLabelsFollowTheStoredCodes()
+        {
+            Assert.Equal("Francs Suisse", DeviseEnumTools.GetLibelle((short)DeviseEnum.CHF));
+            Assert.Equal("Francs XPF", DeviseEnumTools.GetLibelle(4));
+            Assert.Equal("Euros", DeviseEnumTools.GetLibelle(99));
+            var ids = DeviseEnumTools.GetDevises().Select(d => d.IdDevise).ToList();
+            Assert.Equal(16, ids.Distinct().Count());
+        }
+
+        [Fact]
+        public void SearchResultTypesHaveALabelEach()
+        {
+            Assert.Equal("Alarme", RechercheResultTypeEnumTools.GetLibelle((short)RechercheResultTypeEnum.Panne));
+            Assert.Equal("", RechercheResultTypeEnumTools.GetLibelle(1));
+            Assert.Equal(RechercheResultTypeEnum.Client, RechercheResultTypeEnumTools.GetValue(30));
+            Assert.DoesNotContain(RechercheResultTypeEnumTools.GetRechercheResultTypes(), t => t.Libelle == "");
+        }
+
+        [Fact]
+        public void CryptoToolsRoundTripsAndReportsBadInput()
+        {
+            var crypto = new CryptoTools();
+            string hidden = crypto.EncryptString("server=127.0.0.1;port=3306");
+            Assert.NotEqual("server=127.0.0.1;port=3306", hidden);
+            Assert.Equal("server=127.0.0.1;port=3306", crypto.decryptString(hidden));
+            Assert.NotEqual("", crypto.decryptString("not base64 !"));
+        }
+
+        [Fact]
+        public void ConnectionStringHostIsTakenFromTheServerPart()
+        {
+            Assert.Equal("db01", ConnectManager.ExtraitHostUrl("database=x;server=db01;port=3306"));
+            Assert.Equal("", ConnectManager.ExtraitHostUrl("Server=db01;port=3306"));
+            Assert.Equal("", ConnectManager.ExtraitHostUrl(null));
+        }
+
+        [Fact]
+        public void IdListsRoundTripThroughTheirCsvColumn()
+        {
+            var ids = new List<int>();
+            ConnectManager.RempliListIntFromString("3,7,9", ids);
+            Assert.Equal(new[] { 3, 7, 9 }, ids);
+            Assert.Equal("3,7,9", ConnectManager.ConvertiListIntToString(ids));
+            Assert.Throws<System.FormatException>(() => ConnectManager.RempliListIntFromString("3,,9", new List<int>()));
+        }
+    }
+}
