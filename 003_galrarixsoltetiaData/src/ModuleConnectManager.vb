@@ -256,13 +256,13 @@ Public Class ModuleConnectManager
         ' Only one of the four adapter commands is set. An enum value not listed here leaves all
         ' four empty.
         Select Case _type
-            Case CoreStd.EnumTypeCommand.INSERT_CMD
+            Case CoreStd.EnumTypeCommand.insertCommand
                 adaptphone.InsertCommand = _cmd
-            Case CoreStd.EnumTypeCommand.SELECT_CMD
+            Case CoreStd.EnumTypeCommand.selectCommand
                 adaptphone.SelectCommand = _cmd
-            Case CoreStd.EnumTypeCommand.UPDATE_CMD
+            Case CoreStd.EnumTypeCommand.updateCommand
                 adaptphone.UpdateCommand = _cmd
-            Case CoreStd.EnumTypeCommand.DELETE_CMD
+            Case CoreStd.EnumTypeCommand.deleteCommand
                 adaptphone.DeleteCommand = _cmd
         End Select
         ' The builder registers with the adapter. At Update time it can generate the missing

@@ -1,8 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 
-Namespace Global.lorritro.Data
 ''' <summary>
 ''' Data access for the `client` table and its joined `adresse` row. All members are Shared, so the
 ''' connection, command and reader fields are reassigned on every call. Each public method opens its
@@ -832,4 +830,3 @@ Public Class ClientData
 #End Region
 
 End Class
-End Namespace

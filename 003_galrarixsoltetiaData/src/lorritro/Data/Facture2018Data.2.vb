@@ -1,8 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 
-Namespace Global.lorritro.Data
 Partial Public Class Facture2018Data
 
 #Region "Métier : Ecritures comptables"
@@ -772,4 +770,3 @@ Partial Public Class Facture2018Data
 #End Region
 
 End Class
-End Namespace

@@ -2,10 +2,8 @@ Imports galrarix.soltetia.Data
 Imports System.Data
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 Imports System.Text
 
-Namespace Global.lorritro.Data
 Partial Public Class Facture2018Data
 
 #Region "Request Exercice comptable"
@@ -385,4 +383,3 @@ Partial Public Class Facture2018Data
 
 
 End Class
-End Namespace

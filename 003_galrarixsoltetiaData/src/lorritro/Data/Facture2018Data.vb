@@ -1,7 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
 
-Namespace Global.lorritro.Data
 Partial Public Class Facture2018Data
 
     ''' <summary>
@@ -28,15 +27,11 @@ Partial Public Class Facture2018Data
     ''' Every method reassigns these shared fields. A value held here is good only until the next
     ''' call into this class.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 
@@ -665,4 +660,3 @@ Partial Public Class Facture2018Data
 
 End Class
 
-End Namespace

@@ -1,8 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 
-Namespace Global.lorritro.Data
 ''' <summary>
 ''' Reads and writes the rows of lien_item_accessoire_evt, each tying an item or accessory and its
 ''' rented quantity to an event, travel stage or work site. Every lookup returns rows ordered by
@@ -603,4 +601,3 @@ Public Class LienItemAccessoireEventData
 #End Region
 
 End Class
-End Namespace

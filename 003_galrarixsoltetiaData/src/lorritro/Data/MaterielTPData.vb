@@ -1,8 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 
-Namespace Global.lorritro.Data
 Partial Public Class MaterielTPData
 
     '----------------------------------------------------------------------------------------------------
@@ -18,8 +16,6 @@ Partial Public Class MaterielTPData
     '----------------------------------------------------------------------------------------------------
     Private Shared InfoConn As New InfoConnection
     Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -28,7 +24,6 @@ Partial Public Class MaterielTPData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     '----------------------------------------------------------------------------------------------------
@@ -42,7 +37,7 @@ Partial Public Class MaterielTPData
         Sql += " INNER JOIN " & m_NomTable3 & " ON `tarif_base_item`.`ID_ITEM` = `mat_tp`.`ID_ITEM` "
         ' The group filter sits in the join condition; with inner joins this acts like a WHERE
         ' clause, so only items of the MaterielTP group are returned.
-        Sql += " AND `item`.`ID_GROUP` = " & CoreStd.Enumerations.GroupEcriture.MaterielTP
+        Sql += " AND `item`.`ID_GROUP` = " & CoreStd.ItemGroupTypeEnum.MaterielTP
         ' The list is built in the items' display order.
         Sql += " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
 
@@ -79,7 +74,7 @@ Partial Public Class MaterielTPData
         Sql = "SELECT * FROM " & m_NomTable1
         Sql += " INNER JOIN " & m_NomTable2 & " ON `item`.`ID_ITEM` = `mat_tp`.`ID_ITEM` "
         Sql += " INNER JOIN " & m_NomTable3 & " ON `tarif_base_item`.`ID_ITEM` = `mat_tp`.`ID_ITEM` "
-        Sql += " AND `item`.`ID_GROUP` = " & CoreStd.Enumerations.GroupEcriture.MaterielTP
+        Sql += " AND `item`.`ID_GROUP` = " & CoreStd.ItemGroupTypeEnum.MaterielTP
         ' An item with this ID that is not in the MaterielTP group matches no row either.
         Sql += " AND `item`.`ID_ITEM` = " & _idItem
 
@@ -104,4 +99,3 @@ Partial Public Class MaterielTPData
 
 
 End Class
-End Namespace

@@ -1,8 +1,6 @@
 Imports galrarix.soltetia.Data
 Imports MySql.Data.MySqlClient
-Imports lorritro.CoreStd
 
-Namespace Global.lorritro.Data
 Public Class SousCategorieAnnonceData
 
     Public Shared Function DefinitConnectionStringWWW_Annonce_Principal(_connectionStringWWW As String, _hostBddWWW As String, _estWritable As Boolean) As Boolean
@@ -278,4 +276,3 @@ Public Class SousCategorieAnnonceData
     End Function
 
 End Class
-End Namespace
