@@ -276,7 +276,7 @@ namespace galrarix.soltetia.ServiceStd
 								break;
 							case (int)EvenementTypeEnum.Livraison:
 								break;
-							case (int)EvenementTypeEnum.Logistique:
+							case (int)EvenementTypeEnum.Alarme:
 								break;
 						}
 					}

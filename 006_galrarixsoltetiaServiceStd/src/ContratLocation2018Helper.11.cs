@@ -1,5 +1,4 @@
 using galrarix.soltetia.CoreStd;
-using galrarix.soltetia.DataStd.StGen;
 using System;
 
 namespace galrarix.soltetia.ServiceStd

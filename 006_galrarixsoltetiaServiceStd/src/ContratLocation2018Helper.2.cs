@@ -23,7 +23,7 @@ namespace galrarix.soltetia.ServiceStd
                 {
                     // Only contracts in standard mode produce free-priced lines; the automatic
                     // modes are handled by CreateLignesElementsLouer.
-                    if (contrat.Tarification_2018 != null && contrat.Tarification_2018.ModeTarification == (short)enumModeTarification2018.TarificationStandard)
+                    if (contrat.Tarification_2018 != null && contrat.Tarification_2018.ModeTarification == (short)Tarification2018ModeEnum.TarificationLibre)
                     {
                         if (contrat.Tarification_2018.TarificationLignes != null &&
                             contrat.Tarification_2018.TarificationLignes.Count > 0)
@@ -209,7 +209,7 @@ namespace galrarix.soltetia.ServiceStd
             LigneRapport ligneTitre = new LigneRapport();
             // The title is an article-type line with every amount at 0 so it adds nothing to the
             // totals.
-            ligneTitre.TypeLigneRapport = (short)ReferentielEvt.enumTypeLigneRapport.Article;
+            ligneTitre.TypeLigneRapport = (short)LigneGrilleTypeEnum.TitreBlocElementLouer;
             // A leading line break separates the title from the lines printed before it.
             ligneTitre.libelleLigne = Environment.NewLine + _titre;
             ligneTitre.Quantite = 0;
@@ -232,7 +232,7 @@ namespace galrarix.soltetia.ServiceStd
 
             // si ce n'est pas une tarification libre
             if (_contrat.Tarification_2018 != null && _MasterContrat.IdTarificationMaitre == 0 &&
-                _contrat.Tarification_2018.ModeTarification != (short)enumModeTarification2018.TarificationStandard
+                _contrat.Tarification_2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre
                 && _contrat.Tarification_2018.TarificationLocationAuto != null && _contrat.Tarification_2018.IdTarificationAuto_Loc > 0
                 && _contrat.Tarification_2018.TarificationLocationAuto.TypeTotal > 0)
             {
@@ -308,7 +308,7 @@ namespace galrarix.soltetia.ServiceStd
                         {
                             // Long-term rent lines differ only in whether the first rent or the
                             // following rents are billed.
-                            if (_options.LLD_TypeLoyerFacturer == (short)TarificationLocationLLDByEventHelper.enumTypeLoyerFacturer.Loy1er)
+                            if (_options.LLD_TypeLoyerFacturer == (short)EnumTypeTotalTarification.LLD_1erLoyer)
                             {
                                 foreach (Item it in _contrat.ListItemLouer)
                                 {
@@ -333,7 +333,7 @@ namespace galrarix.soltetia.ServiceStd
                                 // Any value other than the first rent is normalised to following
                                 // rents on the shared options object, so later contracts printed
                                 // with the same options also see following rents.
-                                _options.LLD_TypeLoyerFacturer = (short)TarificationLocationLLDByEventHelper.enumTypeLoyerFacturer.LoyersSuiv;
+                                _options.LLD_TypeLoyerFacturer = (short)EnumTypeTotalTarification.LLD_LoyerSuivant;
 
                                 foreach (Item it in _contrat.ListItemLouer)
                                 {
@@ -365,7 +365,7 @@ namespace galrarix.soltetia.ServiceStd
                 // because free-priced lines carry the amounts.
                 if (_MasterContrat.LocationMaster == null || (_MasterContrat.LocationMaster != null &&
                     _MasterContrat.LocationMaster.IdTarification2018Globale == 0 &&
-                    _contrat.Tarification_2018.ModeTarification != (short)enumModeTarification2018.TarificationStandard))
+                    _contrat.Tarification_2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre))
                 {
 
 
@@ -468,7 +468,7 @@ namespace galrarix.soltetia.ServiceStd
 
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
-            lge.TypeLigneGrille = (short)enumTypeLigneReferentiel.EvenementPrestation;
+            lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
             lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
@@ -596,7 +596,7 @@ namespace galrarix.soltetia.ServiceStd
 
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
-            lge.TypeLigneGrille = (short)enumTypeLigneReferentiel.EvenementPrestation; 
+            lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer; 
             lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
@@ -746,7 +746,7 @@ namespace galrarix.soltetia.ServiceStd
 
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
-            lge.TypeLigneGrille = (short)enumTypeLigneReferentiel.EvenementPrestation;
+            lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
             lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
@@ -824,9 +824,9 @@ namespace galrarix.soltetia.ServiceStd
                 qteUnMultipliationSiNecessaire = GetQtyTarifBaseSelonFrequence(_contrat, _options, _it);
             }
 
-            // Only a per-unit base frequency treats the item's card price as VAT-inclusive; every
-            // other frequency uses that price directly as HT.
-            if (_contrat.Tarification_2018.TarificationLocationAuto.FrequenceTarifBase == (short)enumFrequenceTarif2018.TarifBase_Unitaire)
+            // Only the day frequency at TTC rate treats the item's card price as VAT-inclusive;
+            // every other frequency uses that price directly as HT.
+            if (_contrat.Tarification_2018.TarificationLocationAuto.FrequenceTarifBase == (short)FrequenceTarificationEnum.Jour_TTC)
             {
                 isTarifBaseTTC = true;
             }
@@ -854,7 +854,7 @@ namespace galrarix.soltetia.ServiceStd
 
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
-            lge.TypeLigneGrille = (short)enumTypeLigneReferentiel.EvenementPrestation;
+            lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
             lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +

@@ -1,6 +1,4 @@
 using galrarix.soltetia.CoreStd;
-using galrarix.soltetia.DataStd.DataAccess;
-using galrarix.soltetia.DataStd.Dto;
 using galrarix.soltetia.ServiceStd;
 using System;
 
@@ -893,7 +891,7 @@ namespace galrarix.soltetia.ServiceStd
             // The month length comes from AppContext.NbJourMois, not from the calendar. For
             // example, 45 days with NbJourMois 30 gives 1.5 months. A zero NbJourMois makes the
             // double division infinite, and Convert.ToDecimal then throws OverflowException.
-            qtyMois = nbjourTotal / _contrat.AppContext.NbJourMois;
+            qtyMois = nbjourTotal / (double)_contrat.AppContext.NbJourMois;
             return Convert.ToDecimal(qtyMois);
         }
 
@@ -922,7 +920,7 @@ namespace galrarix.soltetia.ServiceStd
 
             // A quarter is three configured months. For example, 180 days with NbJourMois 30 gives
             // 6 months, which is 2 quarters.
-            doubleQty = nbjourTotal / _contrat.AppContext.NbJourMois;
+            doubleQty = nbjourTotal / (double)_contrat.AppContext.NbJourMois;
 
             return Convert.ToDecimal(doubleQty / 3);
         }

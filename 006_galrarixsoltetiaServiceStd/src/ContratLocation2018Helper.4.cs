@@ -608,7 +608,7 @@ namespace galrarix.soltetia.ServiceStd
         {
             switch (_contrat.Tarification_2018.TarificationLocationAuto.FrequenceTarifBase)
             {
-                case (byte)_enumConstFreqTarifBase.DemiJournee:
+                case (byte)FrequenceTarificationEnum.Demi_Heure:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -619,7 +619,7 @@ namespace galrarix.soltetia.ServiceStd
                             return _Item.TarifBaseItem.Tarif_DemiH_C;
                     }
                     break;
-                case (byte)_enumConstFreqTarifBase.HeureHt:
+                case (byte)FrequenceTarificationEnum.Heure:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -630,9 +630,8 @@ namespace galrarix.soltetia.ServiceStd
                             return _Item.TarifBaseItem.Tarif_1H_C;
                     }
                     break;
-                // The Jour frequency reads the DemiJ rate fields, and HeureTtc reads the 1J
-                // fields; this mapping is kept as it stands.
-                case (byte)_enumConstFreqTarifBase.Jour:
+                // Each frequency code reads the rate fields of its own duration.
+                case (byte)FrequenceTarificationEnum.Demi_Journee:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -644,7 +643,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.HeureTtc:
+                case (byte)FrequenceTarificationEnum.Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -656,7 +655,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.HeureTtc2:
+                case (byte)FrequenceTarificationEnum.Jour_TTC:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -668,7 +667,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTC2Jours:
+                case (byte)FrequenceTarificationEnum.Deux_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -680,7 +679,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTC3Jours:
+                case (byte)FrequenceTarificationEnum.Trois_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -692,7 +691,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTC4Jours:
+                case (byte)FrequenceTarificationEnum.Quatre_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -704,7 +703,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTC5Jours:
+                case (byte)FrequenceTarificationEnum.Cinq_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -716,7 +715,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTCWeekend:
+                case (byte)FrequenceTarificationEnum.Weekend:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -728,7 +727,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTCSemaine:
+                case (byte)FrequenceTarificationEnum.Semaine:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -740,7 +739,7 @@ namespace galrarix.soltetia.ServiceStd
                     }
                     break;
 
-                case (byte)_enumConstFreqTarifBase.TTCMois:
+                case (byte)FrequenceTarificationEnum.Mois:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -753,7 +752,7 @@ namespace galrarix.soltetia.ServiceStd
                     break;
 
 
-                case (byte)_enumConstFreqTarifBase.TTCTrimestre:
+                case (byte)FrequenceTarificationEnum.Trimestre:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:
@@ -768,7 +767,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 
 
-                case (byte)_enumConstFreqTarifBase.TTCAnnee:
+                case (byte)FrequenceTarificationEnum.Annee:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
                         case 1:

@@ -142,7 +142,7 @@ namespace galrarix.soltetia.ServiceStd
         private LigneRapport CreateLigneTitreLivraison(string _titre)
         {
             LigneRapport ligneRapport = new LigneRapport();
-            ligneRapport.TypeLigneRapport = (short)TypeLigneRapport.infolibre;
+            ligneRapport.TypeLigneRapport = (short)LigneGrilleTypeEnum.TitreBlocElementALivrer;
             ligneRapport.libelleLigne = Environment.NewLine + _titre ;
             ligneRapport.Quantite = 0;
             ligneRapport.PourcentageRemise = 0;
@@ -210,7 +210,7 @@ namespace galrarix.soltetia.ServiceStd
                 // DEPART
                 if (_etape.IdGeopointDepart > 0)
                 {
-                    GpDepart = m_svcTravel.GetGeopointById(_etape.IdGeopointDepart);
+                    GpDepart = m_svcTravel.GetGeopointById(_etape.IdGeopointDepart, null);
                     // A departure geopoint with id 1 is overwritten with the agency address, when
                     // that option is on. The result from GetGeopointById is modified in place.
                     if (GpDepart != null && GpDepart.IdGeoPoint == 1)
@@ -273,7 +273,7 @@ namespace galrarix.soltetia.ServiceStd
                 //ARRIVEE
                 if (_etape.IdGeopointArrivee > 0)
                 {
-                    GpArrivee = m_svcTravel.GetGeopointById(_etape.IdGeopointArrivee);
+                    GpArrivee = m_svcTravel.GetGeopointById(_etape.IdGeopointArrivee, null);
                     // The arrival point follows the same id 1 and id 2 substitution rules as the
                     // departure point.
                     if (GpArrivee != null && GpArrivee.IdGeoPoint == 1)
@@ -412,7 +412,7 @@ namespace galrarix.soltetia.ServiceStd
 
 
                 LigneGrille ligneGrille = new LigneGrille();
-                ligneGrille.TypeLigneGrille = (short)TypeLigneGrille.Traject;
+                ligneGrille.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLivrTravel_ElementLivrer;
                 ligneGrille.Libelle = strLibelleLigneForFacture;
                 // Quantity is 1 whenever a tariff applied and 0 otherwise. The cast to int is
                 // exact because only those two values are possible.
@@ -485,7 +485,7 @@ namespace galrarix.soltetia.ServiceStd
             string strLibelle = string.Empty;
             switch (_etape.IdTypeEtape)
             {
-                case (int)TypeEtape.Trajet_Aller:
+                case (int)TravelEtapeTypeEnum.TrajetAllerArriveeChezClient:
                     strLibelle = "** TRAJET : " + _etape.Libelle + Environment.NewLine;
                     strLibelle += Environment.NewLine + _strItemALivrerForContrat + Environment.NewLine + Environment.NewLine;
                     strLibelle += "Type : trajet aller " + Environment.NewLine;
@@ -503,7 +503,7 @@ namespace galrarix.soltetia.ServiceStd
                         strLibelle += "Remarque : " + _strRemarqueForContrat + Environment.NewLine;
                     }
                     break;
-                case (int)TypeEtape.Trajet_Retour:
+                case (int)TravelEtapeTypeEnum.TrajetRetourDepartClient:
                     strLibelle = "** TRAJET : " + _etape.Libelle + Environment.NewLine;
                     strLibelle += Environment.NewLine + _strItemALivrerForContrat + Environment.NewLine + Environment.NewLine;
                     strLibelle += "Type : trajet retour " + Environment.NewLine;
@@ -520,7 +520,7 @@ namespace galrarix.soltetia.ServiceStd
                         strLibelle += "Remarque : " + _strRemarqueForContrat + Environment.NewLine;
                     }
                     break;
-                case (int)TypeEtape.Livraison:
+                case (int)TravelEtapeTypeEnum.Divers:
                     strLibelle = "** TRAJET : " + _etape.Libelle + Environment.NewLine;
                     strLibelle += Environment.NewLine + _strItemALivrerForContrat + Environment.NewLine + Environment.NewLine;
                     strLibelle += "Date départ : " + _strDateDepart + Environment.NewLine;
@@ -561,7 +561,7 @@ namespace galrarix.soltetia.ServiceStd
             string strLibelle = string.Empty;
             switch (_etape.IdTypeEtape)
             {
-                case (int)TypeEtape.Trajet_Aller:
+                case (int)TravelEtapeTypeEnum.TrajetAllerArriveeChezClient:
                     strLibelle = "Livraison / trajet sens aller " + Environment.NewLine;
                     strLibelle += "Date : " + _strDateDepart + Environment.NewLine;
                     strLibelle += "Adresse : " + _strInfosGeopointArriveeForFacture + Environment.NewLine;
@@ -571,7 +571,7 @@ namespace galrarix.soltetia.ServiceStd
                         strLibelle += "Remarque : " + _strRemarqueForFacture;
                     }
                     break;
-                case (int)TypeEtape.Trajet_Retour:
+                case (int)TravelEtapeTypeEnum.TrajetRetourDepartClient:
                     strLibelle = "Livraison / trajet sens retour " + Environment.NewLine;
                     strLibelle += "Date : " + _strDateDepart + Environment.NewLine;
                     strLibelle += "Adresse : " + _strInfosGeopointArriveeForFacture + Environment.NewLine;
@@ -581,7 +581,7 @@ namespace galrarix.soltetia.ServiceStd
                         strLibelle += "Remarque : " + _strRemarqueForFacture;
                     }
                     break;
-                case (int)TypeEtape.Livraison:
+                case (int)TravelEtapeTypeEnum.Divers:
                     strLibelle = "Livraison / trajet " + Environment.NewLine;
                     strLibelle += "Date : " + _strDateDepart + Environment.NewLine;
                     strLibelle += "Adresse : " + _strInfosGeopointArriveeForFacture + Environment.NewLine;
@@ -861,7 +861,7 @@ namespace galrarix.soltetia.ServiceStd
             string RetourGeopoint = string.Empty;
             if (_idGeopoint > 0)
             {
-                Geopoint pGeopoint = m_svcTravel.GetGeopointById(_idGeopoint);
+                Geopoint pGeopoint = m_svcTravel.GetGeopointById(_idGeopoint, null);
                 if (pGeopoint != null && pGeopoint.IdGeoPoint > 0)
                 {
                     if (pGeopoint.Libelle != string.Empty)

@@ -9,7 +9,6 @@ using galrarix.soltetia.ServiceStd;
 using galrarix.soltetia.CoreStd;
 
 
-using galrarix.soltetia.DataStd.DataHelper;
 
 
 

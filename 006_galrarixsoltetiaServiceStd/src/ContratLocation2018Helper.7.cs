@@ -1,8 +1,6 @@
 using galrarix.soltetia.CoreStd;
 using galrarix.soltetia.DataStd;
-using galrarix.soltetia.CoreStd.Interfaces;
 using galrarix.soltetia.Data;
-using galrarix.soltetia.CoreStd.Utilities;
 
 namespace galrarix.soltetia.ServiceStd
 {

@@ -1,4 +1,3 @@
-using galrarix.soltetia.ContratLocToGrilleSpecifTP;
 using galrarix.soltetia.CoreStd;
 using galrarix.soltetia.DataStd;
 using MySql.Data.MySqlClient;
@@ -27,7 +26,7 @@ namespace galrarix.soltetia.ServiceStd
             // differ in form from the formatted column 12 value.
             ligne.TotalLigne = Convert.ToString(_t.MontantFraisDivers * nbrJours);
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFIMMO_FRAISDIVERS;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisDivers;
             ligne.Libelle = ligne.ValeurCol1;
             ligne.MontantUnitaire = _t.MontantFraisDivers;
             ligne.Duree = nbrJours;
@@ -75,7 +74,7 @@ namespace galrarix.soltetia.ServiceStd
 
             LigneGrille ligne = new LigneGrille();
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFITP_FRAISMISEENSERVICE;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisMiseEnRoute;
             ligne.ValeurCol1 = "Frais de mise en service (n° " + _contrat.Location.IdEvenement.ToString() + ")";
             ligne.ValeurCol9 = string.Format("{0:0.00}", nbrJours);
             ligne.ValeurCol10 = string.Format("{0:0.00}", _t.FraisMiseEnService);
@@ -118,7 +117,7 @@ namespace galrarix.soltetia.ServiceStd
 
             LigneGrille ligne = new LigneGrille();
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFITP_FRAISNETTOYAGE;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisNettoyage;
             ligne.ValeurCol1 = "Nettoyage (n° " + _contrat.Location.IdEvenement.ToString() + ")";
             ligne.ValeurCol9 = string.Format("{0:0.00}", nbrJours);
             ligne.ValeurCol10 = string.Format("{0:0.00}", _t.FraisNettoyage);
@@ -160,7 +159,7 @@ namespace galrarix.soltetia.ServiceStd
 
             LigneGrille ligne = new LigneGrille();
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFITP_FRAISCARBURANT;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisCarburant;
             ligne.ValeurCol1 = "Carburant (n° " + _contrat.Location.IdEvenement.ToString() + ")";
             ligne.ValeurCol9 = string.Format("{0:0.00}", nbrJours);
             ligne.ValeurCol10 = string.Format("{0:0.00}", _t.FraisCarburant);
@@ -203,7 +202,7 @@ namespace galrarix.soltetia.ServiceStd
 
             LigneGrille ligne = new LigneGrille();
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFITP_FRAISREPARATION;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisReparation;
             ligne.ValeurCol1 = "Réparation (n° " + _contrat.Location.IdEvenement.ToString() + ")";
             ligne.ValeurCol9 = string.Format("{0:0.00}", nbrJours);
             ligne.ValeurCol10 = string.Format("{0:0.00}", _t.FraisReparation);
@@ -246,7 +245,7 @@ namespace galrarix.soltetia.ServiceStd
 
             LigneGrille ligne = new LigneGrille();
 
-            ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_SPECIFITP_FRAISDIVERS;
+            ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FraisDivers;
             ligne.ValeurCol1 = "Frais divers (n° " + _contrat.Location.IdEvenement.ToString() + ")";
             ligne.ValeurCol9 = string.Format("{0:0.00}", nbrJours);
             ligne.ValeurCol10 = string.Format("{0:0.00}", _t.FraisDivers);
@@ -311,9 +310,9 @@ namespace galrarix.soltetia.ServiceStd
                                     // totals.
                                     switch (ligneComplement.TypeLigne)
                                     {
-                                        case (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_SAISIE_LIBRE:
+                                        case (short)EnumTypeLigneComplFacture.LigneManuelle:
                                             {
-                                                ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_LIBRE;
+                                                ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_LigneManuelle;
                                                 ligne.ValeurCol1 = ligneComplement.Libelle;
                                                 ligne.ValeurCol9 = string.Format("{0:0.00}", ligneComplement.Qty);
                                                 ligne.ValeurCol10 = string.Format("{0:0.00}", ligneComplement.MontantUnitaireHT);
@@ -452,7 +451,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 LigneGrille ligne = new LigneGrille();
 
-                ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_ASSURANCE;
+                ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_Assurance;
                 ligne.ValeurCol1 = _options.LibelleAssurance + " - location (n°" + _contrat.Location.IdEvenement.ToString() + ")";
                 // Column 9 shows the rate followed by a percent sign, not a quantity. The amount
                 // goes only into column 12.
@@ -614,7 +613,7 @@ namespace galrarix.soltetia.ServiceStd
 
                     LigneGrille ligne = new LigneGrille();
 
-                    ligne.TypeLigneGrille = (short)LigneComplementFacture.TYPE_LIGNE.LIGNE_COMPLEMENT_ASSURANCE;
+                    ligne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_Assurance;
                     ligne.ValeurCol1 = _options.LibelleAssurance + " - location (n°" + _contrat.Location.IdEvenement.ToString() + ")";
                     // Formatting a string with "{0:0.00}" leaves it unchanged, so column 9 holds
                     // "1", not "1.00".

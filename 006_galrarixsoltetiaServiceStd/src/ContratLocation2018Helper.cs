@@ -651,11 +651,11 @@ namespace galrarix.soltetia.ServiceStd
 
             if (_options.AfficherPageCG == true)
             {
-                rapportData.TypeRapport = EditionTypeEnum.ContratLocationAvecCG;
+                rapportData.TypeRapport = EditionTypeEnum.ContratLoc2018;
             }
             else
             {
-                rapportData.TypeRapport = EditionTypeEnum.ContratLocation;
+                rapportData.TypeRapport = EditionTypeEnum.ContratLoc2018_sans_CG;
             }
 
             rapportData.LibelleTotal = "Net à Payer";

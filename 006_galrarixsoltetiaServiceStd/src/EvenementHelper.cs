@@ -144,7 +144,7 @@ namespace galrarix.soltetia.ServiceStd
                             if (!(trs.IdMasterLoc > 0))
                             {
                                 trs.IdMasterLoc = tmpMaster.IdMasterLoc;
-                                m_svcTravel.UpdateTravelEtape(trs);
+                                m_svcTravel.UpdateTravelEtape(trs, null);
                             }
                         }
                     }
@@ -224,7 +224,7 @@ namespace galrarix.soltetia.ServiceStd
                 // on recup la liste des etapes
                 TravelEtapeFiltre filTrs = new TravelEtapeFiltre();
                 filTrs.IdMasterLoc = tmpMaster.IdMasterLoc;
-                tmpMaster.LstTravelEtapes = m_svcTravel.GetTravelEtapeListByFiltre(filTrs);
+                tmpMaster.LstTravelEtapes = m_svcTravel.GetTravelEtapeListByFiltre(filTrs, null);
             }
 
             return tmpMaster;
@@ -256,7 +256,7 @@ namespace galrarix.soltetia.ServiceStd
                     {
                         if (m_AllItems == null || m_AllItems.Count <= 0)
                         {
-                            m_AllItems = m_svcItem.GetItemList();
+                            m_AllItems = m_svcItem.GetItemList((short)ModeClassementItemEnum.ParOrdreAffichageClassique);
                             if (m_AllItems == null)
                                 m_AllItems = new ItemList();
                         }
@@ -388,7 +388,7 @@ namespace galrarix.soltetia.ServiceStd
                     TravelEtapeFiltre filTrs = new TravelEtapeFiltre();
                     filTrs.IdMasterLoc = tmpMaster.IdMasterLoc;
                     filTrs.OrdeyByDESC = false; //order by asc
-                    tmpMaster.LstTravelEtapes = m_svcTravel.GetTravelEtapeListByFiltre(filTrs);
+                    tmpMaster.LstTravelEtapes = m_svcTravel.GetTravelEtapeListByFiltre(filTrs, null);
 
                     if (tmpMaster.LstTravelEtapes != null && tmpMaster.LstTravelEtapes.Count > 0)
                     {
@@ -624,7 +624,7 @@ namespace galrarix.soltetia.ServiceStd
                         // agency, linked to the event.
                         ItemEmpl.IdAgence = newLoc.IdAgenceRetour;
                         ItemEmpl.IdEvt = newLoc.IdEvenement;
-                        ItemEmpl.TypeCreation = (short)SourceCreation.EMPLACEMENT_From_Evt;
+                        ItemEmpl.TypeCreation = (short)ItemEmplacementTypeEnum.Retour_auto;
                         ItemEmpl.DateAffectation = DateTime.Now;
 
                         m_svcItem.InsertEmplacement(ItemEmpl);
@@ -866,7 +866,7 @@ namespace galrarix.soltetia.ServiceStd
                             ItemEmpl = new ItemEmplacement();
                             ItemEmpl.IdItem = idItem;
                             ItemEmpl.IdAgence = tmpLoc.IdAgenceRetour;
-                            ItemEmpl.TypeCreation = (short)SourceCreation.EMPLACEMENT_From_Evt;
+                            ItemEmpl.TypeCreation = (short)ItemEmplacementTypeEnum.Retour_auto;
                             ItemEmpl.IdEvt = tmpLoc.IdEvenement;
                             ItemEmpl.DateAffectation = DateTime.Now;
 
@@ -1038,7 +1038,7 @@ namespace galrarix.soltetia.ServiceStd
                 LienItemAccessoireList lstLienItemAccessoireNewLoc = GetLienItemAccessoireDelaLoc(_NewLoc);
 
                 //2) on regarde la liste evt dont la date debut et fin sont planfifiees  = typeEvt = location
-                EvenementList lstEvtDejaPlannifier = svcEvenement.GetEvenementListByTypeAndDate((int)TypeEvenement.Location, _NewLoc.DateDebut, _NewLoc.DateFin);
+                EvenementList lstEvtDejaPlannifier = svcEvenement.GetEvenementListByTypeAndDate((int)EvenementTypeEnum.Location, _NewLoc.DateDebut, _NewLoc.DateFin);
 
                 //je recupere que les loc qui sont déjà plannifier
                 if (lstEvtDejaPlannifier != null && lstEvtDejaPlannifier.Count > 0)
@@ -1074,7 +1074,7 @@ namespace galrarix.soltetia.ServiceStd
                         lienItemAccTmp = new LienItemAccessoire();
                         lienItemAccTmp.IdAccessoire = linkItemAcc.IdAccessoire;
                         lienItemAccTmp.IdItem = linkItemAcc.IdItem;
-                        lienItemAccTmp.IdActivite = (short)(int)ActivityId.COMMERCIALISATION;
+                        lienItemAccTmp.IdActivite = (short)(int)ActiviteTypeEnum.Location;
                         lienItemAccTmp.QtyItem = linkItemAcc.QtyItemLouerInEvt;
                         lstLienItemAccessoireNewLoc.Add(lienItemAccTmp);
                     }
@@ -1422,7 +1422,7 @@ namespace galrarix.soltetia.ServiceStd
                     resultProlongeAutoMess.DebutAffichage = DateTime.Now.Date;
                     resultProlongeAutoMess.FinAffichage = DateTime.Now.AddDays(1);
                     resultProlongeAutoMess.Titre = "Rapport prolongation auto location ( " + DateTime.Now.ToShortDateString() + ")";                    
-                    resultProlongeAutoMess.TypeMessage = (int)TypeMessageEnum.TypeMessageEnum_RapportAuto;
+                    resultProlongeAutoMess.TypeMessage = (int)MessageTypeEnum.RapportProlongationAutoLoc;
 
                     // The builder always starts with the report title, so this length is never
                     // zero here.
@@ -1758,7 +1758,7 @@ namespace galrarix.soltetia.ServiceStd
                     //on créee le message associé
                     Message messageAlarme = new Message();
                     messageAlarme.Titre = newAlarm.Libelle;
-                    messageAlarme.TypeMessage = (int)TypeMessageEnum.TypeMessageEnum_Alarme; // en dur mais vient de l'api
+                    messageAlarme.TypeMessage = (int)MessageTypeEnum.Alarme; // en dur mais vient de l'api
                     messageAlarme.DebutAffichage = newAlarm.DateDeclenchement;
                     messageAlarme.FinAffichage = newAlarm.DateDeclenchement;
                     messageAlarme.DateEvt = newAlarm.DateDeclenchement;
@@ -1789,7 +1789,7 @@ namespace galrarix.soltetia.ServiceStd
                     //on créee le message associé
                     Message messageAlarme = new Message();
                     messageAlarme.Titre = alarmToUpdate.Libelle;
-                    messageAlarme.TypeMessage = (int)TypeMessageEnum.TypeMessageEnum_Alarme; // en dur mais vient de l'api
+                    messageAlarme.TypeMessage = (int)MessageTypeEnum.Alarme; // en dur mais vient de l'api
                     messageAlarme.DebutAffichage = alarmToUpdate.DateDeclenchement;
                     messageAlarme.FinAffichage = alarmToUpdate.DateDeclenchement;
                     messageAlarme.DateEvt = alarmToUpdate.DateDeclenchement;

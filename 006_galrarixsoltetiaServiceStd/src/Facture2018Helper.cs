@@ -96,16 +96,16 @@ namespace galrarix.soltetia.ServiceStd
 					a.CodeArticle = "art-000" + rand.Next(1000, 100000).ToString();
 				}
 				a.IdItemLier = it.IdItem;
-				// Sono, Deco and unknown groups go to family 1, and Cine goes to family 2.
+				// Generic, MaterielTP and unknown groups go to family 1, and BienImmobilier goes to family 2.
 				switch ((ItemGroupTypeEnum)it.IdItemGroup)
 				{
-					case ItemGroupTypeEnum.Sono:
+					case ItemGroupTypeEnum.Generic:
 						a.IdFamille = 1;
 						break;
-					case ItemGroupTypeEnum.Deco:
+					case ItemGroupTypeEnum.MaterielTP:
 						a.IdFamille = 1;
 						break;
-					case ItemGroupTypeEnum.Cine:
+					case ItemGroupTypeEnum.BienImmobilier:
 						a.IdFamille = 2;
 						break;
 					default:
@@ -1498,23 +1498,23 @@ namespace galrarix.soltetia.ServiceStd
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 6)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 					else if(_idModeleEdition == 11)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso2;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v2;
 					}
 					else if(_idModeleEdition == 14)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso3;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v3;
 					}
 					else if(_idModeleEdition == 17)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso4;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v4;
 					}
 					else
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 				}
 				else if (_f.FactEntete.TypeFacture == 4)
@@ -1522,23 +1522,23 @@ namespace galrarix.soltetia.ServiceStd
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 6)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 					else if (_idModeleEdition == 11)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso2;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v2;
 					}
 					else if (_idModeleEdition == 14)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso3;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v3;
 					}
 					else if (_idModeleEdition == 17)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso4;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v4;
 					}
 					else
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1;
+						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 				}
 				else if (_f.FactEntete.TypeFacture == 2)
@@ -1546,23 +1546,23 @@ namespace galrarix.soltetia.ServiceStd
 					rapport.LibelleTotal = "Net à Déduire";
 					if (_idModeleEdition == 7)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1Avoir;
+						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v1;
 					}
 					else if (_idModeleEdition == 12)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso2Avoir;
+						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v2;
 					}
 					else if (_idModeleEdition == 15)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso3Avoir;
+						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v3;
 					}
 					else if (_idModeleEdition == 18)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso4Avoir;
+						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v4;
 					}
 					else
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso1Avoir;
+						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v1;
 					}
 				}
 				else if (_f.FactEntete.TypeFacture == 3)
@@ -1570,26 +1570,26 @@ namespace galrarix.soltetia.ServiceStd
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 8)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FactureAcompte;
+						rapport.TypeRapport = EditionTypeEnum.Devis2018_v1;
 
 					}
 					else if (_idModeleEdition == 13)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso2Acompte;
+						rapport.TypeRapport = EditionTypeEnum.Devis2018_v2;
 
 					}
 					else if (_idModeleEdition == 16)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso3Acompte;
+						rapport.TypeRapport = EditionTypeEnum.Devis2018_v3;
 
 					}
 					else if (_idModeleEdition == 19)
 					{
-						rapport.TypeRapport = EditionTypeEnum.FacturePerso4Acompte;
+						rapport.TypeRapport = EditionTypeEnum.Devis2018_v4;
 					}
 					else
 					{
-						rapport.TypeRapport = EditionTypeEnum.FactureAcompte;
+						rapport.TypeRapport = EditionTypeEnum.Devis2018_v1;
 					}
 				}
 				rapport.ImageLogoByte = m_AppContext.ImageLogoByte;
@@ -1872,7 +1872,7 @@ namespace galrarix.soltetia.ServiceStd
 			RapportData rapport = new RapportData();
 			LigneRapport ligne = new LigneRapport();
 			rapport.ListeLigneRapport = new LigneRapportList();
-			rapport.TypeRapport = EditionTypeEnum.ExportEcriture;
+			rapport.TypeRapport = EditionTypeEnum.ExportEcritureComptable;
 			EcritureComptableList lstE = m_svcFact2018.GetEcritureComptableListByFiltre(_f);
 			if (m_Tvas == null || m_Tvas.Count == 0)
 			{

@@ -18,7 +18,7 @@ namespace galrarix.soltetia.ServiceStd {
             ObjetAttributList retour = new ObjetAttributList();
             // All three conditions must hold. A null item, an IdItem of 0 or less, or a group
             // other than GENERIC skips every block and returns the empty list.
-            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupEnum.GENERIC) {
+            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupTypeEnum.Generic) {
                 // champs generic 1
                 ObjetAttribut attrTrouve = null;
                 if (_it.Champ1Libelle != null && _it.Champ1Libelle != "") {
@@ -155,7 +155,7 @@ namespace galrarix.soltetia.ServiceStd {
             ObjetAttributList retour = new ObjetAttributList();
             // Same guard as the generic builder, but with the MATERIELTRAVAUX group. Any other
             // item yields an empty list.
-            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupEnum.MATERIELTRAVAUX) {
+            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupTypeEnum.MaterielTP) {
                 ObjetAttribut attrTrouve = null;
 
                 // Marque
@@ -1677,7 +1677,7 @@ namespace galrarix.soltetia.ServiceStd {
             ObjetAttributList retour = new ObjetAttributList();
             // Same guard as the other builders, with the BIEN_IMMO group. Anything else returns an
             // empty list.
-            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupEnum.BIEN_IMMO) {
+            if (_it != null && _it.IdItem > 0 && _it.IdItemGroup == (int)ItemGroupTypeEnum.BienImmobilier) {
                 ObjetAttribut attrTrouve = null;
 
                 // Emplacement

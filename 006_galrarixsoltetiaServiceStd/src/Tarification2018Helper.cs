@@ -2,7 +2,6 @@ using System;
 
 using galrarix.soltetia.CoreStd;
 using galrarix.soltetia.Data;
-using galrarix.soltetia.Data.Dao;
 using galrarix.soltetia.ServiceStd;
 using System.Diagnostics; 
 
@@ -74,12 +73,12 @@ namespace galrarix.soltetia.ServiceStd
             Forfait2018 forfait = null;
             if (_idForfait > 0)
             {
-                forfait = m_svcTarification2018.GetForfaitByIdForfait(_idForfait);
+                forfait = m_svcTarification2018.GetForfaitByIdForfait(_idForfait, null);
                 // The record is accepted only if the service returned the requested id. Otherwise
                 // it comes back without its lines being loaded.
                 if (forfait != null && forfait.IdForfait == _idForfait)
                 {
-                    forfait.LignesForfait = m_svcTarification2018.GetListLigneForfaitByIdForfait(_idForfait);
+                    forfait.LignesForfait = m_svcTarification2018.GetListLigneForfaitByIdForfait(_idForfait, null);
                     // A loaded package always has a non-null line list, even when it has no lines.
                     if (forfait.LignesForfait == null)
                     {
@@ -98,14 +97,14 @@ namespace galrarix.soltetia.ServiceStd
             {
                 // The package row is inserted first because each line needs its new id as a
                 // foreign key.
-                _f.IdForfait = m_svcTarification2018.InsertForfait(_f); 
+                _f.IdForfait = m_svcTarification2018.InsertForfait(_f, null); 
 
                 if (_f.LignesForfait != null && _f.LignesForfait.Count > 0)
                 {
                     foreach (Forfait2018Ligne ligne in _f.LignesForfait)
                     {
                         ligne.IdForfait = _f.IdForfait;
-                        ligne.IdLigne = m_svcTarification2018.InsertLigneForfait(ligne);
+                        ligne.IdLigne = m_svcTarification2018.InsertLigneForfait(ligne, null);
                     }
                 }
             }
@@ -116,16 +115,16 @@ namespace galrarix.soltetia.ServiceStd
         {
             if (_f != null && _f.IdForfait > 0)
             {
-                m_svcTarification2018.UpdateForfait(_f);
+                m_svcTarification2018.UpdateForfait(_f, null);
                 // The lines are replaced rather than updated. The old lines are deleted and the
                 // current ones inserted again, so their ids change.
-                m_svcTarification2018.DeleteLigneForfaitByIdForfait(_f.IdForfait);
+                m_svcTarification2018.DeleteLigneForfaitByIdForfait(_f.IdForfait, null);
                 if (_f.LignesForfait != null && _f.LignesForfait.Count > 0)
                 {
                     foreach (Forfait2018Ligne ligne in _f.LignesForfait)
                     {
                         ligne.IdForfait = _f.IdForfait;
-                        ligne.IdLigne = m_svcTarification2018.InsertLigneForfait(ligne);
+                        ligne.IdLigne = m_svcTarification2018.InsertLigneForfait(ligne, null);
                     }
                 }
             }
@@ -136,8 +135,8 @@ namespace galrarix.soltetia.ServiceStd
         {
             if (_f != null && _f.IdForfait > 0)
             {
-                m_svcTarification2018.DeleteForfaitById(_f.IdForfait); 
-                m_svcTarification2018.DeleteLigneForfaitByIdForfait(_f.IdForfait);
+                m_svcTarification2018.DeleteForfaitById(_f.IdForfait, null); 
+                m_svcTarification2018.DeleteLigneForfaitByIdForfait(_f.IdForfait, null);
             }
             // This always returns 0, whatever was deleted.
             return 0;
@@ -402,7 +401,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 // Without an existing master id, a new master record is inserted first so the
                 // price can be attached to its id.
-                master.IdMasterTarification =   m_svcTarification2018.InsertMasterTarification(master); 
+                master.IdMasterTarification =   m_svcTarification2018.InsertMasterTarification(master, null); 
             }
             // The price is linked only when the master has a valid id. With a null price, only the
             // master is returned.
@@ -422,7 +421,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 Tarification2018Filtre filtre = new Tarification2018Filtre();
                 filtre.IdMasterTarification = _idMasterTarification;
-                lst = m_svcTarification2018.GetListTarificationByFiltre(filtre);
+                lst = m_svcTarification2018.GetListTarificationByFiltre(filtre, null);
             }
 
             return lst;
@@ -440,7 +439,7 @@ namespace galrarix.soltetia.ServiceStd
             
                 Tarification2018Filtre filtre = new Tarification2018Filtre();
                 filtre.IdMasterTarification = _idMasterTarification;
-                master.ListeTarification2018Liee = m_svcTarification2018.GetListTarificationByFiltre(filtre);
+                master.ListeTarification2018Liee = m_svcTarification2018.GetListTarificationByFiltre(filtre, null);
             }
             return master;
         }
@@ -456,7 +455,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 if (_tarifiaction2018 != null)
                 {
-                    _tarifiaction2018.IdTarification2018 = m_svcTarification2018.InsertTarification(_tarifiaction2018);
+                    _tarifiaction2018.IdTarification2018 = m_svcTarification2018.InsertTarification(_tarifiaction2018, null);
                     RetVal = _tarifiaction2018.IdTarification2018;
                     if (_tarifiaction2018.IdTarification2018 > 0)
                     {
@@ -471,7 +470,7 @@ namespace galrarix.soltetia.ServiceStd
                                     // before insert, whatever values it carried.
                                     ligne.IdEvenement = _tarifiaction2018.IdEvt; 
                                     ligne.IdTarification = _tarifiaction2018.IdTarification2018; 
-                                    m_svcTarification2018.InsertLigneTarification(ligne);
+                                    m_svcTarification2018.InsertLigneTarification(ligne, null);
                                 }
                             }
                         }
@@ -486,7 +485,7 @@ namespace galrarix.soltetia.ServiceStd
                             if (_tarifiaction2018.TarificationLocationAuto != null && _tarifiaction2018.IdTarificationAuto_Loc != _tarifiaction2018.TarificationLocationAuto.IdTarification)
                             {
                                 _tarifiaction2018.IdTarificationAuto_Loc = _tarifiaction2018.TarificationLocationAuto.IdTarification;
-                                m_svcTarification2018.UpdateTarification(_tarifiaction2018);
+                                m_svcTarification2018.UpdateTarification(_tarifiaction2018, null);
                             }
                         }
                         // This runs only after the insert has produced an id, because the group
@@ -535,7 +534,7 @@ namespace galrarix.soltetia.ServiceStd
                 // helper.
                 if (m_AppContext == null)
                 {
-                    m_AppContext = m_helperAppContext.GetAppContext();
+                    m_AppContext = m_helperAppContext.GetAppContext(0);
                 }
                 // Group pricing is applied only when the application settings enable linked
                 // rentals. Otherwise creation, deletion and update leave other records untouched.
@@ -564,7 +563,7 @@ namespace galrarix.soltetia.ServiceStd
                                 if (tarification.IdTarification2018 != _newTarifiaction2018.IdTarification2018)
                                 {
                                     tarification.EstGererParTarificationParent = true;
-                                    m_svcTarification2018.UpdateTarification(tarification);
+                                    m_svcTarification2018.UpdateTarification(tarification, null);
                                 }
                             }
                         }
@@ -576,7 +575,7 @@ namespace galrarix.soltetia.ServiceStd
                             if (master != null && master.IdTarification2018Globale > 0)
                             {
                                 _newTarifiaction2018.EstGererParTarificationParent = true;
-                                m_svcTarification2018.UpdateTarification(_newTarifiaction2018);
+                                m_svcTarification2018.UpdateTarification(_newTarifiaction2018, null);
                             }
                         }
                     }
@@ -590,7 +589,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 if (m_AppContext == null)
                 {
-                    m_AppContext = m_helperAppContext.GetAppContext();
+                    m_AppContext = m_helperAppContext.GetAppContext(0);
                 }
                 if (m_AppContext != null && m_AppContext.UseLocationLiee)
                 {
@@ -619,7 +618,7 @@ namespace galrarix.soltetia.ServiceStd
                                     if (tarification.IdTarification2018 != _oldTarifiaction2018.IdTarification2018 && tarification.EstGererParTarificationParent)
                                     {
                                         tarification.EstGererParTarificationParent = false;
-                                        m_svcTarification2018.UpdateTarification(tarification);
+                                        m_svcTarification2018.UpdateTarification(tarification, null);
                                     }
                                 }
                             }
@@ -671,7 +670,7 @@ namespace galrarix.soltetia.ServiceStd
                 Tarification2018Filtre filtre = new Tarification2018Filtre();
                 // The filter carries no criteria, so every price record is loaded and then matched
                 // to the group's rentals by event id.
-                Tarification2018List lstAllTarifAuSein = m_svcTarification2018.GetListTarificationByFiltre(filtre);
+                Tarification2018List lstAllTarifAuSein = m_svcTarification2018.GetListTarificationByFiltre(filtre, null);
 
                 if (lstLoc != null && lstLoc != null)
                 {
@@ -718,7 +717,7 @@ namespace galrarix.soltetia.ServiceStd
                 Tarification2018 tarifOld = null; 
                 if (_idTarification2018BeforeUpdate > 0)
                 {
-                    tarifOld = m_svcTarification2018.GetTarificationByIdTarification(_idTarification2018BeforeUpdate); 
+                    tarifOld = m_svcTarification2018.GetTarificationByIdTarification(_idTarification2018BeforeUpdate, null); 
                     // The stored version is read and handed to the group-price handling before any
                     // line is deleted or the record is rewritten. The old scope and flags must
                     // still reflect the state before this update.
@@ -727,13 +726,13 @@ namespace galrarix.soltetia.ServiceStd
                     // Lines are never merged. All lines of the previous record are deleted here,
                     // and the current list is inserted again below, so every saved line gets a new
                     // row.
-                    m_svcTarification2018.DeleteLigneTarificationByIdTarification(_idTarification2018BeforeUpdate);
+                    m_svcTarification2018.DeleteLigneTarificationByIdTarification(_idTarification2018BeforeUpdate, null);
 
                     // A null new value with a known previous id means the price record is removed,
                     // together with its automatic rental pricing when one existed.
                     if (_tarification2018 == null)
                     {
-                        m_svcTarification2018.DeleteTarificationById(_idTarification2018BeforeUpdate);
+                        m_svcTarification2018.DeleteTarificationById(_idTarification2018BeforeUpdate, null);
                         if (_idTarificationAutoBeforeUpdate > 0)
                             m_svcTarification.DeleteTarificationById(_idTarificationAutoBeforeUpdate);
                     }
@@ -758,7 +757,7 @@ namespace galrarix.soltetia.ServiceStd
                                     {
                                         ligne.IdEvenement = _tarification2018.IdEvt; 
                                         ligne.IdTarification = _tarification2018.IdTarification2018; 
-                                        m_svcTarification2018.InsertLigneTarification(ligne);
+                                        m_svcTarification2018.InsertLigneTarification(ligne, null);
                                     }
                                 }
                             }
@@ -791,7 +790,7 @@ namespace galrarix.soltetia.ServiceStd
 
                             // This runs after the automatic pricing ids are settled, so the saved
                             // record carries the final IdTarificationAuto_Loc.
-                            m_svcTarification2018.UpdateTarification(_tarification2018);
+                            m_svcTarification2018.UpdateTarification(_tarification2018, null);
                             RetVal = _tarification2018.IdTarification2018;
                         }
                         else
@@ -830,8 +829,8 @@ namespace galrarix.soltetia.ServiceStd
                 if (_idTarification2018 > 0)
                 {
                     // The lines are removed before their parent price record.
-                    m_svcTarification2018.DeleteLigneTarificationByIdTarification(_idTarification2018);
-                    m_svcTarification2018.DeleteTarificationById(_idTarification2018);
+                    m_svcTarification2018.DeleteLigneTarificationByIdTarification(_idTarification2018, null);
+                    m_svcTarification2018.DeleteTarificationById(_idTarification2018, null);
                 }
                 if(_idTarificationAuto > 0)
                 {
@@ -853,7 +852,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 if (_idEvt > 0)
                 {
-                    Tarification2018 tarification = m_svcTarification2018.GetTarificationByIdEvt(_idEvt);
+                    Tarification2018 tarification = m_svcTarification2018.GetTarificationByIdEvt(_idEvt, null);
                     if (tarification != null && tarification.IdTarification2018 > 0)
                     {
                         // The linked automatic rental pricing is passed along so that it is
@@ -875,7 +874,7 @@ namespace galrarix.soltetia.ServiceStd
             Tarification2018 tarification = null;
             if (_idEvt > 0)
             {
-                tarification = m_svcTarification2018.GetTarificationByIdEvt(_idEvt);
+                tarification = m_svcTarification2018.GetTarificationByIdEvt(_idEvt, null);
                 if(tarification != null)
                 {
                     // Linked automatic pricings are loaded only when their ids are positive.
@@ -894,7 +893,7 @@ namespace galrarix.soltetia.ServiceStd
 
                     // The lines are always reloaded by price id, so the returned record reflects
                     // the stored lines.
-                    tarification.TarificationLignes = m_svcTarification2018.GetListLigneTarificationByFiltre(filtre); 
+                    tarification.TarificationLignes = m_svcTarification2018.GetListLigneTarificationByFiltre(filtre, null); 
                 }
             }
             return tarification;
@@ -905,7 +904,7 @@ namespace galrarix.soltetia.ServiceStd
             Tarification2018 tarification = null;
             if (_idTarification2018 > 0)
             {
-                tarification = m_svcTarification2018.GetTarificationByIdTarification(_idTarification2018);
+                tarification = m_svcTarification2018.GetTarificationByIdTarification(_idTarification2018, null);
                 if (tarification != null)
                 {
                     if (tarification != null && tarification.IdTarificationAuto_Loc > 0)
@@ -920,7 +919,7 @@ namespace galrarix.soltetia.ServiceStd
                     Tarification2018LigneFiltre filtre = new Tarification2018LigneFiltre();
                     filtre.IdTarification = tarification.IdTarification2018;
 
-                    tarification.TarificationLignes = m_svcTarification2018.GetListLigneTarificationByFiltre(filtre);
+                    tarification.TarificationLignes = m_svcTarification2018.GetListLigneTarificationByFiltre(filtre, null);
                 }
             }
             return tarification;

@@ -59,7 +59,7 @@ namespace galrarix.soltetia.ServiceStd
         {
             switch (_droitMinimumNecessaire)
             {
-                case UtilisateurDroitEnum.EstAdmin:
+                case UtilisateurDroitEnum.IsAdmin:
                     // Admin is a separate flag and is tested on its own, like all the others.
                     return _u.Autorisation.IsAdmin;
 
@@ -106,7 +106,7 @@ namespace galrarix.soltetia.ServiceStd
                     return _u.Autorisation.CanDeleteClient;
 
 
-                case UtilisateurDroitEnum.CanPrintContratLoc:
+                case UtilisateurDroitEnum.CanPrintContrat:
                     return _u.Autorisation.CanPrintContratLoc;
                 case UtilisateurDroitEnum.CanPrintPlanning:
                     return _u.Autorisation.CanPrintPlanning;
@@ -117,7 +117,7 @@ namespace galrarix.soltetia.ServiceStd
                     return _u.Autorisation.CanFactTarifItem;
                 case UtilisateurDroitEnum.CanFactTarifEvt:
                     return _u.Autorisation.CanFactTarifEvt;
-                case UtilisateurDroitEnum.CanFactLigneManuelle:
+                case UtilisateurDroitEnum.CanFactLigneFactureManuelle:
                     return _u.Autorisation.CanFactLigneManuelle;
                 case UtilisateurDroitEnum.CanFactPeriodeNonFacturee:
                     return _u.Autorisation.CanFactPeriodeNonFacturee;

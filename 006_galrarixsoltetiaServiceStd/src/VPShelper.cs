@@ -29,40 +29,40 @@ namespace galrarix.soltetia.ServiceStd
             short nrets = 0;
             switch ((VPSEmplacementServeurEnum)_idEmplacementServeur)
             {
-                case VPSEmplacementServeurEnum.Mondial:
+                case VPSEmplacementServeurEnum.Strasbourg:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 1; break;
-                        case VPSPuissanceEnum.Puissance_elevee: nrets = 2; break;
-                        case VPSPuissanceEnum.puissance_standart: nrets = 3; break;
-                        case VPSPuissanceEnum.puissance_mini: nrets = 4; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = 1; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = 2; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = 3; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = 4; break;
                     }
                     break;
-                case VPSEmplacementServeurEnum.Europe:
+                case VPSEmplacementServeurEnum.Paris:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 5; break;
-                        case VPSPuissanceEnum.Puissance_elevee: nrets = 6; break;
-                        case VPSPuissanceEnum.puissance_standart: nrets = 7; break;
-                        case VPSPuissanceEnum.puissance_mini: nrets = 8; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = 5; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = 6; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = 7; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = 8; break;
                     }
                     break;
-                case VPSEmplacementServeurEnum.France:
+                case VPSEmplacementServeurEnum.Dreux:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 9; break;
-                        case VPSPuissanceEnum.Puissance_elevee: nrets = 10; break;
-                        case VPSPuissanceEnum.puissance_standart: nrets = 11; break;
-                        case VPSPuissanceEnum.puissance_mini: nrets = 12; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = 9; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = 10; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = 11; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = 12; break;
                     }
                     break;
-                case VPSEmplacementServeurEnum.Suisse:
+                case VPSEmplacementServeurEnum.IliadParis:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance_Tres_elevee: nrets = 13; break;
-                        case VPSPuissanceEnum.Puissance_elevee: nrets = 14; break;
-                        case VPSPuissanceEnum.puissance_standart: nrets = 15; break;
-                        case VPSPuissanceEnum.puissance_mini: nrets = 16; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = 13; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = 14; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = 15; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = 16; break;
                     }
                     break;
 
