@@ -82,7 +82,7 @@ Partial Public Class Facture2018Data
     Public Shared Function GetFactLigne2018List() As FactLigne2018List
 
         Sql = "SELECT * FROM `fact2018_ligne`"
-        Sql &= " INNER JOIN `fact2018_article` ON `fact2018_ligne`.`ID_ARTICLE_COMPTABLE` = `fact2018_article`.`ID`"
+        Sql &= " INNER JOIN `fact2018_article` ON `fact2018_ligne`.`ID_ARTICLE_COMPTABLE` = `fact2018_article`.`ID_ARTICLE`"
         Sql &= " ORDER BY `ORDRE` ASC"
 
         Dim result As New FactLigne2018List

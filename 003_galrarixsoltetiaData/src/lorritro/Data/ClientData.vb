@@ -788,7 +788,7 @@ Public Class ClientData
         Dim retourDelAdresse As Integer
 
         If value.Adresse.IdAdresse > 0 Then
-            retourDelAdresse = AdresseData.Update(value.Adresse)
+            retourDelAdresse = AdresseData.Delete(value.Adresse)
             Return retourDelAdresse
         End If
 

@@ -1,0 +1,96 @@
+-- SQLInstaller_INV100: undoes SQLInstaller100 (run by MDIPrincipal.BgwDoWorkUpdateBddInstall when
+-- step 100 fails, before it runs SQLInstaller100 again). Same execution rules as SQLInstaller100.
+-- Leaves the database as InstallerData.GetRequeteSqlCreateBdd made it: parametrage_installer at 99.
+
+DROP TABLE IF EXISTS `accessoire`;
+DROP TABLE IF EXISTS `acompte`;
+DROP TABLE IF EXISTS `adresse`;
+DROP TABLE IF EXISTS `agence`;
+DROP TABLE IF EXISTS `alarme`;
+DROP TABLE IF EXISTS `arrhes`;
+DROP TABLE IF EXISTS `bien_immo`;
+DROP TABLE IF EXISTS `bien_immo_type`;
+DROP TABLE IF EXISTS `blockchain_block`;
+DROP TABLE IF EXISTS `blockchain_chain`;
+DROP TABLE IF EXISTS `caution`;
+DROP TABLE IF EXISTS `chantier`;
+DROP TABLE IF EXISTS `client`;
+DROP TABLE IF EXISTS `departement2016`;
+DROP TABLE IF EXISTS `depot_garantie`;
+DROP TABLE IF EXISTS `display_item_group`;
+DROP TABLE IF EXISTS `evenement`;
+DROP TABLE IF EXISTS `fact2018_article`;
+DROP TABLE IF EXISTS `fact2018_compte`;
+DROP TABLE IF EXISTS `fact2018_compteur`;
+DROP TABLE IF EXISTS `fact2018_ecriture`;
+DROP TABLE IF EXISTS `fact2018_entete`;
+DROP TABLE IF EXISTS `fact2018_exercice`;
+DROP TABLE IF EXISTS `fact2018_famille`;
+DROP TABLE IF EXISTS `fact2018_journal`;
+DROP TABLE IF EXISTS `fact2018_ligne`;
+DROP TABLE IF EXISTS `fact2018_ligne_contrat`;
+DROP TABLE IF EXISTS `fact2018_mode_reglement`;
+DROP TABLE IF EXISTS `fact2018_pied`;
+DROP TABLE IF EXISTS `fact2018_reglement`;
+DROP TABLE IF EXISTS `fact2018_tva`;
+DROP TABLE IF EXISTS `fact_entete`;
+DROP TABLE IF EXISTS `fact_ligne`;
+DROP TABLE IF EXISTS `forfait2018`;
+DROP TABLE IF EXISTS `forfait2018_ligne`;
+DROP TABLE IF EXISTS `generic_item`;
+DROP TABLE IF EXISTS `generic_item_libelle`;
+DROP TABLE IF EXISTS `geopoint`;
+DROP TABLE IF EXISTS `item`;
+DROP TABLE IF EXISTS `item_2018`;
+DROP TABLE IF EXISTS `item_emplacement`;
+DROP TABLE IF EXISTS `jeu_couleur`;
+DROP TABLE IF EXISTS `jour_ferie`;
+DROP TABLE IF EXISTS `lien_chantier_item`;
+DROP TABLE IF EXISTS `lien_entre_evt`;
+DROP TABLE IF EXISTS `lien_item_accessoire`;
+DROP TABLE IF EXISTS `lien_item_accessoire_evt`;
+DROP TABLE IF EXISTS `lien_message_evt`;
+DROP TABLE IF EXISTS `ligne_complement_facture`;
+DROP TABLE IF EXISTS `livraison`;
+DROP TABLE IF EXISTS `location`;
+DROP TABLE IF EXISTS `mailing_campagne`;
+DROP TABLE IF EXISTS `mailing_lien_Campagne_List`;
+DROP TABLE IF EXISTS `mailing_lien_suscriber_List`;
+DROP TABLE IF EXISTS `mailing_list`;
+DROP TABLE IF EXISTS `mailing_suscriber`;
+DROP TABLE IF EXISTS `master_location`;
+DROP TABLE IF EXISTS `master_tarification`;
+DROP TABLE IF EXISTS `mat_tp`;
+DROP TABLE IF EXISTS `message`;
+DROP TABLE IF EXISTS `modele_options_printing`;
+DROP TABLE IF EXISTS `modele_tarification`;
+DROP TABLE IF EXISTS `objet_attribut_base`;
+DROP TABLE IF EXISTS `objet_attribut_groupe`;
+DROP TABLE IF EXISTS `objet_attribut_item`;
+DROP TABLE IF EXISTS `options_printing`;
+DROP TABLE IF EXISTS `paiement_base`;
+DROP TABLE IF EXISTS `parametrage_general`;
+DROP TABLE IF EXISTS `pays2016`;
+DROP TABLE IF EXISTS `periode_non_facturable`;
+DROP TABLE IF EXISTS `personne`;
+DROP TABLE IF EXISTS `personne_fonction`;
+DROP TABLE IF EXISTS `personne_type`;
+DROP TABLE IF EXISTS `region2016`;
+DROP TABLE IF EXISTS `richtextbox_content`;
+DROP TABLE IF EXISTS `stock_mouvement`;
+DROP TABLE IF EXISTS `suivi_soft`;
+DROP TABLE IF EXISTS `tarif_base_item`;
+DROP TABLE IF EXISTS `tarification`;
+DROP TABLE IF EXISTS `tarification2018`;
+DROP TABLE IF EXISTS `tarification2018_ligne`;
+DROP TABLE IF EXISTS `tarification_specifique`;
+DROP TABLE IF EXISTS `travel_etape`;
+DROP TABLE IF EXISTS `user`;
+DROP TABLE IF EXISTS `user_droit`;
+DROP TABLE IF EXISTS `vehicule_livraison`;
+
+ALTER TABLE `parametrage_installer`
+  DROP COLUMN IF EXISTS `LI_KEY`,
+  DROP COLUMN IF EXISTS `LAST_PROLONGATION_LOC`;
+
+UPDATE `parametrage_installer` SET `VERSION_SQL` = '99' WHERE `ID_PARAM` = 1;

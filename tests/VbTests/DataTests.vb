@@ -1,0 +1,87 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' The Data classes of 003 against the test database. One class, so the tests that rewrite the
+''' settings file never run beside the others.
+''' </summary>
+Public Class DataTests
+    Implements IClassFixture(Of TestDatabase)
+
+    Private ReadOnly db As TestDatabase
+
+    Public Sub New(fixture As TestDatabase)
+        db = fixture
+    End Sub
+
+    <Fact>
+    Public Sub ConnectionComesFromTheEncryptedSettingsFile()
+        Assert.DoesNotContain(TestDatabase.Base, File.ReadAllText(db.SettingsFile))
+        Assert.Equal("100", InstallerData.GetVersionSQLCourante(1).VersionSQLCourant)
+        Dim conn = ModuleConnectManager.InitialiseConnectionInXmlFile()
+        Assert.Equal(ConnectionState.Open, conn.State)
+        Assert.Equal(TestDatabase.Base, conn.Database)
+        ModuleConnectManager.FermeConnection(conn)
+    End Sub
+
+    <Fact>
+    Public Sub ClientIsInsertedReadUpdatedAndDeletedWithItsAddress()
+        Dim c As New Client() With {.Libelle = "Dupont SA", .TypeClient = 1, .SIRET = "123"}
+        c.Adresse.Nom = "Dupont"
+        c.Adresse.Ville = "Lyon"
+        Dim id As Integer = ClientData.Insert(c)
+
+        Dim lu As Client = ClientData.GetClientByIdClient(id)
+        Assert.Equal("Lyon", lu.Adresse.Ville)
+        Assert.Equal("Dupont SA ( Dupont " & lu.Adresse.Prenom & ") - 123", lu.LibelleCbo)
+
+        lu.Libelle = "Dupont SARL"
+        lu.Adresse.Ville = "Paris"
+        Assert.Equal(2, ClientData.Update(lu))
+        lu = ClientData.GetClientByIdClient(id)
+        Assert.Equal("Dupont SARL", lu.Libelle)
+        Assert.Equal("Paris", lu.Adresse.Ville)
+        Assert.Contains(ClientData.GetClientList(), Function(x) x.idClient = id)
+
+        ClientData.Delete(lu)
+        Assert.Equal(0, ClientData.GetClientByIdClient(id).idClient)
+        Assert.Equal(0, AdresseData.GetAdresseByIdAdresse(lu.Adresse.IdAdresse).IdAdresse)
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceHeaderAndLinesAreWrittenReadAndDeletedTogether()
+        Dim article As Integer = Facture2018Data.InsertArticleComptable(New ArticleComptable() With {.CodeArticle = "LOC", .Libelle = "Location"})
+        Dim entete As New FactEntete2018() With {.NumFacture = "F-0001", .TypeFacture = 1, .Statut = 1, .DateCreation = Date.Today,
+            .DateEcheance = Date.Today.AddDays(30), .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D}
+        Dim idEntete As Integer = Facture2018Data.InsertFactEntete(entete)
+        Assert.True(idEntete > 0)
+        For Each ordre In {2, 1}
+            Facture2018Data.InsertFactLigne(New FactLigne2018() With {.IdFactEntete = idEntete, .IdArticleComptable = article,
+                .LibelleLigne = "Ligne " & ordre, .MontantUnitaire = 50D, .Quantite = 1D, .TauxTva = 20D, .OrdreLigneSurFacture = ordre})
+        Next
+
+        Dim lignes = Facture2018Data.GetFactLigne2018ListByFiltre(New FactLigne2018Filtre() With {.IdFactEntete = idEntete})
+        Assert.Equal({"Ligne 1", "Ligne 2"}, lignes.Select(Function(l) l.LibelleLigne))
+        Assert.Equal("LOC", lignes(0).Article.CodeArticle)
+
+        entete.RestantARegler = 0D
+        Assert.Equal(1, Facture2018Data.UpdateFactEntete(entete))
+        Dim lue = Facture2018Data.GetFactEntete2018ListByFiltre(New FactEntete2018Filtre() With {.NumFacture = "F-0001"}).Single()
+        Assert.Equal(0D, lue.RestantARegler)
+        Assert.Empty(Facture2018Data.GetFactEntete2018ListByFiltre(New FactEntete2018Filtre() With {.UniquementFactureNonSoldee = True}))
+
+        Assert.Equal(3, Facture2018Data.DeleteFactureByIdEntete(idEntete))
+        Assert.Empty(Facture2018Data.GetFactLigne2018ListByFiltre(New FactLigne2018Filtre() With {.IdFactEntete = idEntete}))
+    End Sub
+
+    <Fact>
+    Public Sub RefusedLoginRaisesTheConnectionErrorInApiMode()
+        InstallerData.UpdateConnectionStringComplete(TestDatabase.Light.Replace("password=galtest", "password=faux"), TestDatabase.Base)
+        Try
+            Dim ex = Assert.Throws(Of Exception)(Function() ClientData.GetClientList())
+            Assert.Equal("La connexion vers la base de données n'a pas pu être établie", ex.Message)
+        Finally
+            InstallerData.UpdateConnectionStringComplete(TestDatabase.Light, TestDatabase.Base)
+        End Try
+    End Sub
+End Class
