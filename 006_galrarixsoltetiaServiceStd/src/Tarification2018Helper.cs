@@ -346,8 +346,8 @@ namespace galrarix.soltetia.ServiceStd
                             case 5: return _tarif.Tarif_3J_A;
                             case 6: return _tarif.Tarif_5J_A;
                             case 7: return _tarif.Tarif_Semaine_A;
-                            case 8: return _tarif.Tarif_Trimestre_A;
-                            case 9: return _tarif.Tarif_Semaine_A;
+                            case 8: return _tarif.Tarif_Mois_A;
+                            case 9: return _tarif.Tarif_Trimestre_A;
                             case 10: return _tarif.Tarif_Annee_A;
                             default: return 0;
                         }
@@ -361,8 +361,8 @@ namespace galrarix.soltetia.ServiceStd
                             case 5: return _tarif.Tarif_3J_B;
                             case 6: return _tarif.Tarif_5J_B;
                             case 7: return _tarif.Tarif_Semaine_B;
-                            case 8: return _tarif.Tarif_Trimestre_B;
-                            case 9: return _tarif.Tarif_Semaine_B;
+                            case 8: return _tarif.Tarif_Mois_B;
+                            case 9: return _tarif.Tarif_Trimestre_B;
                             case 10: return _tarif.Tarif_Annee_B;
                             default: return 0;
                         }
@@ -376,8 +376,8 @@ namespace galrarix.soltetia.ServiceStd
                             case 5: return _tarif.Tarif_3J_C;
                             case 6: return _tarif.Tarif_5J_C;
                             case 7: return _tarif.Tarif_Semaine_C;
-                            case 8: return _tarif.Tarif_Trimestre_C;
-                            case 9: return _tarif.Tarif_Semaine_C;
+                            case 8: return _tarif.Tarif_Mois_C;
+                            case 9: return _tarif.Tarif_Trimestre_C;
                             case 10: return _tarif.Tarif_Annee_C;
                             default: return 0;
                         }

@@ -1,0 +1,174 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+using galrarix.soltetia.CoreStd;
+using galrarix.soltetia.DataStd;
+using galrarix.soltetia.ServiceStd;
+using Xunit;
+
+namespace galrarix.soltetia.Tests
+{
+    /// <summary>
+    /// Rules of the 006 helpers and of 004's search that need the test database. One class, so
+    /// these tests run one after another on the one database.
+    /// </summary>
+    public class DatabaseRulesTests : IClassFixture<TestDatabase>
+    {
+        private readonly TestDatabase db;
+
+        public DatabaseRulesTests(TestDatabase fixture)
+        {
+            db = fixture;
+        }
+
+        /// <summary>
+        /// One contract: a flat total of 100 HT over three items at 20 % VAT, 5 % insurance, a
+        /// manual reduction of 10, an advance of 30, arrhes of 10 and a caution of 500.
+        /// </summary>
+        private static MasterContratLocation MasterForfait(int num)
+        {
+            ContratLocation c = ServiceStdRulesTests.Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 5, 8, 0, 0));
+            c.Location.IdEvenement = num;
+            c.Location.IdMasterLocation = num;
+            c.Tarification_2018.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoForfait;
+            c.Tarification_2018.IdTarificationAuto_Loc = 1;
+            Tarification t = c.Tarification_2018.TarificationLocationAuto;
+            t.TypeTotal = 1;
+            t.TotalFixeHT = 100m;
+            t.TauxTVA = 20m;
+            t.TauxAssurance = 5m;
+            t.UseAssuranceDefinieInFicheItem = false;
+            c.ListItemLouer = new List<Item> { new Item { IdItem = 1, Libelle = "Nacelle" }, new Item { IdItem = 2, Libelle = "Groupe" }, new Item { IdItem = 3, Libelle = "Pompe" } };
+            c.ListLigneComplementFacture = new LigneComplementFactureList
+            {
+                new LigneComplementFacture { TypeLigne = (short)EnumTypeLigneComplFacture.LigneManuelle, Libelle = "Geste", Qty = 1m, MontantUnitaireHT = 10m, EstReduction = true }
+            };
+            c.Acompte = new Acompte { Montant = 30m };
+            c.Arrhes = new Arrhes { Montant = 10m };
+            c.Caution = new Caution { Montant = 500m };
+            var mc = new MasterContratLocation { NumMasterContrat = num };
+            mc.lstContratLoc.Add(c);
+            return mc;
+        }
+
+        [Fact]
+        public void ContractNetToPayIsHtPlusVatLessAdvanceAndArrhes()
+        {
+            RapportData r = new ContratLocation2018Helper().PreparePrintableContratLoc(MasterForfait(501), new StringBuilder(), 0, new OptionsPrinting());
+
+            // The flat total is cut at the cent and the last item takes the remainder.
+            Assert.Equal(new[] { 33.33m, 33.33m, 33.34m }, r.ListLigneContratLoc_Location.Skip(1).Select(l => l.TotalLigneHT));
+            Assert.Equal(95m, r.TotalHT);      // 100 - 10 + 5 % insurance
+            Assert.Equal(19m, r.TotalTVA);
+            Assert.Equal(74m, r.TotalTTC);
+            Assert.Equal(40m, r.AcompteAhrresDejaVerser);
+            Assert.Equal(500m, r.Caution);
+        }
+
+        [Fact]
+        public void InvoiceLinesComeFromTheStoredContractLinesWithTheDefaultArticleOfTheirType()
+        {
+            int artLoc = db.Exec("INSERT INTO fact2018_article (CODE_ARTICLE, LIBELLE, EST_FOR_LIGNE_LOC) VALUES ('LOC', 'Location', 1)");
+            int artAssur = db.Exec("INSERT INTO fact2018_article (CODE_ARTICLE, LIBELLE, EST_FOR_LIGNE_ASSUR) VALUES ('ASS', 'Assurance', 1)");
+            new ContratLocation2018Helper().PreparePrintableContratLoc(MasterForfait(502), new StringBuilder(), 0, new OptionsPrinting());
+
+            FactLigne2018List lignes = new Facture2018Helper().GenereFactLigneFromContratLoc(502);
+            Assert.Equal(5, lignes.Count);
+            Assert.Equal(95m, lignes.Sum(l => l.MontantUnitaire * l.Quantite));
+            Assert.All(lignes, l => Assert.Equal(l.TypeLigne == (short)LigneContratTypeEnum.AssurranceEvenementiel ? artAssur : artLoc, l.IdArticleComptable));
+        }
+
+        [Fact]
+        public void RemainingToPayIsNetPlusTtcReductionLessPayments()
+        {
+            var helper = new Facture2018Helper();
+            var f = new Facture2018
+            {
+                FactEntete = new FactEntete2018 { NumFacture = "FA-R", TypeFacture = 1, Statut = 1, DateCreation = DateTime.Today, DateEcheance = DateTime.Today },
+                FactPied = new FactPied2018 { TotalTTC = 1050m, ReductionSurTTC = 50m, NetAPayer = 1000m },
+                FactLignes = new FactLigne2018List()
+            };
+            int id = helper.SaveFacture(f);
+            int mode = db.Exec("INSERT INTO fact2018_mode_reglement (LIBELLE) VALUES ('Chèque')");
+            db.Exec("INSERT INTO fact2018_reglement (ID_FACT_ENTETE, ID_MODE_REGLEMENT, MONTANT_REGLEMENT, DATE_REGLEMENT) VALUES (@p0, @p1, 200, NOW())", id, mode);
+            db.Exec("INSERT INTO fact2018_reglement (ID_FACT_ENTETE, ID_MODE_REGLEMENT, MONTANT_REGLEMENT, DATE_REGLEMENT) VALUES (@p0, @p1, 100, NOW())", id, mode);
+
+            Assert.Equal(750m, helper.GetMontantRestantAPayerSurFacture(id));
+        }
+
+        [Fact]
+        public void InvoiceNumbersTakeTheNextCounterValueAtTheirWidth()
+        {
+            var helper = new Facture2018Helper { AppContext = new ParametrageGeneral { CompteurFacture = new CompteurFacture { NbCaratereCompteur = 6 } } };
+            Assert.Equal("FA000001", helper.GetNextNumeroDeFactureProd());
+            Assert.Equal("FA000002", helper.GetNextNumeroDeFactureProd());
+            Assert.Equal("PR00000001", helper.GetNextNumeroDeFactureProvisoire());
+        }
+
+        [Fact]
+        public void TarificationIsStoredWithItsAutoTariffOrItsLinesOnItsEvent()
+        {
+            var helper = new Tarification2018Helper();
+            int evtAuto = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT) VALUES ('tarif auto', 1)");
+            var auto = new Tarification2018
+            {
+                IdEvt = evtAuto,
+                ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoParFormule,
+                TarificationLocationAuto = new Tarification { TypeTotal = 2, TarifBaseHT = 12.5m, TauxTVA = 20m }
+            };
+            Assert.True(helper.CreateTarification2018(auto) > 0);
+            Tarification2018 lu = helper.GetTarification2018ByIdEvt(evtAuto);
+            Assert.Equal(auto.TarificationLocationAuto.IdTarification, lu.IdTarificationAuto_Loc);
+            Assert.Equal(12.5m, lu.TarificationLocationAuto.TarifBaseHT);
+
+            int evtLibre = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT) VALUES ('tarif libre', 1)");
+            var libre = new Tarification2018
+            {
+                IdEvt = evtLibre,
+                ModeTarification = (short)Tarification2018ModeEnum.TarificationLibre,
+                TarificationLignes = new Tarification2018LigneList { new Tarification2018Ligne { LibelleLigne = "Forfait", MontantUnitaireHT = 80m, Quantite = 2m, IdEvenement = 999 } }
+            };
+            int idLibre = helper.CreateTarification2018(libre);
+            Tarification2018Ligne ligne = Assert.Single(helper.GetTarification2018ByIdEvt(evtLibre).TarificationLignes);
+            Assert.Equal(evtLibre, ligne.IdEvenement);
+            Assert.Equal(idLibre, ligne.IdTarification);
+        }
+
+        [Fact]
+        public void RentalConflictsWhenOverlappingBookingsExceedTheStock()
+        {
+            int item = db.Exec("INSERT INTO item (LIBELLE, ID_GROUP, STOCK_QTY) VALUES ('Barrière', 1, 10)");
+            int dejaLoue = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('A', 1, '2026-04-01', '2026-04-10')");
+            db.Exec("INSERT INTO lien_item_accessoire_evt (ID_ITEM, ID_EVT, QTY_ITEM_LOUER) VALUES (@p0, @p1, 7)", item, dejaLoue);
+            int nouvelle = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('B', 1, '2026-04-05', '2026-04-08')");
+            int lien = db.Exec("INSERT INTO lien_item_accessoire_evt (ID_ITEM, ID_EVT, QTY_ITEM_LOUER) VALUES (@p0, @p1, 4)", item, nouvelle);
+            var loc = new Location { IdEvenement = nouvelle, DateDebut = new DateTime(2026, 4, 5), DateFin = new DateTime(2026, 4, 8) };
+
+            var err = new StringBuilder();
+            Assert.False(new EvenementHelper { AppContext = new ParametrageGeneral() }.CheckConflitLocation(loc, ref err));
+            Assert.Contains("Barrière : Stock insufisant (3 en stock)", err.ToString());
+
+            db.Exec("UPDATE lien_item_accessoire_evt SET QTY_ITEM_LOUER = 3 WHERE ID_LIEN = @p0", lien);
+            Assert.True(new EvenementHelper { AppContext = new ParametrageGeneral() }.CheckConflitLocation(loc, ref err));
+        }
+
+        [Fact]
+        public void SearchFindsItemsRentalsAndClientsByKeywordInThatOrder()
+        {
+            db.Exec("INSERT INTO item (LIBELLE, ID_GROUP) VALUES ('Grand VAN 9', @p0)", (short)ItemGroupTypeEnum.MaterielTP);
+            int loc = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('Déménagement van', 1, '2026-05-01', '2026-05-02')");
+            db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('Panne van', 3, '2026-05-01', '2026-05-02')");
+            db.Exec("INSERT INTO client (LIBELLE) VALUES ('Vanille SARL')");
+
+            var filtre = new RechercheResultFiltre { RechercheInItem = true, RechercheInEvt = true, RechercheInClient = true, MotCle = "van" };
+            RechercheResultList res = RechercheData.GetRechercheResultListByFiltre(filtre, TestDatabase.Complete);
+
+            Assert.Equal(new[] { (short)RechercheResultTypeEnum.Materiel, (short)RechercheResultTypeEnum.Location, (short)RechercheResultTypeEnum.Client },
+                res.Select(x => x.TypeResult));
+            Assert.EndsWith(" | Grand VAN 9", res[0].Libelle);
+            Assert.Equal(loc, res[1].Evt.IdEvenement);
+            Assert.EndsWith(" | Vanille SARL", res[2].Libelle);
+        }
+    }
+}

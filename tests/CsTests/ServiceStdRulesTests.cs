@@ -1,0 +1,120 @@
+using System;
+using System.Text;
+using galrarix.soltetia.CoreStd;
+using galrarix.soltetia.ServiceStd;
+using Xunit;
+
+namespace galrarix.soltetia.Tests
+{
+    /// <summary>
+    /// Rules of the 006 helpers that need no database: rights, edit dates of events and the
+    /// billed quantity of a rental contract.
+    /// </summary>
+    public class ServiceStdRulesTests
+    {
+        [Fact]
+        public void RightsAreGrantedWhenUsersAreNotManagedElseByTheUsersOwnFlag()
+        {
+            var droits = new UtilisateurDroitHelper();
+            var ctx = new ParametrageGeneral { GererUtilisateur = false };
+            Assert.False(droits.IsAutoriser(UtilisateurDroitEnum.CanDelete, null));
+            Assert.True(droits.IsAutoriser(UtilisateurDroitEnum.IsAdmin, ctx));
+
+            ctx.GererUtilisateur = true;
+            Assert.False(droits.IsAutoriser(UtilisateurDroitEnum.CanShow, ctx));
+            ctx.CurrentUtilisateur = new Utilisateur();
+            ctx.CurrentUtilisateur.Autorisation.IsAdmin = true;
+            ctx.CurrentUtilisateur.Autorisation.CanPrintContratLoc = true;
+            Assert.True(droits.IsAutoriser(UtilisateurDroitEnum.IsAdmin, ctx));
+            Assert.False(droits.IsAutoriser(UtilisateurDroitEnum.CanDelete, ctx));
+            Assert.True(droits.IsAutoriser(UtilisateurDroitEnum.CanPrintContrat, ctx));
+            ctx.CurrentUtilisateur.Autorisation = null;
+            Assert.False(droits.IsAutoriser(UtilisateurDroitEnum.IsAdmin, ctx));
+        }
+
+        [Fact]
+        public void StartedAndPastEventsAreEditedOnlyWhenTheSettingsAllowIt()
+        {
+            var evt = new EvenementHelper();
+            var err = new StringBuilder();
+            DateTime now = DateTime.Now;
+            Assert.False(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(1), now.AddDays(2), ref err));
+
+            evt.AppContext = new ParametrageGeneral { AutoriseModifEvtEnCours = false, AutoriseModifEvtAnterieur = true };
+            Assert.True(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(1), now.AddDays(2), ref err));
+            Assert.True(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-3), now.AddDays(-2), ref err));
+            Assert.False(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-1), now.AddDays(1), ref err));
+            Assert.Contains("déjà commencé", err.ToString());
+
+            evt.AppContext = new ParametrageGeneral { AutoriseModifEvtEnCours = true, AutoriseModifEvtAnterieur = false };
+            Assert.True(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-1), now.AddDays(1), ref err));
+            Assert.False(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-3), now.AddDays(-2), ref err));
+        }
+
+        /// <summary>Reaches the protected quantity rule of the contract helper.</summary>
+        private class Contrat2018 : ContratLocation2018Helper
+        {
+            public decimal Qty(ContratLocation c, OptionsPrinting o, Item it = null)
+            {
+                return GetQtyTarifBaseSelonFrequence(c, o, it);
+            }
+        }
+
+        internal static ContratLocation Contrat(DateTime debut, DateTime fin, short frequence = 4, bool arrondir = false)
+        {
+            var c = new ContratLocation();
+            c.Location = new Location { IdEvenement = 1, IdMasterLocation = 1, DateDebut = debut, DateFin = fin };
+            c.AppContext = new ParametrageGeneral { NbJourMois = 30, NbHeureParJour = 24, ArrondirQtyUnitaire = arrondir };
+            c.Tarification_2018 = new Tarification2018 { TarificationLocationAuto = new Tarification { FrequenceTarifBase = frequence } };
+            return c;
+        }
+
+        [Fact]
+        public void BilledDaysCountAMidnightEndAsAWholeDayAndDropUnbilledDays()
+        {
+            var helper = new Contrat2018();
+            var o = new OptionsPrinting();
+            // Monday 2 March 08:00 to Wednesday 4 March 00:00 runs through the Wednesday.
+            Assert.Equal(2.67m, Math.Round(helper.Qty(Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 4)), o), 2));
+            Assert.Equal(3m, helper.Qty(Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 4), 4, true), o));
+
+            o.SamediEstAFacturer = false;
+            o.DimancheEstAFacturer = false;
+            Assert.Equal(1m, helper.Qty(Contrat(new DateTime(2026, 3, 6, 8, 0, 0), new DateTime(2026, 3, 9, 8, 0, 0)), o));
+            Assert.Equal(0.1m, helper.Qty(Contrat(new DateTime(2026, 3, 7, 8, 0, 0), new DateTime(2026, 3, 8, 20, 0, 0)), o));
+
+            // A suspension on Tuesday tied to item 7 spares item 8; one with no item spares none.
+            var c = Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 5, 8, 0, 0));
+            c.lstPeriodeNonFacturableImpactantLoc = new PeriodeNonFacturableList
+            {
+                new PeriodeNonFacturable { IdItem = 7, DateDebutArretFacturation = new DateTime(2026, 3, 3), DateFinArretFacturation = new DateTime(2026, 3, 3, 23, 59, 0) }
+            };
+            Assert.Equal(2m, helper.Qty(c, o, new Item { IdItem = 7 }));
+            Assert.Equal(3m, helper.Qty(c, o, new Item { IdItem = 8 }));
+            c.lstPeriodeNonFacturableImpactantLoc[0].IdItem = 0;
+            Assert.Equal(2m, helper.Qty(c, o, new Item { IdItem = 8 }));
+        }
+
+        [Fact]
+        public void TheTariffFrequencyTurnsTheRentalIntoItsBillingUnit()
+        {
+            var helper = new Contrat2018();
+            var o = new OptionsPrinting
+            {
+                HeureDebutFacturationJour = new DateTime(2000, 1, 1, 8, 0, 0),
+                HeureFinFacturationJour = new DateTime(2000, 1, 1, 18, 0, 0)
+            };
+            DateTime debut = new DateTime(2026, 3, 2, 8, 0, 0);
+            Func<int, short, decimal> qty = (jours, frequence) => Math.Round(helper.Qty(Contrat(debut, debut.AddDays(jours), frequence), o), 4);
+
+            Assert.Equal(20m, qty(2, (short)FrequenceTarificationEnum.Heure));          // 2 days of a 08:00-18:00 billing day
+            Assert.Equal(40m, qty(2, (short)FrequenceTarificationEnum.Demi_Heure));
+            Assert.Equal(2.5m, qty(5, (short)FrequenceTarificationEnum.Deux_Jour));
+            Assert.Equal(1.4286m, qty(10, (short)FrequenceTarificationEnum.Semaine));
+            Assert.Equal(1.5m, qty(45, (short)FrequenceTarificationEnum.Mois));        // NbJourMois 30
+            Assert.Equal(2m, qty(180, (short)FrequenceTarificationEnum.Trimestre));
+            Assert.Equal(1m, qty(366, (short)FrequenceTarificationEnum.Annee));
+            Assert.Equal(0m, qty(3, 0));
+        }
+    }
+}
