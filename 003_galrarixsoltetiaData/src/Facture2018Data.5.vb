@@ -266,7 +266,7 @@ Partial Public Class Facture2018Data
     Public Shared Function GetReglementById(_id As Integer) As Reglement
 
         ' Creation chaine de caractere d'execution de la requete SQL : 
-        Sql = "SELECT * FROM `fact2018_reglement` WHERE `ID` = @ID "
+        Sql = "SELECT * FROM `fact2018_reglement` WHERE `ID_REGLEMENT` = @ID "
 
         Dim myObj As New Reglement
 

@@ -896,17 +896,6 @@ namespace galrarix.soltetia.ServiceStd
             }
             ligne.TotalLigneTva = ligne.TotalLigneHT * ligne.TauxTVA / 100;
 
-            // Prices are blanked only after the line total is computed; the caller adds the real
-            // total before blanking again.
-            if (_options.AfficherTarif == false)
-            {
-                ligne.TauxTVA = 0;
-                ligne.PrixUnitaireHT = 0;
-                ligne.TotalLigneTva = 0;
-                ligne.TotalLigneHT = 0;
-                ligne.PourcentageRemise = 0;
-            }
-
             #endregion
 
             return ligne;

@@ -360,7 +360,6 @@ CREATE TABLE IF NOT EXISTS `fact2018_article` (
   `EST_FOR_LIGNE_LOC` tinyint(1) NULL DEFAULT 0,
   `EST_FOR_LIGNE_LIVR` tinyint(1) NULL DEFAULT 0,
   `EST_FOR_LIGNE_ASSUR` tinyint(1) NULL DEFAULT 0,
-  `ID` int(11) AS (`ID_ARTICLE`) VIRTUAL INVISIBLE,
   PRIMARY KEY (`ID_ARTICLE`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
@@ -525,7 +524,6 @@ CREATE TABLE IF NOT EXISTS `fact2018_reglement` (
   `ID_TYPE_REGLEMENT` int(11) NULL DEFAULT 0,
   `EST_POINTER` tinyint(1) NULL DEFAULT 0,
   `DATE_POINTAGE` datetime NULL DEFAULT NULL,
-  `ID` int(11) AS (`ID_REGLEMENT`) VIRTUAL INVISIBLE,
   PRIMARY KEY (`ID_REGLEMENT`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
@@ -1703,7 +1701,9 @@ INSERT IGNORE INTO `parametrage_general` (`ID_PARAM`, `NB_HEURE_JOUR`, `NB_JOUR_
   VALUES (1, 8, 5, 30, 1, 1,
   '2000-01-01 08:00:00', '2000-01-01 18:00:00', '2000-01-01 08:00:00', '2000-01-01 18:00:00',
   1, 1, 1, 1, 1, 0, 0,
-  1, 3, 20, 1, 0, 2, 0);
+  1, 3, 20, 1, 1, 2, 1);
 INSERT IGNORE INTO `jeu_couleur` (`id`) VALUES (1);
+-- The one item group the settings screen offers (ItemGroupTypeEnum.Item2018 = 5), shown.
+INSERT IGNORE INTO `display_item_group` (`ID_GROUP`, `DISPLAY`) VALUES (5, 1);
 
 UPDATE `parametrage_installer` SET `VERSION_SQL` = '100' WHERE `ID_PARAM` = 1;
