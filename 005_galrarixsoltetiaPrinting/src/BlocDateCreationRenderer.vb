@@ -40,8 +40,8 @@ Public Class BlocDateCreationRenderer
         ' the block rectangle.
         Dim resultat As New RectangleF(m_Bloc.Rectangle.Location, Size.Empty)
 
-        Dim _font As New XFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
-        Dim _color As XColor = Color.Black
+        Dim _font As XFont = PdfTools.ToXFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
+        Dim _color As XColor = XColors.Black
         Dim _brush As XBrush = New XSolidBrush(_color)
         Dim _pen As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
         Dim _Position As PointF = m_Bloc.Rectangle.Location()
@@ -64,7 +64,7 @@ Public Class BlocDateCreationRenderer
         ' configured area even for short text.
         If m_Bloc.Rectangle.Width > resultat.Width Then resultat.Width = m_Bloc.Rectangle.Width
         If m_Bloc.Rectangle.Height > resultat.Height Then resultat.Height = m_Bloc.Rectangle.Height
-        m_pdfTools.DessineTextInInvisibleRectangle(g, _font, cstLib & m_Bloc.DateCreation.ToShortDateString, resultat, Brushes.Black, XParagraphAlignment.Right)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, _font, cstLib & m_Bloc.DateCreation.ToShortDateString, resultat, XBrushes.Black, XParagraphAlignment.Right)
 
         Return resultat
 

@@ -32,7 +32,7 @@ Public Class BlocGrilleOneColRenderer
         If _it.ValeurCol1 IsNot Nothing AndAlso Trim(_it.ValeurCol1) <> "" AndAlso m_Bloc.TailleCol1 > 0 Then
             ' Y sits below the block title and table header, plus the margin and one row height.
             ' The width loses the margin on both sides, e.g. width 60 with margin 2 gives 56.
-            m_tfLeft.DrawString(_it.ValeurCol1, _font, _xb, New XRect(_Position.X + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol1 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _PremiereLigne - _MarginText))
+            m_tfLeft.DrawString(_it.ValeurCol1, PdfTools.ToXFont(_font), _xb, New XRect(_Position.X + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol1 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _PremiereLigne - _MarginText))
         End If
 
     End Sub
@@ -42,7 +42,7 @@ Public Class BlocGrilleOneColRenderer
                   ByVal _multiplicateurHauteur As Short, ByVal _HauteurLigne As Double, _
                   ByVal _MarginText As Single, ByVal _PremiereLigne As Single, ByVal _dessineTraitFinLigne As Boolean)
         If _it.ValeurCol10 IsNot Nothing AndAlso Trim(_it.ValeurCol10) <> "" AndAlso m_Bloc.TailleCol10 > 0 Then
-            m_tfCenter.DrawString(_it.ValeurCol10, _font, _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol10 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
+            m_tfCenter.DrawString(_it.ValeurCol10, PdfTools.ToXFont(_font), _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol10 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
 
         End If
     End Sub
@@ -53,7 +53,7 @@ Public Class BlocGrilleOneColRenderer
                  ByVal _MarginText As Single, ByVal _PremiereLigne As Single, ByVal _dessineTraitFinLigne As Boolean)
         If _it.ValeurCol11 IsNot Nothing AndAlso Trim(_it.ValeurCol11) <> "" AndAlso m_Bloc.TailleCol11 > 0 Then
             ' Right-aligned; X adds the widths of columns 1 to 10.
-            m_tfRight.DrawString(_it.ValeurCol11, _font, _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol11 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
+            m_tfRight.DrawString(_it.ValeurCol11, PdfTools.ToXFont(_font), _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol11 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
 
         End If
 
@@ -65,7 +65,7 @@ Public Class BlocGrilleOneColRenderer
                               ByVal _MarginText As Single, ByVal _PremiereLigne As Single, ByVal _dessineTraitFinLigne As Boolean)
         If _it.ValeurCol12 IsNot Nothing AndAlso Trim(_it.ValeurCol12) <> "" AndAlso m_Bloc.TailleCol12 > 0 Then
             ' Same layout as column 11, shifted by the widths of columns 1 to 11.
-            m_tfRight.DrawString(_it.ValeurCol12, _font, _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol12 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
+            m_tfRight.DrawString(_it.ValeurCol12, PdfTools.ToXFont(_font), _xb, New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11 + _MarginText, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne, m_Bloc.TailleCol12 - 2 * _MarginText, _multiplicateurHauteur * _HauteurLigne + _MarginText + _multiplicateurHauteur * _PremiereLigne))
 
         End If
 
@@ -99,17 +99,17 @@ Public Class BlocGrilleOneColRenderer
 
                     ' Amounts are written with two decimals followed by the currency; the text
                     ' rectangle is 10 narrower than its box.
-                    m_tfRight.DrawString(String.Format("Total HT : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalHT), m_font, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 4.5 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 5, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
-                    m_tfRight.DrawString(String.Format("Tva : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalTva) & " ", m_font, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 3 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 5, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
+                    m_tfRight.DrawString(String.Format("Total HT : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalHT), PdfTools.ToXFont(m_font), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 4.5 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 5, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
+                    m_tfRight.DrawString(String.Format("Tva : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalTva) & " ", PdfTools.ToXFont(m_font), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 3 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 5, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
                     ' The total with tax is bold and sits 2 below the spacing instead of 5.
-                    m_tfRight.DrawString(String.Format("Total TTC : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalGeneral), m_fontBold, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 1.5 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 2, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
+                    m_tfRight.DrawString(String.Format("Total TTC : {0:0.00} " + m_Bloc.Devise, m_Bloc.TotalGeneral), PdfTools.ToXFont(m_fontBold), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - 1.5 * m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement + 2, 1.5 * m_Bloc.TailleCaseTotal - 10, m_Bloc.HauteurPiedTableau))
                 Else
                     ' The mark sits in the last TailleCaseTotal width; its width removes 2 ×
                     ' MarginText × 4.
-                    m_tfCenter.DrawString(" - - ", m_font, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _MarginText4, m_Bloc.HauteurPiedTableau))
+                    m_tfCenter.DrawString(" - - ", PdfTools.ToXFont(m_font), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _MarginText4, m_Bloc.HauteurPiedTableau))
                     ' The note spans the table width left of the mark, less the same eight
                     ' margins.
-                    m_tfLeft.DrawString("Suite du tableau page suivante", m_font, xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _MarginText4, m_Bloc.HauteurPiedTableau))
+                    m_tfLeft.DrawString("Suite du tableau page suivante", PdfTools.ToXFont(m_font), xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _MarginText4, m_Bloc.HauteurPiedTableau))
                 End If
             End If
         End If

@@ -87,7 +87,7 @@ Public Class BlocGrilleRenderer
     ''' </summary>
     Public Sub New()
         MyBase.New()
-        m_xc = Color.Black
+        m_xc = XColors.Black
         m_xb = New XSolidBrush(m_xc)
         m_pen = New XPen(m_xc, 0.7)
     End Sub
@@ -101,7 +101,7 @@ Public Class BlocGrilleRenderer
         m_fontContenu = _fontContenu
         m_fontBold = _fontBold
         ' The column headers use a bold font at 90% of m_font's size; for example, 10 becomes 9.
-        m_MiniFontBold = New XFont(m_font.OriginalFontName, m_font.Size * 0.9, XFontStyle.Bold)
+        m_MiniFontBold = New XFont(m_font.OriginalFontName, m_font.Size * 0.9, XFontStyleEx.Bold)
         m_HauteurPageDispo = _HauteurPageDispo
         m_TableauScinde = _tableauScinde
         m_pdfTools = _pdfTools
@@ -110,7 +110,7 @@ Public Class BlocGrilleRenderer
         m_HauteurMiniLigne = _HauteurMiniLigne
         m_ForceLigneFictive = _ForceLigneFictive
         m_DessineTraitFinLigne = _dessineTraitFinLigne
-        m_xc = Color.Black
+        m_xc = XColors.Black
         m_xb = New XSolidBrush(m_xc)
         m_pen = New XPen(m_xc, 0.5)
     End Sub
@@ -207,9 +207,9 @@ Public Class BlocGrilleRenderer
             _g.DrawRectangle(_pen, m_BackGroundColorTitreBloc, New XRect(_Position.X, _Position.Y, m_Bloc.LargeurTableau, m_Bloc.HauteurTitreBloc))
             If m_Bloc.TitreBloc <> "" Then
                 If _tableauScinde Then
-                    _tf.DrawString(m_Bloc.TitreBloc & " (Suite...)", m_fontBold, _xb, New XRect(_Position.X + MarginText, _Position.Y, m_Bloc.LargeurTableau, m_Bloc.HauteurTitreBloc))
+                    _tf.DrawString(m_Bloc.TitreBloc & " (Suite...)", PdfTools.ToXFont(m_fontBold), _xb, New XRect(_Position.X + MarginText, _Position.Y, m_Bloc.LargeurTableau, m_Bloc.HauteurTitreBloc))
                 Else
-                    _tf.DrawString(m_Bloc.TitreBloc, m_fontBold, _xb, New XRect(_Position.X + MarginText, _Position.Y, m_Bloc.LargeurTableau, m_Bloc.HauteurTitreBloc))
+                    _tf.DrawString(m_Bloc.TitreBloc, PdfTools.ToXFont(m_fontBold), _xb, New XRect(_Position.X + MarginText, _Position.Y, m_Bloc.LargeurTableau, m_Bloc.HauteurTitreBloc))
                 End If
             End If
         End If
@@ -452,7 +452,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol1 Is Nothing And m_Bloc.TailleCol1 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol1, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol1, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol1 - 2 * _MarginText,
@@ -461,8 +461,8 @@ Public Class BlocGrilleRenderer
         ' Separator lines are drawn per column, so hidden columns leave a gap in the line.
         If _dessineTraitFinLigne And m_Bloc.TailleCol1 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -470,7 +470,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol2 Is Nothing And m_Bloc.TailleCol2 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol2, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol2, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol2 - 2 * _MarginText,
@@ -478,8 +478,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol2 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -487,7 +487,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol3 Is Nothing And m_Bloc.TailleCol3 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol3, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol3, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol3 - 2 * _MarginText,
@@ -495,8 +495,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol3 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -504,7 +504,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol4 Is Nothing And m_Bloc.TailleCol4 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol4, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol4, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol4 - 2 * _MarginText,
@@ -512,8 +512,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol4 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -521,7 +521,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol5 Is Nothing And m_Bloc.TailleCol5 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol5, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol5, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol5 - 2 * _MarginText,
@@ -529,8 +529,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol5 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -538,7 +538,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol6 Is Nothing And m_Bloc.TailleCol6 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol6, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol6, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol6 - 2 * _MarginText,
@@ -546,8 +546,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol6 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -555,7 +555,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol7 Is Nothing And m_Bloc.TailleCol7 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol7, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol7, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol7 - 2 * _MarginText,
@@ -563,8 +563,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol7 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -572,7 +572,7 @@ Public Class BlocGrilleRenderer
                                                  _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol8 Is Nothing And m_Bloc.TailleCol8 > 0 Then
-            m_tfLeft.DrawString(_it.ValeurCol8, _font, _xb,
+            m_tfLeft.DrawString(_it.ValeurCol8, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + _MarginText,
                                           _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                           m_Bloc.TailleCol8 - 2 * _MarginText,
@@ -580,8 +580,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol8 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -591,7 +591,7 @@ Public Class BlocGrilleRenderer
         If Not _it.ValeurCol9 Is Nothing And m_Bloc.TailleCol9 > 0 Then
             ' Columns 9 and 10 are centred, columns 11 and 12 are right-aligned, and columns 1 to
             ' 8 are left-aligned.
-            m_tfCenter.DrawString(_it.ValeurCol9, _font, _xb,
+            m_tfCenter.DrawString(_it.ValeurCol9, PdfTools.ToXFont(_font), _xb,
                                   New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + _MarginText,
                                             _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                             m_Bloc.TailleCol9 - 2 * _MarginText,
@@ -599,8 +599,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol9 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -608,7 +608,7 @@ Public Class BlocGrilleRenderer
                                                   _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol10 Is Nothing And m_Bloc.TailleCol10 > 0 Then
-            m_tfCenter.DrawString(_it.ValeurCol10, _font, _xb,
+            m_tfCenter.DrawString(_it.ValeurCol10, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + _MarginText,
                                             _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                             m_Bloc.TailleCol10 - 2 * _MarginText,
@@ -616,8 +616,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol10 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -626,7 +626,7 @@ Public Class BlocGrilleRenderer
 
         If Not _it.ValeurCol11 Is Nothing And m_Bloc.TailleCol11 > 0 Then
             ' Right alignment keeps numbers lined up on their last digit.
-            m_tfRight.DrawString(_it.ValeurCol11, _font, _xb,
+            m_tfRight.DrawString(_it.ValeurCol11, PdfTools.ToXFont(_font), _xb,
                                 New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + _MarginText,
                                             _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                             m_Bloc.TailleCol11 - 2 * _MarginText,
@@ -634,8 +634,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol11 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -643,7 +643,7 @@ Public Class BlocGrilleRenderer
                                                   _multiplicateurHauteur As Short, _HauteurLigne As Double, _MarginText As Single, _PremiereLigne As Single, _dessineTraitFinLigne As Boolean)
 
         If Not _it.ValeurCol12 Is Nothing And m_Bloc.TailleCol12 > 0 Then
-            m_tfRight.DrawString(_it.ValeurCol12, _font, _xb,
+            m_tfRight.DrawString(_it.ValeurCol12, PdfTools.ToXFont(_font), _xb,
                                   New XRect(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11 + _MarginText,
                                             _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _MarginText + _HauteurLigne,
                                             m_Bloc.TailleCol12 - 2 * _MarginText,
@@ -652,8 +652,8 @@ Public Class BlocGrilleRenderer
         End If
         If _dessineTraitFinLigne And m_Bloc.TailleCol12 > 0 Then
             _g.DrawLine(m_pen,
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
-                        New Point(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11 + m_Bloc.TailleCol12, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne),
+                        New XPoint(_Position.X + m_Bloc.TailleCol1 + m_Bloc.TailleCol2 + m_Bloc.TailleCol3 + m_Bloc.TailleCol4 + m_Bloc.TailleCol5 + m_Bloc.TailleCol6 + m_Bloc.TailleCol7 + m_Bloc.TailleCol8 + m_Bloc.TailleCol9 + m_Bloc.TailleCol10 + m_Bloc.TailleCol11 + m_Bloc.TailleCol12, _Position.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurTitreBloc + _multiplicateurHauteur * _HauteurLigne + _PremiereLigne))
         End If
     End Sub
 
@@ -687,13 +687,13 @@ Public Class BlocGrilleRenderer
                     ' culture's separator; for example, 1234.5 becomes "1234.50 ". The text is
                     ' lowered by m_VerticalEspacement inside the box, and its width shrinks by 2 ×
                     ' _margeCase.
-                    m_tfCenter.DrawString(String.Format("{0:0.00} ", m_Bloc.TotalGeneral), m_fontBold, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
+                    m_tfCenter.DrawString(String.Format("{0:0.00} ", m_Bloc.TotalGeneral), PdfTools.ToXFont(m_fontBold), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
                     ' The label is right-aligned in the space left of the total box, so it ends
                     ' next to the amount.
-                    m_tfRight.DrawString(m_Bloc.TitreLigneTotal, m_fontBold, xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
+                    m_tfRight.DrawString(m_Bloc.TitreLigneTotal, PdfTools.ToXFont(m_fontBold), xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
                 Else
-                    m_tfCenter.DrawString(" - - ", m_fontBold, xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
-                    m_tfLeft.DrawString("Suite du tableau page suivante", m_fontBold, xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
+                    m_tfCenter.DrawString(" - - ", PdfTools.ToXFont(m_fontBold), xb, New XRect(currentPosition.X + m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
+                    m_tfLeft.DrawString("Suite du tableau page suivante", PdfTools.ToXFont(m_fontBold), xb, New XRect(currentPosition.X + MarginText, currentPosition.Y + m_Bloc.HauteurEnteteTableau + m_Bloc.HauteurContenuTableau + m_Bloc.HauteurTitreBloc + m_VerticalEspacement, m_Bloc.LargeurTableau - m_Bloc.TailleCaseTotal - 2 * _margeCase, m_Bloc.HauteurPiedTableau))
                 End If
             End If
         End If
@@ -718,7 +718,7 @@ Public Class BlocGrilleRenderer
         Dim multiplicateurHauteurLigne As Short = 1
         Dim PremiereLigneInf As Single
 
-        Dim xc As XColor = Color.Black
+        Dim xc As XColor = XColors.Black
         Dim pen As New XPen(xc)
 
         Dim LigneAEcrire As Integer = 0
@@ -850,18 +850,18 @@ Public Class BlocGrilleRenderer
     ''' </summary>
     Protected Function CalculMultiplicateurHauteurLigne(_g As XGraphics, _it As LigneGrille, _font As Font, _MarginText As Single) As Short
         Dim multiplicateurHauteurLigne As Integer = 0
-        Dim coloneLargeurLigneTextLine1 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol1, _font, XStringFormats.TopCenter)
-        Dim coloneLargeurLigneTextLine2 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol2, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine3 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol3, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine4 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol4, _font, XStringFormats.TopCenter)
-        Dim coloneLargeurLigneTextLine5 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol5, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine6 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol6, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine7 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol7, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine8 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol8, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine9 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol9, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine10 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol10, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine11 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol11, _font, XStringFormats.TopLeft)
-        Dim coloneLargeurLigneTextLine12 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol12, _font, XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine1 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol1, PdfTools.ToXFont(_font), XStringFormats.TopCenter)
+        Dim coloneLargeurLigneTextLine2 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol2, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine3 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol3, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine4 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol4, PdfTools.ToXFont(_font), XStringFormats.TopCenter)
+        Dim coloneLargeurLigneTextLine5 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol5, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine6 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol6, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine7 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol7, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine8 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol8, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine9 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol9, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine10 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol10, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine11 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol11, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
+        Dim coloneLargeurLigneTextLine12 As XSize = m_pdfTools.MesureLaChaine(_g, _it.ValeurCol12, PdfTools.ToXFont(_font), XStringFormats.TopLeft)
         Dim MultiplicateurTepMesure As Integer = 0
         If m_Bloc.TailleCol1 > 0 AndAlso Not String.IsNullOrEmpty(_it.ValeurCol1) Then
             ' Lines = ceiling(measured single-line width / usable width) + embedded line breaks.

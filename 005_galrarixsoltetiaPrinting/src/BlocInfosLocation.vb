@@ -67,13 +67,13 @@ Public Class BlocInfosLocationRendere
 
   ' PdfFontEmbedding.Always puts the font into the PDF, so the text shows even where the font is
   ' not installed.
-  Dim xFont As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_Font, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
-  Dim xFontBol As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_FontBold, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
+  Dim xFont As PdfSharp.Drawing.XFont = PdfTools.ToXFont(m_Font, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
+  Dim xFontBol As PdfSharp.Drawing.XFont = PdfTools.ToXFont(m_FontBold, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
 
-  Dim xFontBolUnderline As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_FontBoldUnderline, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
-  Dim xFontBolItalicUnderline As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_FontBoldItalicUnderline, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
+  Dim xFontBolUnderline As PdfSharp.Drawing.XFont = PdfTools.ToXFont(m_FontBoldUnderline, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
+  Dim xFontBolItalicUnderline As PdfSharp.Drawing.XFont = PdfTools.ToXFont(m_FontBoldItalicUnderline, New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Always))
 
-  Dim xColor As PdfSharp.Drawing.XColor = Color.Black
+  Dim xColor As PdfSharp.Drawing.XColor = PdfSharp.Drawing.XColors.Black
   Dim xBrush As PdfSharp.Drawing.XBrush = New PdfSharp.Drawing.XSolidBrush(xColor)
 
   Dim pen As PdfSharp.Drawing.XPen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(0, 0, 0), 1)
@@ -186,22 +186,22 @@ Public Class BlocInfosLocationRendere
   If rendering Then
 
    ' The outline uses the computed rectangle, which can be larger than the block's own rectangle.
-   If (m_DessineContour) Then m_pdfTools.DessineRectangle(g, resultRectangle, Brushes.Transparent, m_pdfTools.PenDefaut)
+   If (m_DessineContour) Then m_pdfTools.DessineRectangle(g, resultRectangle, PdfSharp.Drawing.XBrushes.Transparent, m_pdfTools.PenDefaut)
 
    m_pdfTools.DessineTextInInvisibleRectangle(g, xFontBolItalicUnderline, "Location", _
-                                              New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeTitle.Height), Brushes.Black, _
+                                              New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeTitle.Height), PdfSharp.Drawing.XBrushes.Black, _
                                               PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
    point.Y += xSizeTitle.Height
    m_pdfTools.DessineTextInInvisibleRectangle(g, xFont, "N° contrat: " & m_Bloc.NumeroContrat.ToString(), _
-                                              New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeNumLoc.Height), Brushes.Black, _
+                                              New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeNumLoc.Height), PdfSharp.Drawing.XBrushes.Black, _
                                               PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
    point.Y += xSizeNumLoc.Height
 
    If m_Bloc.Caution > 0 Then
     m_pdfTools.DessineTextInInvisibleRectangle(g, xFont, "Caution: " & m_Bloc.Caution.ToString() & " " & m_Bloc.Devise, _
-                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), Brushes.Black, _
+                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), PdfSharp.Drawing.XBrushes.Black, _
                                                PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
     point.Y += xSizeCaution.Height
@@ -209,7 +209,7 @@ Public Class BlocInfosLocationRendere
 
    If m_Bloc.Acompte > 0 Then
     m_pdfTools.DessineTextInInvisibleRectangle(g, xFont, "Acompte: " & m_Bloc.Acompte.ToString() & " " & m_Bloc.Devise, _
-                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), Brushes.Black, _
+                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), PdfSharp.Drawing.XBrushes.Black, _
                                                PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
 
@@ -218,7 +218,7 @@ Public Class BlocInfosLocationRendere
 
    If m_Bloc.DepotGarantie > 0 Then
     m_pdfTools.DessineTextInInvisibleRectangle(g, xFont, "Dépot Garantie: " & m_Bloc.DepotGarantie.ToString() & " " & m_Bloc.Devise, _
-                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), Brushes.Black, _
+                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), PdfSharp.Drawing.XBrushes.Black, _
                                                PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
     point.Y += xSizeDepotGarantie.Height
@@ -226,7 +226,7 @@ Public Class BlocInfosLocationRendere
 
    If m_Bloc.Arrhes > 0 Then
     m_pdfTools.DessineTextInInvisibleRectangle(g, xFont, "Arrhes: " & m_Bloc.Arrhes.ToString() & " " & m_Bloc.Devise, _
-                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), Brushes.Black, _
+                                               New RectangleF(point.X, point.Y, resultRectangle.Width, xSizeCaution.Height), PdfSharp.Drawing.XBrushes.Black, _
                                                PdfSharp.Drawing.Layout.XParagraphAlignment.Left)
 
     point.Y += xSizeArrhes.Height

@@ -28,10 +28,10 @@ Public Class BlocLogoRenderer
 
   ' With no logo, the configured rectangle is returned so the layout still reserves that space.
   If m_Bloc.Logo IsNot Nothing Then
-   Dim xImg As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromGdiPlusImage(m_Bloc.Logo)
+   Dim xImg As PdfSharp.Drawing.XImage = PdfTools.ToXImage(m_Bloc.Logo)
    Dim recImgResult As RectangleF = ComputeImageRectangle(xImg)
    If rendering Then
-    g.DrawImage(xImg, recImgResult)
+    g.DrawImage(xImg, New PdfSharp.Drawing.XRect(recImgResult.X, recImgResult.Y, recImgResult.Width, recImgResult.Height))
    End If
    Return recImgResult
   Else

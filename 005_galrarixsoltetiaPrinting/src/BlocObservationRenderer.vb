@@ -56,9 +56,9 @@ Public Class BlocObservationRenderer
         m_Font = _font
         m_pdfTools = _pdfTools
 
-        m_xf = New XFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
+        m_xf = PdfTools.ToXFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
 
-        m_xc = Color.Black
+        m_xc = XColors.Black
         m_xb = New XSolidBrush(m_xc)
 
 
@@ -72,7 +72,7 @@ Public Class BlocObservationRenderer
         m_FontBold = New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.World)
         ' Derived from the reassigned m_Font, so it is Arial bold at 8 * 0.9 = 7.2. Moving this
         ' above the reassignment would size it from the caller's font instead.
-        m_MiniFontBold = New XFont(m_Font.OriginalFontName, m_Font.Size * 0.9, XFontStyle.Bold)
+        m_MiniFontBold = New XFont(m_Font.OriginalFontName, m_Font.Size * 0.9, XFontStyleEx.Bold)
         m_FontBoldUnderline = New Font("Arial", 10, m_StyleBoldUnderline, GraphicsUnit.World)
         m_FontBoldItalicUnderline = New Font("Arial", 10, m_StyleBoldItalicUnderline, GraphicsUnit.World)
 
@@ -103,7 +103,7 @@ Public Class BlocObservationRenderer
 
         ' Border of the whole block, drawn before the sections so their fills and lines sit on top
         ' of it.
-        m_pdfTools.DessineRectangle(g, _result, Brushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, _result, XBrushes.Transparent, m_pdfTools.PenDefaut)
 
         DessineContenuBlocObservation(g, rendering, _result)
 
@@ -140,7 +140,7 @@ Public Class BlocObservationRenderer
     Private Sub DessineTitreBloc(g As XGraphics, rendering As Boolean, _rectTitre As RectangleF)
         ' The fill must come before the text, or the slate-gray band would cover the title.
         m_pdfTools.DessineRectangle(g, _rectTitre, XBrushes.SlateGray, m_pdfTools.PenDefaut)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_FontBold, m_Bloc.Titrebloc, New RectangleF(_rectTitre.Location.X, _rectTitre.Location.Y, _rectTitre.Width, _rectTitre.Height), Brushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_FontBold), m_Bloc.Titrebloc, New RectangleF(_rectTitre.Location.X, _rectTitre.Location.Y, _rectTitre.Width, _rectTitre.Height), XBrushes.Black, XParagraphAlignment.Center)
     End Sub
 
     Private Sub DessineAllBlocSousTitreAllerRetour(g As XGraphics, rendering As Boolean, _rectSousTitreAllerRetour As RectangleF)
@@ -158,14 +158,14 @@ Public Class BlocObservationRenderer
 
         ' Text starts 5 below the band's top and keeps the band's bottom edge, so it sits in the
         ' lower 15 of the 20.
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_FontBold, m_Bloc.SousTitreAller, _
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_FontBold), m_Bloc.SousTitreAller, _
                                                     New RectangleF(blocSousTitreAller.Location.X, blocSousTitreAller.Location.Y + 5, _
                                                     blocSousTitreAller.Width, blocSousTitreAller.Height - 5), _
-                                                    Brushes.Black, XParagraphAlignment.Center)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_FontBold, m_Bloc.SousTitreRetour, _
+                                                    XBrushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_FontBold), m_Bloc.SousTitreRetour, _
                                             New RectangleF(blocSousTitreRetour.Location.X, blocSousTitreRetour.Location.Y + 5, _
                                             blocSousTitreRetour.Width, blocSousTitreRetour.Height - 5), _
-                                            Brushes.Black, XParagraphAlignment.Center)
+                                            XBrushes.Black, XParagraphAlignment.Center)
     End Sub
 
     Private Sub DessineContenuAller(g As XGraphics, rendering As Boolean, _rectContenuAller As RectangleF)
@@ -176,10 +176,10 @@ Public Class BlocObservationRenderer
                                     New RectangleF(_rectContenuAller.Location.X, _rectContenuAller.Location.Y + 15, _rectContenuAller.Width, _rectContenuAller.Height - 15), _
                                     XBrushes.Transparent, m_pdfTools.PenDefaut)
 
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_Font, m_Bloc.TexteDateLivraisonReelle, New RectangleF(_rectContenuAller.Location.X + 5, _rectContenuAller.Location.Y + 5, _rectContenuAller.Width - 5, _rectContenuAller.Height - 5), Brushes.Black, XParagraphAlignment.Left)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_Font), m_Bloc.TexteDateLivraisonReelle, New RectangleF(_rectContenuAller.Location.X + 5, _rectContenuAller.Location.Y + 5, _rectContenuAller.Width - 5, _rectContenuAller.Height - 5), XBrushes.Black, XParagraphAlignment.Left)
         ' Starts at +20, 5 below the dividing line, matching the 5 inset of the date text above
         ' it.
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_Font, m_Bloc.TexteObservation1, New RectangleF(_rectContenuAller.Location.X + 5, _rectContenuAller.Location.Y + 20, _rectContenuAller.Width - 5, _rectContenuAller.Height - 20), Brushes.Black, XParagraphAlignment.Left)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_Font), m_Bloc.TexteObservation1, New RectangleF(_rectContenuAller.Location.X + 5, _rectContenuAller.Location.Y + 20, _rectContenuAller.Width - 5, _rectContenuAller.Height - 20), XBrushes.Black, XParagraphAlignment.Left)
 
     End Sub
 
@@ -189,8 +189,8 @@ Public Class BlocObservationRenderer
             New RectangleF(_rectContenuRetour.Location.X, _rectContenuRetour.Location.Y + 15, _rectContenuRetour.Width, _rectContenuRetour.Height - 15), _
             XBrushes.Transparent, m_pdfTools.PenDefaut)
 
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_Font, m_Bloc.TexteDateRetourReel, New RectangleF(_rectContenuRetour.Location.X + 5, _rectContenuRetour.Location.Y + 5, _rectContenuRetour.Width - 5, _rectContenuRetour.Height - 5), Brushes.Black, XParagraphAlignment.Left)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_Font, m_Bloc.TexteObservation2, New RectangleF(_rectContenuRetour.Location.X + 5, _rectContenuRetour.Location.Y + 20, _rectContenuRetour.Width - 5, _rectContenuRetour.Height - 20), Brushes.Black, XParagraphAlignment.Left)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_Font), m_Bloc.TexteDateRetourReel, New RectangleF(_rectContenuRetour.Location.X + 5, _rectContenuRetour.Location.Y + 5, _rectContenuRetour.Width - 5, _rectContenuRetour.Height - 5), XBrushes.Black, XParagraphAlignment.Left)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_Font), m_Bloc.TexteObservation2, New RectangleF(_rectContenuRetour.Location.X + 5, _rectContenuRetour.Location.Y + 20, _rectContenuRetour.Width - 5, _rectContenuRetour.Height - 20), XBrushes.Black, XParagraphAlignment.Left)
     End Sub
 
     Private Sub DessineAllBlocSignature(g As XGraphics, rendering As Boolean, _rectAllSignature As RectangleF)
@@ -206,49 +206,49 @@ Public Class BlocObservationRenderer
         Dim blocSignature3 As RectangleF = New RectangleF(LocSignature3, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
         Dim blocSignature4 As RectangleF = New RectangleF(LocSignature4, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
 
-        m_pdfTools.DessineRectangle(g, _rectAllSignature, Brushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, _rectAllSignature, XBrushes.Transparent, m_pdfTools.PenDefaut)
 
-        m_pdfTools.DessineRectangle(g, blocSignature1, Brushes.Transparent, m_pdfTools.PenDefaut)
-        m_pdfTools.DessineRectangle(g, blocSignature2, Brushes.Transparent, m_pdfTools.PenDefaut)
-        m_pdfTools.DessineRectangle(g, blocSignature3, Brushes.Transparent, m_pdfTools.PenDefaut)
-        m_pdfTools.DessineRectangle(g, blocSignature4, Brushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, blocSignature1, XBrushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, blocSignature2, XBrushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, blocSignature3, XBrushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, blocSignature4, XBrushes.Transparent, m_pdfTools.PenDefaut)
 
         ' Each caption goes 5 below its box's top, in the 7.2 bold font.
         m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFontBold, m_Bloc.TexteSignature1, _
                                         New RectangleF(blocSignature1.Location.X, blocSignature1.Location.Y + 5, _
                                         blocSignature1.Width, blocSignature1.Height - 5), _
-                                        Brushes.Black, XParagraphAlignment.Center)
+                                        XBrushes.Black, XParagraphAlignment.Center)
         m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFontBold, m_Bloc.TexteSignature2, _
                                     New RectangleF(blocSignature2.Location.X, blocSignature2.Location.Y + 5, _
                                     blocSignature2.Width, blocSignature2.Height - 5), _
-                                    Brushes.Black, XParagraphAlignment.Center)
+                                    XBrushes.Black, XParagraphAlignment.Center)
         m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFontBold, m_Bloc.TexteSignature3, _
                                     New RectangleF(blocSignature3.Location.X, blocSignature3.Location.Y + 5, _
                                     blocSignature3.Width, blocSignature3.Height - 5), _
-                                    Brushes.Black, XParagraphAlignment.Center)
+                                    XBrushes.Black, XParagraphAlignment.Center)
         m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFontBold, m_Bloc.TexteSignature4, _
                                     New RectangleF(blocSignature4.Location.X, blocSignature4.Location.Y + 5, _
                                     blocSignature4.Width, blocSignature4.Height - 5), _
-                                    Brushes.Black, XParagraphAlignment.Center)
+                                    XBrushes.Black, XParagraphAlignment.Center)
 
         ' The same TexteSousSignature is repeated under every caption, 15 below the box top, in
         ' the 4-unit font.
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFont, m_Bloc.TexteSousSignature, _
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_MiniFont), m_Bloc.TexteSousSignature, _
                                         New RectangleF(blocSignature1.Location.X, blocSignature1.Location.Y + 15, _
                                         blocSignature1.Width, blocSignature1.Height - 5), _
-                                        Brushes.Black, XParagraphAlignment.Center)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFont, m_Bloc.TexteSousSignature, _
+                                        XBrushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_MiniFont), m_Bloc.TexteSousSignature, _
                                                 New RectangleF(blocSignature2.Location.X, blocSignature2.Location.Y + 15, _
                                                 blocSignature2.Width, blocSignature2.Height - 5), _
-                                                Brushes.Black, XParagraphAlignment.Center)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFont, m_Bloc.TexteSousSignature, _
+                                                XBrushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_MiniFont), m_Bloc.TexteSousSignature, _
                                                 New RectangleF(blocSignature3.Location.X, blocSignature3.Location.Y + 15, _
                                                 blocSignature3.Width, blocSignature3.Height - 5), _
-                                                Brushes.Black, XParagraphAlignment.Center)
-        m_pdfTools.DessineTextInInvisibleRectangle(g, m_MiniFont, m_Bloc.TexteSousSignature, _
+                                                XBrushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, PdfTools.ToXFont(m_MiniFont), m_Bloc.TexteSousSignature, _
                                                 New RectangleF(blocSignature4.Location.X, blocSignature4.Location.Y + 15, _
                                                 blocSignature4.Width, blocSignature4.Height - 5), _
-                                                Brushes.Black, XParagraphAlignment.Center)
+                                                XBrushes.Black, XParagraphAlignment.Center)
     End Sub
 
 End Class

@@ -58,12 +58,12 @@ Partial Public Class BlocRecapFactureRenderer
   Dim resultRectangle As New RectangleF(m_Bloc.Rectangle.Location, m_Bloc.Rectangle.Size)
 
   ' Bold is always applied, whatever style m_font has.
-  Dim xFont As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_font.OriginalFontName, m_font.Size, PdfSharp.Drawing.XFontStyle.Bold)
+  Dim xFont As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_font.OriginalFontName, m_font.Size, PdfSharp.Drawing.XFontStyleEx.Bold)
   Dim resizetotal As Double = 1.2
-  Dim xFontTotal As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_fontTotal.OriginalFontName, m_fontTotal.Size, PdfSharp.Drawing.XFontStyle.Bold)
+  Dim xFontTotal As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont(m_fontTotal.OriginalFontName, m_fontTotal.Size, PdfSharp.Drawing.XFontStyleEx.Bold)
 
 
-  Dim xColor As PdfSharp.Drawing.XColor = Color.Black
+  Dim xColor As PdfSharp.Drawing.XColor = PdfSharp.Drawing.XColors.Black
   Dim xBrush As PdfSharp.Drawing.XBrush = New PdfSharp.Drawing.XSolidBrush(xColor)
   Dim xBrushFoodGrey As PdfSharp.Drawing.XBrush = PdfSharp.Drawing.XBrushes.Transparent
   Dim xBrushFoodWhite As PdfSharp.Drawing.XBrush = PdfSharp.Drawing.XBrushes.Transparent
@@ -91,7 +91,7 @@ Partial Public Class BlocRecapFactureRenderer
   Dim textPoint As PointF
   textPoint = m_Bloc.Rectangle.Location
 
-  g.DrawRectangle(New SolidBrush(Color.Gray), resultRectangle)
+  g.DrawRectangle(PdfSharp.Drawing.XBrushes.Gray, New PdfSharp.Drawing.XRect(resultRectangle.X, resultRectangle.Y, resultRectangle.Width, resultRectangle.Height))
 
 
   tfLigneCenter.DrawString("Prestations ", xFont, xBrush, New PdfSharp.Drawing.XRect(startPosition.X + pointNum, startPosition.Y + pointNum, widthColonneNom, heightLigne))

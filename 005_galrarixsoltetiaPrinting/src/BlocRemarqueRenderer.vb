@@ -27,8 +27,8 @@ Public Class BlocRemarqueRenderer
         ' steps below grow it.
         Dim result As New RectangleF(m_Bloc.Rectangle.Location, Size.Empty)
         ' Les fonts
-        Dim mFont As XFont = New XFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
-        Dim mColor As XColor = Color.Black
+        Dim mFont As XFont = PdfTools.ToXFont(m_Font, New XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Automatic))
+        Dim mColor As XColor = XColors.Black
         Dim mFontBrush As XBrush = New XSolidBrush(mColor)
         ' Pen par défaut
         Dim mPen As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
@@ -95,10 +95,10 @@ Public Class BlocRemarqueRenderer
         ' Composition du résultat graphique
         If rendering Then
             ' On affiche un rectangle invisible pour avoir un encadrement de test
-            m_pdfTools.DessineRectangle(g, result, Brushes.Transparent, m_pdfTools.PenDefaut)
+            m_pdfTools.DessineRectangle(g, result, XBrushes.Transparent, m_pdfTools.PenDefaut)
 
             ' Affichage du texte et de son titre lui-même
-            m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.TitreInterne & m_Bloc.TexteContenu, New RectangleF(locationTIC.X, locationTIC.Y + margeInterieure, result.Width, result.Height), Brushes.Black, XParagraphAlignment.Left)
+            m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.TitreInterne & m_Bloc.TexteContenu, New RectangleF(locationTIC.X, locationTIC.Y + margeInterieure, result.Width, result.Height), XBrushes.Black, XParagraphAlignment.Left)
         End If
 
         Return result

@@ -49,7 +49,7 @@ Public MustInherit Class BlocRenderer
             Dim lineHeight As Single = Math.Max(size.Height, verticalEspacement)
             Dim rectLigne As RectangleF = New RectangleF(currentPosition, New SizeF(maxWidth, 0))
             If rendering Then
-                g.DrawString(value, xf, xb, rectLigne, format)
+                g.DrawString(value, xf, xb, New XRect(rectLigne.X, rectLigne.Y, rectLigne.Width, rectLigne.Height), format)
             End If
             currentPosition.Y = currentPosition.Y + lineHeight
             ' result.Width follows the measured text width, not maxWidth.

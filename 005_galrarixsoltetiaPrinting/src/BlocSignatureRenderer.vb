@@ -24,8 +24,8 @@ Public Class BlocSignatureRenderer
 
     Public Overrides Function Render(g As XGraphics, rendering As Boolean) As RectangleF
         Dim result As New RectangleF(m_Bloc.Rectangle.Location, Size.Empty)
-        Dim mFont As XFont = New XFont(m_Font, New XPdfFontOptions(PdfFontEmbedding.Automatic))
-        Dim mColor As XColor = Color.Black
+        Dim mFont As XFont = PdfTools.ToXFont(m_Font, New XPdfFontOptions(PdfSharp.Pdf.PdfFontEmbedding.Automatic))
+        Dim mColor As XColor = XColors.Black
         Dim mFontBrush As XBrush = New XSolidBrush(mColor)
         Dim mPen As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
 
@@ -46,9 +46,9 @@ Public Class BlocSignatureRenderer
         Dim locationTIC As PointF = m_Bloc.Rectangle.Location
         ' Drawing here does not check the rendering flag, so a measuring pass also draws the
         ' frame and the text.
-        m_pdfTools.DessineRectangle(g, result, Brushes.Transparent, m_pdfTools.PenDefaut)
+        m_pdfTools.DessineRectangle(g, result, XBrushes.Transparent, m_pdfTools.PenDefaut)
         ' The text rectangle is the frame itself, with no inner margin.
-        m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.Texte, New RectangleF(locationTIC.X, locationTIC.Y, result.Width, result.Height), Brushes.Black, XParagraphAlignment.Left)
+        m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.Texte, New RectangleF(locationTIC.X, locationTIC.Y, result.Width, result.Height), XBrushes.Black, XParagraphAlignment.Left)
         Return result
     End Function
 

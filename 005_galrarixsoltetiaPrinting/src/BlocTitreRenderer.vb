@@ -31,8 +31,8 @@ Public Class BlocTitreRenderer
         Dim coef As Double = 1.4
         ' Only the base font's name and size are reused. For example, a 10-point base gives a
         ' 14-point bold title.
-        Dim mFont As XFont = New XFont(m_Font.OriginalFontName, m_Font.Size * coef, XFontStyle.Bold)
-        Dim mColor As XColor = Color.Blue
+        Dim mFont As XFont = New XFont(m_Font.OriginalFontName, m_Font.Size * coef, XFontStyleEx.Bold)
+        Dim mColor As XColor = XColors.Blue
         Dim mFontBrush As XBrush = New XSolidBrush(mColor)
 
         Dim locationTIC As PointF = m_Bloc.Rectangle.Location
@@ -61,7 +61,7 @@ Public Class BlocTitreRenderer
             result.Height = m_Bloc.Rectangle.Height
         End If
         ' Drawing here does not check the rendering flag, so a measuring pass also draws.
-        m_pdfTools.DessineTextWithRectangleContour(g, mFont, m_Bloc.Titre, result, Brushes.Transparent, m_pdfTools.PenDefaut, Brushes.Black, XParagraphAlignment.Center)
+        m_pdfTools.DessineTextWithRectangleContour(g, mFont, m_Bloc.Titre, result, XBrushes.Transparent, m_pdfTools.PenDefaut, XBrushes.Black, XParagraphAlignment.Center)
         Return result
     End Function
 End Class

@@ -342,7 +342,7 @@ Public Class ContratLocImmoPrinting
                     ' row is inserted at most once, and only when one of them adds a line.
                     Dim TitreLoc As Boolean = False
 
-                    Dim StrInfosLivraison As New Text.StringBuilder()
+                    Dim StrInfosLivraison As New System.Text.StringBuilder()
                     StrInfosLivraison.AppendLine()
                     StrInfosLivraison.Append("-----------")
                     StrInfosLivraison.Append(" Location : ")
@@ -371,7 +371,7 @@ Public Class ContratLocImmoPrinting
 
         ' The builder starts with one space, so the separator check in
         ' CompleteLigneInfoTarificationAvecLibelleQty always sees text and adds " - ".
-        Dim strInfoTarification As New Text.StringBuilder(" ")
+        Dim strInfoTarification As New System.Text.StringBuilder(" ")
         If Not _contrat.TarificationLoc Is Nothing AndAlso _contrat.TarificationLoc.IdTarification > 0 Then
 
             If _titrePartieLocEnPlace = False Then
@@ -462,7 +462,7 @@ Public Class ContratLocImmoPrinting
 
     End Sub
 
-    Protected Sub CompleteLigneInfoTarificationAvecLibelleQty(_contrat As ContratLocation, _str As Text.StringBuilder)
+    Protected Sub CompleteLigneInfoTarificationAvecLibelleQty(_contrat As ContratLocation, _str As System.Text.StringBuilder)
         If Not _contrat.TarificationLoc Is Nothing Then
             ' Any text already present gets a " - " separator before the frequency label.
             If _str.ToString() <> "" Then
@@ -632,7 +632,7 @@ Public Class ContratLocImmoPrinting
             Dim montantTotalLigneLivr As Decimal = 0
             Dim TitreLivr As Boolean = False
 
-            Dim StrInfosLivraison As New Text.StringBuilder()
+            Dim StrInfosLivraison As New System.Text.StringBuilder()
             StrInfosLivraison.AppendLine()
             StrInfosLivraison.Append("-----------")
             StrInfosLivraison.Append(" Livraison : ")
@@ -669,7 +669,7 @@ Public Class ContratLocImmoPrinting
             Dim montantTotalLigneLivr As Decimal = 0
             Dim ligneGrille As New LigneGrille()
 
-            Dim strInfos As New Text.StringBuilder()
+            Dim strInfos As New System.Text.StringBuilder()
 
             ' Only a delivery pricing with an id above 0 is priced. Otherwise an
             ' undefined-pricing row of 1.00 × 0.00 is shown and the delivery total is set to
@@ -778,7 +778,7 @@ Public Class ContratLocImmoPrinting
 
         Dim TitreComplement As Boolean = False
 
-        Dim StrInfosComplement As New Text.StringBuilder()
+        Dim StrInfosComplement As New System.Text.StringBuilder()
         StrInfosComplement.AppendLine()
         StrInfosComplement.Append("------------")
         StrInfosComplement.Append(" Complément : ")

@@ -2064,7 +2064,7 @@ Public Class ContratLocMaterielPrinting
         m_FontRestrictionPro = New System.Drawing.Font("Arial", 60, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic Or System.Drawing.FontStyle.Underline, GraphicsUnit.World)
         _g.RotateTransform(-60)
         _g.TranslateTransform(0, -300)
-        _g.DrawString("Version Pro Uniquement", m_FontRestrictionPro, System.Drawing.Brushes.LightGray, New Point(-550, 750))
+        _g.DrawString("Version Pro Uniquement", PdfTools.ToXFont(m_FontRestrictionPro), XBrushes.LightGray, New XPoint(-550, 750))
     End Sub
 
     ''' <summary>

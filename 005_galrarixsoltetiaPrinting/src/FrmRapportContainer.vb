@@ -10,6 +10,13 @@ Public Class FrmRapportContainer
     Dim m_listAccessoires As New AccessoireList()
     Dim m_ds1 As New DataSet
 
+    ''' <summary>
+    ''' The viewer renders its PDF through PDFsharp, which needs the font resolver first.
+    ''' </summary>
+    Shared Sub New()
+        LiberationFontResolver.Installe()
+    End Sub
+
 
     Private Sub FrmRapportContainer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -82,77 +89,77 @@ Public Class FrmRapportContainer
 
 
         Select Case _data.TypeRapport
-            Case EditionTypeEnum.LISTING_LOCATIONS
+            Case EditionTypeEnum.ListeDesLocations
                 AfficheRapportListeLocation(_data)
 
-            Case EditionTypeEnum.LISTING_LOC_PAR_ITEM
+            Case EditionTypeEnum.ListeDesLocationAvecDetailClient
                 AfficheRapportListeLocationParIem(_data)
 
-            Case EditionTypeEnum.LISTING_LIVRAISONS
+            Case EditionTypeEnum.ListeDesLivraisons
                 AfficheRapportListeLivraisons(_data)
 
-            Case EditionTypeEnum.FREQUENCE_ITEM_LOUES
+            Case EditionTypeEnum.StatFrequenceLocation
                 AfficheRapportFrequenceLocationItem(_data)
 
-            Case EditionTypeEnum.EMPLACEMENTS_ITEMS
+            Case EditionTypeEnum.ListeEmplacementItem
                 AfficheRapportEmplacementItem(_data)
 
-            Case EditionTypeEnum.FACTURE
+            Case EditionTypeEnum.Facture2018_v1
                 ' VB resolves names without regard to case, so the _V2, _V3 and _V4 calls below
                 ' reach the methods declared as _v2, _v3 and _v4. Renaming one of them in a way
                 ' that changes more than case breaks the dispatch at compile time.
                 AfficheRapportFacture2018_PDF(data:=_data)
 
-            Case EditionTypeEnum.FACTURE_V2
+            Case EditionTypeEnum.Facture2018_v2
                 AfficheRapportFacture2018_V2_PDF(data:=_data)
 
-            Case EditionTypeEnum.FACTURE_V3
+            Case EditionTypeEnum.Facture2018_v3
                 AfficheRapportFacture2018_V3_PDF(data:=_data)
 
-            Case EditionTypeEnum.FACTURE_V4
+            Case EditionTypeEnum.Facture2018_v4
                 AfficheRapportFacture2018_V4_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_DEVIS
+            Case EditionTypeEnum.Devis2018_v1
                 AfficheRapportFacture2018_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V2
+            Case EditionTypeEnum.Devis2018_v2
                 AfficheRapportFacture2018_V2_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V3
+            Case EditionTypeEnum.Devis2018_v3
                 AfficheRapportFacture2018_V3_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V4
+            Case EditionTypeEnum.Devis2018_v4
                 AfficheRapportFacture2018_V4_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_AVOIR
+            Case EditionTypeEnum.Avoir2018_v1
                 AfficheRapportFacture2018_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V2
+            Case EditionTypeEnum.Avoir2018_v2
                 AfficheRapportFacture2018_V2_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V3
+            Case EditionTypeEnum.Avoir2018_v3
                 AfficheRapportFacture2018_V3_PDF(data:=_data)
 
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V4
+            Case EditionTypeEnum.Avoir2018_v4
                 AfficheRapportFacture2018_V4_PDF(data:=_data)
 
 
-            Case EditionTypeEnum.CONTRAT_LOC_TRAVEL_CG
+            Case EditionTypeEnum.ContratLocTravel2018
                 AfficheRapportContratLocTravel2018_PDF(data:=_data) 'VERSION AVEC CONDITIONS GENERALES
 
-            Case EditionTypeEnum.CONTRAT_LOC_TRAVEL_SANS_CG
+            Case EditionTypeEnum.ContratLocTravel2018_sans_CG
                 AfficheRapportContratLocTravel2018SansCG_PDF(data:=_data) 'VERSION sans conditions Generales
 
-            Case EditionTypeEnum.CONTRAT_LOC_CG
+            Case EditionTypeEnum.ContratLoc2018
                 AfficheRapportContratLoc2018_PDF(data:=_data) 'VERSION AVEC CONDITIONS GENERALES
 
-            Case EditionTypeEnum.CONTRAT_LOC_SANS_CG
+            Case EditionTypeEnum.ContratLoc2018_sans_CG
                 AfficheRapportContratLoc2018SansCG_PDF(data:=_data) 'VERSION sans conditions Generales
 
-            Case EditionTypeEnum.ECRITURE_COMPTABLE
+            Case EditionTypeEnum.ExportEcritureComptable
                 AfficheRapportEcritureComptable(data:=_data)
 
-            Case EditionTypeEnum.EXPORT_FACTURE
+            Case EditionTypeEnum.ExportFactEntete
                 AfficheRapportExportFacture(data:=_data)
 
         End Select
@@ -422,11 +429,11 @@ Public Class FrmRapportContainer
         ' Only the three types of this version get a prefix. Any other type leaves filename empty,
         ' so it becomes "_" plus the number, or stays empty.
         Select Case data.TypeRapport
-            Case EditionTypeEnum.DOC_TYPE_AVOIR
+            Case EditionTypeEnum.Avoir2018_v1
                 filename = "Avoir"
-            Case EditionTypeEnum.DOC_TYPE_DEVIS
+            Case EditionTypeEnum.Devis2018_v1
                 filename = "Devis"
-            Case EditionTypeEnum.FACTURE
+            Case EditionTypeEnum.Facture2018_v1
                 filename = "Facture"
         End Select
         ' In VB a Nothing string compares equal to String.Empty, so a missing number is skipped
@@ -520,11 +527,11 @@ Public Class FrmRapportContainer
         Dim filename As String = ""
         ' Only the three _V2 types give a prefix; any other type leaves it empty.
         Select Case data.TypeRapport
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V2
+            Case EditionTypeEnum.Avoir2018_v2
                 filename = "Avoir"
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V2
+            Case EditionTypeEnum.Devis2018_v2
                 filename = "Devis"
-            Case EditionTypeEnum.FACTURE_V2
+            Case EditionTypeEnum.Facture2018_v2
                 filename = "Facture"
         End Select
         If data.NumFacture <> String.Empty Then
@@ -605,11 +612,11 @@ Public Class FrmRapportContainer
         Dim filename As String = ""
         ' Only the three _V3 types give a prefix; any other type leaves it empty.
         Select Case data.TypeRapport
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V3
+            Case EditionTypeEnum.Avoir2018_v3
                 filename = "Avoir"
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V3
+            Case EditionTypeEnum.Devis2018_v3
                 filename = "Devis"
-            Case EditionTypeEnum.FACTURE_V3
+            Case EditionTypeEnum.Facture2018_v3
                 filename = "Facture"
         End Select
         If data.NumFacture <> String.Empty Then
@@ -690,11 +697,11 @@ Public Class FrmRapportContainer
         Dim filename As String = ""
         ' Only the three _V4 types give a prefix; any other type leaves it empty.
         Select Case data.TypeRapport
-            Case EditionTypeEnum.DOC_TYPE_AVOIR_V4
+            Case EditionTypeEnum.Avoir2018_v4
                 filename = "Avoir"
-            Case EditionTypeEnum.DOC_TYPE_DEVIS_V4
+            Case EditionTypeEnum.Devis2018_v4
                 filename = "Devis"
-            Case EditionTypeEnum.FACTURE_V4
+            Case EditionTypeEnum.Facture2018_v4
                 filename = "Facture"
         End Select
         If data.NumFacture <> String.Empty Then

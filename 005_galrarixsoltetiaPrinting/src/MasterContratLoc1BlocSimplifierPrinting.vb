@@ -411,7 +411,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     ' ****************************************
     '  Creation texte avec infos Tarification
     ' ****************************************
-    Dim strb As New Text.StringBuilder
+    Dim strb As New System.Text.StringBuilder
     strb.AppendLine()
     strb.Append("-----------")
     strb.Append(" Location : ")
@@ -470,7 +470,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' The builder starts with a space and only the detailed case appends text, so for types 1, 3
     ' and 4 the info line added at the end is blank.
-    Dim strb As New Text.StringBuilder(" ")
+    Dim strb As New System.Text.StringBuilder(" ")
 
     '
     ' On ne prend en compte que les contrats qui ont une tarification
@@ -605,7 +605,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
   ''' Appends a label for FrequenceTarifBase. Codes without a case, such as 14, add only the
   ''' separating space.
   ''' </summary>
-  Protected Sub CompleteLigneInfoTarificationAvecLibelleQty(_contrat As ContratLocation, _str As Text.StringBuilder)
+  Protected Sub CompleteLigneInfoTarificationAvecLibelleQty(_contrat As ContratLocation, _str As System.Text.StringBuilder)
     If _contrat.TarificationLoc IsNot Nothing Then
 
       If _str.ToString <> "" Then
@@ -1009,7 +1009,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     Dim montantTTCLivraison As Decimal = 0
     Dim titrePartieLivrEnPlace As Boolean = False
 
-    Dim strb As New Text.StringBuilder
+    Dim strb As New System.Text.StringBuilder
     strb.AppendLine()
     strb.Append("-----------")
     strb.Append(" Livraison : ")
@@ -1059,7 +1059,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       Dim MontantHTLivraison As Integer = 0
       Dim PrixUnitaireNow As Decimal = 0
 
-      Dim strb As New Text.StringBuilder
+      Dim strb As New System.Text.StringBuilder
 
       Dim nbItemEnLivraison As Integer = 0
       Dim nbItemEnLivraisonTotal As Integer = 0
@@ -1296,7 +1296,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
 
     ' Contenu ligne titre complément 
-    Dim strb As New Text.StringBuilder
+    Dim strb As New System.Text.StringBuilder
     ' Indicateur titre de partie complement deja mis 
     Dim titreComplementDejaEcrit As Boolean = False
 

@@ -429,7 +429,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         _g.RotateTransform(-60)
         _g.TranslateTransform(0, -300)
         ' The point is in the rotated and shifted space set up above, not in page coordinates.
-        _g.DrawString("Version Pro Uniquement", m_FontRestrictionPro, Brushes.LightGray, New Point(-550, 750))
+        _g.DrawString("Version Pro Uniquement", PdfTools.ToXFont(m_FontRestrictionPro), XBrushes.LightGray, New XPoint(-550, 750))
     End Sub
 
     ''' <summary>

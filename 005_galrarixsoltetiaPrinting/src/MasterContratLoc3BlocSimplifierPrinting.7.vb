@@ -40,7 +40,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' be made in every one of them, or the printed, totalled and saved figures disagree.
         lgCreated.TotalLigne = (_tarifBase.TarifTaxeSejour * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.TaxeSejour
+        lgCreated.TypeLigneGrille = BlocItemType.TaxeSejour
         lgCreated.Libelle = "Taxe de séjour (" & _t.NombrePersTaxeSejour & " pers. x " & m_NbJourLocationForTarificationBienImmo & " jrs )"
 
         lgCreated.MontantUnitaire = _tarifBase.TarifTaxeSejour
@@ -87,7 +87,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifAnimal * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Animaux
+        lgCreated.TypeLigneGrille = BlocItemType.Animaux
         ' Libelle copies Col1, so the saved label shows only the animal count and not the days
         ' that enter the quantity.
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
@@ -126,7 +126,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifAdultSupp * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.AdultSup
+        lgCreated.TypeLigneGrille = BlocItemType.AdulteSupplementaire
         ' Unlike most lines, Libelle is built separately from Col1 so the saved label carries
         ' the persons-by-days breakdown.
         lgCreated.Libelle = "Adultes Supplémentaires (" & _t.NombreAdultSupp & " pers. x " & m_NbJourLocationForTarificationBienImmo & " jrs)"
@@ -167,7 +167,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         ' Typed MenageRenduCompte, so anything that picks saved lines by TypeLigneGrille finds
         ' the end-of-stay cleaning under that value.
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.MenageRenduCompte
+        lgCreated.TypeLigneGrille = BlocItemType.NettoyageFinSejour
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifNettoyageFinSejour
@@ -205,7 +205,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifFournitureDrap * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FournitureDrap
+        lgCreated.TypeLigneGrille = BlocItemType.FournitureDrap
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifFournitureDrap
@@ -229,7 +229,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     End Function
 
     ''' <summary>
-    ''' Shares TarifFemmeMenage and LigneGrilleEnum.FemmeMenage with CreateLigneFemmeMenage, and
+    ''' Shares TarifFemmeMenage and BlocItemType.FemmeMenage with CreateLigneFemmeMenage, and
     ''' only the printed label differs. Once saved, the two lines cannot be told apart by type
     ''' or rate, and building both charges that rate twice for the same days.
     ''' </summary>
@@ -245,7 +245,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifFemmeMenage * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FemmeMenage
+        lgCreated.TypeLigneGrille = BlocItemType.FemmeMenage
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifFemmeMenage
@@ -280,7 +280,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifFournitureLinge * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FournitureLinge
+        lgCreated.TypeLigneGrille = BlocItemType.FournitureLinge
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifFournitureLinge
@@ -315,7 +315,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifFournitureVaisselle * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FournitureVaisselle
+        lgCreated.TypeLigneGrille = BlocItemType.FournitureVaisselle
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifFournitureVaisselle
@@ -350,7 +350,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifOrdinateur * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FournitureOrdinateur
+        lgCreated.TypeLigneGrille = BlocItemType.FournitureOrdi
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifOrdinateur
@@ -389,7 +389,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifFemmeMenage * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.FemmeMenage
+        lgCreated.TypeLigneGrille = BlocItemType.FemmeMenage
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifFemmeMenage
@@ -424,7 +424,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifInternet * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Internet
+        lgCreated.TypeLigneGrille = BlocItemType.Internet
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifInternet
@@ -459,7 +459,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifWifi * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Wifi
+        lgCreated.TypeLigneGrille = BlocItemType.Wifi
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifWifi
@@ -494,7 +494,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifElec * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Elec
+        lgCreated.TypeLigneGrille = BlocItemType.Elec
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifElec
@@ -529,7 +529,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifChauffage * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Chauffage
+        lgCreated.TypeLigneGrille = BlocItemType.Chauffage
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifChauffage
@@ -564,7 +564,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifEau * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Eau
+        lgCreated.TypeLigneGrille = BlocItemType.Eau
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifEau
@@ -599,7 +599,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         lgCreated.TotalLigne = (_tarifBase.TarifGaz * qty)
 
-        lgCreated.TypeLigneGrille = LigneGrilleEnum.Gaz
+        lgCreated.TypeLigneGrille = BlocItemType.Gaz
         lgCreated.Libelle = String.Format("{0}", lgCreated.ValeurCol1)
 
         lgCreated.MontantUnitaire = _tarifBase.TarifGaz

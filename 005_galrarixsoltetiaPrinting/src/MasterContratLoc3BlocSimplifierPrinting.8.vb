@@ -135,7 +135,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ligne.ValeurCol11 = String.Format("{0:0.00}", _t.MontantFraisDivers)
         ligne.ValeurCol12 = String.Format("{0:0.00}", _t.MontantFraisDivers * qty)
         ligne.TotalLigne = _t.MontantFraisDivers * qty
-        ligne.TypeLigneGrille = LigneGrilleTypeLine.FraisDivers
+        ligne.TypeLigneGrille = BlocItemType.FraisDivers
         ligne.Libelle = ligne.ValeurCol1
         ligne.MontantUnitaire = _t.MontantFraisDivers
         ligne.Duree = qty   'uniquement pour affichage libelle dans LigneCorpsFacture (format multilocation)
@@ -166,8 +166,8 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                         Dim ligne As New LigneGrille
 
                         Select Case Lig.TypeLigne
-                            Case LigneFacture.TypeLigneFacture.LignesComplementsRsx
-                                ligne.TypeLigneGrille = LigneGrilleTypeLine.LignesComplementsRsx 'typeLigneManuelle pour un controlPrintingComplement
+                            Case EnumTypeLigneComplFacture.LigneManuelle
+                                ligne.TypeLigneGrille = BlocItemType.LigneSaisieManuelle 'typeLigneManuelle pour un controlPrintingComplement
                                 ligne.ValeurCol1 = Lig.Libelle
                                 ligne.ValeurCol9 = String.Format("{0:0.00}", Lig.Qty)
                                 ligne.ValeurCol10 = String.Format("{0:0.00}", Lig.MontantUnitaireHT) 'MontantUnitaire
@@ -232,7 +232,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     If cont.TarificationLoc IsNot Nothing AndAlso cont.TarificationLoc.PourcentageReduction > 0 Then
                         If cont.TotalHTBlocLoc > 0 Then
                             Dim ligne As New LigneGrille
-                            ligne.TypeLigneGrille = LigneGrilleTypeLine.ReductionOnLoc
+                            ligne.TypeLigneGrille = BlocItemType.ReductionLoc
                             ligne.ValeurCol1 = "Réduction sur location (n° " & cont.Location.IdEvenement & ")"
                             ligne.ValeurCol11 = String.Format("{0:0.00}", cont.TarificationLoc.PourcentageReduction)
                             ligne.ValeurCol12 = String.Format("-{0:0.00}", ((cont.TotalHTBlocLoc * cont.TarificationLoc.PourcentageReduction) / 100))
@@ -248,7 +248,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     If cont.TarificationLivr IsNot Nothing AndAlso cont.TarificationLivr.PourcentageReduction > 0 Then
                         If cont.TotalHTBlocLivr > 0 Then
                             Dim ligne As New LigneGrille
-                            ligne.TypeLigneGrille = LigneGrilleTypeLine.ReductionOnLivr
+                            ligne.TypeLigneGrille = BlocItemType.ReductionLivr
                             ligne.ValeurCol1 = "Réduction sur livraison (n° " & cont.Location.IdEvenement & ")"
                             ligne.ValeurCol11 = String.Format("{0:0.00}", cont.TarificationLivr.PourcentageReduction)
                             ligne.ValeurCol12 = String.Format("-{0:0.00}", ((cont.TotalHTBlocLivr * cont.TarificationLivr.PourcentageReduction) / 100))
@@ -369,7 +369,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 _Contrat.TotalAssuranceLoc += TotalThisItem
 
                 Dim ligne As New LigneGrille
-                ligne.TypeLigneGrille = LigneGrilleTypeLine.AssuranceLocation
+                ligne.TypeLigneGrille = BlocItemType.LigneAssurance
                 ligne.ValeurCol1 = "Assurance location (n° " & _Contrat.Location.IdEvenement & ")"
                 ligne.ValeurCol9 = String.Format("{0:0.00}", String.Format("{0:0}", 1))
                 ligne.ValeurCol10 = String.Format("{0:0.00}", TotalThisItem) 'MontantUnitaire
@@ -404,7 +404,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 If _Contrat.TotalHTBlocLoc > 0 Then
                     _Contrat.TotalAssuranceLoc = (_Contrat.TotalHTBlocLoc * _Contrat.TarificationLoc.TauxAssurance) / 100
                     Dim ligne As New LigneGrille
-                    ligne.TypeLigneGrille = LigneGrilleTypeLine.AssuranceLocation
+                    ligne.TypeLigneGrille = BlocItemType.LigneAssurance
                     ligne.ValeurCol1 = "Assurance location (n°" & _Contrat.Location.IdEvenement & ")"
                     ligne.ValeurCol9 = String.Format("{0:0.00}", _Contrat.TarificationLoc.TauxAssurance) & "%"
                     ligne.ValeurCol12 = String.Format("{0:0.00}", _Contrat.TotalAssuranceLoc)

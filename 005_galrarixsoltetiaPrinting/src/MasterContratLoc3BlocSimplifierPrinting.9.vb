@@ -186,7 +186,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             ' The lists are passed by position, and all of them are List(Of LigneGrille).
             ' Their order here must follow the parameter order of ReconstruitLignes, because
             ' swapping two of them still compiles without any error.
-            lstLgRetour = ReconstruitLignes(lstLgFiltreLigneSaisieManuelle, lstLgFiltreLigneAssurance, lstLgFiltreItemTva, lstLgFiltreItemReductionLivr,
+            lstLgRetour = ReconstruitLignes(Nothing, Nothing, Nothing, Nothing, Nothing, lstLgFiltreLigneSaisieManuelle, lstLgFiltreLigneAssurance, lstLgFiltreItemTva, lstLgFiltreItemReductionLivr,
                                               lstLgFiltreItemReductionLoc, lstLgFiltreItemAcompte, lstLgFiltreItemAhrres, lstLgFiltreItemFraisCarburant,
                                               lstLgFiltreItemFraisMiseEnRoute, lstLgFiltreItemFraisNettoyage, lstLgFiltreItemFraisReparations,
                                               lstLgFiltreItemFraisDivers, lstLgFiltreItemHonoraireAgence, lstLgFiltreItemNettoyageFinSejour,

@@ -49,9 +49,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             If Not (_options Is Nothing) AndAlso _options.MettreNumContratDansTitre Then
                 ' In manual mode with NumContrat empty, nothing is appended. For example, title
                 ' "Contrat" with NumContrat "A12" gives "Contrat ( n° A12 )".
-                If _options.ModeNumerotationContrat = ParamContrat.AvecNumManuelSaisie AndAlso _options.NumContrat <> "" Then
+                If _options.ModeNumerotationContrat = ModeNumerotationContratEnum.Manuelle AndAlso _options.NumContrat <> "" Then
                     _Page1.TitrePage = _Page1.TitrePage + " ( n° " + _options.NumContrat + " )"
-                ElseIf _options.ModeNumerotationContrat = ParamContrat.AvecNumAutoIncremente Then
+                ElseIf _options.ModeNumerotationContrat = ModeNumerotationContratEnum.Auto Then
                     _Page1.TitrePage = _Page1.TitrePage & " ( n° " & _Mastercontrat.NumMasterContrat & " )"
                 End If
 
@@ -758,9 +758,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         ' Mirrors the page 1 title rule. A manual number is used only when it is non-empty, auto
         ' mode uses NumMasterContrat, and any other case shows no number.
-        If _options.ModeNumerotationContrat = ParamContrat.AvecNumManuelSaisie AndAlso _options.NumContrat <> "" Then
+        If _options.ModeNumerotationContrat = ModeNumerotationContratEnum.Manuelle AndAlso _options.NumContrat <> "" Then
             _blocInfosLoc.NumeroContrat = _options.NumContrat
-        ElseIf _options.ModeNumerotationContrat = ParamContrat.AvecNumAutoIncremente Then
+        ElseIf _options.ModeNumerotationContrat = ModeNumerotationContratEnum.Auto Then
             _blocInfosLoc.NumeroContrat = _Mastercontrat.NumMasterContrat.ToString
         Else
             _blocInfosLoc.NumeroContrat = String.Empty

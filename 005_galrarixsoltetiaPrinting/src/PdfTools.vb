@@ -75,12 +75,37 @@ Public Class PdfTools
         End Set
     End Property
 
+    Shared Sub New()
+        LiberationFontResolver.Installe()
+    End Sub
+
+    ''' <summary>
+    ''' The XFont of a GDI font of the documents (GraphicsUnit.World, so its size is in points):
+    ''' same name, size and style.
+    ''' </summary>
+    Public Shared Function ToXFont(ByVal _font As Font, Optional ByVal _options As XPdfFontOptions = Nothing) As XFont
+        If _options Is Nothing Then
+            Return New XFont(_font.Name, _font.Size, CType(_font.Style, XFontStyleEx))
+        End If
+        Return New XFont(_font.Name, _font.Size, CType(_font.Style, XFontStyleEx), _options)
+    End Function
+
+    ''' <summary>
+    ''' The XImage of a GDI image, passed as PNG.
+    ''' </summary>
+    Public Shared Function ToXImage(ByVal _image As Image) As XImage
+        Dim ms As New MemoryStream()
+        _image.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+        ms.Position = 0
+        Return XImage.FromStream(ms)
+    End Function
+
     ''' <summary>
     ''' The default drawing tools are a black pen 0.5 point wide and Verdana 8 regular.
     ''' </summary>
     Public Sub New()
         m_penDefaut = New XPen(XColor.FromArgb(0, 0, 0), 0.5)
-        m_FontDefaut = New XFont("Verdana", 8, XFontStyle.Regular)
+        m_FontDefaut = New XFont("Verdana", 8, XFontStyleEx.Regular)
     End Sub
     ''' <summary>
     ''' Page d'origine portrait
@@ -180,7 +205,7 @@ Public Class PdfTools
     Public Sub AfficheDocumentPdf(ByVal _ChemminDocPdf As String)
         ' A missing file is ignored without any message. Process.Start with a file path opens it
         ' in the application Windows associates with its extension.
-        If IO.File.Exists(_ChemminDocPdf) Then
+        If System.IO.File.Exists(_ChemminDocPdf) Then
 
             System.Diagnostics.Process.Start(_ChemminDocPdf)
 
@@ -218,7 +243,7 @@ Public Class PdfTools
         ' either.
         If _colorFond Is Nothing Then _colorFond = XBrushes.White
         If _PenContour Is Nothing Then _PenContour = Me.m_penDefaut
-        _g.DrawRectangle(_PenContour, _colorFond, _rect)
+        _g.DrawRectangle(_PenContour, _colorFond, New XRect(_rect.X, _rect.Y, _rect.Width, _rect.Height))
 
     End Sub
 
@@ -259,9 +284,9 @@ Public Class PdfTools
 
         ' The rectangle is drawn first so its fill does not cover the text. Unlike
         ' DessineRectangle, this method substitutes no default for a Nothing pen or brush.
-        _g.DrawRectangle(_PenContour, ColorFond, _rect)
+        _g.DrawRectangle(_PenContour, ColorFond, New XRect(_rect.X, _rect.Y, _rect.Width, _rect.Height))
         tf.Alignment = _Align
-        tf.DrawString(_text, _font, CouleurText, _rect)
+        tf.DrawString(_text, _font, CouleurText, New XRect(_rect.X, _rect.Y, _rect.Width, _rect.Height))
 
     End Sub
 
@@ -274,7 +299,7 @@ Public Class PdfTools
             Dim tf As XTextFormatter = New XTextFormatter(_g)
 
             tf.Alignment = _Align
-            tf.DrawString(_text, _font, CouleurText, _rect)
+            tf.DrawString(_text, _font, CouleurText, New XRect(_rect.X, _rect.Y, _rect.Width, _rect.Height))
         End If
     End Sub
     ''' <summary>
@@ -306,7 +331,7 @@ Public Class PdfTools
         If _chaine <> "" Then
             Return _g.MeasureString(_chaine, _xf, _format)
         Else
-            Return Size.Empty
+            Return XSize.Empty
         End If
     End Function
     ''' <summary>
@@ -379,20 +404,20 @@ Public Class PdfTools
     ''' Each code gives a single style, so bold italic cannot be requested here. Codes outside 0 to
     ''' 4 give Regular.
     ''' </summary>
-    Public Function appliqueStylePolice(ByVal iStylePolice As Integer) As XFontStyle
+    Public Function appliqueStylePolice(ByVal iStylePolice As Integer) As XFontStyleEx
         Select Case iStylePolice
             Case 0
-                appliqueStylePolice = XFontStyle.Regular
+                appliqueStylePolice = XFontStyleEx.Regular
             Case 1
-                appliqueStylePolice = XFontStyle.Bold
+                appliqueStylePolice = XFontStyleEx.Bold
             Case 2
-                appliqueStylePolice = XFontStyle.Italic
+                appliqueStylePolice = XFontStyleEx.Italic
             Case 3
-                appliqueStylePolice = XFontStyle.Underline
+                appliqueStylePolice = XFontStyleEx.Underline
             Case 4
-                appliqueStylePolice = XFontStyle.Strikeout
+                appliqueStylePolice = XFontStyleEx.Strikeout
             Case Else
-                appliqueStylePolice = XFontStyle.Regular
+                appliqueStylePolice = XFontStyleEx.Regular
         End Select
     End Function
 #End Region

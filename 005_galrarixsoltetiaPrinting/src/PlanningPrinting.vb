@@ -2718,7 +2718,7 @@ Public Class PlanningPrinting
             g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
             ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
             ' here, before AddPage below moves m_gfx to the next page.
-            m_gfx.DrawImage(m_ImagePageVierge, New Point(20, 0))
+            m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New PdfSharp.Drawing.XPoint(20, 0))
             ' The comparison is against the unrounded NbPage. After the strip where NumPage is the
             ' last loop value, a page is still added whenever NbPage is above that value.
             If NumPage < NbPage Then

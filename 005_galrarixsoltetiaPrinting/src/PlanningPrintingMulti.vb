@@ -165,7 +165,7 @@ Public Class PlanningPrintingMulti
     End Property
 
     Protected m_PenForContourPlanning As System.Drawing.Pen
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property PenForContourPlanning() As System.Drawing.Pen
         Get
             Return m_PenForContourPlanning
@@ -435,7 +435,7 @@ Public Class PlanningPrintingMulti
     ''' </summary>
     ''' <remarks></remarks>
     Protected m_CouleurFondPlanning As Color = Color.LightSteelBlue
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property CouleurFondPlanning() As Color
         Get
             Return m_CouleurFondPlanning
@@ -450,7 +450,7 @@ Public Class PlanningPrintingMulti
     ''' </summary>
     ''' <remarks></remarks>
     Protected m_BrushCouleurFondPlanning As System.Drawing.SolidBrush
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property BrushCouleurFondPlanning() As System.Drawing.SolidBrush
         Get
             Return m_BrushCouleurFondPlanning
@@ -808,7 +808,7 @@ Public Class PlanningPrintingMulti
         End Set
     End Property
 
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_CurrentChantier As Chantier
     Public Property CurrentChantier() As Chantier
         Get
@@ -823,7 +823,7 @@ Public Class PlanningPrintingMulti
     ''' Variable should be set before dessine planning
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_EspaceEntreChantier As Integer
     ''' <summary>
     ''' Initialise_ImgCalendrier sets this to 30 on each run.
@@ -842,7 +842,7 @@ Public Class PlanningPrintingMulti
     ''' cette liste sera utilisée pour dimensionner l'image vierge contenant tout les chantiers à imprimer.
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_ListChantier As ChantierList
     Public Property ListChantier() As ChantierList
         Get
@@ -859,7 +859,7 @@ Public Class PlanningPrintingMulti
     ''' cette liste sera utilisée pour dimensionner l'image vierge contenant tout les chantiers à imprimer.
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_ListChantierAvecItem As New ChantierList
     Public Property ListChantierAvecItem() As ChantierList
         Get
@@ -876,7 +876,7 @@ Public Class PlanningPrintingMulti
     ''' Cette variable est utilisée pour le calcul des doublons, afin de déterminer la hauteur de l'image (affichage en cours)
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_ListAllLocationPeriodeCal1 As LocationList
     Public Property ListAllLocationPeriodeCal1() As LocationList
         Get
@@ -891,7 +891,7 @@ Public Class PlanningPrintingMulti
     ''' Cette propriété contient l'intégralité des location saisie en base pour la periode de recherche des calendrier 2
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_ListAllLocationPeriodeCal2 As LocationList
     Public Property ListAllLocationPeriodeCal2() As LocationList
         Get
@@ -906,7 +906,7 @@ Public Class PlanningPrintingMulti
     ''' Contient le parametrage du calendrier 1 pour le chantier à imprimer
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_CurrentParamCal1 As ParametrageCalendrier
     Public Property CurrentParamCal1() As ParametrageCalendrier
         Get
@@ -921,7 +921,7 @@ Public Class PlanningPrintingMulti
     ''' Contient le parametrage du calendrier 2 pour le chantier à imprimer
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_CurrentParamCal2 As ParametrageCalendrier
     Public Property CurrentParamCal2() As ParametrageCalendrier
         Get
@@ -936,7 +936,7 @@ Public Class PlanningPrintingMulti
     ''' Contient la case de départ du clique pour permettre la création d'une nouvelle location
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_PremierJourAddNewLoc As CoordonneeCalendrier
     Public Property PremierJourAddNewLoc() As CoordonneeCalendrier
         Get
@@ -951,7 +951,7 @@ Public Class PlanningPrintingMulti
     ''' Contient la case de relachement du clique pour permettre la création d'une nouvelle location
     ''' </summary>
     ''' <remarks></remarks>
-    <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Content)>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
     Protected m_DernierJourAddNewLoc As CoordonneeCalendrier
     Public Property DernierJourAddNewLoc() As CoordonneeCalendrier
         Get
@@ -2515,7 +2515,7 @@ Public Class PlanningPrintingMulti
 
 
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
+        g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
         'coordonnée de la case Nom mois (en haut a gauche)
@@ -2821,7 +2821,7 @@ Public Class PlanningPrintingMulti
                                                  ByVal _xDebutCase As Single, ByVal _yDebutCase As Single, ByVal _largeurCase As Single, ByVal _hauteurCase As Single)
 
         _g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        _g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
+        _g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         _g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
         Dim myRect As Rectangle
@@ -2904,7 +2904,7 @@ Public Class PlanningPrintingMulti
                                ByVal _xDebutCase As Single, ByVal _yDebutCase As Single, ByVal _largeurCase As Single, ByVal _hauteurCase As Single)
 
         _g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        _g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
+        _g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         _g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
         ' The width is LargeurLigneNomMois, the span of the day columns: 620 pixels for 31
@@ -3657,7 +3657,7 @@ Public Class PlanningPrintingMulti
             End If
 
             g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
+            g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
             g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
             Dim BrushForFondSynthese As SolidBrush = New SolidBrush(Color.Pink)
@@ -3734,7 +3734,7 @@ Public Class PlanningPrintingMulti
             g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
             ' The page bitmap is placed on the PDF page 20 units from the left, through the
             ' current page's XGraphics.
-            m_gfx.DrawImage(m_ImagePageVierge, New System.Drawing.Point(20, 0))
+            m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New XPoint(20, 0))
 
             ' A page is added while i is below the exact ratio: with 1.6, after strips 0 and 1
             ' but not after strip 2. AddPage swaps in the page, XGraphics and bitmap that the

@@ -399,7 +399,7 @@ Public Class RapportHelper
                   ' Lost revenue is the number of unrented days times the item's one-day rate of
                   ' type A. For example, 23 unrented days at a rate of 50 gives 1150. Each call
                   ' looks up the item and its rate through the services again.
-                  tmpLigne.ManqueAGagner = tmpLigne.NbJourNonLouerLouer * GetTarifForFrequenceAndType(tmpItem.IdItem, FrequenceTarificationEnum._1J, TypeTarifEnum.TarifA)
+                  tmpLigne.ManqueAGagner = tmpLigne.NbJourNonLouerLouer * GetTarifForFrequenceAndType(tmpItem.IdItem, FrequenceTarificationEnum.Jour, TypeTarifEnum.TarifA)
                   _rdata.ListeLigneRapport.Add(tmpLigne)
                 End If
               End If
@@ -432,7 +432,7 @@ Public Class RapportHelper
             Dim lstTmpAccessoire As New AccessoireList()
             Dim lstTmpAcc As New List(Of Integer)
             '''''''''''''''''''''
-            For Each loc In _rdata.ListLocation
+            For Each loc As Location In _rdata.ListLocation
               ' Item deduplication is reset for each location. An item linked several times to the
               ' same event is therefore attached once to that location.
               lstTmpItem.Clear()
@@ -482,7 +482,7 @@ Public Class RapportHelper
     Dim myRes As LienItemAccessoireChantierEventEtapeList
     Try
       Dim lstIdEvt As New List(Of Integer)
-      For Each loc In _lstLocInPeriode
+      For Each loc As Location In _lstLocInPeriode
         lstIdEvt.Add(loc.IdEvenement)
       Next
       ' One service call covers all the events of the period, instead of one call per event. On
@@ -1114,7 +1114,7 @@ Public Class RapportHelper
   Private Function GetTarifForFrequenceAndTypeMatTP(tmpMatTP As MaterielTP, _frequenceTarification As FrequenceTarificationEnum, _typeTarif As TypeTarifEnum) As Decimal
     Dim myRes As Decimal
     Select Case _frequenceTarification
-      Case FrequenceTarificationEnum._1_2_j
+      Case FrequenceTarificationEnum.Demi_Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_DemiH_A
@@ -1123,7 +1123,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_DemiH_C
         End Select
-      Case FrequenceTarificationEnum._1H
+      Case FrequenceTarificationEnum.Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_1H_A
@@ -1132,7 +1132,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_1H_C
         End Select
-      Case FrequenceTarificationEnum._1_2J
+      Case FrequenceTarificationEnum.Demi_Journee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_DemiJ_A
@@ -1141,7 +1141,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_DemiJ_C
         End Select
-      Case FrequenceTarificationEnum._1J
+      Case FrequenceTarificationEnum.Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_1J_A
@@ -1150,7 +1150,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_1J_C
         End Select
-      Case FrequenceTarificationEnum._3J
+      Case FrequenceTarificationEnum.Trois_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_3J_A
@@ -1159,7 +1159,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_3J_C
         End Select
-      Case FrequenceTarificationEnum._5J
+      Case FrequenceTarificationEnum.Cinq_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_5J_A
@@ -1168,7 +1168,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_5J_C
         End Select
-      Case FrequenceTarificationEnum._1Semaine
+      Case FrequenceTarificationEnum.Semaine
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_Semaine_A
@@ -1177,7 +1177,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_Semaine_C
         End Select
-      Case FrequenceTarificationEnum._1Mois
+      Case FrequenceTarificationEnum.Mois
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_Mois_A
@@ -1186,7 +1186,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_Mois_C
         End Select
-      Case FrequenceTarificationEnum._1Trimestre
+      Case FrequenceTarificationEnum.Trimestre
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_Trimestre_A
@@ -1195,7 +1195,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpMatTP.TarifBaseItem.Tarif_Trimestre_C
         End Select
-      Case FrequenceTarificationEnum._1Annee
+      Case FrequenceTarificationEnum.Annee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpMatTP.TarifBaseItem.Tarif_Annee_A
@@ -1217,7 +1217,7 @@ Public Class RapportHelper
   Private Function GetTarifForFrequenceAndTypeBienImmo(tmpBienImmo As BienImmobilier, _frequenceTarification As FrequenceTarificationEnum, _typeTarif As TypeTarifEnum) As Decimal
     Dim myRes As Decimal
     Select Case _frequenceTarification
-      Case FrequenceTarificationEnum._1_2_j
+      Case FrequenceTarificationEnum.Demi_Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_DemiH_A
@@ -1226,7 +1226,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_DemiH_C
         End Select
-      Case FrequenceTarificationEnum._1H
+      Case FrequenceTarificationEnum.Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_1H_A
@@ -1235,7 +1235,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_1H_C
         End Select
-      Case FrequenceTarificationEnum._1_2J
+      Case FrequenceTarificationEnum.Demi_Journee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_DemiJ_A
@@ -1244,7 +1244,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_DemiJ_C
         End Select
-      Case FrequenceTarificationEnum._1J
+      Case FrequenceTarificationEnum.Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_1J_A
@@ -1253,7 +1253,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_1J_C
         End Select
-      Case FrequenceTarificationEnum._3J
+      Case FrequenceTarificationEnum.Trois_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_3J_A
@@ -1262,7 +1262,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_3J_C
         End Select
-      Case FrequenceTarificationEnum._5J
+      Case FrequenceTarificationEnum.Cinq_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_5J_A
@@ -1271,7 +1271,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_5J_C
         End Select
-      Case FrequenceTarificationEnum._1Semaine
+      Case FrequenceTarificationEnum.Semaine
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Semaine_A
@@ -1280,7 +1280,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Semaine_C
         End Select
-      Case FrequenceTarificationEnum._1Mois
+      Case FrequenceTarificationEnum.Mois
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Mois_A
@@ -1289,7 +1289,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Mois_C
         End Select
-      Case FrequenceTarificationEnum._1Trimestre
+      Case FrequenceTarificationEnum.Trimestre
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Trimestre_A
@@ -1298,7 +1298,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Trimestre_C
         End Select
-      Case FrequenceTarificationEnum._1Annee
+      Case FrequenceTarificationEnum.Annee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpBienImmo.TarifBaseItem.Tarif_Annee_A
@@ -1319,7 +1319,7 @@ Public Class RapportHelper
   Private Function GetTarifForFrequenceAndTypeGenericItem(tmpGenericItem As GenericItem, _frequenceTarification As FrequenceTarificationEnum, _typeTarif As TypeTarifEnum) As Decimal
     Dim myRes As Decimal
     Select Case _frequenceTarification
-      Case FrequenceTarificationEnum._1_2_j
+      Case FrequenceTarificationEnum.Demi_Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_DemiH_A
@@ -1328,7 +1328,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_DemiH_C
         End Select
-      Case FrequenceTarificationEnum._1H
+      Case FrequenceTarificationEnum.Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_1H_A
@@ -1337,7 +1337,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_1H_C
         End Select
-      Case FrequenceTarificationEnum._1_2J
+      Case FrequenceTarificationEnum.Demi_Journee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_DemiJ_A
@@ -1346,7 +1346,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_DemiJ_C
         End Select
-      Case FrequenceTarificationEnum._1J
+      Case FrequenceTarificationEnum.Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_1J_A
@@ -1355,7 +1355,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_1J_C
         End Select
-      Case FrequenceTarificationEnum._3J
+      Case FrequenceTarificationEnum.Trois_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_3J_A
@@ -1364,7 +1364,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_3J_C
         End Select
-      Case FrequenceTarificationEnum._5J
+      Case FrequenceTarificationEnum.Cinq_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_5J_A
@@ -1373,7 +1373,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_5J_C
         End Select
-      Case FrequenceTarificationEnum._1Semaine
+      Case FrequenceTarificationEnum.Semaine
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Semaine_A
@@ -1382,7 +1382,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Semaine_C
         End Select
-      Case FrequenceTarificationEnum._1Mois
+      Case FrequenceTarificationEnum.Mois
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Mois_A
@@ -1391,7 +1391,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Mois_C
         End Select
-      Case FrequenceTarificationEnum._1Trimestre
+      Case FrequenceTarificationEnum.Trimestre
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Trimestre_A
@@ -1400,7 +1400,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Trimestre_C
         End Select
-      Case FrequenceTarificationEnum._1Annee
+      Case FrequenceTarificationEnum.Annee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpGenericItem.TarifBaseItem.Tarif_Annee_A
@@ -1421,7 +1421,7 @@ Public Class RapportHelper
   Private Function GetTarifForFrequenceAndTypePersonne(tmpPers As Personne, _frequenceTarification As FrequenceTarificationEnum, _typeTarif As TypeTarifEnum) As Decimal
     Dim myRes As Decimal
     Select Case _frequenceTarification
-      Case FrequenceTarificationEnum._1_2_j
+      Case FrequenceTarificationEnum.Demi_Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_DemiH_A
@@ -1430,7 +1430,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_DemiH_C
         End Select
-      Case FrequenceTarificationEnum._1H
+      Case FrequenceTarificationEnum.Heure
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_1H_A
@@ -1439,7 +1439,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_1H_C
         End Select
-      Case FrequenceTarificationEnum._1_2J
+      Case FrequenceTarificationEnum.Demi_Journee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_DemiJ_A
@@ -1448,7 +1448,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_DemiJ_C
         End Select
-      Case FrequenceTarificationEnum._1J
+      Case FrequenceTarificationEnum.Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_1J_A
@@ -1457,7 +1457,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_1J_C
         End Select
-      Case FrequenceTarificationEnum._3J
+      Case FrequenceTarificationEnum.Trois_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_3J_A
@@ -1466,7 +1466,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_3J_C
         End Select
-      Case FrequenceTarificationEnum._5J
+      Case FrequenceTarificationEnum.Cinq_Jour
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_5J_A
@@ -1475,7 +1475,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_5J_C
         End Select
-      Case FrequenceTarificationEnum._1Semaine
+      Case FrequenceTarificationEnum.Semaine
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_Semaine_A
@@ -1484,7 +1484,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_Semaine_C
         End Select
-      Case FrequenceTarificationEnum._1Mois
+      Case FrequenceTarificationEnum.Mois
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_Mois_A
@@ -1493,7 +1493,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_Mois_C
         End Select
-      Case FrequenceTarificationEnum._1Trimestre
+      Case FrequenceTarificationEnum.Trimestre
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_Trimestre_A
@@ -1502,7 +1502,7 @@ Public Class RapportHelper
           Case TypeTarifEnum.TarifC
             myRes = tmpPers.TarifBaseItem.Tarif_Trimestre_C
         End Select
-      Case FrequenceTarificationEnum._1Annee
+      Case FrequenceTarificationEnum.Annee
         Select Case _typeTarif
           Case TypeTarifEnum.TarifA
             myRes = tmpPers.TarifBaseItem.Tarif_Annee_A
