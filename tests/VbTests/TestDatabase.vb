@@ -7,19 +7,19 @@ Imports MySql.Data.MySqlClient
 ''' the database and loads the shipped schema the way the program's first install does.
 ''' </summary>
 Public Class TestDatabase
-    Public Const Base As String = "galrarix_vbtests"
+    Public Shared ReadOnly Base As String = If(Environment.GetEnvironmentVariable("GALRARIX_TEST_DB"), "galrarix_vbtests")
     Public Const Light As String = "server=127.0.0.1;user id=galtest;password=galtest;port=3306;SslMode=none;"
     Public ReadOnly SettingsFile As String
 
     Public Sub New()
         Using root As New MySqlConnection("Server=/run/mysqld/mysqld.sock;Protocol=unix;Uid=root;SslMode=none;")
             root.Open()
-            Call New MySqlCommand("CREATE OR REPLACE USER 'galtest'@'localhost' IDENTIFIED BY 'galtest'; GRANT ALL ON `" & Base & "`.* TO 'galtest'@'localhost';", root).ExecuteNonQuery()
+            Call New MySqlCommand("CREATE USER IF NOT EXISTS 'galtest'@'localhost' IDENTIFIED BY 'galtest'; GRANT ALL ON `" & Base & "`.* TO 'galtest'@'localhost';", root).ExecuteNonQuery()
         End Using
 
         ' The settings live under LocalApplicationData, which Mono takes from XDG_DATA_HOME: a
         ' folder of the test's own keeps the real user's file untouched.
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), "galrarix-vbtests"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), Base))
         Dim dossier As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LocaPlanning_v5")
         Directory.CreateDirectory(dossier)
         SettingsFile = dossier & "\LocaPlanning.User.Config.xml"
