@@ -18,8 +18,8 @@ Public Class CboFacturesWpf
 
 
     Private myAssembly As Reflection.Assembly = [GetType]().Assembly
-    Private myResourceManager As New Resources.ResourceManager("galrarix.soltetia.UILibForm.Resources", myAssembly)
-    Private rs As Resources.ResourceSet = myResourceManager.GetResourceSet(System.Globalization.CultureInfo.CurrentUICulture, True, True)
+    Private myResourceManager As New System.Resources.ResourceManager("galrarix.soltetia.UILibForm.Resources", myAssembly)
+    Private rs As System.Resources.ResourceSet = myResourceManager.GetResourceSet(System.Globalization.CultureInfo.CurrentUICulture, True, True)
 
 
     Private m_AppContext As ParametrageGeneral
@@ -198,15 +198,15 @@ Public Class CboFacturesWpf
         filtre.DateFinPeriode = m_DateFinPeriode
         filtre.TypeFacture = FactureTypeEnum.FactureAcompte
         filtre.IdClientFacturer = m_IdClient
-        ' Only deposit invoices in these statuses are returned. PayerTotalement and Archiver are
+        ' Only deposit invoices in these statuses are returned. The deducted and used ones are
         ' added below unless UniquementAcompteNonUtiliser is True.
-        filtre.ListStatut.Add(FactureEtatTypeEnum.Realisee)
-        filtre.ListStatut.Add(FactureEtatTypeEnum.Valider)
-        filtre.ListStatut.Add(FactureEtatTypeEnum.ValiderAnnuler)
-        filtre.ListStatut.Add(FactureEtatTypeEnum.PayerPartiellement)
+        filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteBrouillon)
+        filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteEditee)
+        filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteIntegreeAvantCbo)
+        filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteIntegree)
         If m_UniquementAcompteNonUtiliser = False Then
-            filtre.ListStatut.Add(FactureEtatTypeEnum.PayerTotalement)
-            filtre.ListStatut.Add(FactureEtatTypeEnum.Archiver)
+            filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteIntegreeEtDeduite)
+            filtre.ListStatut.Add(StatutFactureEnum.FactureAcompteEditeeEtUtilisee)
         End If
 
         m_Factentetes = ServiceFactory.CreateServiceFacture2018.GetFactEntete2018ListByFiltre(filtre)

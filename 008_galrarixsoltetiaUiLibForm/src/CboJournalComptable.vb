@@ -81,7 +81,7 @@ Public Class CboJournalComptable
     ''' afterwards. Service errors are not caught.
     ''' </summary>
     Public Sub LoadJournalComptables()
-        Dim srvr As Facture2018.IFacture2018ServiceClient
+        Dim srvr As IServiceFacture2018
 
         srvr = ServiceFactory.CreateServiceFacture2018
 

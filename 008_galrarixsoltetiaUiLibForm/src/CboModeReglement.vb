@@ -77,7 +77,7 @@ Imports galrarix.soltetia.ServiceStd
     ''' afterwards. Service errors are not caught.
     ''' </summary>
     Public Sub LoadModeReglements()
-        Dim srvr As Facture2018.IFacture2018ServiceClient
+        Dim srvr As IServiceFacture2018
 
         srvr = ServiceFactory.CreateServiceFacture2018
 

@@ -255,7 +255,7 @@ Partial Class CtrlArticleComptable
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CboItemLier1.BlockEnvoiEvtCboSelected = False
         Me.CboItemLier1.IdChantier = 0
-        Me.CboItemLier1.ItemGroupType = galrarix.soltetia.CoreStd.ItemGroupTypeEnum.Tous
+        Me.CboItemLier1.ItemGroupType = 0
         Me.CboItemLier1.LibelleElementAucun = "Aucun"
         Me.CboItemLier1.ListAllLienItemChantier = Nothing
         Me.CboItemLier1.Location = New System.Drawing.Point(348, 504)

@@ -7,7 +7,7 @@ Imports galrarix.soltetia.ServiceStd
 
 
 Public Class CtrlBrowser
-    Implements galrarix.soltetia.ServiceStd.IContainable
+    Implements IContainable
 
     Private m_TitreForm As String = ""
     Private m_AfficheBoutonFermer As Boolean = False
@@ -40,17 +40,17 @@ Public Class CtrlBrowser
     End Sub
 
     ' Implémentation de IContainable
-    Public Function PerformOK() As Boolean Implements galrarix.soltetia.ServiceStd.IContainable.PerformOK
+    Public Function PerformOK() As Boolean Implements IContainable.PerformOK
         ' checkValues always returns True, so PerformOK always succeeds.
         If checkValues() Then
             Return (True)
         End If
         Return (False)
     End Function
-    Public Function PerformClosing() As Boolean Implements galrarix.soltetia.ServiceStd.IContainable.PerformClosing
+    Public Function PerformClosing() As Boolean Implements IContainable.PerformClosing
         Return True
     End Function
-    Public ReadOnly Property Properties() As galrarix.soltetia.ServiceStd.ContainableProperties Implements galrarix.soltetia.ServiceStd.IContainable.Properties
+    Public ReadOnly Property Properties() As ContainableProperties Implements IContainable.Properties
         Get
             ' A new object is built on every read, so changes made to a returned instance are not
             ' kept.
@@ -80,7 +80,7 @@ Public Class CtrlBrowser
     ''' Kept in a field so that every read of CustomEvents returns the same events object.
     ''' </summary>
     Private myEvents As New ContainableEvents
-    Public ReadOnly Property CustomEvents() As galrarix.soltetia.ServiceStd.ContainableEvents Implements galrarix.soltetia.ServiceStd.IContainable.CustomEvents
+    Public ReadOnly Property CustomEvents() As ContainableEvents Implements IContainable.CustomEvents
         Get
             Return myEvents
         End Get

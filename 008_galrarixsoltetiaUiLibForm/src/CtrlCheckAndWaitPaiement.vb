@@ -146,9 +146,9 @@ Public Class CtrlCheckAndWaitPaiement
                 ' taken from the filter alone.
                 If pEnControle.PaiementToken = m_PaiementEnValidation.PaiementToken AndAlso
                 pEnControle.IdUserRegister = m_PaiementEnValidation.IdUserRegister AndAlso
-                pEnControle.PaiementStatut = PaiementBase.eStatusPaiement.VALIDATE Then
+                pEnControle.PaiementStatut = PaiementStatutEnum.Valider Then
                     'le paiement est validé on recupere les valeurs dans le paiement en mode test, mais on ne traite pas le paiement, ca sera fait lors du close de la fenetre
-                    PaiementEnValidation.PaiementStatut = PaiementBase.eStatusPaiement.VALIDATE
+                    PaiementEnValidation.PaiementStatut = PaiementStatutEnum.Valider
                     ' These fields are written into the object held by PaiementEnValidation, so
                     ' the caller that set it sees them.
                     PaiementEnValidation.DateReceptionPaiement = pEnControle.DateReceptionPaiement

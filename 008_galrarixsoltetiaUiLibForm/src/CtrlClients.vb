@@ -125,7 +125,7 @@ Public Class CtrlClients
 
     Public Sub Ajouter()
 
-        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_AjouterClient, m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanCreateClient, m_AppContext) = True Then
 
             ' The free-version cap is checked against the service's list, not the grid, so clients
             ' that are not loaded still count.
@@ -155,7 +155,7 @@ Public Class CtrlClients
             End If
 
         Else
-            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_AjouterClient))
+            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanCreateClient))
         End If
 
     End Sub
@@ -176,7 +176,7 @@ Public Class CtrlClients
 
     Public Sub Modifier(ByVal tmpClient As galrarix.soltetia.CoreStd.Client)
 
-        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_ModifierClient, m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanUpdateClient, m_AppContext) = True Then
 
             Dim CtrlClientUI As New CtrlClient
             CtrlClientUI.CurrentClient = tmpClient
@@ -195,14 +195,14 @@ Public Class CtrlClients
             End If
 
         Else
-            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_ModifierClient))
+            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanUpdateClient))
         End If
 
     End Sub
 
     Public Sub Supprimer(ByVal tmpClient As galrarix.soltetia.CoreStd.Client)
 
-        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_SupprimerClient, m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanDeleteClient, m_AppContext) = True Then
 
             Dim msg As String = ""
 
@@ -224,7 +224,7 @@ Public Class CtrlClients
             End If
 
         Else
-            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_SupprimerClient))
+            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanDeleteClient))
         End If
 
     End Sub
@@ -247,8 +247,8 @@ Public Class CtrlClients
     ''' </summary>
     Private Sub Visualiser()
 
-        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_VoirClient, m_AppContext) = False Then
-            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_VoirClient))
+        If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanShowClient, m_AppContext) = False Then
+            MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanShowClient))
             Exit Sub
         End If
 
@@ -277,7 +277,7 @@ Public Class CtrlClients
         ctrl.PerformLoad()
         ctrl.ShowClient()
 
-        Dim form As FrmContainer = New FrmContainer(ctrl, galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_ModifierClient, m_AppContext, True)
+        Dim form As FrmContainer = New FrmContainer(ctrl, galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanUpdateClient, m_AppContext, True)
         If form.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
         End If
@@ -365,21 +365,21 @@ Public Class CtrlClients
 
             ' Edit takes precedence over view. Without either right, the message shown names the
             ' view right.
-            If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_ModifierClient, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanUpdateClient, m_AppContext) = True Then
 
                 If tmpClient IsNot Nothing Then
                     Modifier(tmpClient)
 
                 End If
 
-            ElseIf m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_VoirClient, m_AppContext) = True Then
+            ElseIf m_UserDroitHelper.IsAutoriser(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanShowClient, m_AppContext) = True Then
 
                 If tmpClient IsNot Nothing Then
                     VisualiserClient(tmpClient)
                 End If
 
             Else
-                MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.Client_VoirClient))
+                MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanShowClient))
 
             End If
 

@@ -61,7 +61,7 @@ Public Class CtrlFactureWpf
 
     Private m_AppContext As ParametrageGeneral
     Private m_AutorisePro As Boolean = False
-    Private m_TypeFacture As Short = TypeFactureEnum.Facture
+    Private m_TypeFacture As Short = FactureTypeEnum.Facture
 
     ''' <summary>
     ''' AppContext must be set through this property so both helpers receive it. The numbering and
@@ -456,7 +456,7 @@ Public Class CtrlFactureWpf
         If Not CboClient1.SelectedClient Is Nothing Then
             CboFactureAcompteWpf.IdClient = CboClient1.SelectedClient.idClient
             CboFactureAcompteWpf.ClearListFactures()
-            CboFactureAcompteWpf.TypeFacture = TypeFactureEnum.FactureAcompte
+            CboFactureAcompteWpf.TypeFacture = FactureTypeEnum.FactureAcompte
             CboFactureAcompteWpf.ShowFactures()
 
             If Not CurrentFacture2018 Is Nothing AndAlso Not CurrentFacture2018.FactPied Is Nothing Then
@@ -665,17 +665,17 @@ Public Class CtrlFactureWpf
             colTotalHT.Binding.StringFormat = "{0:n4}"
         End If
         'Charger les listes de ComboBox
-        If m_TypeFacture = TypeFactureEnum.Facture Then
+        If m_TypeFacture = FactureTypeEnum.Facture Then
             CboRapportTypeWpf1.UniquementModelesFactures = True
             lblLibelleTotal.Text = "Net à payer"
 
-        ElseIf m_TypeFacture = TypeFactureEnum.Avoir Then
+        ElseIf m_TypeFacture = FactureTypeEnum.Avoir Then
             CboRapportTypeWpf1.UniquementModelesAvoirs = True
 
             lblAcompte.IsEnabled = False
             CboFactureAcompteWpf.IsEnabled = False
             lblLibelleTotal.Text = "Net à Déduire"
-        ElseIf m_TypeFacture = TypeFactureEnum.Devis Then
+        ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
             CboRapportTypeWpf1.UniquementModelesDevis = True
 
             lblLibelleTotal.Text = "Net à payer"
@@ -684,7 +684,7 @@ Public Class CtrlFactureWpf
 
             lblDateFacture.Text = "Date Devis"
             lblNumFacture.Text = "N° de Devis"
-        ElseIf m_TypeFacture = TypeFactureEnum.FactureAcompte Then
+        ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
             CboRapportTypeWpf1.UniquementModelesFactures = True
 
             lblLibelleTotal.Text = "Net à payer"
@@ -747,7 +747,7 @@ Public Class CtrlFactureWpf
         AjouteInRemarqueLigneAompteContratLoc()
         VerrouilleControlNonModifiable()
         CboFactureAcompteWpf.AppContext = m_AppContext
-        CboFactureAcompteWpf.TypeFacture = TypeFactureEnum.FactureAcompte
+        CboFactureAcompteWpf.TypeFacture = FactureTypeEnum.FactureAcompte
         CboFactureAcompteWpf.UniquementAcompteNonUtiliser = False
         CboFactureAcompteWpf.ShowElementAucun = False
         CboFactureAcompteWpf.ShowFactures()
@@ -1114,25 +1114,25 @@ Public Class CtrlFactureWpf
         ' The status changes only while the document is still FacturePasAvalider. After that,
         ' toggling automatic numbering no longer affects it.
         If CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePasAvalider Then
-            If m_TypeFacture = TypeFactureEnum.Facture Then
+            If m_TypeFacture = FactureTypeEnum.Facture Then
                 If chkNumerotationFactureAuto.IsChecked = True Then
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureEstimeAvalider
                 Else
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePasAvaliderAvecNumerotationChoisie
                 End If
-            ElseIf m_TypeFacture = TypeFactureEnum.FactureAcompte Then
+            ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
                 If chkNumerotationFactureAuto.IsChecked = True Then
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureAcompteEstimeAvalider
                 Else
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureAcompteAvaliderAvecNumerotationChoisie
                 End If
-            ElseIf m_TypeFacture = TypeFactureEnum.Avoir Then
+            ElseIf m_TypeFacture = FactureTypeEnum.Avoir Then
                 If chkNumerotationFactureAuto.IsChecked = True Then
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.AvoirEstimeAvalider
                 Else
                     CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.AvoirAvaliderAvecNumerotationChoisie
                 End If
-            ElseIf m_TypeFacture = TypeFactureEnum.Devis Then
+            ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
                 ' An automatically numbered quote goes straight to DevisEditerNonIntegre. It never
                 ' takes an EstimeAvalider status, so the print paths never give it a production
                 ' number.
@@ -1565,7 +1565,7 @@ Public Class CtrlFactureWpf
 
     Private Sub btnNewClient_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnNewClient.Click
         ' The user's right is checked before the free-version cap.
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ClientCreate, m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateClient, m_AppContext) = True Then
             If VerifiyRestrictionClientAutorisationPro() = True Then
                 Dim ctrl As CtrlClient = New CtrlClient
                 ctrl.PerformLoad()
@@ -1590,7 +1590,7 @@ Public Class CtrlFactureWpf
                 MessageBox.Show("Nombre maximum de client autorisé par la version gratuite atteint.")
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ClientCreate))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateClient))
         End If
     End Sub
 
@@ -1624,7 +1624,7 @@ Public Class CtrlFactureWpf
             Dim Value As Integer = CurrentFacture2018.FactEntete.Id
             UpdateFacture()
 
-            If m_TypeFacture = TypeFactureEnum.FactureAcompte Then
+            If m_TypeFacture = FactureTypeEnum.FactureAcompte Then
                 If CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureAcompteEditerNonIntegrer Then
                     UpdateModificationAutoriseInFactureIntegree(CurrentFacture2018)
                 ElseIf CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePayeAcompteDeduite Then
@@ -1734,16 +1734,16 @@ Public Class CtrlFactureWpf
 
         ' Dispatches on the TypeFacture property, which ShowFacture keeps equal to the header's
         ' type.
-        If TypeFacture = TypeFactureEnum.Facture Then
+        If TypeFacture = FactureTypeEnum.Facture Then
             PrintFacture()
 
-        ElseIf TypeFacture = TypeFactureEnum.FactureAcompte Then
+        ElseIf TypeFacture = FactureTypeEnum.FactureAcompte Then
             PrintFactureAcompte()
 
-        ElseIf TypeFacture = TypeFactureEnum.Avoir Then
+        ElseIf TypeFacture = FactureTypeEnum.Avoir Then
             PrintAvoir()
 
-        ElseIf TypeFacture = TypeFactureEnum.Devis Then
+        ElseIf TypeFacture = FactureTypeEnum.Devis Then
             PrintDevis()
         End If
 
@@ -1990,7 +1990,7 @@ Public Class CtrlFactureWpf
                     DirectCast(_frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
 
                     'affectation spécifique
-                    If CurrentFacture.FactEntete.TypeFacture = TypeFactureEnum.FactureAcompte Then
+                    If CurrentFacture.FactEntete.TypeFacture = FactureTypeEnum.FactureAcompte Then
                         rdata.Titre = "FACTURE D'ACOMPTE"
                     Else
                         rdata.Titre = "FACTURE"
@@ -2588,15 +2588,15 @@ Public Class CtrlFactureWpf
     ''' normal quote print.
     ''' </summary>
     Private Sub btnPrintProforma_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnPrintProforma.Click
-        If CurrentFacture2018.FactEntete.TypeFacture = TypeFactureEnum.Facture Then
+        If CurrentFacture2018.FactEntete.TypeFacture = FactureTypeEnum.Facture Then
             PrintFactureProforma()
 
-        ElseIf CurrentFacture2018.FactEntete.TypeFacture = TypeFactureEnum.FactureAcompte Then
+        ElseIf CurrentFacture2018.FactEntete.TypeFacture = FactureTypeEnum.FactureAcompte Then
             PrintFactureAcompteProforma()
 
-        ElseIf CurrentFacture2018.FactEntete.TypeFacture = TypeFactureEnum.Avoir Then
+        ElseIf CurrentFacture2018.FactEntete.TypeFacture = FactureTypeEnum.Avoir Then
             PrintAvoirProforma()
-        ElseIf CurrentFacture2018.FactEntete.TypeFacture = TypeFactureEnum.Devis Then
+        ElseIf CurrentFacture2018.FactEntete.TypeFacture = FactureTypeEnum.Devis Then
             PrintDevis()
         End If
     End Sub

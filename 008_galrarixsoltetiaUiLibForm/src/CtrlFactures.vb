@@ -100,7 +100,7 @@ Public Class CtrlFactures
         ' Button set per document type. Print stays hidden for every type. Only Facture and
         ' Acompte allow payments and the "non soldée" filter, and only Devis can be converted into
         ' an invoice.
-        If m_TypeFacture = FactureTypeEnum.Acompte Then
+        If m_TypeFacture = FactureTypeEnum.FactureAcompte Then
 
             BtnPrint.Visible = False
             btnAddReglement.Enabled = True
@@ -338,7 +338,7 @@ Public Class CtrlFactures
                 newCtrl.TitreFormulaire = "Avoir..."
             ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
                 newCtrl.TitreFormulaire = "Devis..."
-            ElseIf m_TypeFacture = FactureTypeEnum.Acompte Then
+            ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
                 newCtrl.TitreFormulaire = "Facture d'acompte..."
             End If
 
@@ -383,7 +383,7 @@ Public Class CtrlFactures
             newCtrl.TitreFormulaire = "Avoir..."
         ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
             newCtrl.TitreFormulaire = "Devis..."
-        ElseIf m_TypeFacture = FactureTypeEnum.Acompte Then
+        ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
             newCtrl.TitreFormulaire = "Facture d'acompte..."
         End If
 
@@ -828,7 +828,7 @@ Public Class CtrlFactures
     Public Sub Imprimer(ByVal tmpFactEntete As FactEntete2018)
         ' Only acomptes are printed here; any other type gets a message. A separate helper with
         ' the same AppContext builds the printable document.
-        If tmpFactEntete.TypeFacture = FactureTypeEnum.Acompte Then
+        If tmpFactEntete.TypeFacture = FactureTypeEnum.FactureAcompte Then
 
             Dim withDetailsOutPuts As Boolean = False
             Dim rapport As New Text.StringBuilder
@@ -881,7 +881,7 @@ Public Class CtrlFactures
                     newCtrl.TitreFormulaire = "Avoir..."
                 ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
                     newCtrl.TitreFormulaire = "Devis..."
-                ElseIf m_TypeFacture = FactureTypeEnum.Acompte Then
+                ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
                     newCtrl.TitreFormulaire = "Facture d'acompte..."
                 End If
 
@@ -896,20 +896,20 @@ Public Class CtrlFactures
 
                 ' --- On initialise le statut en fonction du type de facture qu'on duplique 
                 If m_TypeFacture = FactureTypeEnum.Facture Then
-                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Saisie
+                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.FactureBrouillon
                 ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
                     newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Devis
                 End If
                 ' This block sets the final status for all four types. For Avoir and Acompte it is
                 ' the only one that applies.
                 If m_TypeFacture = FactureTypeEnum.Facture Then
-                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Saisie
+                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.FactureBrouillon
                 ElseIf m_TypeFacture = FactureTypeEnum.Avoir Then
-                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Avoir_Saisie
+                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.AvoirBrouillon
                 ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
                     newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Devis
-                ElseIf m_TypeFacture = FactureTypeEnum.Acompte Then
-                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.Acompte
+                ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
+                    newCtrl.EnteteFactureForDuplicateFacture.Statut = StatutFactureEnum.FactureAcompteBrouillon
                 End If
 
 
@@ -947,11 +947,11 @@ Public Class CtrlFactures
 
             ' --- on recopie l'entete de devis comme modele pour l'entete de facture 
             newCtrl.EnteteFactureFromDevis = factureComplete.FactEntete
-            ' Id 0, type Facture and status Saisie make the copied header a new invoice. This
+            ' Id 0, type Facture and status FactureBrouillon make the copied header a new invoice. This
             ' method never writes the devis record back.
             newCtrl.EnteteFactureFromDevis.Id = 0
             newCtrl.EnteteFactureFromDevis.TypeFacture = FactureTypeEnum.Facture
-            newCtrl.EnteteFactureFromDevis.Statut = StatutFactureEnum.Saisie
+            newCtrl.EnteteFactureFromDevis.Statut = StatutFactureEnum.FactureBrouillon
 
             newCtrl.LstLigneFactureFromDevis = factureComplete.FactLignes
             newCtrl.PiedFactureFromFromDevis = factureComplete.FactPied
@@ -1243,7 +1243,7 @@ Public Class CtrlFactures
                     Dim statut As Integer = DirectCast(row.DataBoundItem, FactEntete2018).Statut
                     ' Statuses of 0 or less are shown as numbers, since they have no label.
                     If statut > 0 Then
-                        e.Value = CType(statut, StatutFactureEnum).GetLibelle
+                        e.Value = StatutFactureEnumTools.GetLibelle(CType(statut, StatutFactureEnum))
                     Else
                         e.Value = statut
                     End If
@@ -1258,7 +1258,7 @@ Public Class CtrlFactures
                     Dim row As DataGridViewRow = DataGridView1.Rows(e.RowIndex)
                     Dim typeFacture As Integer = DirectCast(row.DataBoundItem, FactEntete2018).TypeFacture
                     If typeFacture > 0 Then
-                        e.Value = CType(typeFacture, FactureTypeEnum).GetLibelle
+                        e.Value = FactureTypeEnumTools.GetLibelle(CType(typeFacture, FactureTypeEnum))
                     Else
                         e.Value = typeFacture
                     End If
@@ -1382,7 +1382,7 @@ Public Class CtrlFactures
     Private Sub DataGridView_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles DataGridView1.DoubleClick
         Try
             ' Double-click opens the editor except on the acompte screen.
-            If Me.m_TypeFacture <> FactureTypeEnum.Acompte Then
+            If Me.m_TypeFacture <> FactureTypeEnum.FactureAcompte Then
 
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -1494,7 +1494,7 @@ Public Class CtrlFactures
             rapport.Titre = "Export Avoirs..."
         ElseIf m_TypeFacture = FactureTypeEnum.Devis Then
             rapport.Titre = "Export Devis..."
-        ElseIf m_TypeFacture = FactureTypeEnum.Acompte Then
+        ElseIf m_TypeFacture = FactureTypeEnum.FactureAcompte Then
             rapport.Titre = "Export Facture d'acompte..."
         End If
 

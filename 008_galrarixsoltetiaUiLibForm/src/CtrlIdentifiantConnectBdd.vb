@@ -11,7 +11,7 @@ Imports System.Drawing
 Public Class CtrlIdentifiantConnectBdd
     Implements IContainable
 
-    Private myEvents As CoreStd.ContainableEvents = New ContainableEvents
+    Private myEvents As ContainableEvents = New ContainableEvents
 
     Private svcInstaller As galrarix.soltetia.ServiceStd.IServiceInstaller
 
@@ -198,7 +198,7 @@ Public Class CtrlIdentifiantConnectBdd
     ''' </summary>
     Private Function GetMessageConnectionNok() As String
 
-        Dim sbMsg As Text.StringBuilder = New Text.StringBuilder
+        Dim sbMsg As System.Text.StringBuilder = New System.Text.StringBuilder
         sbMsg.Append(" ")
         sbMsg.AppendLine()
         sbMsg.Append(" Echec de la connection à la base de données. ")
@@ -212,7 +212,7 @@ Public Class CtrlIdentifiantConnectBdd
 
     Private Function GetMessageConnectionOk() As String
 
-        Dim sbMsg As Text.StringBuilder = New Text.StringBuilder
+        Dim sbMsg As System.Text.StringBuilder = New System.Text.StringBuilder
         sbMsg.Append(" ")
         sbMsg.AppendLine()
         sbMsg.Append(" Connection à la base de données réussie !")
@@ -224,7 +224,7 @@ Public Class CtrlIdentifiantConnectBdd
 
     Private Function GetMessageWait() As String
 
-        Dim sbMsg As Text.StringBuilder = New Text.StringBuilder
+        Dim sbMsg As System.Text.StringBuilder = New System.Text.StringBuilder
         sbMsg.Append(" ")
         sbMsg.AppendLine()
         sbMsg.Append(" Test connection à la base de données... ")
@@ -237,14 +237,14 @@ Public Class CtrlIdentifiantConnectBdd
 #Region "IContainable"
 
 
-    Public Function PerformClosing() As Boolean Implements CoreStd.IContainable.PerformClosing
+    Public Function PerformClosing() As Boolean Implements IContainable.PerformClosing
         Return True
     End Function
 
     ''' <summary>
     ''' The container's OK only succeeds when the fields are filled and the connection opens.
     ''' </summary>
-    Public Function PerformOK() As Boolean Implements CoreStd.IContainable.PerformOK
+    Public Function PerformOK() As Boolean Implements IContainable.PerformOK
 
         If checkValues() Then
             Return True
@@ -255,7 +255,7 @@ Public Class CtrlIdentifiantConnectBdd
 
     End Function
 
-    Public ReadOnly Property Properties() As CoreStd.ContainableProperties Implements CoreStd.IContainable.Properties
+    Public ReadOnly Property Properties() As ContainableProperties Implements IContainable.Properties
         Get
             ' Built fresh on each read, so changes made by a caller are not kept.
             Dim oProperties As ContainableProperties = New ContainableProperties
@@ -266,7 +266,7 @@ Public Class CtrlIdentifiantConnectBdd
         End Get
     End Property
 
-    Public ReadOnly Property CustomEvents As CoreStd.ContainableEvents Implements CoreStd.IContainable.CustomEvents
+    Public ReadOnly Property CustomEvents As ContainableEvents Implements IContainable.CustomEvents
         Get
             Return Me.myEvents
         End Get

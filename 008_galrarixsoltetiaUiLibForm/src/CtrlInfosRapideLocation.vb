@@ -623,7 +623,7 @@ Public Class CtrlInfosRapideLocation
             Me.m_Evt1 = Me.svcEvt.GetEvenementByIdEvt(Me.m_IdEventSelectedInPlanning)
 
             Select Case Me.m_Evt1.IdTypeEvenement
-                Case TypeEvenement.Location
+                Case EvenementTypeEnum.Location
 
                     Me.m_tmpEvtSelected.Location = Me.ChercheInfosLocation(Me.m_IdEventSelectedInPlanning)
                     ' The client is looked up from the billed client id of the rental found just

@@ -133,9 +133,9 @@ Public Class CtrlItemEmplacement
         If Me.CboItems1.SelectedItem IsNot Nothing AndAlso Me.CboItems1.SelectedItem.IdItem > 0 Then
             Me.m_CurrentItemEmplacement.IdItem = Me.CboItems1.SelectedItem.IdItem
         End If
-        ' Every record written from this panel is marked ManuelAuto, whatever its earlier creation
+        ' Every record written from this panel is marked Retour_manuel, whatever its earlier creation
         ' type.
-        m_CurrentItemEmplacement.TypeCreation = ItemEmplacement.e_TypeCreation.ManuelAuto
+        m_CurrentItemEmplacement.TypeCreation = ItemEmplacementTypeEnum.Retour_manuel
 
         Me.m_CurrentItemEmplacement.DateAffectation = Me.CtrlDateTimePiker1.GetDateTime()
         Me.m_CurrentItemEmplacement.Remarque = Me.txtRemarque.Text

@@ -119,7 +119,7 @@ Public Class CtrlItemEmplacements
     ''' </summary>
     Public Sub Ajouter()
         Try
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvtCreer, m_AppContext) _
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) _
             Then
                 Dim pCtrlProgressBar = New CtrlProgressBarSimple()
                 pCtrlProgressBar.ProgressBar1.Value = 0
@@ -164,7 +164,7 @@ Public Class CtrlItemEmplacements
                     pFrmProgressBar.Dispose()
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EvtCreer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -174,7 +174,7 @@ Public Class CtrlItemEmplacements
     Public Sub Modifier(ByVal tmpItemEmplacement As ItemEmplacement)
         Try
             ' Editing requires the same EvtCreer right as creation.
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvtCreer, m_AppContext) _
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) _
             Then
                 Dim pCtrlProgressBar = New CtrlProgressBarSimple()
                 pCtrlProgressBar.ProgressBar1.Value = 0
@@ -214,7 +214,7 @@ Public Class CtrlItemEmplacements
                     DataGridView1.Refresh()
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EvtCreer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
 
         Catch ex As Exception
@@ -225,7 +225,7 @@ Public Class CtrlItemEmplacements
     Public Sub Supprimer(ByVal tmpItemRetour As ItemEmplacement)
         Try
             ' Deleting also requires the EvtCreer right.
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvtCreer, m_AppContext) _
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) _
             Then
                 ' LibelleItem is filled only by ShowItemEmplacements, Ajouter or Modifier. If it
                 ' is Nothing, ToString throws and the error message is shown instead of the
@@ -239,7 +239,7 @@ Public Class CtrlItemEmplacements
                     m_ItemEmplacements.Remove(tmpItemRetour)
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EvtCreer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -248,14 +248,14 @@ Public Class CtrlItemEmplacements
 
     Private Sub Visualiser()
         Try
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvttoutConsulter, m_AppContext) _
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, m_AppContext) _
             Then
                 Cursor.Current = Cursors.WaitCursor
                 Dim ItememplacementSelectionner As ItemEmplacement = GetSelectedItemEmplacement()
                 If Not ItememplacementSelectionner Is Nothing Then VisualiserItemEmplacement(ItememplacementSelectionner)
                 Cursor.Current = Cursors.Default
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EvttoutConsulter))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -365,13 +365,13 @@ Public Class CtrlItemEmplacements
             Dim ItememplacementSelectionner As ItemEmplacement = GetSelectedItemEmplacement()
             ' Double-click opens the editor for users with EvtCreer, and falls back to read-only
             ' viewing for EvttoutConsulter.
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvtCreer, m_AppContext) _
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) _
             Then
                 If Not ItememplacementSelectionner Is Nothing Then Modifier(ItememplacementSelectionner)
-            ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.EvttoutConsulter, m_AppContext) Then
+            ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, m_AppContext) Then
                 If Not ItememplacementSelectionner Is Nothing Then VisualiserItemEmplacement(ItememplacementSelectionner)
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EvttoutConsulter))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
             Cursor.Current = Cursors.Default
         Catch ex As Exception

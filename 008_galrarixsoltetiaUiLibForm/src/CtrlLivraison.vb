@@ -457,7 +457,7 @@ Public Class CtrlLivraison
         'Recherche si d'autres évènements livraison ont déjà lieu sur la période
         CheckConflitLivraison = True
 
-        Dim _lstEvtDejaPlannifier As EvenementList = Me.svcEvenement.GetEvenementListByTypeAndDate(TypeEvenement.Livraison, Me.CtrlDateTimeAller.GetDateTime, Me.CtrlDateTimeRetour.GetDateTime)
+        Dim _lstEvtDejaPlannifier As EvenementList = Me.svcEvenement.GetEvenementListByTypeAndDate(EvenementTypeEnum.Livraison, Me.CtrlDateTimeAller.GetDateTime, Me.CtrlDateTimeRetour.GetDateTime)
         ' With no other delivery found, the result stays True and no service beyond the event
         ' lookup is called.
         If _lstEvtDejaPlannifier IsNot Nothing AndAlso _lstEvtDejaPlannifier.Count > 0 Then
@@ -1007,7 +1007,7 @@ Public Class CtrlLivraison
 
     Public Sub updateLivraison()
         If Me.m_CurrentLivraison Is Nothing Then Me.m_CurrentLivraison = New Livraison
-        m_CurrentLivraison.IdTypeEvenement = TypeEvenement.Livraison
+        m_CurrentLivraison.IdTypeEvenement = EvenementTypeEnum.Livraison
         ' txtIdLivraison is read-only and filled by ShowLivraison. An empty box gives id 0.
         If txtIdLivraison.Text <> "" Then m_CurrentLivraison.IdEvenement = txtIdLivraison.Text Else m_CurrentLivraison.IdEvenement = 0
         m_CurrentLivraison.Libelle = txtLibelle.Text
@@ -1104,7 +1104,7 @@ Public Class CtrlLivraison
             If CtrlAlarme1.checkValues Then
                 If Me.m_CurrentAlarme Is Nothing Then
                     m_CurrentAlarme = New Alarme
-                    m_CurrentAlarme.IdTypeEvenement = TypeEvenement.Alarme
+                    m_CurrentAlarme.IdTypeEvenement = EvenementTypeEnum.Alarme
                 End If
                 If Me.CtrlAlarme1.txtId.Text <> "" Then
                     m_CurrentAlarme.IdEvenement = CtrlAlarme1.txtId.Text

@@ -145,7 +145,7 @@ Public Class CtrlMessage
             m_CurrentMessage.FinAffichage = DTP_DateEvt.GetDateTime
         End If
         'pour force le ctrl saisie dans taglist car une date necessaire(d'affichage)
-        m_CurrentMessage.TypeMessage = TypeMessage.mess_BULLETIN
+        m_CurrentMessage.TypeMessage = MessageTypeEnum.SaisieUtilisateur
     End Sub
 
 End Class

@@ -177,7 +177,7 @@ Public Class CtrlModeleTarificationLocation
         m_CurrentModeleTarification.IdTarification = m_CurrentTarification.IdTarification
 
         ' Templates saved from this panel are always marked as rental templates.
-        m_CurrentModeleTarification.SourceModele = ModeleTarification.SourceEnum.Location
+        m_CurrentModeleTarification.SourceModele = SourceModeleTarificationEnum.Location
         m_CurrentModeleTarification.MontantBaseHT = m_CurrentTarification.TarifBaseHT
         m_CurrentModeleTarification.SourceTarifBase = m_CurrentTarification.TypeTarifBase
 

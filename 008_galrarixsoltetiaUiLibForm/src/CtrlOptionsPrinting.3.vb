@@ -447,8 +447,6 @@ Partial Public Class CtrlOptionsPrinting
     End Sub
 
 
-    Public Property ModeNumerotationContrat As Short
-
     Public Property DateContrat As Date
         Get
             Return m_DateContrat

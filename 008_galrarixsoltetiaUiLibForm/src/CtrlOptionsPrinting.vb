@@ -92,8 +92,6 @@ Partial Public Class CtrlOptionsPrinting
     ''' </summary>
     <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
     Private m_CurrentModeleOptionsPrinting As CoreStd.ModeleOptionsPrinting
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Private m_AutorisePro As Boolean
     ''' <summary>
     ''' Unlike the fields around it, this one is Protected, so a class that inherits from this
     ''' control can read it and replace it.
@@ -102,22 +100,6 @@ Partial Public Class CtrlOptionsPrinting
     Protected m_AppContext As CoreStd.ParametrageGeneral
     <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
     Private m_RemarqueFromNewContrat As String
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Private m_ForceQtyJourLoc1 As Boolean
-    ''' <summary>
-    ''' As a Short it reads 0 until it is assigned. Nothing in these declarations links its values
-    ''' to the three numbering radio buttons, so keep the two in step by hand.
-    ''' </summary>
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Private m_ModeNumerotationContrat As Short
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Private m_NumeroContrat As String
-    ''' <summary>
-    ''' Until it is assigned, a Date field holds Date.MinValue (1 January 0001), not today's date.
-    ''' An unset contract date therefore reads as that value.
-    ''' </summary>
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Private m_DateContrat As Date
     <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
     Private m_ArticlesComptables As CoreStd.ArticleComptableList
     <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>

@@ -275,8 +275,8 @@ Public Class CtrlReglement
         CboModeReglement1.SelectFirst()
 
         CboFactEntete1.ShowElementAucun = False
-        CboFactEntete1.RestrictionListTypeFacture.Add(EnumFactureTypeFacture.FACTURE)
-        CboFactEntete1.RestrictionListTypeFacture.Add(EnumFactureTypeFacture.FACTUREANNULATION)
+        CboFactEntete1.RestrictionListTypeFacture.Add(FactureTypeEnum.Facture)
+        CboFactEntete1.RestrictionListTypeFacture.Add(FactureTypeEnum.Avoir)
         ' An empty linked list falls back to the full invoice list.
         If m_lstFactEnteteLiee IsNot Nothing AndAlso m_lstFactEnteteLiee.Count > 0 Then
             CboFactEntete1.ShowFactEntetes(m_lstFactEnteteLiee)
@@ -421,9 +421,9 @@ Public Class CtrlReglement
         m_CurrentReglement.Montant = CDec(txtMontant.Text)
 
         If m_EstCreationAcompteFacture Then
-            m_CurrentReglement.TypeReglement = EnumReglementTypeReglement.ACOMPTELIEFACTURE
+            m_CurrentReglement.TypeReglement = TypeReglementEnum.Acompte
         Else
-            m_CurrentReglement.TypeReglement = EnumReglementTypeReglement.REGLEMENTCOMPTANT
+            m_CurrentReglement.TypeReglement = TypeReglementEnum.Classique
         End If
 
         m_CurrentReglement.EstPointer = ChkEstPointer.Checked

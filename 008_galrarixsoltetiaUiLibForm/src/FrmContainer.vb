@@ -10,6 +10,10 @@ Public Class FrmContainer
 
     Private m_InnerControl As Control
 
+    Private m_DroitMinimumPourOkBouton As UtilisateurDroitEnum?
+
+    Private m_AppContext As ParametrageGeneral
+
 #Region "Message de la forme"
     ''' <summary>
     '''  Gère le message de la forme vers le contrôle
@@ -17,6 +21,11 @@ Public Class FrmContainer
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' OK closes the form only when the hosted control implements IContainable and PerformOK
         ' returns True. With any other control, OK does nothing.
+        ' Rights are checked only when a minimum is set (four-argument constructor).
+        If m_DroitMinimumPourOkBouton.HasValue AndAlso Not New ServiceStd.UtilisateurDroitHelper().IsAutoriser(m_DroitMinimumPourOkBouton.Value, m_AppContext) Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(m_DroitMinimumPourOkBouton.Value))
+            Exit Sub
+        End If
         If TypeOf m_InnerControl Is IContainable Then
             Dim obj = DirectCast(m_InnerControl, IContainable)
             If obj.PerformOK Then
@@ -67,6 +76,20 @@ Public Class FrmContainer
         ' not add it.
         Me.Panel1.Controls.Add(Me.InnerControl)
 
+    End Sub
+
+    ''' <summary>
+    ''' Like the one-argument constructor; OK then needs the given right, and in read-only mode
+    ''' OK is hidden and Cancel reads "Fermer".
+    ''' </summary>
+    Public Sub New(ByVal _ctrl As Control, ByVal _DroitMinimumPourOkBouton As UtilisateurDroitEnum, ByVal _AppContext As ParametrageGeneral, ByVal _ModeLectureSeule As Boolean)
+        Me.New(_ctrl)
+        m_DroitMinimumPourOkBouton = _DroitMinimumPourOkBouton
+        m_AppContext = _AppContext
+        If _ModeLectureSeule Then
+            Me.OK_Button.Visible = False
+            Me.Cancel_Button.Text = "Fermer"
+        End If
     End Sub
 
     Public Property InnerControl() As Control

@@ -78,7 +78,7 @@ Public Class CtrlAgences
         Try
             ' m_AppContext must be set through AppContext before any action. It is used for the
             ' rights check and is also passed to CtrlAgence.
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Creer, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreate, m_AppContext) = True Then
 
                 ' Creation du container de progress bar
                 Dim ctlProgressBar As New CtrlProgressBarSimple
@@ -141,7 +141,7 @@ Public Class CtrlAgences
 
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Creer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -178,7 +178,7 @@ Public Class CtrlAgences
     Public Sub Modifier(tmpAgence As Agence)
         Try
 
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Creer, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreate, m_AppContext) = True Then
 
                 ' Creation du container de progress bar
                 Dim ctlProgressBar As New CtrlProgressBarSimple
@@ -222,7 +222,7 @@ Public Class CtrlAgences
 
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Creer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -255,7 +255,7 @@ Public Class CtrlAgences
     ''' <param name="tmpAgence"></param>
     Public Sub Supprimer(tmpAgence As Agence)
         Try
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Creer, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreate, m_AppContext) = True Then
 
                 Dim message As String = String.Format("Confirmez-vous la suppression de l'agence sélectionnée ({0})?", tmpAgence.Libelle)
                 ' Agency id 1 is the main agency and is never deleted, because the sites, events
@@ -287,7 +287,7 @@ Public Class CtrlAgences
                     End If
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Creer))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -317,7 +317,7 @@ Public Class CtrlAgences
     Private Sub Visualiser()
         Try
 
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Visualiser, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShow, m_AppContext) = True Then
                 Cursor.Current = Windows.Forms.Cursors.WaitCursor
                 Dim tmpAgence As Agence = GetSelectedAgence()
                 If Not tmpAgence Is Nothing Then
@@ -325,7 +325,7 @@ Public Class CtrlAgences
                 End If
                 Cursor.Current = Windows.Forms.Cursors.Default
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Visualiser))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShow))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -438,17 +438,17 @@ Public Class CtrlAgences
             Dim tmpAgence As Agence = GetSelectedAgence()
             ' A user with the Creer right edits the agency on double click. A user with only the
             ' Visualiser right gets a read-only view.
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Creer, m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreate, m_AppContext) = True Then
                 If Not tmpAgence Is Nothing Then
                     Modifier(tmpAgence)
                 End If
             Else
-                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Visualiser, m_AppContext) = True Then
+                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShow, m_AppContext) = True Then
                     If Not tmpAgence Is Nothing Then
                         VisualiserAgence(tmpAgence)
                     End If
                 Else
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Visualiser))
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShow))
                 End If
             End If
             Cursor.Current = Windows.Forms.Cursors.Default
