@@ -6,6 +6,8 @@ namespace galrarix.soltetia.CoreStd
     /// </summary>
     public enum CategorieSuiviEnum : short
     {
+        // no category chosen yet (the support form starts on it)
+        AucunCategorie = 0,
         Amelioration=1,
         Annomalie =2,
         Information=3,

@@ -6,6 +6,7 @@ namespace galrarix.soltetia.CoreStd
     public enum EnumTypeTarifBase : short
     {
         TarifUniqueFixeParItem = 1,
-        TarifRenseignerDansFicheItem=2
+        TarifRenseignerDansFicheItem=2,
+        LivraisonDemontageRetRemontage = 3  //tarif d'une livraison (aller, démontage, retour, remontage), 008 CtrlLivraison
     }
 }

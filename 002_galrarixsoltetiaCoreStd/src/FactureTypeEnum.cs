@@ -9,6 +9,7 @@ namespace galrarix.soltetia.CoreStd
         Avoir = 2,      //avoir client
         Devis = 3,      //devis client
         FactureAcompte = 4,      //facture acompte client
-        ContratLocation = 5     //contrat de location client
+        ContratLocation = 5,     //contrat de location client
+        Tous = 999      //entrée "Tous..." des listes de types (008 CboFactureType), aucun document
     }
 }

@@ -8,6 +8,8 @@ namespace galrarix.soltetia.CoreStd
         UpdateLocation=1,
         CreateLocationLiee=2,
         IsoleLocationLiee=3,
-        CloturerLocation=4
+        CloturerLocation=4,
+        // a new rental made from the selected one, outside its master location
+        Dupliquer=5
     }
 }

@@ -18,6 +18,13 @@ namespace galrarix.soltetia.CoreStd
         SouscriptionHebergementCloud_OK=10,
         SouscriptionHebergementCloud_NoK=11,
         RenouvellementHebergementCloud_OK=12,
-        RenouvellementHebergementCloud_NoK=13
+        RenouvellementHebergementCloud_NoK=13,
+        // start-up steps reported by the UI (MDIPrincipal.CompleteShadowRapport)
+        ChoixModeConnexionBddPendantInstallation = 14,
+        TestInfosLicence_MsgInfo_LicenceInvalideOuExpiree = 15,
+        TestInfosLicence_MsgInfo_ConnexionReussie = 16,
+        TestInfosLicence_MsgInfo_ImpossibleConnexionMasterServeur = 17,
+        InscriptionBlocLogiciel_Valide = 18,
+        ConnexionOffline_UtilisationReussie = 19
     }
 }

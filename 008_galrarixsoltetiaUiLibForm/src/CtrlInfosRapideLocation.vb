@@ -632,10 +632,10 @@ Public Class CtrlInfosRapideLocation
 
                     Me.m_tmpEvtSelected.Livraison = Me.ChercheInfosLivraisonLoc(Me.m_IdEventSelectedInPlanning)
 
-                Case TypeEvenement.VenteMarchandise
+                Case EvenementTypeEnum.VenteMarchandise
                     Me.resetInfos()
 
-                Case TypeEvenement.Intervention
+                Case EvenementTypeEnum.Intervention
                     Me.resetInfos()
 
                 Case Else

@@ -1091,7 +1091,7 @@ Public Class CtrlLivraison
             Me.CtrlTarification1.updateTarification()
             m_CurrentTarification = CtrlTarification1.CurrentTarification
             ' This type is forced on every delivery pricing, whatever model was loaded.
-            m_CurrentTarification.TypeTarifBase = TarificationTypeFamille.LivraisonDemontageRetRemontage
+            m_CurrentTarification.TypeTarifBase = EnumTypeTarifBase.LivraisonDemontageRetRemontage
         Else
             ' With pricing off, the delivery keeps no pricing and its IdTarification is reset to
             ' 0.

@@ -1,5 +1,6 @@
 Imports galrarix.soltetia.CoreStd
 
+Namespace Global.galrarix.soltetia.UiLibForm
 ''' <summary>
 ''' Classe de propriétés "BackColor", Titre...
 ''' </summary>
@@ -57,3 +58,4 @@ Public Class ContainableProperties
     Public Property AcceptButtonText As String
 
 End Class
+End Namespace

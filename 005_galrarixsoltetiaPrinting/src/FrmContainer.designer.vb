@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmContainer
     Inherits System.Windows.Forms.Form
@@ -104,3 +105,4 @@ Partial Class FrmContainer
     Friend WithEvents Cancel_Button As Button
     Friend WithEvents Panel1 As Panel
 End Class
+End Namespace

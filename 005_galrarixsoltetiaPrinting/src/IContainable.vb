@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 ''' <summary>
 ''' Zone d'abstraction de la notion de container
 ''' Pour l'instant, les user_control sont contenu dans une FrmContainer
@@ -40,3 +41,4 @@ Public Interface IContainable
 
 
 End Interface
+End Namespace

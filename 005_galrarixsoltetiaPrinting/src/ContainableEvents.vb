@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 ''' <summary>
 ''' Events a hosted control gives to its container (FrmContainer, FrmContainerWpf). VB twin of
 ''' UiLib's ContainableEvents (007 ClassBase.cs).
@@ -15,3 +16,4 @@ Public Class ContainableEvents
         RaiseEvent AutoriseFermeture(Etat)
     End Sub
 End Class
+End Namespace

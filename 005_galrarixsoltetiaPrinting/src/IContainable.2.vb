@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 ''' <summary>
 ''' Contract for a hosted screen part: settings, events, and Boolean-returning confirm and
 ''' closing actions.
@@ -8,3 +9,4 @@ Public Interface IContainable
 Function PerformOK() As Boolean
 Function PerformClosing() As Boolean
 End Interface
+End Namespace

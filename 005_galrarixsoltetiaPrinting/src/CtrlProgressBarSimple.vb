@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 Public Class CtrlProgressBarSimple
     Implements IContainable
 
@@ -49,3 +50,4 @@ Public Class CtrlProgressBarSimple
 #End Region
 
 End Class
+End Namespace

@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 Public Class ContainableProperties
     Public Property Title As String = String.Empty
     Public Property BackColor As Color = SystemColors.Control
@@ -11,3 +12,4 @@ Public Class ContainableProperties
     Public Property CancelButtonText As String
     Public Property AcceptButtonText As String
 End Class
+End Namespace

@@ -1,3 +1,4 @@
+Namespace Global.galrarix.soltetia.UiLibForm
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class CtrlProgressBarSimple
     Inherits System.Windows.Forms.UserControl
@@ -60,3 +61,4 @@ Partial Class CtrlProgressBarSimple
     Public WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Public WithEvents Label1 As System.Windows.Forms.Label
 End Class
+End Namespace

@@ -1,5 +1,6 @@
 Imports galrarix.soltetia.CoreStd
 
+Namespace Global.galrarix.soltetia.UiLibForm
 ''' <summary>
 ''' Classe intégrant un contrôle utilisateur. Ce contrôle utilisateur doit être uniquement 
 ''' composé de dcontrole standard car les contrôles et menus fournis par cette forme ne pourront pas
@@ -151,3 +152,4 @@ Public Class FrmContainer
         End If
     End Sub
 End Class
+End Namespace
