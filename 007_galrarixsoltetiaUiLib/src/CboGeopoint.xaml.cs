@@ -1,4 +1,3 @@
-using galrarix.soltetia.Core;
 using galrarix.soltetia.CoreStd;
 using System;
 using System.Text;
@@ -94,7 +93,7 @@ namespace galrarix.soltetia.UiLib
     {
       GeopointFiltre filtre = new GeopointFiltre();
       // A filter with no criteria set is passed, and the result replaces any list shown before.
-      m_Geopoints = ServiceStd.ServiceFactory.CreateServiceTravel().GetGeopointListByFiltre(filtre);
+      m_Geopoints = ServiceStd.ServiceFactory.CreateServiceTravel().GetGeopointListByFiltre(filtre, null);
       ShowGeopoints(m_Geopoints);
     }
     public void ShowGeopoints(GeopointList lst)

@@ -1,4 +1,3 @@
-using galrarix.soltetia.Core;
 using galrarix.soltetia.CoreStd;
 using System;
 using System.Text;
@@ -90,7 +89,7 @@ namespace galrarix.soltetia.UiLib
     {
       TravelEtapeFiltre filtre = new TravelEtapeFiltre();
       // A filter with no criteria set is used, and the result replaces the stored list.
-      m_TravelEtapes = ServiceStd.ServiceFactory.CreateServiceTravel().GetTravelEtapeListByFiltre(filtre);
+      m_TravelEtapes = ServiceStd.ServiceFactory.CreateServiceTravel().GetTravelEtapeListByFiltre(filtre, null);
       ShowTravelEtapes(m_TravelEtapes);
     }
     public void ShowTravelEtapes(TravelEtapeList lst)

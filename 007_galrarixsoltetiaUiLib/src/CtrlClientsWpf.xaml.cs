@@ -306,7 +306,7 @@ namespace galrarix.soltetia.UiLib
             {
                 // Rights are checked first, so a user without the add right never triggers the
                 // client-count query.
-                if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ClientAjouter, m_AppContext))
+                if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateClient, m_AppContext))
                 {
                     // Ajout Client
                     if (m_AutoriserPro)
@@ -329,7 +329,7 @@ namespace galrarix.soltetia.UiLib
                 }
                 else
                 {
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ClientAjouter));
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateClient));
                 }
             }
             catch (System.Exception exp)

@@ -374,7 +374,7 @@ namespace galrarix.soltetia.UiLib
                 EvenementFiltre evtFiltre = new EvenementFiltre();
                 // Only events of type Evt that fall within the period chosen in the two date
                 // pickers are counted as taking stock.
-                evtFiltre.IdTypeEvenement = (short)TypeEvenement.Evt;
+                evtFiltre.IdTypeEvenement = (short)EvenementTypeEnum.Location;
                 evtFiltre.DateDebut = CtrlDTP_DebutLoc.GetDateTime();
                 evtFiltre.DateFin = CtrlDTP_FinLoc.GetDateTime();
 

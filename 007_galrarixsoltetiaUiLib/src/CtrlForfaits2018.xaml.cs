@@ -376,8 +376,8 @@ namespace galrarix.soltetia.UiLib {
                             // succeed; a throw leaves the row shown.
                             if ((System.Windows.Forms.MessageBox.Show("Etes vous certain de vouloir supprimer le forfait de tarification : "
                                                 + _currentFt.LibelleForfait + "?", "Suppression Forfait", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question) == System.Windows.Forms.DialogResult.Yes)) {
-                                m_svcForfait.DeleteForfaitById(_currentFt.IdForfait);
-                                m_svcForfait.DeleteLigneForfaitByIdForfait(_currentFt.IdForfait);
+                                m_svcForfait.DeleteForfaitById(_currentFt.IdForfait, null);
+                                m_svcForfait.DeleteLigneForfaitByIdForfait(_currentFt.IdForfait, null);
                                 m_lstLigneGridCollection.Remove(_currentFt);
                                 MessageBox.Show("Forfait supprimé avec succès");
 
@@ -411,7 +411,7 @@ namespace galrarix.soltetia.UiLib {
             // A fresh filter is passed with no criteria set.
             Forfait2018Filtre _filtre = new Forfait2018Filtre();
 
-            m_Forfaits = m_svcForfait.GetListForfaitByFiltre(_filtre);
+            m_Forfaits = m_svcForfait.GetListForfaitByFiltre(_filtre, null);
         }
         #endregion
 
@@ -427,7 +427,7 @@ namespace galrarix.soltetia.UiLib {
                     TextBox newval = e.EditingElement as TextBox;
                     if (_ft != null && newval != null && newval.Text != "") {
                         _ft.LibelleForfait = newval.Text;
-                        m_svcForfait.UpdateForfait(_ft);
+                        m_svcForfait.UpdateForfait(_ft, null);
                     }
                 }
             } catch (Exception ex) {

@@ -1,4 +1,3 @@
-using galrarix.soltetia.Core;
 using galrarix.soltetia.CoreStd;
 using System;
 using System.Text;

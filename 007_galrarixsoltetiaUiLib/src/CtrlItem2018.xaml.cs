@@ -640,7 +640,7 @@ namespace galrarix.soltetia.UiLib
             try
             {
                 CtrlItemTvWpf ctrl = new CtrlItemTvWpf();
-                ctrl.ModeAffichageItemTreeView = ModeAffichageItemTreeView.AccessoireDansDefaut;
+                ctrl.ModeAffichageItemTreeView = ModeAffichageItemTreeView.AccessoireOnly;
                 ctrl.AppContext = m_AppContext;
                 ctrl.CurrentItem = m_CurrentItem2018;
                 ctrl.AfficheNodeTousLesElements = false;
@@ -714,14 +714,14 @@ namespace galrarix.soltetia.UiLib
 
                     // Full-path documents are listed but are not among the modes offered for new
                     // saves.
-                    ctrl.ListModeStockageAAfficher.Add((short)o2013wpf.ModeStockage.Inconnu);
-                    ctrl.ListModeStockageAAfficher.Add((short)o2013wpf.ModeStockage.FullPath);
-                    ctrl.ListModeStockageAAfficher.Add((short)o2013wpf.ModeStockage.FileStream);
-                    ctrl.ListModeStockageAAfficher.Add((short)o2013wpf.ModeStockage.Blob);
+                    ctrl.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.Bdd_Base64);
+                    ctrl.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.LocalPath);
+                    ctrl.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.FTP);
+                    ctrl.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.Bdd_Blob);
 
-                    ctrl.ListModeStockageAUtiliserForSave.Add((short)o2013wpf.ModeStockage.Inconnu);
-                    ctrl.ListModeStockageAUtiliserForSave.Add((short)o2013wpf.ModeStockage.FileStream);
-                    ctrl.ListModeStockageAUtiliserForSave.Add((short)o2013wpf.ModeStockage.Blob);
+                    ctrl.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.Bdd_Base64);
+                    ctrl.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.FTP);
+                    ctrl.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.Bdd_Blob);
 
                     ctrl.OnlyForIdClientSuperieurAZero = false;
                     ctrl.OnlyForIdItemSuperieurAZero = true;

@@ -18,7 +18,7 @@ namespace galrarix.soltetia.UiLib
     {
         #region Properties
         [System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)]
-        private ModeAffichageItemTreeView m_ModeAffichageItemTreeView = ModeAffichageItemTreeView.Itemsuniquement;
+        private ModeAffichageItemTreeView m_ModeAffichageItemTreeView = ModeAffichageItemTreeView.ItemAndAccessoire;
         /// <summary>
         /// Selects the tree shape and which lists are loaded, so set it before ShowTV. The
         /// Set…Checked and GetSelectedNode methods branch on the current value. Changing it after
@@ -357,28 +357,28 @@ namespace galrarix.soltetia.UiLib
             // accessories, worksites or group types.
             switch (m_ModeAffichageItemTreeView)
             {
-                case ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier:
+                case ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty:
                     CreerTV_ItemAccessoireChantier_WithItemQty();
                     break;
-                case ModeAffichageItemTreeView.ItemAccessoireChantier:
+                case ModeAffichageItemTreeView.ChantierAndItemAndAccessoire:
                     CreerTV_ItemAccessoireChantier();
                     break;
-                case ModeAffichageItemTreeView.ItemAccessoireWithoutChantier:
+                case ModeAffichageItemTreeView.ChantierAndItem:
                     CreerTV_ItemAccessoireChantier();
                     break;
-                case ModeAffichageItemTreeView.Itemsuniquement:
+                case ModeAffichageItemTreeView.ItemAndAccessoire:
                     CreerTV_ItemAccessoire();
                     break;
-                case ModeAffichageItemTreeView.ItemsuniquementWithoutchantier:
+                case ModeAffichageItemTreeView.ItemOnly:
                     CreerTV_1Level();
                     break;
-                case ModeAffichageItemTreeView.Accessoiresuniquement:
+                case ModeAffichageItemTreeView.AccessoireOnly:
                     CreerTV_1Level();
                     break;
-                case ModeAffichageItemTreeView.Chantieruniquement:
+                case ModeAffichageItemTreeView.ChantierOnly:
                     CreerTV_1Level();
                     break;
-                case ModeAffichageItemTreeView.ItemGroupetypeuniquement:
+                case ModeAffichageItemTreeView.GroupeItemOnly:
                     CreerTV_1Level();
                     break;
             }
@@ -556,8 +556,8 @@ namespace galrarix.soltetia.UiLib
                                 TreeViewItem l_stpChantier = new TreeViewItem();
                                 l_stpChantier.Header = l_chkChantier;
 
-                                if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier) ||
-                                    this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier)
+                                if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire) ||
+                                    this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem)
                                 {
                                     // A null or empty restriction list means no restriction.
                                     // Otherwise only items whose IdItem is listed are kept, in
@@ -595,7 +595,7 @@ namespace galrarix.soltetia.UiLib
                                         // ItemAccessoireChantier. ItemAccessoireWithoutChantier
                                         // also reaches this builder, and its item nodes get no
                                         // children.
-                                        if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier)
+                                        if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire)
                                         {
                                             foreach (Accessoire _accessoire in ChargeChildrenAccessoire(_item))
                                             {
@@ -690,10 +690,10 @@ namespace galrarix.soltetia.UiLib
                                     TreeViewItem l_stpItem = new TreeViewItem();
                                     l_stpItem.Header = l_gridItem;
 
-                                    if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier) ||
-                                        (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier)
+                                    if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty) ||
+                                        (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire)
                                         ||
-                                        (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier))
+                                        (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem))
                                     {
                                         if (m_lstRestrictionIdItemInTV != null && m_lstRestrictionIdItemInTV.Count > 0)
                                         {
@@ -706,9 +706,9 @@ namespace galrarix.soltetia.UiLib
                                             l_Chantier.LstItemRattacher = l_lstPurge;
                                         }
 
-                                        if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier)
+                                        if ((this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty)
                                             ||
-                                            (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier))
+                                            (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire))
                                         {
                                             foreach (Accessoire _accessoire in ChargeChildrenAccessoire(_item))
                                             {
@@ -766,7 +766,7 @@ namespace galrarix.soltetia.UiLib
             TreeViewItem l_stpRoot = new TreeViewItem();
             l_stpRoot.Header = "Liste des éléments...";
 
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement && m_ListAllItem != null && m_ListAllItem.Count > 0)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire && m_ListAllItem != null && m_ListAllItem.Count > 0)
             {
                 foreach (Item _item in m_ListAllItem)
                 {
@@ -821,7 +821,7 @@ namespace galrarix.soltetia.UiLib
 
             TreeViewItem l_stpRoot = new TreeViewItem();
 
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Chantieruniquement && m_ListAllChantier != null && m_ListAllChantier.Count > 0)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierOnly && m_ListAllChantier != null && m_ListAllChantier.Count > 0)
             {
                 l_stpRoot.Header = "Chantier";
 
@@ -839,7 +839,7 @@ namespace galrarix.soltetia.UiLib
                     l_stpRoot.Items.Add(l_stp);
                 }
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemsuniquementWithoutchantier && m_ListAllItem != null && m_ListAllItem.Count > 0)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemOnly && m_ListAllItem != null && m_ListAllItem.Count > 0)
             {
                 l_stpRoot.Header = "Eléments à louer";
 
@@ -857,7 +857,7 @@ namespace galrarix.soltetia.UiLib
                     l_stpRoot.Items.Add(l_stp);
                 }
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Accessoiresuniquement && m_ListAccessoires != null && m_ListAccessoires.Count > 0)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.AccessoireOnly && m_ListAccessoires != null && m_ListAccessoires.Count > 0)
             {
                 l_stpRoot.Header = "Accessoires";
 
@@ -879,7 +879,7 @@ namespace galrarix.soltetia.UiLib
                     l_stpRoot.IsExpanded = true;
                 }
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemGroupetypeuniquement)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.GroupeItemOnly)
             {
                 l_stpRoot.Header = "Type d'éléments";
 
@@ -933,11 +933,11 @@ namespace galrarix.soltetia.UiLib
             }
 
 
-            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier ||
-            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemsuniquementWithoutchantier)
+            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty ||
+            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemOnly)
             {
                 if (m_ListAllItem == null || m_ListAllItem.Count == 0)
                 {
@@ -954,10 +954,10 @@ namespace galrarix.soltetia.UiLib
                 }
             }
 
-            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier ||
-            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.Chantieruniquement)
+            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty ||
+            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierOnly)
             {
                 if (m_ListAllChantier == null || m_ListAllChantier.Count == 0)
                 {
@@ -981,10 +981,10 @@ namespace galrarix.soltetia.UiLib
 
             // ItemAccessoireWithoutChantier and the worksite, item and group-type flat modes load
             // no accessories, which matches builders that never show them.
-            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier ||
-            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement
-            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.Accessoiresuniquement)
+            if (ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty ||
+            ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire
+            || ModeAffichageItemTreeView == ModeAffichageItemTreeView.AccessoireOnly)
             {
                 {
                     m_ListAccessoires = m_svcAccessoire.GetAccessoireList();
@@ -1064,7 +1064,7 @@ namespace galrarix.soltetia.UiLib
         {
             UnCheckAllNode();
 
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemsuniquementWithoutchantier)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemOnly)
             {
                 if (TV_Item.Items != null && TV_Item.Items.Count > 0 && _lstIdItem != null && _lstIdItem.Count > 0)
                 {
@@ -1117,7 +1117,7 @@ namespace galrarix.soltetia.UiLib
             {
                 if (_idItem > 0)
                 {
-                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier)
+                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty)
                     {
                         foreach (TreeViewItem _firstLevelChantier in TV_Item.Items)
                         {
@@ -1195,7 +1195,7 @@ namespace galrarix.soltetia.UiLib
                         }
                     }
 
-                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier)
+                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire)
                     {
                         foreach (TreeViewItem _firstLevelChantier in TV_Item.Items)
                         {
@@ -1248,7 +1248,7 @@ namespace galrarix.soltetia.UiLib
                         }
                     }
 
-                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement)
+                    if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
                     {
                         foreach (TreeViewItem _firstLevelItem in TV_Item.Items)
                         {
@@ -1297,7 +1297,7 @@ namespace galrarix.soltetia.UiLib
         {
             UnCheckAllNode();
 
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Accessoiresuniquement)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.AccessoireOnly)
             {
                 if (_lstIdAcc != null && _lstIdAcc.Count > 0)
                 {
@@ -1333,7 +1333,7 @@ namespace galrarix.soltetia.UiLib
         {
             UnCheckAllNode();
 
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Chantieruniquement)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierOnly)
             {
                 if (_lstIdChantier != null && _lstIdChantier.Count > 0)
                 {
@@ -1377,16 +1377,16 @@ namespace galrarix.soltetia.UiLib
 
             if (TV_Item.Items != null && TV_Item.HasItems && _lstLien != null && _lstLien.Count > 0)
             {
-                if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier)
+                if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty)
                 {
                     SetItemAccessoireChantierAChecked_WidthQty(_lstLien);
                 }
-                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier ||
-                         this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier)
+                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire ||
+                         this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem)
                     {
                     SetItemAccessoireChantierAChecked(_lstLien);
                 }
-                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement)
+                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
                 {
                     SetItemAccessoireAChecked(_lstLien);
 
@@ -1617,23 +1617,23 @@ namespace galrarix.soltetia.UiLib
         public List<CustomNodeItemTreeViewValue> GetSelectedNode()
         {
             List<CustomNodeItemTreeViewValue> l_lstValueNodeSelected = null;
-            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemsuniquementWithoutchantier ||
-            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Accessoiresuniquement ||
-            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Chantieruniquement ||
-            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemGroupetypeuniquement)
+            if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemOnly ||
+            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.AccessoireOnly ||
+            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierOnly ||
+            this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.GroupeItemOnly)
             {
                 l_lstValueNodeSelected = GetSelectedNode_1LevelNode();
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier ||
-                     this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem ||
+                     this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
             {
                 l_lstValueNodeSelected = GetSelectedNode_2LevelNode();
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemQtyWithAccessoireChantier)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty)
             {
                 l_lstValueNodeSelected = GetSelectedNode_3LevelNode(false, true);
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireChantier)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire)
             {
                 l_lstValueNodeSelected = GetSelectedNode_3LevelNode(false, true);
             }
@@ -1812,7 +1812,7 @@ namespace galrarix.soltetia.UiLib
                                         {
                                             if (l_chkSecondLevel.IsChecked == true)
                                             {
-                                                if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.Itemsuniquement)
+                                                if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
                                                 {
                                                     l_lstValueNodeSelected.Add( new CustomNodeItemTreeViewValue()
                                                     {
@@ -1824,7 +1824,7 @@ namespace galrarix.soltetia.UiLib
                                                     });
 
                                                 }
-                                                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAccessoireWithoutChantier)
+                                                else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem)
                                                 {
                                                     // Here the parent level is a worksite and the child
                                                     // is an item. The item, group type and quantity

@@ -1077,7 +1077,7 @@ namespace galrarix.soltetia.UiLib
                     m_LstAllItems = m_svcItem.GetItemList(m_AppContext.ModeClassementItem);
                 }
                 CtrlItemTvWpf1.AppContext = m_AppContext;
-                CtrlItemTvWpf1.ModeAffichageItemTreeView = ModeAffichageItemTreeView.tousLesItemsSaufGroupeSelectInFicheEvt;
+                CtrlItemTvWpf1.ModeAffichageItemTreeView = ModeAffichageItemTreeView.ChantierAndItemAndAccessoire_WithItemQty;
                 CtrlItemTvWpf1.AfficheNodeTousLesElements = false;
                 CtrlItemTvWpf1.AfficherUniquementIteGroupemDisplayed = true;
                 CtrlItemTvWpf1.PerformLoad();
@@ -2098,14 +2098,14 @@ namespace galrarix.soltetia.UiLib
 
         private void BtnCreateNewClient_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.typeUDroitClientAjouter, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateClient, m_AppContext))
             {
                 if (VerifiyRestrictionClientAutorisationPro())
                 {
                     CtrlClientWpf ctrlClient = new CtrlClientWpf();
                     ctrlClient.AppContext = m_AppContext;
                     ctrlClient.PerformLoad();
-                    WpfContainer container = new WpfContainer(ctrlClient, UtilisateurDroitEnum.typeUDroitClientModifier, m_AppContext, false);
+                    WpfContainer container = new WpfContainer(ctrlClient, UtilisateurDroitEnum.CanUpdateClient, m_AppContext, false);
 
                     // The new client's id is read back with GetMaxId right after the insert, so it
                     // assumes the insert produced the highest id.
@@ -2131,7 +2131,7 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.typeUDroitClientAjouter));
+                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateClient));
             }
         }
 
@@ -2479,7 +2479,7 @@ namespace galrarix.soltetia.UiLib
         {
             try
             {
-                if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.typeUDroitContratLocation, m_AppContext))
+                if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanPrintContrat, m_AppContext))
                 {
                     // The location is saved first so that the contract is built from stored data.
                     // Printing needs a location id and a master id, both above 0.
@@ -2657,7 +2657,7 @@ namespace galrarix.soltetia.UiLib
 
         private void btnFacture_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.typeUDroitFacturation, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext))
             {
                 if (m_CurrentLocation != null && m_CurrentLocation.IdEvenement > 0)
                 {
@@ -2709,13 +2709,13 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.typeUDroitFacturation));
+                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact));
             }
         }
 
         private void BtnDevis_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.typeUDroitFacturation, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext))
             {
                 if (m_CurrentLocation != null && m_CurrentLocation.IdEvenement > 0)
                 {
@@ -2763,7 +2763,7 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.typeUDroitFacturation));
+                System.Windows.MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact));
             }
         }
 

@@ -13,8 +13,6 @@ using System.ComponentModel;
 using System.Collections.ObjectModel;
 using System.Runtime.ExceptionServices;
 using LiveCharts;
-using LiveCharts.Configurations;
-using LiveCharts.Defaults;
 using LiveCharts.Wpf;
 
 

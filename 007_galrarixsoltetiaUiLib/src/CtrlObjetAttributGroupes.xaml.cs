@@ -97,7 +97,7 @@ namespace galrarix.soltetia.UiLib
         }
         private void btnAdd_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModificationPosteAttribut, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
             {
                 try
                 {
@@ -133,12 +133,12 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModificationPosteAttribut));
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem));
             }
         }
         private void btnEdit_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModificationPosteAttribut, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
             {
                 if (dataGrid1.SelectedItem != null)
                 {
@@ -187,13 +187,13 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModificationPosteAttribut));
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem));
             }
         }
 
         private void btnDelete_Click(object sender, RoutedEventArgs e)
         {
-            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModificationPosteAttribut, m_AppContext))
+            if (m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
             {
                 if (dataGrid1.SelectedItem != null)
                 {
@@ -238,7 +238,7 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModificationPosteAttribut));
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem));
             }
         }
         private void dataGridAttributs_SelectionChanged(object sender, SelectionChangedEventArgs e)
@@ -259,10 +259,10 @@ namespace galrarix.soltetia.UiLib
         {
             // Cancelling here keeps the cell out of edit mode, so no text can be typed by a user
             // without the right.
-            if (!m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModificationPosteAttribut, m_AppContext))
+            if (!m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
             {
                 e.Cancel = true;
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModificationPosteAttribut));
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem));
             }
         }
 
@@ -270,7 +270,7 @@ namespace galrarix.soltetia.UiLib
         {
             // Only the save is skipped here, with no message, since BeginningEdit already refuses
             // and warns an unauthorised user before any cell can enter edit mode.
-            if (!m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModificationPosteAttribut, m_AppContext))
+            if (!m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
                 return;
             //Libelle
             if (e.Column.DisplayIndex == colLibelle.DisplayIndex)

@@ -23,6 +23,13 @@ namespace galrarix.soltetia.UiLib
         IServiceLienItemAccessoire m_svcLienItemAccessoire;
         IServiceImageStored m_svcImageStored;
         IserviceLocation m_svcLocation;
+        IserviceLivraison m_svcLivraison;
+        IserviceAlarme m_svcAlarme;
+        IServiceMaterielTP m_svcMaterielTP;
+        IServiceGenericItem m_svcGenericItem;
+        IServiceBienImmobilier m_svcBienImmo;
+        IServicePersonne m_svcPersonne;
+        IServiceFacture2018 m_svcFact2018;
         EvenementHelper m_helperEvt = new EvenementHelper();
         EvenementHelperUI m_helperEvtUI = new EvenementHelperUI();
 
@@ -80,6 +87,13 @@ namespace galrarix.soltetia.UiLib
             m_svcLienItemAccessoire = ServiceFactory.CreateServiceLienItemAccessoire();
             m_svcImageStored = ServiceFactory.CreateServiceImageStored();
             m_svcLocation = ServiceFactory.CreateServiceLocation();
+            m_svcLivraison = ServiceFactory.CreateServiceLivraison();
+            m_svcAlarme = ServiceFactory.CreateServiceAlarme();
+            m_svcMaterielTP = ServiceFactory.CreateServiceMaterielTP();
+            m_svcGenericItem = ServiceFactory.CreateServiceGenericItem();
+            m_svcBienImmo = ServiceFactory.CreateServiceBienImmobilier();
+            m_svcPersonne = ServiceFactory.CreateServicePersonne();
+            m_svcFact2018 = ServiceFactory.CreateServiceFacture2018();
         }
 
         private void BtnRecherche_Click(object sender, RoutedEventArgs e)
@@ -218,49 +232,49 @@ namespace galrarix.soltetia.UiLib
             {
                 switch (_r.TypeResult)
                 {
-                    case ConstantesRechercheResult.TYPERESULT_CLIENT:
+                    case (short)RechercheResultTypeEnum.Client:
                         ShowDetailsClient(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_EVT:
+                    case (short)RechercheResultTypeEnum.Evenement:
                         ShowDetailsEvt(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_EVTLOC:
+                    case (short)RechercheResultTypeEnum.Location:
                         ShowDetailsEvtLoc(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_EVTLIVR:
+                    case (short)RechercheResultTypeEnum.Livraison:
                         ShowDetailsEvtLivr(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_EVTALARME:
+                    case (short)RechercheResultTypeEnum.Panne:
                         ShowDetailsEvtAlarme(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_FACTURATION_ARTICLE_COMPTABLE:
+                    case (short)RechercheResultTypeEnum.ArticleComtable:
                         ShowDetailsArticleComptable(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_FACTURATION_ACOMPTE:
+                    case (short)RechercheResultTypeEnum.FactureAcompte:
                         ShowDetailsAcompte(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_FACTURATION_AVOIR:
+                    case (short)RechercheResultTypeEnum.FactureAvoir:
                         ShowDetailsAvoir(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_FACTURATION_FACTURE:
+                    case (short)RechercheResultTypeEnum.Facture:
                         ShowDetailsFacture(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM:
+                    case (short)RechercheResultTypeEnum.Item:
                         ShowDetailsItem(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM2018:
+                    case (short)RechercheResultTypeEnum.ItemForm:
                         ShowDetailsItem2018(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM_MATRIEL_TP:
+                    case (short)RechercheResultTypeEnum.Materiel:
                         ShowDetailsItemMatTP(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM_BIENIMMO:
+                    case (short)RechercheResultTypeEnum.BienImmobilier:
                         ShowDetailsItemBienimmo(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM_GENERIC:
+                    case (short)RechercheResultTypeEnum.ItemGenerique:
                         ShowDetailsItemGeneric(_r);
                         break;
-                    case ConstantesRechercheResult.TYPERESULT_ITEM_PERSONNE:
+                    case (short)RechercheResultTypeEnum.Personne:
                         ShowDetailsItemPersonne(_r);
                         break;
                     default:
@@ -283,7 +297,7 @@ namespace galrarix.soltetia.UiLib
                     _ctrlClient.CurrentClient = tmpClient;
                     _ctrlClient.PerformLoad();
                     _ctrlClient.ShowClient();
-                    WpfContainer _frmContainer = new WpfContainer(_ctrlClient, UtilisateurDroitEnum.Client, this.m_AppContext, false);
+                    WpfContainer _frmContainer = new WpfContainer(_ctrlClient, UtilisateurDroitEnum.CanUpdateClient, this.m_AppContext, false);
                     // ShowDialog returns a nullable bool. A null result is treated like Cancel, so
                     // nothing is saved.
                     if (_frmContainer.ShowDialog() ?? false)
@@ -314,7 +328,7 @@ namespace galrarix.soltetia.UiLib
                     _ctrlItem2018.CurrentItem2018 = tmpItem2018;
                     _ctrlItem2018.PerformLoad();
                     _ctrlItem2018.ShowItem2018();
-                    WpfContainer _frmContainer = new WpfContainer(_ctrlItem2018, UtilisateurDroitEnum.Client, this.m_AppContext, false);
+                    WpfContainer _frmContainer = new WpfContainer(_ctrlItem2018, UtilisateurDroitEnum.CanUpdateClient, this.m_AppContext, false);
                     if (_frmContainer.ShowDialog() ?? false)
                     {
                         // UpdateItem2018 must run before CurrentItem2018 and the accessory lists
@@ -440,7 +454,7 @@ namespace galrarix.soltetia.UiLib
         private void ShowDetailsEvtLoc(RechercheResult _r)
         {
             // Only events whose type is rental are opened here.
-            if (_r.Evt != null && _r.Evt.IdEvenement > 0 && _r.Evt.IdTypeEvenement == ConstantesEvenement.IDTYPEEVT_LOCATION)
+            if (_r.Evt != null && _r.Evt.IdEvenement > 0 && _r.Evt.IdTypeEvenement == (short)EvenementTypeEnum.Location)
             {
                 Location tmpLocation = this.m_svcLocation.GetLocationByIdEvt(_r.Evt.IdEvenement);
                 ModifierLocation(tmpLocation);
@@ -593,6 +607,320 @@ namespace galrarix.soltetia.UiLib
                                     _ctrlLocation._IdLivraisonBeforUpdate,
                                     tmpLocation);
                         }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// An event row opens the editor of its own type, as the events grid does.
+        /// </summary>
+        private void ShowDetailsEvt(RechercheResult _r)
+        {
+            if (_r.Evt != null && _r.Evt.IdEvenement > 0)
+            {
+                switch (_r.Evt.IdTypeEvenement)
+                {
+                    case (short)EvenementTypeEnum.Location:
+                        ShowDetailsEvtLoc(_r);
+                        break;
+                    case (short)EvenementTypeEnum.Livraison:
+                        ShowDetailsEvtLivr(_r);
+                        break;
+                    case (short)EvenementTypeEnum.Alarme:
+                        ShowDetailsEvtAlarme(_r);
+                        break;
+                }
+            }
+        }
+
+        private void ShowDetailsEvtLivr(RechercheResult _r)
+        {
+            if (_r.Evt != null && _r.Evt.IdEvenement > 0)
+            {
+                Livraison tmpLivraison = this.m_svcLivraison.GetLivraisonByIdEvt(_r.Evt.IdEvenement);
+                if (tmpLivraison != null)
+                {
+                    CtrlLivraison ctrl = new CtrlLivraison();
+                    ctrl.AppContext = this.m_AppContext;
+                    ctrl.CurrentLivraison = tmpLivraison;
+                    ctrl.PerformLoad();
+                    ctrl.ShowLivraison();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.updateLivraison();
+                        m_helperEvt.UpdateLivraison(ctrl.CurrentLivraison, ctrl.CurrentTarification, ctrl._IdTarificationBeforUpdate, ctrl._lstLienItemAccessoireEvtALivrerBeforUpdate, ctrl.CurrentAlarme, ctrl._IdAlarmeBeforUpdate);
+                    }
+                }
+            }
+        }
+
+        private void ShowDetailsEvtAlarme(RechercheResult _r)
+        {
+            if (_r.Evt != null && _r.Evt.IdEvenement > 0)
+            {
+                Alarme tmpAlarme = this.m_svcAlarme.GetAlarmeByIdEvt(_r.Evt.IdEvenement);
+                if (tmpAlarme != null)
+                {
+                    CtrlAlarme ctrl = new CtrlAlarme();
+                    ctrl.AppContext = this.m_AppContext;
+                    ctrl.CurrentAlarme = tmpAlarme;
+                    ctrl.PerformLoad();
+                    ctrl.ShowAlarme();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.updateAlarme();
+                        m_helperEvt.UpdateAlarme(ctrl.CurrentAlarme);
+                    }
+                }
+            }
+        }
+
+        private void ShowDetailsArticleComptable(RechercheResult _r)
+        {
+            ArticleComptable tmpArticleComptable = this.m_svcFact2018.GetArticleComptableById(_r.IdResult);
+            if (tmpArticleComptable != null)
+            {
+                CtrlArticleComptable ctrl = new CtrlArticleComptable();
+                ctrl.AppContext = this.m_AppContext;
+                ctrl.PerformLoad();
+                ctrl.CurrentArticleComptable = tmpArticleComptable;
+                ctrl.ShowArticleComptable();
+                FrmContainer frm = new FrmContainer(ctrl);
+                if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                {
+                    ctrl.updateArticleComptable();
+                    this.m_svcFact2018.UpdateArticleComptable(ctrl.CurrentArticleComptable);
+                }
+            }
+        }
+
+        private void ShowDetailsAcompte(RechercheResult _r)
+        {
+            ShowDetailsFacture2018(_r, FactureTypeEnum.FactureAcompte, "Facture d'acompte...");
+        }
+
+        private void ShowDetailsAvoir(RechercheResult _r)
+        {
+            ShowDetailsFacture2018(_r, FactureTypeEnum.Avoir, "Avoir...");
+        }
+
+        private void ShowDetailsFacture(RechercheResult _r)
+        {
+            ShowDetailsFacture2018(_r, FactureTypeEnum.Facture, "Facture...");
+        }
+
+        /// <summary>
+        /// The invoice editor opens on the header whose id is the result id, as the invoice list
+        /// opens it; the editor saves by itself.
+        /// </summary>
+        private void ShowDetailsFacture2018(RechercheResult _r, FactureTypeEnum _type, string _titre)
+        {
+            FactEntete2018Filtre filtre = new FactEntete2018Filtre();
+            filtre.IdEntete = _r.IdResult;
+            FactEntete2018List lstEntetes = this.m_svcFact2018.GetFactEntete2018ListByFiltre(filtre);
+            if (lstEntetes != null && lstEntetes.Count == 1)
+            {
+                CtrlFactureWpf ctrl = new CtrlFactureWpf();
+                ctrl.TitreFormulaire = _titre;
+                ctrl.TypeFacture = (short)_type;
+                ctrl.CurrentFacture2018 = new Facture2018();
+                ctrl.AppContext = this.m_AppContext;
+                ctrl.CurrentFacture2018.FactEntete = lstEntetes[0];
+                ctrl.PerformLoad();
+                ctrl.ShowFacture();
+                FrmContainerWpf frm = new FrmContainerWpf(ctrl, true);
+                frm.MinimumSize = new System.Drawing.Size(1280, 850);
+                frm.ShowDialog();
+            }
+        }
+
+        /// <summary>
+        /// An item row opens the editor of the item's own group, as the items grid does.
+        /// </summary>
+        private void ShowDetailsItem(RechercheResult _r)
+        {
+            if (_r.Item != null && _r.Item.IdItem > 0)
+            {
+                switch (_r.Item.IdItemGroup)
+                {
+                    case (short)ItemGroupTypeEnum.Generic:
+                        ShowDetailsItemGeneric(_r);
+                        break;
+                    case (short)ItemGroupTypeEnum.MaterielTP:
+                        ShowDetailsItemMatTP(_r);
+                        break;
+                    case (short)ItemGroupTypeEnum.BienImmobilier:
+                        ShowDetailsItemBienimmo(_r);
+                        break;
+                    case (short)ItemGroupTypeEnum.Personne:
+                        ShowDetailsItemPersonne(_r);
+                        break;
+                    case (short)ItemGroupTypeEnum.Item2018:
+                        ShowDetailsItem2018(_r);
+                        break;
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same path as the items grid: the item is saved, then its ad and image links are
+        /// brought in line with PublierSurInternet.
+        /// </summary>
+        private void ShowDetailsItemMatTP(RechercheResult _r)
+        {
+            if (_r.Item != null && _r.Item.IdItem > 0)
+            {
+                MaterielTP tmpMaterielTP = this.m_svcMaterielTP.GetMaterielTPByIdItem(_r.Item.IdItem);
+                if (tmpMaterielTP != null)
+                {
+                    CtrlMaterielTPBase ctrl = new CtrlMaterielTPBase();
+                    ctrl.AppContext = this.m_AppContext;
+                    ctrl.CurrentMaterielTP = tmpMaterielTP;
+                    ctrl.performLoad();
+                    ctrl.ShowMaterielTP();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.UpdateMaterielTP();
+                        tmpMaterielTP = ctrl.CurrentMaterielTP;
+                        int idAnnonce = 0;
+                        if (tmpMaterielTP.PetiteAnnonce != null && tmpMaterielTP.PetiteAnnonce.IdAnnonce > 0)
+                        {
+                            idAnnonce = tmpMaterielTP.PetiteAnnonce.IdAnnonce;
+                        }
+                        if (idAnnonce > 0)
+                        {
+                            if (tmpMaterielTP.PublierSurInternet)
+                            {
+                                this.m_paHelper.UpdateAnnonceMatTP(tmpMaterielTP.PetiteAnnonce, tmpMaterielTP);
+                            }
+                            else
+                            {
+                                this.m_paHelper.DeleteAnnonce(tmpMaterielTP.PetiteAnnonce);
+                                if (tmpMaterielTP.ListImageItem != null)
+                                {
+                                    foreach (ImageStored img in tmpMaterielTP.ListImageItem)
+                                    {
+                                        img.IdPetiteAnnonce = 0;
+                                        this.m_svcImageStored.UpdateImageStored(img);
+                                    }
+                                }
+                            }
+                        }
+                        else if (tmpMaterielTP.PublierSurInternet)
+                        {
+                            PetiteAnnonce annonce = this.m_paHelper.CreateAnnonceMatTP(ctrl, tmpMaterielTP, this.m_AppContext);
+                            if (annonce != null)
+                            {
+                                idAnnonce = this.m_paHelper.AddAnnonce(annonce, tmpMaterielTP);
+                            }
+                            if (idAnnonce > 0)
+                            {
+                                annonce.LstItemPropertyAnnonce = this.m_paHelper.CreateItemPropertyMatTPForAnnonce(annonce, tmpMaterielTP);
+                                this.m_paHelper.InsertPropertyItemAnnonceList(annonce.LstItemPropertyAnnonce);
+                                if (tmpMaterielTP.ListImageItem != null)
+                                {
+                                    foreach (ImageStored img in tmpMaterielTP.ListImageItem)
+                                    {
+                                        img.IdPetiteAnnonce = idAnnonce;
+                                        img.IdItem = tmpMaterielTP.IdItem;
+                                        if (this.m_AppContext.CurrentUserRegister != null && this.m_AppContext.CurrentUserRegister.IdUserRegister > 0)
+                                        {
+                                            img.IdUserRegister = this.m_AppContext.CurrentUserRegister.IdUserRegister;
+                                        }
+                                        else
+                                        {
+                                            img.IdUserRegister = 1;
+                                        }
+                                        this.m_svcImageStored.UpdateImageStored(img);
+                                    }
+                                }
+                            }
+                            else
+                            {
+                                tmpMaterielTP.PublierSurInternet = false;
+                            }
+                        }
+                        this.m_svcMaterielTP.UpdateMaterielTP(tmpMaterielTP);
+                    }
+                }
+            }
+        }
+
+        private void ShowDetailsItemBienimmo(RechercheResult _r)
+        {
+            if (_r.Item != null && _r.Item.IdItem > 0)
+            {
+                BienImmobilier tmpBienImmo = this.m_svcBienImmo.GetBienImmobilierByIdItem(_r.Item.IdItem);
+                if (tmpBienImmo != null)
+                {
+                    CtrlBienImmoBase ctrl = new CtrlBienImmoBase();
+                    ctrl.AppContext = this.m_AppContext;
+                    ctrl.CurrentBienImmo = tmpBienImmo;
+                    ctrl.performLoad();
+                    ctrl.ShowBienImmo();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.UpdateBienImmo();
+                        this.m_svcBienImmo.UpdateBienImmobilier(ctrl.CurrentBienImmo);
+                    }
+                }
+            }
+        }
+
+        private void ShowDetailsItemGeneric(RechercheResult _r)
+        {
+            if (_r.Item != null && _r.Item.IdItem > 0)
+            {
+                GenericItem tmpGenericItem = this.m_svcGenericItem.GetGenericItemByIdItem(_r.Item.IdItem);
+                if (tmpGenericItem != null)
+                {
+                    CtrlGenericItem ctrl = new CtrlGenericItem();
+                    ctrl.AppContext = this.m_AppContext;
+                    // Without configured labels the editor gets none, as in the items grid.
+                    if (this.m_AppContext.GenericItemLibelleParam != null && this.m_AppContext.GenericItemLibelleParam.NomGenericItem != "")
+                    {
+                        ctrl.CurrentGenericItemLibelle = this.m_AppContext.GenericItemLibelleParam;
+                        ctrl.TitreForm = this.m_AppContext.GenericItemLibelleParam.NomGenericItem;
+                    }
+                    else
+                    {
+                        ctrl.CurrentGenericItemLibelle = null;
+                    }
+                    ctrl.CurrentGenericItem = tmpGenericItem;
+                    ctrl.PerformLoad();
+                    ctrl.ShowGenericItem();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.updateGenericItem();
+                        this.m_svcGenericItem.UpdateGenericItem(ctrl.CurrentGenericItem);
+                    }
+                }
+            }
+        }
+
+        private void ShowDetailsItemPersonne(RechercheResult _r)
+        {
+            if (_r.Item != null && _r.Item.IdItem > 0)
+            {
+                Personne tmpPersonne = this.m_svcPersonne.GetPersonneByIdItem(_r.Item.IdItem);
+                if (tmpPersonne != null)
+                {
+                    CtrlPersonneBase ctrl = new CtrlPersonneBase();
+                    ctrl.AppContext = this.m_AppContext;
+                    ctrl.CurrentPersonne = tmpPersonne;
+                    ctrl.performLoad();
+                    ctrl.ShowBienImmo();
+                    FrmContainer frm = new FrmContainer(ctrl);
+                    if (frm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                    {
+                        ctrl.UpdateBienImmo();
+                        this.m_svcPersonne.UpdatePersonne(ctrl.CurrentPersonne);
                     }
                 }
             }

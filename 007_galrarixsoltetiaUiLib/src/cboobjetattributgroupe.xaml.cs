@@ -8,7 +8,7 @@ namespace galrarix.soltetia.UiLib
     using System.Windows.Controls;
     using System.Windows.Controls.Primitives;
 
-    public partial class CboGroupeObjetAttribut : UserControl, galrarix.soltetia.UiLibForm.IContainable
+    public partial class CboGroupeObjetAttribut : UserControl, IContainable
     {
         #region Variables Locales
         private ParametrageGeneral m_AppContext;
@@ -63,11 +63,11 @@ namespace galrarix.soltetia.UiLib
         #endregion
 
         #region Méthodes iContainable
-        galrarix.soltetia.UiLibForm.ContainableProperties galrarix.soltetia.UiLibForm.IContainable.Properties
+        ContainableProperties IContainable.Properties
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableProperties {
+                return new ContainableProperties {
                     Title ="Groupe d'attibut Objet",
                     BackColor = System.Drawing.Color.AliceBlue,
                     NoAcceptBouton = true
@@ -75,18 +75,18 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        galrarix.soltetia.UiLibForm.ContainableEvents galrarix.soltetia.UiLibForm.IContainable.CustomEvents
+        ContainableEvents IContainable.CustomEvents
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableEvents();
+                return new ContainableEvents();
             }
         }
 
         /// <summary>
         /// CheckValues has no checks in this control, so OK is always accepted.
         /// </summary>
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformOK()
+        bool IContainable.PerformOK()
         {
             if (CheckValues())
             {
@@ -98,7 +98,7 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformClosing()
+        bool IContainable.PerformClosing()
         {
             return true;
         }

@@ -84,11 +84,11 @@ namespace galrarix.soltetia.UiLib
         #endregion
 
         #region Méthodes iContainable
-        galrarix.soltetia.UiLibForm.ContainableProperties galrarix.soltetia.UiLibForm.IContainable.Properties
+        ContainableProperties IContainable.Properties
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableProperties {
+                return new ContainableProperties {
                     Title ="Gestion Propriété objet... ",
                     BackColor = System.Drawing.Color.AliceBlue,
                     NoAcceptBouton = true
@@ -96,15 +96,15 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        galrarix.soltetia.UiLibForm.ContainableEvents galrarix.soltetia.UiLibForm.IContainable.CustomEvents
+        ContainableEvents IContainable.CustomEvents
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableEvents();
+                return new ContainableEvents();
             }
         }
 
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformOK()
+        bool IContainable.PerformOK()
         {
             if (CheckValues())
             {
@@ -116,7 +116,7 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformClosing()
+        bool IContainable.PerformClosing()
         {
             return true;
         }

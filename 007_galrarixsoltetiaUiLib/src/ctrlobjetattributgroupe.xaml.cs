@@ -11,7 +11,7 @@ namespace galrarix.soltetia.UiLib
     using galrarix.soltetia.UiLibForm;
     using galrarix.soltetia.ServiceStd;
 
-    public partial class CtrlObjetAttributGroupe : UserControl, galrarix.soltetia.UiLibForm.IContainable
+    public partial class CtrlObjetAttributGroupe : UserControl, IContainable
     {
         #region Variables Locales
         private ObservableCollection<ObjetAttributGroupe> m_ObservableCollectionGroupes;
@@ -73,11 +73,11 @@ namespace galrarix.soltetia.UiLib
         #endregion
 
         #region Méthodes iContainable
-        galrarix.soltetia.UiLibForm.ContainableProperties galrarix.soltetia.UiLibForm.IContainable.Properties
+        ContainableProperties IContainable.Properties
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableProperties {
+                return new ContainableProperties {
                     Title ="Groupes de caractéristiques... ",
                     BackColor = System.Drawing.Color.AliceBlue,
                     NoAcceptBouton = true
@@ -85,18 +85,18 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        galrarix.soltetia.UiLibForm.ContainableEvents galrarix.soltetia.UiLibForm.IContainable.CustomEvents
+        ContainableEvents IContainable.CustomEvents
         {
             get
             {
-                return new galrarix.soltetia.UiLibForm.ContainableEvents();
+                return new ContainableEvents();
             }
         }
 
         /// <summary>
         /// Accepts only when CheckValues passes, which also shows the error messages.
         /// </summary>
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformOK()
+        bool IContainable.PerformOK()
         {
             if (CheckValues())
             {
@@ -108,7 +108,7 @@ namespace galrarix.soltetia.UiLib
             }
         }
 
-        bool galrarix.soltetia.UiLibForm.IContainable.PerformClosing()
+        bool IContainable.PerformClosing()
         {
             return true;
         }

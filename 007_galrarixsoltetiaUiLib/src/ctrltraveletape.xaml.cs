@@ -238,7 +238,7 @@ namespace galrarix.soltetia.UiLib
 
                 //affiche le treeview
                 CtrlItemTvWpf1.AppContext = m_AppContext;
-                CtrlItemTvWpf1.ModeAffichageItemTreeView = ModeAffichageItemTreeView.AvecItemAccessoire;
+                CtrlItemTvWpf1.ModeAffichageItemTreeView = ModeAffichageItemTreeView.ChantierAndItemAndAccessoire;
                 CtrlItemTvWpf1.AfficheNodeTousLesElements = false;
                 CtrlItemTvWpf1.AfficherUniquementIteGroupemDisplayed = true;
                 CtrlItemTvWpf1.PerformLoad();

@@ -493,9 +493,9 @@ Public Class CtrlFactLigne2018
                             Case 7
                                 tarifUnitaire = _tarif.Tarif_Semaine_A
                             Case 8
-                                tarifUnitaire = _tarif.Tarif_Trimestre_A
+                                tarifUnitaire = _tarif.Tarif_Mois_A
                             Case 9
-                                tarifUnitaire = _tarif.Tarif_Semaine_A
+                                tarifUnitaire = _tarif.Tarif_Trimestre_A
                             Case 10
                                 tarifUnitaire = _tarif.Tarif_Annee_A
                             Case Else
@@ -518,9 +518,9 @@ Public Class CtrlFactLigne2018
                             Case 7
                                 tarifUnitaire = _tarif.Tarif_Semaine_B
                             Case 8
-                                tarifUnitaire = _tarif.Tarif_Trimestre_B
+                                tarifUnitaire = _tarif.Tarif_Mois_B
                             Case 9
-                                tarifUnitaire = _tarif.Tarif_Semaine_B
+                                tarifUnitaire = _tarif.Tarif_Trimestre_B
                             Case 10
                                 tarifUnitaire = _tarif.Tarif_Annee_B
                             Case Else
@@ -543,9 +543,9 @@ Public Class CtrlFactLigne2018
                             Case 7
                                 tarifUnitaire = _tarif.Tarif_Semaine_C
                             Case 8
-                                tarifUnitaire = _tarif.Tarif_Trimestre_C
+                                tarifUnitaire = _tarif.Tarif_Mois_C
                             Case 9
-                                tarifUnitaire = _tarif.Tarif_Semaine_C
+                                tarifUnitaire = _tarif.Tarif_Trimestre_C
                             Case 10
                                 tarifUnitaire = _tarif.Tarif_Annee_C
                             Case Else

@@ -11,6 +11,8 @@ CREATE TABLE IF NOT EXISTS `www_tools_cloud` (
   `COMPTEUR_ANNONCE` int(11) NULL DEFAULT 0,
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+-- The one counter row the program reserves its image and ad ids from.
+INSERT IGNORE INTO `www_tools_cloud` (`ID`, `COMPTEUR_BDD`, `COMPTEUR_IMGSTORED`, `COMPTEUR_ANNONCE`) VALUES (1, 0, 0, 0);
 
 CREATE TABLE IF NOT EXISTS `www_fichier_joint` (
   `ID_FICHIER` int(11) NOT NULL AUTO_INCREMENT,
