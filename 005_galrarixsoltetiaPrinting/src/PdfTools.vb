@@ -204,10 +204,15 @@ Public Class PdfTools
 
     Public Sub AfficheDocumentPdf(ByVal _ChemminDocPdf As String)
         ' A missing file is ignored without any message. Process.Start with a file path opens it
-        ' in the application Windows associates with its extension.
+        ' in the application Windows associates with its extension. Mono cannot start a document
+        ' (it throws "Access denied"), so there the desktop's opener, xdg-open, is given the path.
         If System.IO.File.Exists(_ChemminDocPdf) Then
 
-            System.Diagnostics.Process.Start(_ChemminDocPdf)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & _ChemminDocPdf & """")
+            Else
+                System.Diagnostics.Process.Start(_ChemminDocPdf)
+            End If
 
         End If
     End Sub

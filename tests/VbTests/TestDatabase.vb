@@ -1,6 +1,9 @@
 Imports System.IO
 Imports MySql.Data.MySqlClient
 
+' Every test class shares the one settings file and database: they run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Makes the test user on the local MariaDB (as root over the unix socket), points the user's
 ''' settings file at the test database through the program's own InstallerData code, then creates
