@@ -5,7 +5,7 @@ Imports galrarix.soltetia.ServiceStd
 Imports galrarix.soltetia.CoreStd
 
 Public Class CtrlChiffreAffaire
-    Implements IContainable
+    Implements UiLibForm.IContainable
     Implements INotifyPropertyChanged
 
 
@@ -142,7 +142,7 @@ Public Class CtrlChiffreAffaire
         lobjForm1.Close()
     End Sub
 
-    Public ReadOnly Property CustomEvents As ContainableEvents Implements IContainable.CustomEvents
+    Public ReadOnly Property CustomEvents As UiLibForm.ContainableEvents Implements UiLibForm.IContainable.CustomEvents
         Get
             Return myEvents
         End Get
@@ -151,15 +151,15 @@ Public Class CtrlChiffreAffaire
     ''' <summary>
     ''' Closing is never blocked.
     ''' </summary>
-    Public Function PerformClosing() As Boolean Implements IContainable.PerformClosing
+    Public Function PerformClosing() As Boolean Implements UiLibForm.IContainable.PerformClosing
         Return True
     End Function
 
-    Public Function PerformOK() As Boolean Implements IContainable.PerformOK
+    Public Function PerformOK() As Boolean Implements UiLibForm.IContainable.PerformOK
         Return True
     End Function
 
-    Public ReadOnly Property [Properties] As ContainableProperties Implements IContainable.Properties
+    Public ReadOnly Property [Properties] As UiLibForm.ContainableProperties Implements UiLibForm.IContainable.Properties
         Get
 
             ' A new object is built on each read, so changes made to the returned instance are
@@ -175,9 +175,9 @@ Public Class CtrlChiffreAffaire
         End Get
     End Property
 
-    Private myEvents As ContainableEvents = New ContainableEvents
+    Private myEvents As UiLibForm.ContainableEvents = New UiLibForm.ContainableEvents
 
-    Sub PerformLoad() Implements IContainable.PerformLoad
+    Sub PerformLoad()
         ' This defaults to the current month. The first of the next month minus one day gives
         ' the last day, e.g. 28 or 29 for February.
         Me.DTP_PeriodeDebut.SelectedDate = New Date(Date.Now.Year, Date.Now.Month, 1)

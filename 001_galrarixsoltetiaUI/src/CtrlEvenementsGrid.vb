@@ -212,8 +212,8 @@ Public Class CtrlEvenementsGrid
 
         ' Rights are checked before the type dispatch. A type other than location, delivery or
         ' alarm does nothing.
-        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.AjouterUnEvenement, Me.m_AppContext) = False Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.AjouterUnEvenement))
+        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanCreateEvt, Me.m_AppContext) = False Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             Exit Sub
         End If
 
@@ -417,8 +417,8 @@ Public Class CtrlEvenementsGrid
 
 #Region "MODIFIER"
     Public Sub Modifier()
-        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.ModifierUnEvenement, Me.m_AppContext) = False Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModifierUnEvenement))
+        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanUpdateEvt, Me.m_AppContext) = False Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateEvt))
             Exit Sub
         End If
 
@@ -642,8 +642,8 @@ Public Class CtrlEvenementsGrid
 
 #Region "SUPPRIMER"
     Public Sub Supprimer()
-        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.SupprimerUnEvenement, Me.m_AppContext) = False Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.SupprimerUnEvenement))
+        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanDeleteEvt, Me.m_AppContext) = False Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanDeleteEvt))
             Exit Sub
         End If
 
@@ -721,8 +721,8 @@ Public Class CtrlEvenementsGrid
 
 #Region "VISUALISER"
     Private Sub Visualiser()
-        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.VisualiserUnEvenement, Me.m_AppContext) = False Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ConsulterUnEvenement))
+        If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) = False Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             Exit Sub
         End If
 
@@ -792,7 +792,7 @@ Public Class CtrlEvenementsGrid
 
         ' The viewer opens with the modify right and the extra flag set. Its result is ignored,
         ' since nothing is saved here.
-        Dim frm As New UiLib.WpfContainer(ctrl, UtilisateurDroitEnum.ModifierUnEvenement, m_AppContext, True)
+        Dim frm As New UiLib.WpfContainer(ctrl, UtilisateurDroitEnum.CanUpdateEvt, m_AppContext, True)
         If frm.ShowDialog() = True Then
             frm.Close()
         End If
@@ -838,7 +838,7 @@ Public Class CtrlEvenementsGrid
         DirectCast(frmPgb.InnerControl, UiLibForm.CtrlProgressBarSimple).ProgressBar1.Value = 10
 
         ' The dialog result is ignored. Viewing never saves.
-        Dim frm As New UiLibForm.FrmContainer(ctrl, UtilisateurDroitEnum.ModifierUnEvenement, m_AppContext, True)
+        Dim frm As New UiLibForm.FrmContainer(ctrl, UtilisateurDroitEnum.CanUpdateEvt, m_AppContext, True)
         frmPgb.Hide()
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -854,7 +854,7 @@ Public Class CtrlEvenementsGrid
         ctrl.PerformLoad()
         ctrl.ShowAlarme()
 
-        Dim frm As New UiLibForm.FrmContainer(ctrl, UtilisateurDroitEnum.VisualiserUnEvenement, m_AppContext, True)
+        Dim frm As New UiLibForm.FrmContainer(ctrl, UtilisateurDroitEnum.CanShowEvt, m_AppContext, True)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
 
         End If
@@ -1005,12 +1005,12 @@ Public Class CtrlEvenementsGrid
 
             ' Double-click opens the editor when modify rights are held. Otherwise it opens the
             ' viewer when consult rights are held. Visualiser then checks its own right again.
-            If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.ModifierUnEvenement, Me.m_AppContext) Then
+            If m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanUpdateEvt, Me.m_AppContext) Then
                 Me.Modifier()
-            ElseIf m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.ConsulterUnEvenement, Me.m_AppContext) Then
+            ElseIf m_UserDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
                 Me.Visualiser()
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ConsulterUnEvenement))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
 
             Cursor.Current = Cursors.Default

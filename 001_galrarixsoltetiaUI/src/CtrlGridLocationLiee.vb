@@ -254,7 +254,7 @@ Public Class CtrlGridLocationLiee
     ''' </summary>
     Private Sub DataGridView1_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         Try
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.SOLTETIA_OP_Evenement_ModifEvt, m_AppContext) Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateEvt, m_AppContext) Then
                 If (e.ColumnIndex = colLibelle.Index OrElse e.ColumnIndex = colDateDebutEvt.Index OrElse e.ColumnIndex = colDateFinEvt.Index) Then
                     If (TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is LigneGrilleLocLiee) Then
                         Dim ok As Boolean = True
@@ -330,7 +330,7 @@ Public Class CtrlGridLocationLiee
                     End If
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.SOLTETIA_OP_Evenement_ModifEvt))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString())
@@ -364,7 +364,7 @@ Public Class CtrlGridLocationLiee
     ''' </summary>
     Public Sub ModifierLocation(tmpLocation As Location)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.SOLTETIA_OP_Evenement_ModifEvt, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateEvt, m_AppContext) Then
 
             Dim ok As Boolean = False
 
@@ -382,7 +382,7 @@ Public Class CtrlGridLocationLiee
 
             ' The progress values 4, 7, 8, 9 and 10 out of a maximum of 10 are fixed steps, not
             ' measured progress.
-            tmpContainer.InnerControl.ProgressBar1.Value = 4
+            CType(tmpContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
 
             Dim ctrl As UiLib.CtrlLocationWpf = New UiLib.CtrlLocationWpf()
 
@@ -391,13 +391,13 @@ Public Class CtrlGridLocationLiee
             ctrl.CurrentLocation = tmpLocation
             Dim helper As EvenementHelper = New EvenementHelper()
             helper.AppContext = AppContext
-            tmpContainer.InnerControl.ProgressBar1.Value = 7
+            CType(tmpContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 7
             Dim liaisonLocMasterModifiable As Boolean = m_AppContext.UseLocationLiee
-            tmpContainer.InnerControl.ProgressBar1.Value = 8
+            CType(tmpContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
             ctrl.PerformLoad()
-            tmpContainer.InnerControl.ProgressBar1.Value = 9
+            CType(tmpContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
             ctrl.ShowLocation()
-            tmpContainer.InnerControl.ProgressBar1.Value = 10
+            CType(tmpContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             tmpContainer.Hide()
             Dim LocationContainer As UiLib.WpfContainer = New UiLib.WpfContainer(ctrl)
 
@@ -442,7 +442,7 @@ Public Class CtrlGridLocationLiee
             End If
 
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.SOLTETIA_OP_Evenement_ModifEvt))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateEvt))
         End If
 
     End Sub
@@ -481,17 +481,17 @@ Public Class CtrlGridLocationLiee
 
             If result = Windows.Forms.DialogResult.Yes Then
                 tmpContainer3.Show()
-                tmpContainer3.InnerControl.ProgressBar1.Value = 4
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = tmpLivraison
-                tmpContainer3.InnerControl.ProgressBar1.Value = 6
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
                 ctrlLivraison.ParentIsLocation = True
                 ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
                 ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
-                tmpContainer3.InnerControl.ProgressBar1.Value = 8
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
                 ctrlLivraison.PerformLoad()
-                tmpContainer3.InnerControl.ProgressBar1.Value = 9
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
                 ctrlLivraison.ShowLivraison()
-                tmpContainer3.InnerControl.ProgressBar1.Value = 10
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                 tmpContainer3.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 ' The delivery is only saved when its dialog closes with OK.
@@ -507,20 +507,20 @@ Public Class CtrlGridLocationLiee
 
             If result = Windows.Forms.DialogResult.Yes Then
                 tmpContainer3.Show()
-                tmpContainer3.InnerControl.ProgressBar1.Value = 4
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = Nothing
                 ctrlLivraison.ParentIsLocation = True
                 ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
                 ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & CType(_tmpLocation, Evenement).IdEvenement & "  (" & CType(_tmpLocation, Evenement).Libelle & ")"
-                tmpContainer3.InnerControl.ProgressBar1.Value = 6
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
                 ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
                 ctrlLivraison.CtrlDateTimeAller.SetDateTime(CType(_tmpLocation, Evenement).DateDebut)
                 ctrlLivraison.CtrlDateTimeRetour.SetDateTime(CType(_tmpLocation, Evenement).DateFin)
-                tmpContainer3.InnerControl.ProgressBar1.Value = 8
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
                 ctrlLivraison.IdClientDeLaLocation = CType(_tmpLocation, Evenement).IdClientAFacturer
-                tmpContainer3.InnerControl.ProgressBar1.Value = 9
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
                 ctrlLivraison.PerformLoad()
-                tmpContainer3.InnerControl.ProgressBar1.Value = 10
+                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                 tmpContainer3.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 If LivraisonContainer.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -698,7 +698,7 @@ Public Class CtrlGridLocationLiee
     ''' </summary>
     Private Sub ContratDeLocationFactureToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContratDeLocationFactureToolStripMenuItem.Click
         Try
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.SOLTETIA_OP_Location_Facturation, m_AppContext) Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
                 If m_LocationSelectedInGrille IsNot Nothing AndAlso CType(m_LocationSelectedInGrille, Evenement).IdEvenement > 0 Then
                     Dim helper As ContratLocation2018Helper = New ContratLocation2018Helper()
                     helper.AppContext = AppContext
@@ -745,17 +745,17 @@ Public Class CtrlGridLocationLiee
                             ' Only the monthly, quarterly and half-yearly rent types are copied.
                             ' Any other value leaves LLD_TypeLoyerFacturer at its default.
                             Select Case (masterAVoirDernierContrat.ContratLoc_TypeLoyerLLD)
-                                Case Is = ContratLocationTypeLLDEnum.LLD_LOYER_MENSUEL
-                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(ContratLocationTypeLLDEnum.LLD_LOYER_MENSUEL, Short)
-                                Case Is = ContratLocationTypeLLDEnum.LLD_LOYER_TRIMESTRIEL
-                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(ContratLocationTypeLLDEnum.LLD_LOYER_TRIMESTRIEL, Short)
-                                Case Is = ContratLocationTypeLLDEnum.LLD_LOYER_SEMESTRIEL
-                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(ContratLocationTypeLLDEnum.LLD_LOYER_SEMESTRIEL, Short)
+                                Case Is = EnumTypeTotalTarification.LLD_1erLoyer
+                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(EnumTypeTotalTarification.LLD_1erLoyer, Short)
+                                Case Is = EnumTypeTotalTarification.LLD_LoyerSuivant
+                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(EnumTypeTotalTarification.LLD_LoyerSuivant, Short)
+                                Case Is = EnumTypeTotalTarification.Total_LLD
+                                    _optionsPrinting.LLD_TypeLoyerFacturer = CType(EnumTypeTotalTarification.Total_LLD, Short)
                             End Select
 
                             Dim bufferLog As StringBuilder = New StringBuilder()
-                            ' The empty argument leaves that optional parameter at its default.
-                            Dim rapportdata As RapportData = helper.PreparePrintableContratLoc(Master_Location, bufferLog,, _optionsPrinting)
+                            ' Edition model 0, as the other callers of PreparePrintableContratLoc pass.
+                            Dim rapportdata As RapportData = helper.PreparePrintableContratLoc(Master_Location, bufferLog, 0, _optionsPrinting)
                             ' These report fields are set after preparation, so the printing
                             ' options take the final say.
                             rapportdata.NumMasterContratLocation = _optionsPrinting.NumContrat
@@ -772,7 +772,7 @@ Public Class CtrlGridLocationLiee
 
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.SOLTETIA_OP_Location_Facturation))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
             End If
         Catch ex As Exception
 

@@ -153,7 +153,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
 
     'variables
-    Protected ChangeHauteurLigneCalIsClicked As Boolean = False
+    Public ChangeHauteurLigneCalIsClicked As Boolean = False
 
     Protected m_AutorisationPro As Boolean = False
 

@@ -453,7 +453,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     m_IdEventSelected = oCoordonnee.IdEvenementCase
                     ' A booking cell opens that booking for editing. An item name cell with IdItem
                     ' > 0 opens the item detail instead.
-                    AddOrUpdateEventSelected(oCoordonnee.IdEvenementCase, OperationMenuEnum.Modifier)
+                    AddOrUpdateEventSelected(oCoordonnee.IdEvenementCase, OperationMenuEnum.UpdateLocation)
                     'L'affihage d'un article est lancer au clic simple sur l'article dans le resume
                 ElseIf oCoordonnee.IdItem > 0 AndAlso oCoordonnee.CaseEstNomItem Then
                     'Afficher le detail de l'article

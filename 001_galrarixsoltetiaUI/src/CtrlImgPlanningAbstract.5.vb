@@ -325,9 +325,9 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' Any other mode keeps the order returned by
                 ' getListItemByIdChantierAndGroupItemAAfficher. A Nothing Libelle makes the
                 ' sort throw.
-                If m_AppContext.ModeClassementItem = EModeClassementItem.Ordre Then
+                If m_AppContext.ModeClassementItem = ModeClassementItemEnum.ParOrdreAffichageClassique Then
                     oListTempItem.Sort(Function(x, y) x.OrdreAffichage.CompareTo(y.OrdreAffichage))
-                ElseIf m_AppContext.ModeClassementItem = EModeClassementItem.Libelle Then
+                ElseIf m_AppContext.ModeClassementItem = ModeClassementItemEnum.ParOrdreAlphabetique Then
                     oListTempItem.Sort(Function(x, y) x.Libelle.CompareTo(y.Libelle))
                 End If
 
@@ -528,13 +528,13 @@ Partial Public Class CtrlImgPlanningAbstract
                 oLoc = svcLocation.GetLocationByIdEvt(_idEvent)
 
                 Select Case _OperationMenuEnum
-                    Case OperationMenuEnum.Modifier
-                        ' Modifier keeps IdMasterLocation, while Dupliquer passes 0 in its
+                    Case OperationMenuEnum.UpdateLocation
+                        ' UpdateLocation keeps IdMasterLocation, while Dupliquer passes 0 in its
                         ' place.
                         Me.AddOrUpdateLocation(oLoc, 0, 0, oLoc.IdMasterLocation)
                     Case OperationMenuEnum.Dupliquer
                         Me.AddOrUpdateLocation(oLoc, 0, 0, 0)
-                    Case OperationMenuEnum.Isoler
+                    Case OperationMenuEnum.IsoleLocationLiee
                         If Me.IsoleLocation(oLoc) = True Then
                             MessageBox.Show("Isolation de la location réalisée avec succès")
                         Else
@@ -579,7 +579,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
     Protected Sub AfficheResumeEvtSelection()
         ' Without the Reinitialiser right only the message is shown and no event is raised.
-        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.Reinitialiser, Me.m_AppContext) = True Then
+        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) = True Then
 
 
             ' Control.Invoke runs DeclencheEvtBarreSelected on the control's UI thread and
@@ -589,7 +589,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
         Else
 
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.Reinitialiser))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
         End If
     End Sub
 

@@ -23,53 +23,53 @@ Partial Public Class CtrlImgPlanningAbstract
         Dim tmpItem As Item = Me.svcItem.GetItemById(_idItem)
 
         Select Case tmpItem.IdItemGroup
-            Case ItemGroupEnum.MaterielTP
+            Case ItemGroupTypeEnum.MaterielTP
 
                 Dim tmpMaterielTP As MaterielTP = Me.svcItemGrosMatTP.GetMaterielTPByIdItem(tmpItem.IdItem)
-                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.UpdateItem, Me.m_AppContext) Then
+                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) Then
                     Me.ModifierMatTP_DepuisPlanning(tmpMaterielTP)
-                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ViewItem, Me.m_AppContext) Then
+                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                     Me.VisualiserMatTP_DepuisPlanning(tmpMaterielTP)
                 Else
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ViewItem))
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
 
                 End If
 
-            Case ItemGroupEnum.GenericItem
+            Case ItemGroupTypeEnum.Generic
 
                 Dim tmpGenericItem As GenericItem = Me.svcGenericItem.GetGenericItemByIdItem(tmpItem.IdItem)
-                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.UpdateItem, Me.m_AppContext) Then
+                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) Then
                     Me.ModifierGenericItem_DepuisPlanning(tmpGenericItem)
-                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ViewItem, Me.m_AppContext) Then
+                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                     Me.VisualiserGenericItem_DepuisPlanning(tmpGenericItem)
                 Else
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ViewItem))
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
 
                 End If
 
-            Case ItemGroupEnum.BienImmobilier
+            Case ItemGroupTypeEnum.BienImmobilier
 
 
                 Dim tmpBienImmo As BienImmobilier = Me.svcBienImmobilier.GetBienImmobilierByIdItem(tmpItem.IdItem)
 
-                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.UpdateItem, Me.m_AppContext) Then
+                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) Then
                     Me.ModifierBienImmo_DepuisPlanning(tmpBienImmo)
-                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ViewItem, Me.m_AppContext) Then
+                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                     Me.VisualiserBienImmo_DepuisPlanning(tmpBienImmo)
                 Else
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ViewItem))
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
 
                 End If
-            Case ItemGroupEnum.Item2018
+            Case ItemGroupTypeEnum.Item2018
 
                 Dim tmpItem2018 As Item2018 = Me.svcItem2018.GetItem2018ByIdItem(tmpItem.IdItem)
 
-                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.UpdateItem, Me.m_AppContext) Then
+                If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) Then
                     Me.ModifierItem2018_DepuisPlanning(tmpItem2018)
-                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ViewItem, Me.m_AppContext) Then
+                ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                     Me.VisualiserItem2018_DepuisPlanning(tmpItem2018)
                 Else
-                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ViewItem))
+                    MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
 
                 End If
 
@@ -114,7 +114,7 @@ Partial Public Class CtrlImgPlanningAbstract
         ' The progress window is hidden, not disposed, because the same window is shown again for
         ' the save steps.
         frmContainer.Hide()
-        Dim tmpForm As New WpfContainer(tmpCtrlItem2018, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, False)
+        Dim tmpForm As New WpfContainer(tmpCtrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         Dim rslt0 As Boolean? = tmpForm.ShowDialog
 
         ' GetValueOrDefault turns a dialog closed without a result (Nothing) into False, so only
@@ -274,7 +274,7 @@ Partial Public Class CtrlImgPlanningAbstract
         CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmContainer.Hide()
 
-        Dim tmpForm As  New  WpfContainer(tmpCtrlItem2018, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, False)
+        Dim tmpForm As  New  WpfContainer(tmpCtrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         Dim rslt0 As Boolean? = tmpForm.ShowDialog
         If rslt0.GetValueOrDefault() Then
 
@@ -310,7 +310,7 @@ Partial Public Class CtrlImgPlanningAbstract
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             frmContainer.Hide()
 
-            Dim tmpForm As  New  FrmContainer(frmMat, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, False)
+            Dim tmpForm As  New  FrmContainer(frmMat, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
             Dim rslt0 As DialogResult = tmpForm.ShowDialog
 
             ' vbOK and DialogResult.OK share the value 1, so this tests for the OK result.
@@ -425,7 +425,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             ' Unlike the edit path, this passes True as the last argument and ignores the dialog
             ' result, so nothing is saved.
-            Dim tmpForm As  New  FrmContainer(frmMat, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, True)
+            Dim tmpForm As  New  FrmContainer(frmMat, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
             tmpForm.ShowDialog()
  
 
@@ -446,7 +446,7 @@ Partial Public Class CtrlImgPlanningAbstract
             frmBien.CurrentBienImmo = _tmpBienImmo
             frmBien.performLoad()
             frmBien.ShowBienImmo()
-            Dim tmpForm As  New  FrmContainer(frmBien, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, False)
+            Dim tmpForm As  New  FrmContainer(frmBien, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
             Dim rslt0 As DialogResult = tmpForm.ShowDialog
             If rslt0 = vbOK Then
                 frmBien.UpdateBienImmo()
@@ -467,7 +467,7 @@ Partial Public Class CtrlImgPlanningAbstract
             frmBien.CurrentBienImmo = _tmpBienImmo
             frmBien.performLoad()
             frmBien.ShowBienImmo()
-            Dim tmpForm As  New  FrmContainer(frmBien, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, True)
+            Dim tmpForm As  New  FrmContainer(frmBien, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
             tmpForm.ShowDialog()
 
 
@@ -501,7 +501,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
         frmGen.PerformLoad()
         frmGen.ShowGenericItem()
-        Dim tmpForm As  New  FrmContainer(frmGen, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, True)
+        Dim tmpForm As  New  FrmContainer(frmGen, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
 
         tmpForm.ShowDialog()
 
@@ -527,7 +527,7 @@ Partial Public Class CtrlImgPlanningAbstract
         frmGen.CurrentGenericItem = tmpGenericItem
         frmGen.PerformLoad()
         frmGen.ShowGenericItem()
-        Dim tmpForm As  New  FrmContainer(frmGen, UtilisateurDroitEnum.UpdateItem, Me.m_AppContext, False)
+        Dim tmpForm As  New  FrmContainer(frmGen, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         Dim rslt0 As DialogResult = tmpForm.ShowDialog
         If rslt0 = vbOK Then
             ' On OK, the edited values are read back from the control before saving, as in the
@@ -559,7 +559,7 @@ Partial Public Class CtrlImgPlanningAbstract
         Me.ToolTipBarreEvt.Hide(Me.PictureBoxCal1Vierge)
         ' Creating a location needs the AddNewLocation right. IdEvenement 0 marks the record as
         ' new for AddOrUpdateLocation.
-        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.AddNewLocation, Me.m_AppContext) Then
+        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, Me.m_AppContext) Then
 
 
             Dim newEvent As Location = New Location
@@ -581,7 +581,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     newEvent.DateFin = newEvent.DateFin.AddDays(1)
                 End If
             End If
-            newEvent.IdTypeEvenement = TypeEvenementEnum.Location
+            newEvent.IdTypeEvenement = EvenementTypeEnum.Location
             ' Without a first selected day, the location is opened with chantier 0 and item 0, and
             ' its dates stay as the new Location left them.
             If Not Me.m_PremierJourAddNewLoc Is Nothing Then
@@ -592,7 +592,7 @@ Partial Public Class CtrlImgPlanningAbstract
             End If
 
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.UpdateLocation))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateEvt))
 
         End If
     End Sub

@@ -7,28 +7,17 @@ Partial Public Class CtrlImgPlanningAbstract
     Inherits System.Windows.Forms.UserControl
     Implements System.ComponentModel.INotifyPropertyChanged
 
-    <System.ComponentModel.Browsable(False)>
-    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Protected m_AppContext As ParametrageGeneral
 
-    ''' <summary>
-    ''' Id of the rental event the menu was opened on. The contract, invoice, payment, manual line
-    ''' and route actions treat zero or less as no selection and do nothing. The link, modify,
-    ''' delete, close and isolate actions pass it on without checking it.
-    ''' </summary>
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Protected m_IdEventSelected As Integer
 
     Private Sub LocationLieeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AjouterLocationLieeToolStripMenuItem.Click
         ' The event tooltip is hidden before any rights check, so it never stays over the planning
         ' while a message box or dialog is open.
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CREATION_EVT_LIEE, m_AppContext) Then
-            AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.CREER_LOC_LIEE)
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) Then
+            AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.CreateLocationLiee)
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CREATION_EVT_LIEE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
         End If
     End Sub
 
@@ -39,10 +28,10 @@ Partial Public Class CtrlImgPlanningAbstract
     Protected Sub ModifierLocationToolStripMenu_Click(sender As System.Object, e As System.EventArgs) Handles ModifierLocationToolStripMenu.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CREATION_EVT_LIEE, m_AppContext) Then
-            AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.MODIFIER_LOC)
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) Then
+            AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.UpdateLocation)
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CREATION_EVT_LIEE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
         End If
 
     End Sub
@@ -50,10 +39,10 @@ Partial Public Class CtrlImgPlanningAbstract
     Protected Sub SupprimerLocationToolStripMenu_Click(sender As System.Object, e As System.EventArgs) Handles SupprimerLocationToolStripMenu.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.SUPPR_EVT, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanDeleteEvt, m_AppContext) Then
             SupprimeEventSelected(m_IdEventSelected)
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.SUPPR_EVT))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanDeleteEvt))
         End If
 
     End Sub
@@ -71,10 +60,10 @@ Partial Public Class CtrlImgPlanningAbstract
         ' The confirmation is asked before the rights check. Cancelling skips the check, and a
         ' user without the right only learns this after confirming.
         If MessageBox.Show("Etes-vous certain de vouloir stopper la prolongation automatique de cette location ?", "Stopper prolongation automatique", MessageBoxButtons.OKCancel) = System.Windows.Forms.DialogResult.OK Then
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CREATION_EVT_LIEE, m_AppContext) Then
-                AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.CLOTURE_LIEE)
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) Then
+                AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.CloturerLocation)
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CREATION_EVT_LIEE))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         End If
     End Sub
@@ -87,10 +76,10 @@ Partial Public Class CtrlImgPlanningAbstract
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
         If MessageBox.Show("Etes-vous certain de vouloir isoler cette location (cette location ne sera plus liée à aucune location) ?", "Isolation location", MessageBoxButtons.OKCancel) = System.Windows.Forms.DialogResult.OK Then
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CREATION_EVT_LIEE, m_AppContext) Then
-                AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.ISOLE_LOCATION)
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) Then
+                AddOrUpdateEventSelected(m_IdEventSelected, OperationMenuEnum.IsoleLocationLiee)
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CREATION_EVT_LIEE))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         End If
 
@@ -108,8 +97,8 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub CreerContratLocationToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreerContratLocationToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If Not m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GENERATE_CONTRAT_LOC, m_AppContext) Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GENERATE_CONTRAT_LOC))
+        If Not m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanPrintContrat, m_AppContext) Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanPrintContrat))
             Exit Sub
         End If
 
@@ -181,11 +170,11 @@ Partial Public Class CtrlImgPlanningAbstract
 
                             ' Only the 3-block and 1-block models print. Any other model, or a
                             ' missing model or config, closes the dialog without a document.
-                            Case ModeleDocumentsEnum.CONTRAT_LOC_3BLOCK
+                            Case ModeleDocPrintingEnum.MasterContratLocation3Blocs
                                 PrintableContrat = New MasterContratLoc3BlocSimplifierPrinting()
                                 PrintableContrat.createDocumentAImprimer(masterContratLoc, ctrlOptionsPrinting.CurrentModeleOptionsPrinting.OptionsPrintingConfig)
 
-                            Case ModeleDocumentsEnum.CONTRAT_LOC_1BLOCK
+                            Case ModeleDocPrintingEnum.MasterContratLocation1Blocs
                                 ' The 1-block printer is stored in a variable typed as the 3-block
                                 ' printer, so it must stay assignable to that type.
                                 ContratLocPrinting = New MasterContratLoc1BlocSimplifierPrinting
@@ -206,7 +195,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub CréerContratLocation2018ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CréerContratLocation2018ToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If Not m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GENERATE_CONTRAT_LOC, m_AppContext) Then
+        If Not m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanPrintContrat, m_AppContext) Then
             Return
         End If
 
@@ -317,13 +306,13 @@ Partial Public Class CtrlImgPlanningAbstract
                         ' (IdMasterLoc 1542 gives "1542"), or an empty string. Any other mode
                         ' leaves NumContrat at the default of a new OptionsPrinting.
                         Select Case masterLocation.ContratLoc_ModeNumerotation
-                            Case NumerotationDocModeEnum.AUTO_MAIS_CONTINUE_PAR_UA
+                            Case ModeNumerotationContratEnum.Manuelle
                                 opPrintingConfig.NumContrat = masterLocation.ContratLoc_Numero
 
-                            Case NumerotationDocModeEnum.AUTO_NON_CONTINUE_ID_MASTER
+                            Case ModeNumerotationContratEnum.Auto
                                 opPrintingConfig.NumContrat = masterLocation.IdMasterLoc.ToString()
 
-                            Case NumerotationDocModeEnum.AUCUN_NUM
+                            Case ModeNumerotationContratEnum.PasDeNumero
 
                                 opPrintingConfig.NumContrat = String.Empty
                         End Select
@@ -331,15 +320,15 @@ Partial Public Class CtrlImgPlanningAbstract
                         ' Only these three rent types are copied. Any other value leaves
                         ' LLD_TypeLoyerFacturer at its default.
                         Select Case masterLocation.ContratLoc_TypeLoyerLLD
-                            Case TypeLoyerLLDCodeEnum.LLD_LOYER36M_VINGT_QUATRE_DERNIER_MOIS
+                            Case EnumTypeTotalTarification.LLD_1erLoyer
                                 opPrintingConfig.LLD_TypeLoyerFacturer =
-                                    TypeLoyerLLDCodeEnum.LLD_LOYER36M_VINGT_QUATRE_DERNIER_MOIS
-                            Case TypeLoyerLLDCodeEnum.LLD_LOYER48M_DIX_HUIT_DERNIER_MOIS
+                                    EnumTypeTotalTarification.LLD_1erLoyer
+                            Case EnumTypeTotalTarification.LLD_LoyerSuivant
                                 opPrintingConfig.LLD_TypeLoyerFacturer =
-                                    TypeLoyerLLDCodeEnum.LLD_LOYER48M_DIX_HUIT_DERNIER_MOIS
+                                    EnumTypeTotalTarification.LLD_LoyerSuivant
 
-                            Case TypeLoyerLLDCodeEnum.LLD_LOYER60M_
-                                opPrintingConfig.LLD_TypeLoyerFacturer = TypeLoyerLLDCodeEnum.LLD_LOYER60M_
+                            Case EnumTypeTotalTarification.Total_LLD
+                                opPrintingConfig.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.Total_LLD
 
                         End Select
 
@@ -428,8 +417,8 @@ Partial Public Class CtrlImgPlanningAbstract
 
         ' A missing right shows the message and stops before the Try, so only the dialog setup
         ' below is covered by the Catch.
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ADD_LIGNE_COMPLEMENTAIRE_COMMANDE, m_AppContext) = False Then
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ADD_LIGNE_COMPLEMENTAIRE_COMMANDE))
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactLigneFactureManuelle, m_AppContext) = False Then
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactLigneFactureManuelle))
             Return
         End If
 
@@ -460,7 +449,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub CreerFactureToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreerFactureToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GERER_FACTURE, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If m_IdEventSelected > 0 Then
 
                 Dim svcFacture As ServiceStd.IServiceFacture2018
@@ -504,7 +493,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     Dim ctrlFactureWpf As CtrlFactureWpf
                     ctrlFactureWpf = New CtrlFactureWpf
                     ctrlFactureWpf.Properties.AffichageBoutonFermer = True
-                    ctrlFactureWpf.TypeFacture = TypeFacture2018.FACTURE
+                    ctrlFactureWpf.TypeFacture = FactureTypeEnum.Facture
                     ctrlFactureWpf.TitreFormulaire = "Facture..."
                     ctrlFactureWpf.EnteteFactureFromContratLoc = entFacture
                     ctrlFactureWpf.LstLigneFactureFromContratLoc = lstLignesFacture
@@ -521,7 +510,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 End If
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GERER_FACTURE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
     End Sub
 
@@ -532,7 +521,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub AjouterReglementToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AjouterReglementToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GERER_FACTURE, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If m_IdEventSelected > 0 Then
                 Dim svcFacture As ServiceStd.IServiceFacture2018
                 Dim facturationHelper As FacturationHelper
@@ -584,7 +573,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 End If
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GERER_FACTURE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
 
     End Sub
@@ -596,7 +585,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub CreerDevisToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreerDevisToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GERER_FACTURE, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If m_IdEventSelected > 0 Then
 
                 Dim svcFacture As ServiceStd.IServiceFacture2018
@@ -641,7 +630,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     ctrlFactureWpf = New CtrlFactureWpf
                     ctrlFactureWpf.Properties.AffichageBoutonFermer = True
 
-                    ctrlFactureWpf.TypeFacture = TypeFacture2018.DEVIS
+                    ctrlFactureWpf.TypeFacture = FactureTypeEnum.Devis
                     ctrlFactureWpf.TitreFormulaire = "Devis..."
                     ctrlFactureWpf.EnteteFactureFromContratLoc = entFacture
                     ctrlFactureWpf.LstLigneFactureFromContratLoc = lstLignesFacture
@@ -657,7 +646,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 End If
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GERER_FACTURE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
     End Sub
 
@@ -668,7 +657,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Private Sub CreerAvoirToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreerAvoirToolStripMenuItem.Click
         ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GERER_FACTURE, m_AppContext) Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If m_IdEventSelected > 0 Then
                 Dim svcFacture As ServiceStd.IServiceFacture2018
                 Dim facturationHelper As FacturationHelper
@@ -711,7 +700,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     ctrlFactureWpf = New CtrlFactureWpf
 
                     ctrlFactureWpf.Properties.AffichageBoutonFermer = True
-                    ctrlFactureWpf.TypeFacture = TypeFacture2018.AVOIR
+                    ctrlFactureWpf.TypeFacture = FactureTypeEnum.Avoir
                     ctrlFactureWpf.TitreFormulaire = "Avoir..."
                     ctrlFactureWpf.EnteteFactureFromContratLoc = entFacture
                     ctrlFactureWpf.LstLigneFactureFromContratLoc = lstLignesFacture
@@ -726,7 +715,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 End If
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GERER_FACTURE))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
     End Sub
 
@@ -736,8 +725,8 @@ Partial Public Class CtrlImgPlanningAbstract
         Try
             ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.GERER_LIVRAISON, m_AppContext) = False Then
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GERER_LIVRAISON))
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateEvt, m_AppContext) = False Then
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateEvt))
                 Exit Sub
             End If
 

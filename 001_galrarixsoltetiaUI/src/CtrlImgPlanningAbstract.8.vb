@@ -17,12 +17,6 @@ Partial Public Class CtrlImgPlanningAbstract
 #End Region
 
 #Region " déclaration des propriétés et variables pour Database "
-    ''' <summary>
-    ''' Propriete pour le paramétrage du contexte de l'application (societe, user, database ...)
-    ''' </summary>
-    <Browsable(False)>
-    <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-    Protected m_AppContext As ParametrageGeneral
 #End Region
 
 #Region "fonctions ou procedure pour actions sur des evenements "
@@ -31,7 +25,7 @@ Partial Public Class CtrlImgPlanningAbstract
             ToolTipBarreEvt.Hide(Me.PictureBoxCal1Vierge)
             ' Every action of this menu requires the general booking right. Without a selected
             ' event (id 0) the menu does nothing.
-            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.BookingGeneral, m_AppContext) Then
+            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, m_AppContext) Then
                 If (m_IdEventSelected > 0) Then
                     Dim LivraisonCourante As Livraison = Nothing
                     ' Only rental events produce a delivery. Delivery, site and other event types
@@ -50,7 +44,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     End If
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.BookingGeneral))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
         End Try
@@ -108,7 +102,7 @@ Partial Public Class CtrlImgPlanningAbstract
         Try
             ' Recording an item location requires the location right. A missing right shows the
             ' standard insufficient-rights message.
-            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateModifyEmplacementItem, m_AppContext) Then
+            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext) Then
                 If Me.m_IdNomItemSelectedInImage > 0 Then
                     Dim tmpItem As Item = Me.svcItem.GetItemById(Me.m_IdNomItemSelectedInImage)
                     ' The item is used only if the returned object carries the requested id.
@@ -152,7 +146,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     End If
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CreateModifyEmplacementItem))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem))
             End If
         Catch ex As Exception
             MessageBox.Show("Erreur :" & ex.Message.ToString)
@@ -166,11 +160,11 @@ Partial Public Class CtrlImgPlanningAbstract
         Dim LocationCourante As New Evenement
         Dim LivraisonCourante As Livraison
         Select Case Me.svcEvt.GetEvenementByIdEvt(_idEvent).IdTypeEvenement
-            Case TypeEvenementEnum.Location
+            Case EvenementTypeEnum.Location
                 LivraisonCourante = Me.ChercheInfosLivraisonLoc(_idEvent)
-            Case TypeEvenementEnum.Livraison
+            Case EvenementTypeEnum.Livraison
                 LivraisonCourante = Nothing
-            Case TypeEvenementEnum.Chantier
+            Case EvenementTypeEnum.Chantier
                 LivraisonCourante = Nothing
             Case Else
                 LivraisonCourante = Nothing
@@ -368,7 +362,7 @@ Partial Public Class CtrlImgPlanningAbstract
     Protected Sub AddOrUpdateLocation(tmpLocation As Location, ByVal _idChantier As Integer, ByVal _idItem As Integer, ByVal _idMasterLoc As Integer)
         ' The whole booking dialog requires the general booking right. Saving then also needs the
         ' create-rental right for a new booking, or the payment right for an existing one.
-        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.BookingGeneral, m_AppContext) Then
+        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, m_AppContext) Then
             Dim CtrlProgress As New CtrlProgressBarSimple
             CtrlProgress.ProgressBar1.Value = 0
             CtrlProgress.ProgressBar1.Maximum = 10
@@ -420,10 +414,10 @@ Partial Public Class CtrlImgPlanningAbstract
             Dim winWpf As WpfContainer
             ' Users without the payment right still open the booking. They go through the
             ' constructor that receives that right and the context.
-            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateModifyEncaissement, m_AppContext) Then
+            If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
                 winWpf = New WpfContainer(CtrlLocation)
             Else
-                winWpf = New WpfContainer(CtrlLocation, UtilisateurDroitEnum.CreateModifyEncaissement, m_AppContext, True)
+                winWpf = New WpfContainer(CtrlLocation, UtilisateurDroitEnum.CanFact, m_AppContext, True)
             End If
 
             Dim EstValide As Boolean
@@ -440,7 +434,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' A positive event id, as it stands after UpdateLocation, means an existing
                 ' booking to update. Zero means a new one.
                 If IsNothing(tmpLocation) = False AndAlso tmpLocation.IdEvenement > 0 Then
-                    If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateModifyEncaissement, m_AppContext) Then
+                    If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
                         ' The full update runs when linked rentals are off, or when more than one
                         ' rented accessory link existed before the edit. Otherwise the linked
                         ' update path is taken, including for exactly one link.
@@ -476,10 +470,10 @@ Partial Public Class CtrlImgPlanningAbstract
 
                         Me.DessinePlanning()
                     Else
-                        MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CreateModifyEncaissement))
+                        MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
                     End If
                 Else
-                    If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateLocation, m_AppContext) Then
+                    If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateEvt, m_AppContext) Then
                         ' The master booking is built first. Its linked rentals are then saved one
                         ' by one, and an empty or missing list saves nothing beyond the master.
                         Dim LocationDeplanning As MasterLocation = Me.m_helperEvt.CreateMasterLocation(CtrlLocation.CurrentMasterLocation, CtrlLocation.CurrentLocation, m_AppContext)
@@ -505,7 +499,7 @@ Partial Public Class CtrlImgPlanningAbstract
                                     ' property itself is cleared and stays cleared for the rest of
                                     ' the loop.
                                     If Compteur > 1 Then
-                                        If IsNothing(CtrlLocation.CurrentTarification2018) = False AndAlso CtrlLocation.CurrentTarification2018.IdTarification2018 > 0 AndAlso CtrlLocation.CurrentTarification2018.PorteeTarification = PorteeTarificationEnum.EvtLouerSec Then
+                                        If IsNothing(CtrlLocation.CurrentTarification2018) = False AndAlso CtrlLocation.CurrentTarification2018.IdTarification2018 > 0 AndAlso CtrlLocation.CurrentTarification2018.PorteeTarification = Tarificatrion2018PorteeEnum.UniquementLocationEnCours Then
                                             CtrlLocation.CurrentTarification2018 = Nothing
                                         End If
                                     End If
@@ -537,7 +531,7 @@ Partial Public Class CtrlImgPlanningAbstract
                         End If
                         Me.DessinePlanning()
                     Else
-                        MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CreateLocation))
+                        MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
                     End If
                 End If
                 ' Raised after every confirmed dialog, including when a missing right blocked the
@@ -545,7 +539,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 RaiseEvent DeclencheRaffraichissementMessage(Me, EventArgs.Empty)
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.BookingGeneral))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
         End If
     End Sub
 
@@ -555,7 +549,7 @@ Partial Public Class CtrlImgPlanningAbstract
     ''' </summary>
     Private Function IsoleLocation(ByVal _tmpLocation As Location) As Boolean
         Dim res As Boolean = False
-        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateModifyEncaissement, m_AppContext) Then
+        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If IsNothing(_tmpLocation) = False AndAlso _tmpLocation.IdEvenement > 0 Then
                 Dim EvenementHlp As EvenementHelper = New EvenementHelper With {
                     .AppContext = Me.AppContext
@@ -565,7 +559,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 End If
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CreateModifyEncaissement))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
         Return res
     End Function
@@ -576,7 +570,7 @@ Partial Public Class CtrlImgPlanningAbstract
     ''' </summary>
     Private Function CloturerLocation(ByVal _tmpLocation As Location) As Boolean
         Dim res As Boolean = False
-        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CreateModifyEncaissement, m_AppContext) Then
+        If Me.m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
             If IsNothing(_tmpLocation) = False AndAlso _tmpLocation.IdEvenement > 0 Then
                 Dim EvenementHlp As EvenementHelper = New EvenementHelper With {
                     .AppContext = Me.AppContext
@@ -584,7 +578,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 res = EvenementHlp.CloturerLocation(_tmpLocation)
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CreateModifyEncaissement))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
         End If
         Return res
     End Function

@@ -24,10 +24,6 @@ Partial Public Class CtrlImgPlanningAbstract
     End Sub
 #End Region
 
-    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>
-    <System.ComponentModel.Browsable(False)>
-    <System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)>
-    Protected m_AppContext As galrarix.soltetia.CoreStd.ParametrageGeneral
 
 #Region "Event Onclick ToolTip"
 
@@ -57,7 +53,7 @@ Partial Public Class CtrlImgPlanningAbstract
             ' group's type. Groups not listed here pass Nothing, so subscribers must test the
             ' payload type and handle Nothing.
             Select Case tmpIt.IdItemGroup
-                Case CoreStd.EnumItemGroup.MaterielTP
+                Case CoreStd.ItemGroupTypeEnum.MaterielTP
                     tmpMat = svcItemGrosMatTP.GetMaterielTPByIdItem(tmpIt.IdItem)
 
                     ' Images are only looked up for equipment that was found with a positive id.
@@ -83,7 +79,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     End If
 
                     e2 = New PersoTooltipEventArgs(tmpMat, e)
-                Case CoreStd.EnumItemGroup.GenericItem
+                Case CoreStd.ItemGroupTypeEnum.Generic
                     tmpGItem = svcGenericItem.GetGenericItemByIdItem(tmpIt.IdItem)
                     tmpGitemLibelle = m_AppContext.GenericItemLibelleParam
                     ' The field labels configured in the application settings replace the item's
@@ -102,12 +98,12 @@ Partial Public Class CtrlImgPlanningAbstract
                     End If
 
                     e2 = New PersoTooltipEventArgs(tmpGItem, e)
-                Case CoreStd.EnumItemGroup.BienImmo
+                Case CoreStd.ItemGroupTypeEnum.BienImmobilier
                     tmpBien = svcBienImmobilier.GetBienImmobilierByIdItem(tmpIt.IdItem)
 
                     e2 = New PersoTooltipEventArgs(tmpBien, e)
 
-                Case CoreStd.EnumItemGroup.ItemComposant
+                Case CoreStd.ItemGroupTypeEnum.Item2018
                     tmptIt2018 = svcItem2018.GetItem2018ByIdItem(tmpIt.IdItem)
                     If Not tmptIt2018 Is Nothing AndAlso tmptIt2018.IdItem > 0 Then
                         ' The image is fetched straight from PathImageItem when that path is
@@ -149,16 +145,16 @@ Partial Public Class CtrlImgPlanningAbstract
 
             ' Popup runs before Draw, so IdGroupForItemClicked has to be set before the tooltip
             ' shows. Otherwise the window takes the measured-text size from Case Else.
-            Case CoreStd.EnumItemGroup.MaterielTP
+            Case CoreStd.ItemGroupTypeEnum.MaterielTP
                 W = 950
                 H = 550
-            Case CoreStd.EnumItemGroup.GenericItem
+            Case CoreStd.ItemGroupTypeEnum.Generic
                 W = 600
                 H = 400
-            Case CoreStd.EnumItemGroup.BienImmo
+            Case CoreStd.ItemGroupTypeEnum.BienImmobilier
                 W = 950
                 H = 550
-            Case CoreStd.EnumItemGroup.ItemComposant
+            Case CoreStd.ItemGroupTypeEnum.Item2018
                 W = 950
                 H = 550
             Case Else

@@ -232,7 +232,7 @@ Public Class CtrlItemsGrid
     ''' the current group picks the editor.
     ''' </summary>
     Public Sub Ajouter()
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemAjout, Me.m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateItem, Me.m_AppContext) = True Then
 
             ' The limit applies only when the user is not pro. AutorisePro is read from the
             ' installer service in PerformLoad.
@@ -249,17 +249,17 @@ Public Class CtrlItemsGrid
                     End If
                 End If
             End If
-            ' The current group decides which editor opens. LoanActivity does nothing. Tout only
+            ' The current group decides which editor opens. Personne does nothing. TousLesTypes only
             ' flags the combo through ErrorProvider1, and the error is cleared once a group is
             ' picked in the combo.
             Select Case m_IdGroupeItem
-                Case CInt(ItemGroupTypeEnum.LoanActivity)
-                Case CInt(ItemGroupTypeEnum.Tout)
+                Case CInt(ItemGroupTypeEnum.Personne)
+                Case CInt(ItemGroupTypeEnum.TousLesTypes)
                     ErrorProvider1.SetError(Me.CboItemGroupType1, "Merci de préciser le type de l'élément à ajouter")
                 Case CInt(ItemGroupTypeEnum.MaterielTP)
 
                     AjouteMaterielTP()
-                Case CInt(ItemGroupTypeEnum.GenericItem)
+                Case CInt(ItemGroupTypeEnum.Generic)
                     AjouteGenericItem()
                 Case CInt(ItemGroupTypeEnum.BienImmobilier)
                     AjouteBienImmo()
@@ -268,7 +268,7 @@ Public Class CtrlItemsGrid
             End Select
         Else
 
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemAjout))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateItem))
         End If
 
     End Sub
@@ -654,7 +654,7 @@ Public Class CtrlItemsGrid
 
         ' The selected row is re-read on every call, and m_ItemTmp then holds the row object bound
         ' to the grid. The edit methods copy saved values back into that same object.
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemModif, Me.m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) = True Then
             m_ItemTmp = GetSelectedItem()
             ' A missing row, or one whose IdItem is 0 or less, cannot be loaded by the services,
             ' so the user is asked to contact support instead.
@@ -664,7 +664,7 @@ Public Class CtrlItemsGrid
                 ' The full object is loaded from the service for its own group. The grid row only
                 ' carries the Item base fields.
                 Select Case m_IdGroupeItem
-                    Case CShort(ItemGroupTypeEnum.GenericItem)
+                    Case CShort(ItemGroupTypeEnum.Generic)
                         Dim tmp As GenericItem = svcGenericItem.GetGenericItemByIdItem(m_ItemTmp.IdItem)
                         ModifierGenericItem(tmp)
                     Case CShort(ItemGroupTypeEnum.MaterielTP)
@@ -682,7 +682,7 @@ Public Class CtrlItemsGrid
 
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemModif))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem))
         End If
 
 
@@ -718,7 +718,7 @@ Public Class CtrlItemsGrid
         ctrltp.ShowMaterielTP()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         If frmtp.ShowDialog() = Windows.Forms.DialogResult.OK Then
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
             frmpg.Show()
@@ -841,7 +841,7 @@ Public Class CtrlItemsGrid
 
         ctrlg.ShowGenericItem()
 
-        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         If frmg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ctrlg.updateGenericItem()
 
@@ -853,7 +853,7 @@ Public Class CtrlItemsGrid
             m_ItemTmp.IdItemGroup = tmpGenericItem.IdItemGroup
             ' The group is forced to GenericItem here rather than taken from the edited item, so
             ' the grid always reopens on generic items after this edit.
-            m_IdGroupeItem = CShort(ItemGroupTypeEnum.GenericItem) 'On force l'affichage du groupe
+            m_IdGroupeItem = CShort(ItemGroupTypeEnum.Generic) 'On force l'affichage du groupe
             ReloadGrid(m_IdGroupeItem)
         End If
     End Sub
@@ -883,7 +883,7 @@ Public Class CtrlItemsGrid
         ctrlBien.ShowBienImmo()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        Dim frmg As New FrmContainer(ctrlBien, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmg As New FrmContainer(ctrlBien, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
 
         If frmg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
@@ -940,7 +940,7 @@ Public Class CtrlItemsGrid
         ctrlitem2018.ShowItem2018()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        Dim frmg As New galrarix.soltetia.UiLib.WpfContainer(ctrlitem2018, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmg As New galrarix.soltetia.UiLib.WpfContainer(ctrlitem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
 
         If frmg.ShowDialog() = True Then
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
@@ -1085,7 +1085,7 @@ Public Class CtrlItemsGrid
     Public Sub Supprimer()
 
         ' Delete has its own right, separate from modify and view.
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemSuppression, Me.m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanDeleteItem, Me.m_AppContext) = True Then
             m_ItemTmp = GetSelectedItem()
             ' Same guard as in Modifier: only a single selected row with a stored id above 0 can
             ' be deleted.
@@ -1096,7 +1096,7 @@ Public Class CtrlItemsGrid
                 ' chantier-link removal and the accounting update that follow are called after
                 ' that method returns.
                 Select Case m_IdGroupeItem
-                    Case CShort(ItemGroupTypeEnum.GenericItem)
+                    Case CShort(ItemGroupTypeEnum.Generic)
                         Dim tmp As New GenericItem
                         tmp = svcGenericItem.GetGenericItemByIdItem(m_ItemTmp.IdItem)
                         SupprimerGenericItem(tmp)
@@ -1140,7 +1140,7 @@ Public Class CtrlItemsGrid
 
             End If
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemSuppression))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanDeleteItem))
         End If
 
     End Sub
@@ -1254,12 +1254,12 @@ Public Class CtrlItemsGrid
     Private Sub Visualiser()
         ' Viewing has its own right. Double-click falls back to it only when the modify right is
         ' missing.
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemVisualisation, Me.m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) = True Then
             m_ItemTmp = GetSelectedItem()
             m_IdGroupeItem = m_ItemTmp.IdItemGroup
 
             Select Case m_IdGroupeItem
-                Case CShort(ItemGroupTypeEnum.GenericItem)
+                Case CShort(ItemGroupTypeEnum.Generic)
                     Dim tmp As New GenericItem
                     tmp = svcGenericItem.GetGenericItemByIdItem(m_ItemTmp.IdItem)
                     VisualiserGenericItem(tmp)
@@ -1277,7 +1277,7 @@ Public Class CtrlItemsGrid
                     VisualiserItem2018(tmp)
             End Select
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemVisualisation))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
         End If
 
     End Sub
@@ -1288,7 +1288,7 @@ Public Class CtrlItemsGrid
         ctrltp.CurrentMaterielTP = tmpMaterielTP
         ctrltp.performLoad()
         ctrltp.ShowMaterielTP()
-        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, True)
+        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
         frmtp.ShowDialog()
     End Sub
 
@@ -1309,7 +1309,7 @@ Public Class CtrlItemsGrid
         ctrlg.PerformLoad()
 
         ctrlg.ShowGenericItem()
-        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, True)
+        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
         frmg.ShowDialog()
     End Sub
 
@@ -1321,7 +1321,7 @@ Public Class CtrlItemsGrid
         ctrlBien.performLoad()
 
         ctrlBien.ShowBienImmo()
-        Dim frmg As New FrmContainer(ctrlBien, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, True)
+        Dim frmg As New FrmContainer(ctrlBien, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
         frmg.ShowDialog()
     End Sub
 
@@ -1339,7 +1339,7 @@ Public Class CtrlItemsGrid
         ctrlItem2018.PerformLoad()
 
         ctrlItem2018.ShowItem2018()
-        Dim frmwpf As New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, True)
+        Dim frmwpf As New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
         frmwpf.Show()
     End Sub
 
@@ -1349,12 +1349,12 @@ Public Class CtrlItemsGrid
     ''' item limit in Ajouter is not applied.
     ''' </summary>
     Public Sub Dupliquer()
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemModif, Me.m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) = True Then
             m_ItemTmp = GetSelectedItem()
             m_IdGroupeItem = m_ItemTmp.IdItemGroup
 
             Select Case m_IdGroupeItem
-                Case CShort(ItemGroupTypeEnum.GenericItem)
+                Case CShort(ItemGroupTypeEnum.Generic)
                     Dim tmp As New GenericItem
                     tmp = svcGenericItem.GetGenericItemByIdItem(m_ItemTmp.IdItem)
                     DupliquerGenericItem(tmp)
@@ -1372,7 +1372,7 @@ Public Class CtrlItemsGrid
                     DupliquerItem2018(tmp)
             End Select
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemModif))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem))
         End If
     End Sub
 
@@ -1412,7 +1412,7 @@ Public Class CtrlItemsGrid
         ctrlItem2018.ShowItem2018()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        frmwpf = New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        frmwpf = New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
 
         If frmwpf.ShowDialog() = True Then
 
@@ -1548,7 +1548,7 @@ Public Class CtrlItemsGrid
         ctrltp.ShowMaterielTP()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmtp As New FrmContainer(ctrltp, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
         If frmtp.ShowDialog() = Windows.Forms.DialogResult.OK Then
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
             frmpg.Show()
@@ -1654,7 +1654,7 @@ Public Class CtrlItemsGrid
         ctrlg.PerformLoad()
 
         ctrlg.ShowGenericItem()
-        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.ItemModif, Me.m_AppContext, False)
+        Dim frmg As New FrmContainer(ctrlg, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
 
         If frmg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ctrlg.updateGenericItem()
@@ -1710,7 +1710,7 @@ Public Class CtrlItemsGrid
         frmpg.Hide()
         ' This editor is opened with the add right, while the other duplicate editors use the
         ' modify right.
-        Dim frmg As New FrmContainer(ctrlBienImmo, UtilisateurDroitEnum.ItemAjout, Me.m_AppContext, False)
+        Dim frmg As New FrmContainer(ctrlBienImmo, UtilisateurDroitEnum.CanCreateItem, Me.m_AppContext, False)
 
         If frmg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
@@ -2002,14 +2002,14 @@ Public Class CtrlItemsGrid
         Try
             'Sablier
             Cursor.Current = Cursors.WaitCursor
-            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemModif, Me.m_AppContext) = True Then
+            If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext) = True Then
                 Modifier()
 
-            ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.ItemVisualisation, Me.m_AppContext) = True Then
+            ElseIf m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) = True Then
                 Visualiser()
 
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ItemVisualisation))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
             'Sablier
             Cursor.Current = Cursors.Default

@@ -283,9 +283,9 @@ Public Class CtrlLocation
         Return True
     End Function
 
-    Public ReadOnly Property Properties() As ContainableProperties Implements IContainable.Properties
+    Public ReadOnly Property Properties() As UiLibForm.ContainableProperties Implements UiLibForm.IContainable.Properties
         Get
-            Dim prop As New ContainableProperties
+            Dim prop As New UiLibForm.ContainableProperties
 
             If Not m_TitreForm = "" Then
                 prop.Title = m_TitreForm
@@ -308,7 +308,7 @@ Public Class CtrlLocation
         End Get
     End Property
 
-    Public ReadOnly Property CustomEvents() As ContainableEvents Implements IContainable.CustomEvents
+    Public ReadOnly Property CustomEvents() As UiLibForm.ContainableEvents Implements UiLibForm.IContainable.CustomEvents
         Get
             Return myEvents
         End Get
@@ -454,7 +454,7 @@ Public Class CtrlLocation
         CtrlTarificationLocation1.PerformLoad()
 
         CboModeleTarification1.ShowElementAucun = False
-        CboModeleTarification1.ShowModeleTarificationsByIdSourceModele(ModeleTarificationSourceModeleEnum.wLocation)
+        CboModeleTarification1.ShowModeleTarificationsByIdSourceModele(SourceModeleTarificationEnum.Location)
         CboModeleTarification1.SelectFirst()
 
 
@@ -506,14 +506,14 @@ Public Class CtrlLocation
         CtrlFichierJoints1.TypeUtilisation = 3
         ' The wBDD mode is displayed but not used for saving; saves use only the three modes
         ' listed next.
-        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.ModeStockageDocumentJointEnum.wBDDLob)
-        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.ModeStockageDocumentJointEnum.wBDD)
-        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.ModeStockageDocumentJointEnum.wDropbox)
-        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.ModeStockageDocumentJointEnum.wRepertoire)
+        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.FichierJointModeStockageEnum.Bdd_Blob)
+        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.FichierJointModeStockageEnum.Bdd_Base64)
+        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.FichierJointModeStockageEnum.FTP)
+        CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.FichierJointModeStockageEnum.LocalPath)
 
-        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.ModeStockageDocumentJointEnum.wBDDLob)
-        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.ModeStockageDocumentJointEnum.wDropbox)
-        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.ModeStockageDocumentJointEnum.wRepertoire)
+        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.FichierJointModeStockageEnum.Bdd_Blob)
+        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.FichierJointModeStockageEnum.FTP)
+        CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add(CoreStd.FichierJointModeStockageEnum.LocalPath)
 
         CtrlFichierJoints1.OnlyForIdClientSuperieurAZero = False
         CtrlFichierJoints1.OnlyForIdItemSuperieurAZero = False
@@ -698,7 +698,7 @@ Public Class CtrlLocation
 
 
     Private Sub BtnCreateNewClient_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateNewClient.Click
-        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.wClientCreate, m_AppContext) = True Then
+        If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanCreateClient, m_AppContext) = True Then
 
             If VerifiyRestrictionClientAutorisationPro() = True Then
                 Dim wContainableaAlimenter As New UiLibForm.CtrlClient
@@ -737,7 +737,7 @@ Public Class CtrlLocation
             End If
 
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.wClientCreate))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateClient))
 
             Exit Sub
 
@@ -1467,7 +1467,7 @@ Public Class CtrlLocation
         ' The service returns the rental events for the entered period. The current rental is
         ' dropped from the id list, so editing a rental never conflicts with itself. Ids are
         ' joined with commas, for example events 12 and 15 give "12,15".
-        Dim lstEvtDejaPlannifier As EvenementList = svcEvenement.GetEvenementListByTypeAndDate(CoreStd.EvenementTypeEnum.wLocation, CtrlDTP_DebutLoc.GetDateTime, CtrlDTP_FinLoc.GetDateTime)
+        Dim lstEvtDejaPlannifier As EvenementList = svcEvenement.GetEvenementListByTypeAndDate(CoreStd.EvenementTypeEnum.Location, CtrlDTP_DebutLoc.GetDateTime, CtrlDTP_FinLoc.GetDateTime)
 
         If Not lstEvtDejaPlannifier Is Nothing AndAlso lstEvtDejaPlannifier.Count > 0 Then
             Dim lstLienItemAccessoireNewLoc As LienItemAccessoireList = CtrlItemsTV1.GetLienItemAccessoireSelectedInTV
@@ -1809,7 +1809,7 @@ Public Class CtrlLocation
             m_CurrentLocation = New CoreStd.Location
         End If
         'MAJ Location
-        m_CurrentLocation.IdTypeEvenement = CoreStd.EvenementTypeEnum.wLocation
+        m_CurrentLocation.IdTypeEvenement = CoreStd.EvenementTypeEnum.Location
         m_CurrentLocation.EstCloturee = chkCloturee.Checked
         If txtIdLoc.Text <> "" Then
             m_CurrentLocation.IdEvenement = CInt(txtIdLoc.Text)

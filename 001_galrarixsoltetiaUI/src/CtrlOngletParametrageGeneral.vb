@@ -703,17 +703,17 @@ Public Class CtrlOngletParametrageGeneral
             If m_AppContext.LibelleTarif1 <> "" Then
                 CtrlParamFacturation1.txtLibelleTarif1.Text = m_AppContext.LibelleTarif1
             Else
-                CtrlParamFacturation1.txtLibelleTarif1.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J1)
+                CtrlParamFacturation1.txtLibelleTarif1.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifA)
             End If
             If m_AppContext.LibelleTarif2 <> "" Then
                 CtrlParamFacturation1.txtLibelleTarif2.Text = m_AppContext.LibelleTarif2
             Else
-                CtrlParamFacturation1.txtLibelleTarif2.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J2)
+                CtrlParamFacturation1.txtLibelleTarif2.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifB)
             End If
             If m_AppContext.LibelleTarif3 <> "" Then
                 CtrlParamFacturation1.txtLibelleTarif3.Text = m_AppContext.LibelleTarif3
             Else
-                CtrlParamFacturation1.txtLibelleTarif3.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J3)
+                CtrlParamFacturation1.txtLibelleTarif3.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifC)
             End If
         Else
             ' Without pro rights, the currency is forced to id 1 and the tariff labels to their
@@ -728,9 +728,9 @@ Public Class CtrlOngletParametrageGeneral
             CtrlParamFacturation1.txtLibelleTarif2.Enabled = False
             CtrlParamFacturation1.txtLibelleTarif3.Enabled = False
 
-            CtrlParamFacturation1.txtLibelleTarif1.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J1)
-            CtrlParamFacturation1.txtLibelleTarif2.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J2)
-            CtrlParamFacturation1.txtLibelleTarif3.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.J3)
+            CtrlParamFacturation1.txtLibelleTarif1.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifA)
+            CtrlParamFacturation1.txtLibelleTarif2.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifB)
+            CtrlParamFacturation1.txtLibelleTarif3.Text = TypeTarifEnumTools.GetLibelle(TypeTarifEnum.TarifC)
         End If
 
         CtrlParamFacturation1.txtCheminLogo.Text = m_AppContext.CheminLogo

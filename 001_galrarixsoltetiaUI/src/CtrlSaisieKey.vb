@@ -410,7 +410,7 @@ Public Class CtrlSaisieKey
         PaiementInfo.adressefacturation = Adresse
         ' AppContext must be set before this runs, because the payment currency is read from it.
         PaiementInfo.IdDevisePaiement = Me.AppContext.Devise
-        PaiementInfo.MethodePaiement = galrarix.soltetia.CoreStd.Enums.PaiementType.CARTE_CREDIT
+        PaiementInfo.MethodePaiement = galrarix.soltetia.CoreStd.PaiementMethodeEnum.CB
 
         Return PaiementInfo
 

@@ -49,7 +49,7 @@ Public Class FrmContainerPrincipal
     ''' <summary>
     ''' Default mode until AppContext or Load replaces it with ModeAffichagePlanningParDefaut.
     ''' </summary>
-    Public m_ModeAffichagePlanning As Short = EnumModeAffichagePlanning.ClassiqueMultiAgence
+    Public m_ModeAffichagePlanning As Short = ModeAffichagePlanningEnum.MensuelMulti
     Public Property ModeAffichagePlanning() As Short 'Mode d'affichagePlanning au premier chargement : Semaine, multiagence,mensuelmultI,bari
         Set(ByVal value As Short)
             m_ModeAffichagePlanning = value
@@ -110,16 +110,16 @@ Public Class FrmContainerPrincipal
                 splitcontainer1.SplitterDistance = Me.Height - 350
                 btnmaximisepanel.Visible = True
                 btnminimizepanel.Visible = True
-                m_PositionSpliter1 = EnumPosition.PluHaut
+                m_PositionSpliter1 = EnumPosition.Haut
                 ' Both buttons share Location (4,2). While both are visible, the minimise button
                 ' sits 15 px lower so they don't overlap. When only one is visible, both tops
                 ' match.
                 btnminimizepanel.Top = btnmaximisepanel.Top + 15
-            Case EnumPosition.PluHaut
+            Case EnumPosition.Haut
                 splitcontainer1.SplitterDistance = Me.Height - 30
                 btnmaximisepanel.Visible = True
                 btnminimizepanel.Visible = False
-                m_PositionSpliter1 = EnumPosition.PluBas
+                m_PositionSpliter1 = EnumPosition.Bas
                 btnminimizepanel.Top = btnmaximisepanel.Top
         End Select
     End Sub
@@ -131,13 +131,13 @@ Public Class FrmContainerPrincipal
         ' Each click moves the bottom panel one step larger: PluBas, then PluHaut, then Milieu,
         ' where the chart keeps only 50 px. Nothing happens in Milieu.
         Select Case m_PositionSpliter1
-            Case EnumPosition.PluBas
+            Case EnumPosition.Bas
                 splitcontainer1.SplitterDistance = Me.Height - 350
                 btnmaximisepanel.Visible = True
                 btnminimizepanel.Visible = True
-                m_PositionSpliter1 = EnumPosition.PluHaut
+                m_PositionSpliter1 = EnumPosition.Haut
                 btnminimizepanel.Top = btnmaximisepanel.Top + 15
-            Case EnumPosition.PluHaut
+            Case EnumPosition.Haut
                 splitcontainer1.SplitterDistance = 50
                 btnmaximisepanel.Visible = False
                 btnminimizepanel.Visible = True
@@ -151,9 +151,9 @@ Public Class FrmContainerPrincipal
     ''' </summary>
     Private Sub ReSizeForm_MeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged
         Select Case m_PositionSpliter1
-            Case EnumPosition.PluBas
+            Case EnumPosition.Bas
                 btnminimizepanel.Top = btnmaximisepanel.Top
-            Case EnumPosition.PluHaut
+            Case EnumPosition.Haut
                 btnminimizepanel.Top = btnmaximisepanel.Top + 15
             Case EnumPosition.Milieu
                 btnminimizepanel.Top = btnmaximisepanel.Top
@@ -176,12 +176,12 @@ Public Class FrmContainerPrincipal
             btnmaximisepanel.Visible = True
             btnminimizepanel.Visible = True
             btnminimizepanel.Top = btnmaximisepanel.Top + 15
-            m_PositionSpliter1 = EnumPosition.PluHaut
+            m_PositionSpliter1 = EnumPosition.Haut
             ctrlonglets1.Refresh()
         ElseIf splitcontainer1.SplitterDistance >= Me.Height - 80 Then
             btnmaximisepanel.Visible = True
             btnminimizepanel.Visible = False
-            m_PositionSpliter1 = EnumPosition.PluBas
+            m_PositionSpliter1 = EnumPosition.Bas
             btnminimizepanel.Top = btnmaximisepanel.Top
             ctrlonglets1.Refresh()
         End If
@@ -197,7 +197,7 @@ Public Class FrmContainerPrincipal
         Me.WindowState = FormWindowState.Maximized
         btnmaximisepanel.Visible = True
         btnminimizepanel.Visible = True
-        m_PositionSpliter1 = EnumPosition.PluHaut
+        m_PositionSpliter1 = EnumPosition.Haut
         ' The calendar gets its mode before its date is set, so the date is applied in that mode.
         Me.ctrlcalandarwpf1.ModeAffichagePlanning = Me.ModeAffichagePlanning
         Me.ctrlcalandarwpf1.SetDateMSCalendrier(Date.Now)
@@ -275,15 +275,15 @@ Public Class FrmContainerPrincipal
     ''' </summary>
     Private Sub CtrlOnglets1_ParamAffichagePlanningChanged(sender As Object, e As galrarix.soltetia.CoreStd.EventAffichageParamEventArgs) Handles ctrlonglets1.ParamAffichagePlanningChanged
         Select Case e.ModeAffichagePlanning
-            Case EnumModeAffichagePlanning.SemaineMultiAgence
-            Case EnumModeAffichagePlanning.ClassiqueMultiAgence, EnumModeAffichagePlanning.ClassiqueAgence
+            Case ModeAffichagePlanningEnum.Journalier
+            Case ModeAffichagePlanningEnum.MensuelMulti, ModeAffichagePlanningEnum.Mensuel
                 ''Recharger le premier ctrl planning
-                m_ModeAffichagePlanning = EnumModeAffichagePlanning.ClassiqueMultiAgence
+                m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti
                 CtrlImgPlanning.Dispose()
                 ' CtrlImgPlanning is a WithEvents field, so assigning the new instance moves every
                 ' "Handles CtrlImgPlanning" handler off the disposed control and onto this one.
                 CtrlImgPlanning = New CtrlImgPlanningMensuelMulti
-                ctrlcalandarwpf1.ModeAffichagePlanning = EnumModeAffichagePlanning.ClassiqueMultiAgence
+                ctrlcalandarwpf1.ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti
                 Me.splitcontainer1.Panel1.Controls.Add(CtrlImgPlanning)
                 ' AppContext must be set before performLoad, and the filters before
                 ' CalendarSelectionStart. Keep that order so the chart loads with the new settings
@@ -300,11 +300,11 @@ Public Class FrmContainerPrincipal
                 CtrlImgPlanning.RestrictionAffichageItemRef = e.Reference
                 CtrlImgPlanning.RestrictionAffichageItemImmat = e.Immatriculation
 
-                CtrlImgPlanning.ModeAffichagePlanning = EnumModeAffichagePlanning.ClassiqueMultiAgence
+                CtrlImgPlanning.ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti
                 CtrlImgPlanning.CalendarSelectionStart = ctrlcalandarwpf1.DateSelected
                 CtrlImgPlanning.Dock = DockStyle.Fill
                 CtrlImgPlanning.Focus()
-            Case EnumModeAffichagePlanning.DecouperJourneeMultiAgence
+            Case ModeAffichagePlanningEnum.JournalierAvecChantier
         End Select
     End Sub
 

@@ -15,20 +15,20 @@ Partial Public Class MDIPrincipal
 
     'Services devant etre partager entre les differents form
     Private m_svcVersionLogiciel As IVersionLogicielService
-    Private m_svcInstaller As IInstallerService
-    Private m_svcPaiementBase As IPaiementBaseService
-    Private m_svcLocalisation As ILocalisationService
-    Private m_svcChantier As IChantierService
-    Private m_svcAdresse As IAdresseService
-    Private m_svcImageStored As IImageStoredService
-    Private m_svcAnnonce As IPetiteAnnonceService
-    Private m_svcFichierJoint As IFichierJointService
-    Private m_svcItem As IItemBaseService
-    Private m_svcMatTP As IMaterielTpService
+    Private m_svcInstaller As IServiceInstaller
+    Private m_svcPaiementBase As IServicePaiementBase
+    Private m_svcLocalisation As IServiceLocalisation
+    Private m_svcChantier As IServiceChantier
+    Private m_svcAdresse As IServiceLocalisation
+    Private m_svcImageStored As IServiceImageStored
+    Private m_svcAnnonce As IServicePetiteAnnonce
+    Private m_svcFichierJoint As IServiceFichierJoint
+    Private m_svcItem As IServiceItem
+    Private m_svcMatTP As IServiceMaterielTP
     Private m_svcObjetAttribut As IObjetAttributService
-    Private m_svcGenericItem As IGenericItemService
-    Private m_svcUtilisateur As IUtilisateurService
-    Private m_svcBienImmo As IBienImmoService
+    Private m_svcGenericItem As IServiceGenericItem
+    Private m_svcUtilisateur As IServiceUtilisateur
+    Private m_svcBienImmo As IServiceBienImmobilier
 
     Private m_TmpLocalPathWhereMAJLogicielIsDownloaded As String = ""
     Private m_NetHelper As New NetHelper()
@@ -42,7 +42,7 @@ Partial Public Class MDIPrincipal
     Private m_IsPortOpen587 As Boolean = False
     Private m_userDroitHelper As New UtilisateurDroitHelper()
     Private m_LibelleCurrentServeurBdd As String = ""
-    Private m_ModeAffichageCalendrier As Integer = 3
+    Private m_ModeAffichageCalendrier As Int16 = 3
     Private m_conditionGeneraleAccepteeEnAttente As Boolean = False
     Private m_ShowTableauBordInDemarrage As Boolean = False
     Private m_NbMoisAbonnementAcheter As Integer = 1
@@ -186,7 +186,7 @@ Partial Public Class MDIPrincipal
             'Set network mode in xml file => if file migrate from an old version => defaut value is in file InstallerNetworkEnum.PasEncoreDefini
             Dim _modeFonctionnementNetwork As Int16 = m_svcInstaller.GetFonctionnementNetwork() 'File in : Common Application :  DATA : => connectionStringUpdated.xml
 
-            If _modeFonctionnementNetwork = FonctionnementNetworkEnum.PasEncoreDefini Then
+            If _modeFonctionnementNetwork = InstallerNetworkEnum.PasEncoreDefini Then
                 'Define or ask user what kind of network he use
                 DefiniModeFonctionnementNetwork()
 
@@ -206,7 +206,7 @@ Partial Public Class MDIPrincipal
 
                 End If
 
-            ElseIf _modeFonctionnementNetwork = FonctionnementNetworkEnum.ServeurDeTest Then
+            ElseIf _modeFonctionnementNetwork = InstallerNetworkEnum.serveurDeTest Then
                 DefiniModeFonctionnementNetwork()
                 If m_EstSurServeurDeTest Then
                     m_LibelleCurrentServeurBdd = "Bdd : serveur de test"
@@ -223,7 +223,7 @@ Partial Public Class MDIPrincipal
 
                 End If
 
-            ElseIf _modeFonctionnementNetwork = FonctionnementNetworkEnum.ServeurAvecAcces Then
+            ElseIf _modeFonctionnementNetwork = InstallerNetworkEnum.networkVPS Then
                 m_LibelleCurrentServeurBdd = "Bdd : serveur cloud"
                 'Control connexion internet
                 If Not My.Computer.Network.IsAvailable OrElse Not CheckForInternetConnection() Then
@@ -259,7 +259,7 @@ Partial Public Class MDIPrincipal
 
                 End If
 
-            ElseIf _modeFonctionnementNetwork = FonctionnementNetworkEnum.IsLocalNetwork Then
+            ElseIf _modeFonctionnementNetwork = InstallerNetworkEnum.bdd_local Then
                 m_LibelleCurrentServeurBdd = "Bdd : serveur local"
                 'Control connexion internet
                 If My.Computer.Network.IsAvailable AndAlso CheckForInternetConnection() Then
@@ -290,14 +290,14 @@ Partial Public Class MDIPrincipal
 
                 End If
 
-            ElseIf _modeFonctionnementNetwork = FonctionnementNetworkEnum.WasLocalNetwork Then
+            ElseIf _modeFonctionnementNetwork = InstallerNetworkEnum.OrdiSeul Then
                 'the user was on local accessible network, but he not have access anymore.
                 If Not GereAbandonAncienServeurInterne() Then
                     Return False
                 Else
 
                     'Update network mode in xml file
-                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                     _modeFonctionnementNetwork = m_svcInstaller.GetFonctionnementNetwork()
 
                     'Define or ask user what kind of network he use
@@ -327,7 +327,7 @@ Partial Public Class MDIPrincipal
             _modeFonctionnementNetwork = m_svcInstaller.GetFonctionnementNetwork()
 
             'control if think is not done
-            If _modeFonctionnementNetwork = FonctionnementNetworkEnum.PasEncoreDefini Then
+            If _modeFonctionnementNetwork = InstallerNetworkEnum.PasEncoreDefini Then
 
                 'in this case quit
                 strRapport.Append("Erreur lors de confiruration du mode réseau :: InstallerNetworkEnum.PasEncoreDefini toujours present")
@@ -372,7 +372,7 @@ Partial Public Class MDIPrincipal
                 If ctrlInstallerModeNetworkVPS.RadioNetwork.Checked Then
                     CompleteShadowRapport(motifEnvoiMailEnum.ChoixModeConnexionBddPendantInstallation, 0, "")
                     m_EstSurServeurDeTest = False
-                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.IsLocalNetwork)
+                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.bdd_local)
                     'set xml to connectionStringLight updated string and connectionStringComplete updated strig erased, and then => init string connexion to network local
                     Me.ResetXmlConnectionStringForModeReseauClassic()
 
@@ -419,14 +419,14 @@ Partial Public Class MDIPrincipal
                             End If
 
                             'changmement de nomenclature
-                            m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.ServeurDeTest)
+                            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.serveurDeTest)
 
                         ElseIf ctrlInstallerModeNetworkVPS.CurrentVpsUserConfig IsNot Nothing AndAlso ctrlInstallerModeNetworkVPS.CurrentVpsUserConfig.IdVpsConfig = 2 Then
                             'Show message vous etes inscrit en locale, rendez vous pour des equipements plus important sur le site web.
 
                             If m_CurrentUserRegisterTmp Is Nothing Then
                                 MessageBox.Show("Vous devez être inscrit pour utiliser un hébergement cloud")
-                                m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                                m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                             Else
                                 m_EstSurServeurDeTest = False
 
@@ -435,12 +435,12 @@ Partial Public Class MDIPrincipal
 
                                     If CreateBddVPSNewUser() Then
                                         m_svcInstaller.UpdateInfoVpsInXmlFile(m_VPSConfigNewUser)
-                                        m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.ServeurAvecAcces)
+                                        m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.networkVPS)
                                     Else
-                                        m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                                        m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                                     End If
                                 Catch ex As Exception
-                                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                                 End Try
 
 
@@ -453,7 +453,7 @@ Partial Public Class MDIPrincipal
                             m_VPSConfigNewUser = ctrlInstallerModeNetworkVPS.CurrentVpsUserConfig
                             m_svcInstaller.UpdateInfoVpsInXmlFile(m_VPSConfigNewUser)
                             'changmement de nomenclature
-                            m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.ServeurAvecAcces)
+                            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.networkVPS)
 
                         Else
 
@@ -462,7 +462,7 @@ Partial Public Class MDIPrincipal
                             ShowMsgProblemeAbonnementCompte()
                             'demande user, reinit du réseau et quitte ?????? 
 
-                            m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                             Me.InformeReinitialisationFichierXml()
 
                             Me.Close()
@@ -474,27 +474,65 @@ Partial Public Class MDIPrincipal
 
                 Else
                     'must not be append but just in case
-                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                     Me.Close()
                 End If
 
             Else
-                m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                 Me.Close()
             End If
 
         Catch ex As Exception
-            m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Creates in the master database the account of the registered user on the free basic
+    ''' server: a database and a database login of its own on that server.
+    ''' </summary>
+    Private Function CreateCompteServeurDeBaseGratuit() As VPSUserConfig
+        Dim _compte As New VPSUserConfig
+        For Each _serveur As VPSHost In m_svcInstaller.GetServeurVPSList()
+            If _serveur.EstServeurBaseGratuit Then
+                _compte.IdServeurVPS = _serveur.IdServeurVPS
+                _compte.ServeurVPSUtiliser = _serveur
+                _compte.Port_bdd = _serveur.ServeurBddPort
+                Exit For
+            End If
+        Next
+        If _compte.ServeurVPSUtiliser Is Nothing OrElse _compte.IdServeurVPS <= 0 Then
+            Throw New Exception("Aucun serveur de base gratuit disponible")
+        End If
+        _compte.Libelle = "Serveur de base gratuit"
+        _compte.IdUserLogiciel = m_CurrentUserRegisterTmp.IdUserRegister
+        _compte.Email = m_CurrentUserRegisterTmp.Email1
+        _compte.Name_bdd = "lp_" & m_CurrentUserRegisterTmp.IdUserRegister.ToString()
+        _compte.Login_bdd = "lp_u" & m_CurrentUserRegisterTmp.IdUserRegister.ToString()
+        _compte.Password_bdd = Guid.NewGuid().ToString("N").Substring(0, 16)
+        _compte.DateCreation = Date.Now
+        _compte.IdVpsConfig = m_svcInstaller.InsertVPSUserConfig(_compte)
+        Return _compte
+    End Function
+
+    ''' <summary>
+    ''' Creates the database and the database login of the new account on its server.
+    ''' </summary>
+    Private Function CreateBddVPSNewUser() As Boolean
+        If m_VPSConfigNewUser Is Nothing OrElse m_VPSConfigNewUser.IdVpsConfig <= 0 Then
+            Return False
+        End If
+        Return m_svcInstaller.CreateBddNewUserVPS(m_VPSConfigNewUser)
+    End Function
 
     Public Sub DefiniModeFonctionnementNetworkDepuisMDI()
         Try
             'si user droit 7 ???????
 
-            If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.ModifierAcces, m_AppContext) Then
-                Dim properties As New ContainableProperties
+            If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanParam, m_AppContext) Then
+                Dim properties As New UiLibForm.ContainableProperties
 
                 properties.Title = "Gestion mode connection Bdd "
                 properties.BackColor = Color.Transparent
@@ -518,7 +556,7 @@ Partial Public Class MDIPrincipal
                 If result = DialogResult.OK Then
                     If ctrlInstallerModeNetworkVPS.RadioNetwork.Checked Then
 
-                        m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.IsLocalNetwork)
+                        m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.bdd_local)
                         Me.ResetXmlConnectionStringForModeReseauClassic()
                         Me.ShowMsgParamEffectifAuProchainDemarrge()
 
@@ -543,7 +581,7 @@ Partial Public Class MDIPrincipal
                                     m_svcInstaller.ResetInfosUserVpsInXmlFile()
 
                                     '--- COnfigure un mode existant : ceci ne passe pas par UpdateVpsSoftware ==> il faut que les infos soeint présetnes à ce point dans le fcihier xml
-                                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.ServeurDeTest)
+                                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.serveurDeTest)
                                     Me.ShowMsgParamServeurTestAuProchainDemarrge()
 
                                 End If
@@ -552,7 +590,7 @@ Partial Public Class MDIPrincipal
 
                                 m_VPSConfigNewUser = ctrlInstallerModeNetworkVPS.CurrentVpsUserConfig
                                 m_svcInstaller.UpdateInfoVpsInXmlFile(m_VPSConfigNewUser)
-                                m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.ServeurAvecAcces)
+                                m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.networkVPS)
                                 Me.ShowMsgParamEffectifAuProchainDemarrge()
 
                             Else
@@ -567,7 +605,7 @@ Partial Public Class MDIPrincipal
 
 
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ModifierAcces))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
             End If
 
 
@@ -597,7 +635,7 @@ Partial Public Class MDIPrincipal
 
         Dim stringConnectionLight As String
         Dim stringConnectionComplete As String
-        If _ModeFonctionnementNetwork = FonctionnementNetworkEnum.WasLocalNetwork Then
+        If _ModeFonctionnementNetwork = InstallerNetworkEnum.OrdiSeul Then
             'le new user local et non abonné n'avait pas encore décider et viens de créer sa basse => donc Ok 
             stringConnectionLight = m_svcInstaller.GetconnectionStringLightLocal()
             stringConnectionComplete = m_svcInstaller.GetconnectionStringCompleteLocal()
@@ -622,7 +660,7 @@ Partial Public Class MDIPrincipal
                        & " Voulez-vous réinitialiser tous les anciens paramètres pour retenter une installation propre ?", "Erreur connexion base de données", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
 
                     'reset xml file values
-                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                     connectionIsCorrect = False
                     MessageBox.Show("Le fichier de configuration a été réinitialisé avec succès. Merci de relancer le logiciel pour retenter une nouvelle installation")
                     Me.Close()
@@ -654,7 +692,7 @@ Partial Public Class MDIPrincipal
                    & Environment.NewLine _
                    & " Voulez-vous réinitialiser les anciens paramètres et retenter une nouvelle installation ?", "Erreur mise à jour base de données", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
                     'reset xml file values
-                    m_svcInstaller.UpdateFonctionnementNetwork(FonctionnementNetworkEnum.PasEncoreDefini)
+                    m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
                     connectionIsCorrect = False
                     MessageBox.Show("Le fichier de configuration a été réinitialisé avec succès. Merci de relancer le logiciel pour retenter une nouvelle installation")
                     Me.Close()

@@ -82,7 +82,7 @@ Partial Public Class MDIPrincipal
         If MessageBox.Show(msg, "Erreur critique", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Stop) = System.Windows.Forms.DialogResult.Yes Then
             ' Resets the network mode to standalone; the program closes and must be restarted to
             ' pick this up.
-            m_svcInstaller.UpdateFonctionnementNetwork(Install.FonctionnementNetwork.Standalone) 'on réinitialise le fichier de config
+            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.OrdiSeul) 'on réinitialise le fichier de config
 
             MessageBox.Show("Le fichier de configuration a été réinitialisé avec succès. Merci de relancer le logiciel pour retenter une nouvelle installation")
             Me.Close()

@@ -623,7 +623,7 @@ Partial Public Class MDIPrincipal
 #Region "Locations"
     Private Sub GestionDesLocationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GestionDesLocationsToolStripMenuItem.Click
         Try
-            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionLocations, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
                 Dim mdiChildFrm As Form
@@ -652,7 +652,7 @@ Partial Public Class MDIPrincipal
                     Next
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionLocations))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -661,7 +661,7 @@ Partial Public Class MDIPrincipal
 
     Private Sub VéhiculeLivraisonToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VéhiculeLivraisonToolStripMenuItem.Click
         Try
-            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionLocations, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
                 Dim ctrlVehiculeLivraison As New CtrlVehiculeLivraisons
                 ctrlVehiculeLivraison.Dock = DockStyle.Fill
                 ctrlVehiculeLivraison.ShowVehiculeLivraisons()
@@ -669,7 +669,7 @@ Partial Public Class MDIPrincipal
 
                 frmCtrlVehiculeLivraison.Show()
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionLocations))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -678,7 +678,7 @@ Partial Public Class MDIPrincipal
     End Sub
     Private Sub GestionLivraisonsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GestionLivraisonsToolStripMenuItem.Click
         Try
-            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionLocations, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
 
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
@@ -708,7 +708,7 @@ Partial Public Class MDIPrincipal
                     Next
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionLocations))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -720,7 +720,7 @@ Partial Public Class MDIPrincipal
 #Region "Alarmes"
     Private Sub AlarmesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlarmesToolStripMenuItem.Click
         Try
-            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionLocations, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
 
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
@@ -751,7 +751,7 @@ Partial Public Class MDIPrincipal
                     Next
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionLocations))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)

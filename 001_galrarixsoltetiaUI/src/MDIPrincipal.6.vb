@@ -53,6 +53,18 @@ Partial Public Class MDIPrincipal
         Me.LayoutMdi(MdiLayout.ArrangeIcons)
     End Sub
 
+    ''' <summary>
+    ''' The View menu items are CheckOnClick: their checked state shows or hides the tool bar and
+    ''' the status bar.
+    ''' </summary>
+    Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolBarToolStripMenuItem.Click
+        Me.ToolStripPrincipal.Visible = Me.ToolBarToolStripMenuItem.Checked
+    End Sub
+
+    Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBarToolStripMenuItem.Click
+        Me.StatusStrip.Visible = Me.StatusBarToolStripMenuItem.Checked
+    End Sub
+
     Private Sub CloseAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseAllToolStripMenuItem.Click
         ' Close all child forms of the parent.
         For Each ChildForm As Form In Me.MdiChildren
@@ -248,6 +260,39 @@ Partial Public Class MDIPrincipal
     End Sub
 
     ''' <summary>
+    ''' Clicks the left mouse button where the cursor stands, so that the control holding the
+    ''' focus lets it go.
+    ''' </summary>
+    Public Sub SimuleMouseClickForLibererFocus()
+        mouse_event(MOUSEEVENTF_LEFTDOWN, 0, 0, 0, 0)
+        mouse_event(MOUSEEVENTF_LEFTUP, 0, 0, 0, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the colour set of the planning; on OK it is saved and the open plannings redrawn.
+    ''' </summary>
+    Public Sub OpenFormParamJeuCouleur()
+        Try
+            If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanParam, Me.m_AppContext) Then
+                Dim ctrl As New CtrJeuCouleurs
+                ctrl.PerformLoad()
+                ctrl.CurrentJeuCouleur = Me.m_AppContext.JeuCouleur
+                ctrl.ShowJeuCouleur()
+                Dim frm As New FrmContainer(ctrl)
+                If frm.ShowDialog() = DialogResult.OK Then
+                    ServiceFactory.CreateServiceJeuCouleur().UpdateJeuCouleur(ctrl.CurrentJeuCouleur)
+                    Me.m_AppContext.JeuCouleur = ctrl.CurrentJeuCouleur
+                    DeclencheRafraichissementPlanningDepuisMDI()
+                End If
+            Else
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Asks every open planning window to reload.
     ''' </summary>
     Public Sub DeclencheRafraichissementPlanningDepuisMDI()
@@ -280,6 +325,10 @@ Partial Public Class MDIPrincipal
         Dim frm As FrmContainerWpf = New FrmContainerWpf(ctrlEditManagerWpf0, False) With {.StartPosition = FormStartPosition.CenterParent, .Width = 650, .Height = 400}
         frm.ShowDialog()
 
+    End Sub
+
+    Private Sub PrintingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintingToolStripMenuItem.Click
+        GereImpressionFromMDI()
     End Sub
 
     Private Sub PrintPreviewToolStripButton_Click(sender As Object, e As EventArgs)

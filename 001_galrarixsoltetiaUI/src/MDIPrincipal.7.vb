@@ -21,10 +21,10 @@ Partial Public Class MDIPrincipal
         Try
             ' The rights check comes first; without GestionFacture no dialog or service is
             ' created.
-            If m_userDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.GestionFacture, m_AppContext) Then
+            If m_userDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanFact, m_AppContext) Then
 
 
-                Dim svcFact As IServiceFacture = ServiceFactory.CreateServiceFacture2018()
+                Dim svcFact As IServiceFacture2018 = ServiceFactory.CreateServiceFacture2018()
                 Dim helperFact As New ServiceStd.Facture2018Helper
                 helperFact.AppContext = m_AppContext
 
@@ -81,7 +81,7 @@ Partial Public Class MDIPrincipal
                 ' them while loading.
                 Dim ctrl As New CtrlFactureWpf
                 ctrl.Properties.AffichageBoutonFermer = True
-                ctrl.TypeFacture = CoreStd.TypeDocumentClientEnum.facture
+                ctrl.TypeFacture = CoreStd.FactureTypeEnum.Facture
                 ctrl.TitreFormulaire = "Facture..."
                 ctrl.EnteteFactureFromContratLoc = enteteFactureFromContratLoc
                 ctrl.LstLigneFactureFromContratLoc = lstLigneFactureFromContratLoc
@@ -93,7 +93,7 @@ Partial Public Class MDIPrincipal
                 frm.MinimumSize = New System.Drawing.Size(1280, 850)
                 frm.Show()
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -112,7 +112,7 @@ Partial Public Class MDIPrincipal
     Private Sub ToolStripButtonBddConnect_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonBddConnect.Click
         DefiniModeFonctionnementNetworkDepuisMDI()
     End Sub
-    Private Sub ToolStripButtonMaps_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButtonMaps_Click(sender As System.Object, e As System.EventArgs) Handles MapsToolStripMenuItem.Click
         Try
             Dim googleRequest As String = String.Empty
             ' Nothing happens when no client record is loaded or its idClient is not positive.
@@ -167,7 +167,7 @@ Partial Public Class MDIPrincipal
             MessageBox.Show(ex.Message.ToString)
         End Try
     End Sub
-    Private Sub HelpToolStripButton_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub HelpToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
         Try
             Process.Start("http://www.editeur-logiciel.example/forum/")
         Catch ex As Exception
@@ -181,7 +181,7 @@ Partial Public Class MDIPrincipal
     Public Sub GereParametrageDepuisMDI()
         Try
             ' Without ParametrageLogiciel rights no settings are loaded.
-            If m_userDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.ParametrageLogiciel, Me.m_AppContext) Then
+            If m_userDroitHelper.IsAutoriser(CoreStd.UtilisateurDroitEnum.CanParam, Me.m_AppContext) Then
 
 
                 ' Both progress bars run from 0 to 10; loading advances 4, 8, 10 and saving 4, 6,
@@ -280,7 +280,7 @@ Partial Public Class MDIPrincipal
                     End If
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ParametrageLogiciel))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -352,17 +352,17 @@ Partial Public Class MDIPrincipal
 
 
             Dim _strCategSuivi As String = String.Empty
-            ' Maps the stored category number: 1 Bug, 2 Improve, 3 DemandeNouvellefonctionnalitee,
-            ' 4 Contact; any other value leaves the category empty in the subject.
+            ' Maps the stored category number: 1 Amelioration, 2 Annomalie, 3 Information,
+            ' 4 Hotline; any other value leaves the category empty in the subject.
             Select Case _msg.Categorie
                 Case 1
-                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Bug)
+                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Amelioration)
                 Case 2
-                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Improve)
+                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Annomalie)
                 Case 4
-                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Contact)
+                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Hotline)
                 Case 3
-                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.DemandeNouvellefonctionnalitee)
+                    _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Information)
                 Case Else
                     _strCategSuivi = String.Empty
             End Select
@@ -478,6 +478,51 @@ Partial Public Class MDIPrincipal
         StatutBarreProgressBar.Value = 0
         StatutBarreProgressBar.Visible = False
     End Sub
+    ''' <summary>
+    ''' Adds one step of the start-up (its motif, a count such as the trial launches left, and an
+    ''' optional text) to the report sent by EnvoiShadowMail.
+    ''' </summary>
+    Private Sub CompleteShadowRapport(ByVal _motif As motifEnvoiMailEnum, ByVal _nombre As Integer, ByVal _complement As String)
+        m_ShawdowRapport &= "<br/>" & Date.Now.ToString() & " : " & _motif.ToString() & " (" & _nombre & ") " & _complement
+    End Sub
+
+    ''' <summary>
+    ''' Sends the start-up report to the support address in the background, through the same SMTP
+    ''' servers as EnvoiBugTracking. A report that cannot be sent is dropped without a message.
+    ''' </summary>
+    Public Sub EnvoiShadowMail(ByVal _rapport As String)
+        If Not BackgroundWorkerShadowEmail.IsBusy Then
+            BackgroundWorkerShadowEmail.RunWorkerAsync(_rapport)
+        End If
+    End Sub
+
+    Private Sub BackgroundWorkerShadowEmail_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerShadowEmail.DoWork
+        Dim helper As New ServeurSmtp
+        Try
+            Dim mailMsg As New MailMessage()
+            mailMsg.To.Add(New MailAddress("contact@editeur-logiciel.example"))
+            mailMsg.Subject = "[Rapport LocaPlanning]" & If(Me.m_CurrentUserRegisterTmp IsNot Nothing, " - user : " & Me.m_CurrentUserRegisterTmp.IdUserRegister, "")
+            mailMsg.IsBodyHtml = True
+            mailMsg.Body = CStr(e.Argument)
+
+            If TestOuverturePort(helper.SmtpHost, CInt(helper.SmtpPort)) Then
+                mailMsg.From = New MailAddress(helper.SmtpLogin)
+                Dim mysmtpClient As New SmtpClient(helper.SmtpHost, CInt(helper.SmtpPort))
+                mysmtpClient.EnableSsl = True
+                mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin, helper.SmtpPassword)
+                mysmtpClient.Send(mailMsg)
+            ElseIf TestOuverturePort(helper.SmtpHost_2, CInt(helper.SmtpPort_2)) Then
+                mailMsg.From = New MailAddress(helper.SmtpLogin_2)
+                Dim mysmtpClient As New SmtpClient(helper.SmtpHost_2, CInt(helper.SmtpPort_2))
+                mysmtpClient.EnableSsl = True
+                mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin_2, helper.SmtpPassword_2)
+                mysmtpClient.Send(mailMsg)
+            End If
+        Catch ex As Exception
+            strRapportErreurEnvoiBugTracking = ex.Message
+        End Try
+    End Sub
+
     Public Sub GereInfoLicenceDepuisMDI()
         Try
 

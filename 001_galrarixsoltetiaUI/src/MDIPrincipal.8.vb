@@ -54,6 +54,44 @@ Partial Public Class MDIPrincipal
       End Property
    End Class
 
+   ''' <summary>
+   ''' Lists the plugins found in the local Plugins folder (each with its Config.xml) under the
+   ''' Plugins menu, which is shown only when at least one is found.
+   ''' </summary>
+   Private Sub GerePluginsMenu()
+      Try
+         Dim lstPlugins As List(Of PluginConfig) = New PluginHelper().GetListPlugin()
+         If lstPlugins IsNot Nothing AndAlso lstPlugins.Count > 0 Then
+            For Each _plugin As PluginConfig In lstPlugins
+               Me.DynamicPluginMenu = New ToolStripMenuItem(If(String.IsNullOrEmpty(_plugin.MenuTexte), _plugin.Name, _plugin.MenuTexte))
+               Me.DynamicPluginMenu.Tag = _plugin
+               AddHandler Me.DynamicPluginMenu.Click, AddressOf Me.DynamicPluginMenu_Click
+               Me.PluginsToolStripMenuItem.DropDownItems.Add(Me.DynamicPluginMenu)
+            Next
+            Me.PluginsToolStripMenuItem.Visible = True
+         End If
+      Catch ex As Exception
+         MessageBox.Show(ex.Message.ToString)
+      End Try
+   End Sub
+
+   ''' <summary>
+   ''' Opens the plugin whose menu item was clicked in a plugin container.
+   ''' </summary>
+   Private Sub DynamicPluginMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
+      Dim _plugin As PluginConfig = TryCast(CType(sender, ToolStripMenuItem).Tag, PluginConfig)
+      If _plugin Is Nothing Then Return
+      Dim ctrlPlugin As New CtrlContainerPlugin
+      Dim lblPlugin As New Label
+      lblPlugin.Dock = DockStyle.Fill
+      lblPlugin.Text = _plugin.Name & " " & _plugin.Version & Environment.NewLine & Environment.NewLine & _plugin.Description
+      ctrlPlugin.PanelContainer.Controls.Add(lblPlugin)
+      ctrlPlugin.Dock = DockStyle.Fill
+      Dim frm As New FrmContainer(ctrlPlugin)
+      frm.Text = CType(sender, ToolStripMenuItem).Text
+      frm.Show()
+   End Sub
+
 #End Region
 
 
@@ -95,7 +133,7 @@ Partial Public Class MDIPrincipal
             End If
 
             'MAJ it vers it2018
-            Dim strReq As String = "UPDATE `item` SET `ID_GROUP` = " & CType(CategorieItemGroup.IT2018_RMS, Short) & " WHERE `ID_GROUP` = " & CType(CategorieItemGroup.IT_MAT, Short) & "; "
+            Dim strReq As String = "UPDATE `item` SET `ID_GROUP` = " & CType(ItemGroupTypeEnum.Item2018, Short) & " WHERE `ID_GROUP` = " & CType(ItemGroupTypeEnum.MaterielTP, Short) & "; "
             m_svcInstaller.ExectureRequeteSimple(strReq)
             Me.CtrlProgressBarBgw1.ActualiseProgress(70, 100)
 
@@ -109,6 +147,19 @@ Partial Public Class MDIPrincipal
 
 
 #Region "Maj patch Api"
+
+   ''' <summary>
+   ''' Corrective patches run at each start, once the application context is loaded: the API user
+   ''' of the registered user (kept on the master server, so only when a master host answers), the
+   ''' missing item_2018 and tarif_base_item rows, and the VAT accounting codes.
+   ''' </summary>
+   Private Sub AppliquePatchCorrectif()
+      If Me.m_AuMoinsUnMasterHostAccessible Then
+         Me.PatchUserAPI()
+      End If
+      Me.Patch_Repare_TarifAndDetailManquant_ForIt2018()
+      Me.PatchTvaCodeComptable()
+   End Sub
 
 
    ''' <summary>
@@ -241,7 +292,7 @@ Partial Public Class MDIPrincipal
       Me.CtrlProgressBarBgw_MajLogiciel.CurrentVal = 0
 
       AddHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwDoWork, AddressOf Me.BgwDoWorkDownloadLogiciel
-      AddHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwWorkerCompleted, AddressOf Me.BgwWorkerCompletedConvertToItem2018
+      AddHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwWorkerCompleted, AddressOf Me.BgwWorkerCompletedDownloadLogiciel
 
       Dim f As Windows.Forms.Form = New FrmContainer(Me.CtrlProgressBarBgw_MajLogiciel)
       f.StartPosition = FormStartPosition.CenterScreen
@@ -250,7 +301,7 @@ Partial Public Class MDIPrincipal
       f.ShowDialog()
 
       RemoveHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwDoWork, AddressOf Me.BgwDoWorkDownloadLogiciel
-      RemoveHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwWorkerCompleted, AddressOf Me.BgwWorkerCompletedConvertToItem2018
+      RemoveHandler Me.CtrlProgressBarBgw_MajLogiciel.BgwWorkerCompleted, AddressOf Me.BgwWorkerCompletedDownloadLogiciel
    End Sub
 
    Private Sub BgwDoWorkDownloadLogiciel(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
@@ -319,7 +370,7 @@ Partial Public Class MDIPrincipal
                                                       "Réinitialisation paramètres", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
       If dlgresult = Windows.Forms.DialogResult.Yes Then
          ResetXmlConnectionStringForModeReseauClassic()
-         Me.m_svcInstaller.UpdateFonctionnementNetwork(TypeFonctionnementNetWork.ModeReseauClassic)
+         Me.m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.bdd_local)
 
          MessageBox.Show("Vos paramètres de connexion ont été réinitialisés avec succès! " & Environment.NewLine & " Merci de redémarrer le logiciel.")
          Me.Close()

@@ -250,7 +250,7 @@ Partial Public Class MDIPrincipal
             '----------------------------------------------
             'Reinit du fichier de config
             '----------------------------------------------
-            m_svcInstaller.UpdateFonctionnementNetwork(InstallerFonctionnementNetworkEnum.WordGroupeNonDefini)
+            m_svcInstaller.UpdateFonctionnementNetwork(InstallerNetworkEnum.PasEncoreDefini)
             MessageBox.Show("Le fichier de configuration a été réinitialisé avec succès. Merci de relancer le logiciel pour retenter une nouvelle installation")
             Return True
         Else
@@ -614,7 +614,7 @@ Partial Public Class MDIPrincipal
         If m_AppContext IsNot Nothing AndAlso m_AppContext.ModeAffichagePlanningParDefaut > 0 Then
             m_ModeAffichageCalendrier = m_AppContext.ModeAffichagePlanningParDefaut
         Else
-            m_ModeAffichageCalendrier = ModeAffichagePlanningEnum.DateParType
+            m_ModeAffichageCalendrier = ModeAffichagePlanningEnum.MensuelMulti
         End If
     End Sub
 

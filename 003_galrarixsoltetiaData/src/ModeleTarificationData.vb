@@ -296,7 +296,7 @@ Public Class ModeleTarificationData
         ' The VALUES list is positional, so the order of placeholders must match the column order
         ' of `tarification`. The order of the AddWithValue calls below does not matter, because
         ' parameters bind by name.
-        Sql = "INSERT INTO `tarification` VALUES (@ID_TARIFICATION,@TYPE_TARIF_BASE,@FREQUENCE_TARIF_BASE,@NUM_TARIF_ITEM,@TAUX_TVA,@TARIF_BASE_HT,@DISTANCE,@PRIX_KM,@POURCENTAGE_REDUC, @TOTAL_FIXE_HT,@TOTAL_FIXE_JOURNALIER,@TOTAL_FORMULE_HT,@FORMULE,@TYPE_TOTAL,@FORFAIT_LIVR,@TAUX_ASSURANCE,@NB_TRAJET_LIVR,@REMARQUE)"
+        Sql = "INSERT INTO `tarification` VALUES (@ID_TARIFICATION,@TYPE_TARIF_BASE,@FREQUENCE_TARIF_BASE,@NUM_TARIF_ITEM,@TAUX_TVA,@TARIF_BASE_HT,@PRIX_KM,@DISTANCE,@POURCENTAGE_REDUC, @TOTAL_FIXE_HT,@TOTAL_FIXE_JOURNALIER,@TOTAL_FORMULE_HT,@FORMULE,@TYPE_TOTAL,@FORFAIT_LIVR,@TAUX_ASSURANCE,@USE_ASSUR_IN_FICHE_ITEM,@NB_TRAJET_LIVR,@REMARQUE)"
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -341,6 +341,9 @@ Public Class ModeleTarificationData
             cmd.Parameters("@FORFAIT_LIVR").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@TAUX_ASSURANCE", value.TauxAssurance)
             cmd.Parameters("@TAUX_ASSURANCE").Direction = ParameterDirection.Input
+            ' A model has no such flag: the column's default (0) is sent.
+            cmd.Parameters.AddWithValue("@USE_ASSUR_IN_FICHE_ITEM", False)
+            cmd.Parameters("@USE_ASSUR_IN_FICHE_ITEM").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@NB_TRAJET_LIVR", value.NbTrajetLivr)
             cmd.Parameters("@NB_TRAJET_LIVR").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@REMARQUE", value.Remarque)

@@ -1,5 +1,4 @@
 Imports galrarix.soltetia.UI
-Namespace Global.lorritro.UI
 Partial Public Class MDIPrincipal
     Inherits System.Windows.Forms.Form
 
@@ -11,16 +10,11 @@ Partial Public Class MDIPrincipal
     Public WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Public WithEvents ToolStripButtonConfiguration As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButtonMailBugTracking As System.Windows.Forms.ToolStripButton
-    Friend WithEvents BackgroundWorkerMDI As System.ComponentModel.BackgroundWorker
     Friend WithEvents TestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MapsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TimerForRefresh As System.Windows.Forms.Timer
     Friend WithEvents ToolStripButtonRefresh As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents StatutBarreProgressBar As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents BackgroundWorkerMDI2 As System.ComponentModel.BackgroundWorker
-    Friend WithEvents ToolStripButtonLicence As System.Windows.Forms.ToolStripButton
     Friend WithEvents PluginsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ModifierNLicenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -53,4 +47,3 @@ Partial Public Class MDIPrincipal
     Friend WithEvents EditionbetaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FacturationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
-End Namespace

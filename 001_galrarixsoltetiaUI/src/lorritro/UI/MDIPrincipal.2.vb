@@ -1,14 +1,11 @@
 Imports galrarix.soltetia.UI
-Imports lorritro.CoreStd
-Imports lorritro.ServiceStd
-Imports lorritro.UiLib
-Imports lorritro.UiLibForm
-Namespace Global.lorritro.UI
+Imports galrarix.soltetia.CoreStd
+Imports galrarix.soltetia.ServiceStd
+Imports galrarix.soltetia.UiLib
+Imports galrarix.soltetia.UiLibForm
 Partial Public Class MDIPrincipal
     Inherits System.Windows.Forms.Form
 
-    Private m_AppContext As ParametrageGeneral
-    Public Property AppContext() As ParametrageGeneral
 
 #Region "Menus"
 
@@ -18,7 +15,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereClientsDepuisMDI()
         Try
-            If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionClients, m_AppContext) Then
+            If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowClient, m_AppContext) Then
 
                 Dim ctrlClients As New CtrlClientsWpf
                 ' The context is set before PerformLoad so the control loads against the current
@@ -39,7 +36,7 @@ Partial Public Class MDIPrincipal
             Else
                 ' When the right is missing, no control is built and only the right's error text
                 ' is shown.
-                Dim ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionClients)
+                Dim ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowClient)
                 MessageBox.Show(ex)
             End If
         Catch ex As Exception
@@ -186,12 +183,12 @@ Partial Public Class MDIPrincipal
         Try
             ' Returns of rented elements are gated by the GestionAdresse right, not a right of
             ' their own. The same right is passed to the container below.
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionAdresse, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, m_AppContext)) Then
                 Dim ctrlItemEmpl As New CtrlItemEmplacements
                 ctrlItemEmpl.AppContext = m_AppContext
                 ctrlItemEmpl.Performload()
                 ctrlItemEmpl.ShowItemEmplacements()
-                Dim frmC As New FrmContainer(ctrlItemEmpl, UtilisateurDroitEnum.GestionAdresse, m_AppContext, False)
+                Dim frmC As New FrmContainer(ctrlItemEmpl, UtilisateurDroitEnum.CanShowItem, m_AppContext, False)
 
                 Dim f = frmC.ShowDialog()
                 If f = Windows.Forms.DialogResult.OK Then
@@ -202,7 +199,7 @@ Partial Public Class MDIPrincipal
                 End If
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionAdresse)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem)
                 MessageBox.Show(ex)
             End If
 
@@ -246,7 +243,7 @@ Partial Public Class MDIPrincipal
     Private Sub PériodesNonFacturableToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PériodesNonFacturableToolStripMenuItem.Click
         Try
             ' Non-billable periods have a dedicated setup right and open without a dialog.
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.ParametragePeriodeNonFacturable, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactPeriodeNonFacturee, m_AppContext)) Then
                 Dim ctrl As New CtrlPeriodeNonFacturables
                 ctrl.AppContext = m_AppContext
                 ctrl.Performload()
@@ -255,7 +252,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ParametragePeriodeNonFacturable)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactPeriodeNonFacturee)
                 MessageBox.Show(ex)
             End If
 
@@ -269,7 +266,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub CautionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CautionToolStripMenuItem.Click
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.EditionDocument, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactCaution, m_AppContext)) Then
                 Dim ctrlcautions As New CtrlCautions()
                 ctrlcautions.TitreFormulaire = "Gestion des cautions ..."
                 ctrlcautions.Dock = System.Windows.Forms.DockStyle.Fill
@@ -280,7 +277,7 @@ Partial Public Class MDIPrincipal
 
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EditionDocument)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactCaution)
                 MessageBox.Show(ex)
             End If
 
@@ -294,7 +291,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub ArrhesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArrhesToolStripMenuItem.Click
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.EditionDocument, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactCaution, m_AppContext)) Then
                 Dim ctrl As New CtrlArrhess()
                 ctrl.TitreFormulaire = "Gestion des arrhes ..."
                 ctrl.Dock = System.Windows.Forms.DockStyle.Fill
@@ -305,7 +302,7 @@ Partial Public Class MDIPrincipal
 
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EditionDocument)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactCaution)
                 MessageBox.Show(ex)
             End If
 
@@ -319,7 +316,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub DepotDeGarantieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepotDeGarantieToolStripMenuItem.Click
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.EditionDocument, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactCaution, m_AppContext)) Then
                 Dim ctrl As New CtrlDepotGaranties()
                 ctrl.TitreFormulaire = "Gestion des dépôts de garantie ..."
                 ctrl.Dock = System.Windows.Forms.DockStyle.Fill
@@ -330,7 +327,7 @@ Partial Public Class MDIPrincipal
 
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EditionDocument)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactCaution)
                 MessageBox.Show(ex)
             End If
 
@@ -343,7 +340,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub AcomptesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AcomptesToolStripMenuItem.Click
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.EditionDocument, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactCaution, m_AppContext)) Then
                 Dim ctrl As New CtrlAcomptes()
                 ctrl.TitreFormulaire = "Gestion des acomptes ..."
                 ctrl.Dock = System.Windows.Forms.DockStyle.Fill
@@ -354,7 +351,7 @@ Partial Public Class MDIPrincipal
 
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.EditionDocument)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactCaution)
                 MessageBox.Show(ex)
             End If
 
@@ -368,10 +365,10 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub ModeleTarificationLocationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.ParametrageModeleTarificationEtFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactTarifEvt, m_AppContext)) Then
                 ' The source value picks which family of pricing models the control lists. The
                 ' delivery handler below builds the same control with the delivery source.
-                Dim ctrl As New CtrlModeleTarifications(SourceModeleTarificationEnum.tarificationLocation)
+                Dim ctrl As New CtrlModeleTarifications(SourceModeleTarificationEnum.Location)
                 ' This reads the AppContext property, where most actions read the m_AppContext
                 ' field. Both must refer to the same context for the screens to agree.
                 ctrl.AppContext = AppContext
@@ -381,7 +378,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ParametrageModeleTarificationEtFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactTarifEvt)
                 MessageBox.Show(ex)
             End If
         Catch ex As Exception
@@ -394,8 +391,8 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub ModeleTarificationLivraisonToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeleTarificationLivraisonToolStripMenuItem.Click
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.ParametrageModeleTarificationEtFacture, m_AppContext)) Then
-                Dim ctrl As New CtrlModeleTarifications(SourceModeleTarificationEnum.tarificationLivraison)
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactTarifEvt, m_AppContext)) Then
+                Dim ctrl As New CtrlModeleTarifications(SourceModeleTarificationEnum.Livraison)
                 ctrl.AppContext = AppContext
                 ctrl.Dock = System.Windows.Forms.DockStyle.Fill
                 ctrl.ShowModeleTarificationsBySourceModele()
@@ -403,7 +400,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ParametrageModeleTarificationEtFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactTarifEvt)
                 MessageBox.Show(ex)
             End If
         Catch ex As Exception
@@ -414,7 +411,7 @@ Partial Public Class MDIPrincipal
         Try
             ' Manual invoice lines have their own setup right. The control is shown without a load
             ' or list call from here.
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.ParametrageLigneComplementairesFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactLigneFactureManuelle, m_AppContext)) Then
                 Dim ctrl As New CtrlLignesComplementFacture
                 ctrl.TitreFormulaire = "Gestion lignes factures manuelles ..."
                 ctrl.Dock = DockStyle.Fill
@@ -422,7 +419,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.ParametrageLigneComplementairesFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactLigneFactureManuelle)
                 MessageBox.Show(ex)
             End If
         Catch ex As Exception
@@ -440,7 +437,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereDevisDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlFactures
                 ' TypeFacture must be in place before Performload so the load fetches the right
                 ' kind of document.
@@ -456,7 +453,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -475,7 +472,7 @@ Partial Public Class MDIPrincipal
     Public Sub GereFarcturesDepuisMDI()
         Try
 
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlFactures
                 ctrl.TypeFacture = FactureTypeEnum.Facture
                 ctrl.AppContext = m_AppContext
@@ -488,7 +485,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -502,7 +499,7 @@ Partial Public Class MDIPrincipal
     End Sub
     Public Sub GereFarcturesAcompteDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlFactures
                 ctrl.TypeFacture = FactureTypeEnum.FactureAcompte
                 ctrl.AppContext = m_AppContext
@@ -515,7 +512,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -529,7 +526,7 @@ Partial Public Class MDIPrincipal
     End Sub
     Public Sub GereAvoirsDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlFactures
                 ctrl.TypeFacture = FactureTypeEnum.Avoir
                 ctrl.AppContext = m_AppContext
@@ -542,7 +539,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -559,7 +556,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereReglementsDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlReglements
                 ctrl.TitreFormulaire = "Gestion des Règlements ..."
                 ctrl.Dock = System.Windows.Forms.DockStyle.Fill
@@ -569,7 +566,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -586,7 +583,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereEcrituresComptablesDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlEcritureComptables
                 ctrl.Performload()
                 ctrl.TitreFormulaire = "Gestion des Ecritures Comptables ..."
@@ -597,7 +594,7 @@ Partial Public Class MDIPrincipal
                 frmC.Show()
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -615,7 +612,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereArticlesComptablesDepuisMDI()
         Try
-            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.GestionFacture, m_AppContext)) Then
+            If (m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext)) Then
                 Dim ctrl As New CtrlArticleComptables
                 ctrl.AppContext = m_AppContext
                 ctrl.TitreFormulaire = "Gestion des Articles Comptables ..."
@@ -634,7 +631,7 @@ Partial Public Class MDIPrincipal
 
             Else
                 Dim ex As String
-                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.GestionFacture)
+                ex = UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact)
                 MessageBox.Show(ex)
             End If
 
@@ -650,4 +647,3 @@ Partial Public Class MDIPrincipal
 
 
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports galrarix.soltetia.UI
-Namespace Global.lorritro.UI
 Partial Class MDIPrincipal
     Inherits System.Windows.Forms.Form
 
@@ -18,7 +17,6 @@ Partial Class MDIPrincipal
     Public WithEvents TileHorizontalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents ToolTip As System.Windows.Forms.ToolTip
-    Public WithEvents ToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Public WithEvents StatusStrip As System.Windows.Forms.StatusStrip
     Public WithEvents PrintToolStripButton As System.Windows.Forms.ToolStripButton
     Public WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
@@ -56,4 +54,3 @@ Partial Class MDIPrincipal
     Public WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
 
 End Class
-End Namespace
