@@ -169,7 +169,7 @@ Public Class UiLibFormRulesTests
         Next
     End Sub
 
-    Private Shared Iterator Function Tous(parent As Control) As IEnumerable(Of Control)
+    Friend Shared Iterator Function Tous(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c
             For Each e In Tous(c)
@@ -179,7 +179,7 @@ Public Class UiLibFormRulesTests
     End Function
 
     ''' <summary>A screen's designer fields are Friend: read them by name.</summary>
-    Private Shared Function Membre(o As Object, nom As String) As Object
+    Friend Shared Function Membre(o As Object, nom As String) As Object
         Dim p = o.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
         Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(o))
     End Function

@@ -1,0 +1,225 @@
+Imports System.Globalization
+Imports System.Windows.Forms
+Imports galrarix.soltetia.CoreStd
+Imports galrarix.soltetia.Data
+Imports galrarix.soltetia.ServiceStd
+Imports galrarix.soltetia.UiLibForm
+Imports Xunit
+
+''' <summary>
+''' The jobs of the Invoicing menu (issue 13) through the screens the menu opens: each list adds,
+''' edits and deletes through its own edit screen over the test database, as a user does it.
+''' Amounts are typed as a French user types them.
+''' </summary>
+Public Class InvoicingJobsTests
+    Implements IClassFixture(Of TestDatabase), IDisposable
+
+    Private ReadOnly m_Culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Public Sub New(fixture As TestDatabase)
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = m_Culture
+    End Sub
+
+    <Fact>
+    Public Sub CautionIsAddedEditedAndDeletedFromItsList()
+        Dim liste As New CtrlCautions With {.TitreFormulaire = "Gestion des cautions ..."}
+        Cycle(Of CtrlCaution)(liste, AddressOf liste.ShowCautions, "CboTypeCaution1", Function() ServiceFactory.CreateServiceCaution().GetCautionList())
+    End Sub
+
+    <Fact>
+    Public Sub EarnestMoneyIsAddedEditedAndDeletedFromItsList()
+        Dim liste As New CtrlArrhess With {.TitreFormulaire = "Gestion des arrhes ..."}
+        Cycle(Of CtrlArrhes)(liste, AddressOf liste.ShowArrhess, "CboTypeArrhes1", Function() ServiceFactory.CreateServiceArrhes().GetArrhesList())
+    End Sub
+
+    <Fact>
+    Public Sub SecurityDepositIsAddedEditedAndDeletedFromItsList()
+        Dim liste As New CtrlDepotGaranties With {.TitreFormulaire = "Gestion des dépôts de garantie ..."}
+        Cycle(Of CtrlDepotGarantie)(liste, AddressOf liste.ShowDepotGaranties, "CboTypeDepotGarantie1", Function() ServiceFactory.CreateServiceDepotGarantie().GetDepotGarantieList())
+    End Sub
+
+    <Fact>
+    Public Sub DownPaymentIsAddedEditedAndDeletedFromItsList()
+        Dim liste As New CtrlAcomptes With {.TitreFormulaire = "Gestion des acomptes ..."}
+        Cycle(Of CtrlAcompte)(liste, AddressOf liste.ShowAcomptes, "CboTypeAcompte1", Function() ServiceFactory.CreateServiceAcompte().GetAcompteList())
+    End Sub
+
+    <Fact>
+    Public Sub NonBillablePeriodIsAddedEditedAndDeletedFromItsList()
+        Dim nacelle As New Item() With {.Libelle = "Nacelle 12 m", .IdItemGroup = 1, .StockQty = 1}
+        ItemData.Insert(nacelle)
+        Dim liste As New CtrlPeriodeNonFacturables With {.AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        liste.ShowPeriodeNonFacturables()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlPeriodeNonFacturable)(
+            Sub(c)
+                Membre(c, "CboItems1").SelectItemById(nacelle.IdItem)
+                Texte(c, "txtRemarque", "Panne")
+            End Sub)))
+        Dim svc = ServiceFactory.CreateServicePeriodeNonFacturable()
+        Dim lue = Assert.Single(svc.GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre()))
+        Assert.Equal({nacelle.IdItem, Date.Today, Date.Today.AddDays(1)}, {CObj(lue.IdItem), lue.DateDebutArretFacturation, lue.DateFinArretFacturation})
+        liste.ShowPeriodeNonFacturables()
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlPeriodeNonFacturable)(Sub(c) Texte(c, "txtRemarque", "Réparée")))
+        liste.ShowPeriodeNonFacturables()
+        Assert.Equal("Réparée", CStr(Lignes(liste)(0).Remarque))
+        Assert.Equal("Réparée", svc.GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre())(0).Remarque)
+        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        liste.ShowPeriodeNonFacturables()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(svc.GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre()))
+    End Sub
+
+    <Fact>
+    Public Sub ManualInvoiceLineIsAddedEditedAndDeletedForItsRental()
+        Dim idEvt As Integer = LocationData.Insert(New Location() With {.Libelle = "Chantier Part-Dieu", .IdTypeEvenement = 1,
+            .DateDebut = New Date(2026, 3, 2, 8, 0, 0), .DateFin = New Date(2026, 3, 5, 8, 0, 0)})
+        Dim liste As New CtrlLignesComplementFacture With {.TitreFormulaire = "Gestion lignes factures manuelles ..."}
+        Texte(liste, "txtNumEvt", CStr(idEvt))
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlLigneComplementFacture)(
+            Sub(c)
+                Texte(c, "txtLibelle", "Nettoyage")
+                Texte(c, "txtMontant", "12,5")
+                Texte(c, "txtQty", "3")
+            End Sub)))
+        Dim svc = ServiceFactory.CreateServiceLigneComplementFacture()
+        Dim lue = Assert.Single(svc.GetLigneComplementFactureListByIdEvt(idEvt))
+        Assert.Equal({"Nettoyage", 12.5D, 3D, 37.5D}, {CObj(lue.Libelle), lue.MontantUnitaireHT, lue.Qty, lue.TotalHT})
+        liste.ShowLigneComplementFactures()
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlLigneComplementFacture)(Sub(c) Texte(c, "txtQty", "4")))
+        liste.ShowLigneComplementFactures()
+        Assert.Equal(50D, CDec(Lignes(liste)(0).TotalHT))
+        Assert.Equal(50D, svc.GetLigneComplementFactureListByIdEvt(idEvt)(0).TotalHT)
+        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        liste.ShowLigneComplementFactures()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(svc.GetLigneComplementFactureListByIdEvt(idEvt))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryPricingModelIsAddedEditedAndDeletedFromItsList()
+        Dim liste As New CtrlModeleTarifications(SourceModeleTarificationEnum.Livraison) With {.AppContext = New ParametrageGeneral()}
+        liste.ShowModeleTarificationsBySourceModele()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlModeleTarificationLivraison)(
+            Sub(c)
+                Texte(c, "txtLibelle", "Livraison Lyon")
+                Dim t = Membre(c, "CtrlTarificationLivraison1")
+                Membre(t, "btRadioTotalCalculer").Checked = True
+                Texte(t, "txtTarifBase", "50")
+                Texte(t, "txtPrixKm", "1,2")
+                Texte(t, "txtDistance", "30")
+            End Sub)))
+        Dim svc = ServiceFactory.CreateServiceModeleTarification()
+        Dim lue = Assert.Single(svc.GetModeleTarificationListBySourceModele(SourceModeleTarificationEnum.Livraison))
+        Assert.Equal({"Livraison Lyon", 50D, 1.2D, 30D}, {CObj(lue.Libelle), lue.MontantBaseHT, lue.PrixKM, lue.Distance})
+        liste.ShowModeleTarificationsBySourceModele()
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlModeleTarificationLivraison)(Sub(c) Texte(c, "txtLibelle", "Livraison Rhône")))
+        liste.ShowModeleTarificationsBySourceModele()
+        Assert.Equal("Livraison Rhône", CStr(Lignes(liste)(0).Libelle))
+        Assert.Equal(30D, CDec(Lignes(liste)(0).Distance))
+        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        liste.ShowModeleTarificationsBySourceModele()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(svc.GetModeleTarificationListBySourceModele(SourceModeleTarificationEnum.Livraison))
+    End Sub
+
+    <Fact>
+    Public Sub AccountingEntryIsAddedEditedAndDeletedFromItsList()
+        Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Ventes", .CodeJournal = "VE"})
+        Dim liste As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        liste.ShowEcritureComptables()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlEcritureComptable)(
+            Sub(c)
+                Texte(c, "txtLibelle", "Facture F-0100")
+                Texte(c, "txtNumEcriture", "1")
+                Texte(c, "txtRefPiece", "F-0100")
+                Texte(c, "txtCodeComptable", "411000")
+                Texte(c, "txtDebit", "120")
+            End Sub)))
+        Dim svc = ServiceFactory.CreateServiceFacture2018()
+        Dim lue = Assert.Single(svc.GetEcritureComptableList())
+        Assert.Equal({"Facture F-0100", "VE", 120D, 0D}, {CObj(lue.LibelleOperation), lue.CodeJournal, lue.Debit, lue.Credit})
+        liste.ShowEcritureComptables()
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlEcritureComptable)(Sub(c) Texte(c, "txtCredit", "20")))
+        liste.ShowEcritureComptables()
+        Assert.Equal(20D, CDec(Lignes(liste)(0).Credit))
+        Assert.Equal(20D, svc.GetEcritureComptableList()(0).Credit)
+        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        liste.ShowEcritureComptables()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(svc.GetEcritureComptableList())
+    End Sub
+
+    ''' <summary>
+    ''' What the menu's list screens of cautions, earnest money, deposits and down payments offer:
+    ''' add an amount of a type, reopen, edit it, reopen, delete it; each step read back from the
+    ''' database.
+    ''' </summary>
+    Private Shared Sub Cycle(Of T As Control)(liste As Object, montrer As Action, cboType As String, lire As Func(Of IList))
+        montrer()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(Sub() liste.Ajouter(), Valider(Of T)(
+            Sub(c)
+                Texte(c, "txtMontant", "150,5")
+                Membre(c, cboType).SelectCautionTypeById(1)
+                Texte(c, "txtRemarque", "Chèque")
+            End Sub)))
+        Dim lue = Assert.Single(lire())
+        Assert.Equal(150.5D, CDec(lue.Montant))
+        Assert.Equal("Chèque", CStr(lue.Remarque))
+        montrer()
+        Assert.Equal(1, Lignes(liste).Count)
+
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of T)(Sub(c) Texte(c, "txtMontant", "200")))
+        montrer()
+        Assert.Equal(200D, CDec(Lignes(liste)(0).Montant))
+        Assert.Equal(200D, CDec(lire()(0).Montant))
+
+        Assert.StartsWith("Confirmez-vous la suppression de ", Assert.Single(Oui(Sub() liste.Supprimer(Lignes(liste)(0)))))
+        montrer()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(lire())
+    End Sub
+
+    ''' <summary>The rows a list screen shows: its grid's data source.</summary>
+    Private Shared Function Lignes(liste As Control) As IList
+        Return DirectCast(DirectCast(Membre(liste, "DataGridView1"), DataGridView).DataSource, IList)
+    End Function
+
+    Private Shared Function Membre(o As Object, nom As String) As Object
+        Return UiLibFormRulesTests.Membre(o, nom)
+    End Function
+
+    Private Shared Sub Texte(o As Object, nom As String, valeur As String)
+        DirectCast(Membre(o, nom), Control).Text = valeur
+    End Sub
+
+    ''' <summary>Answers the edit window a list opens: fills its screen, then presses OK.</summary>
+    Private Shared Function Valider(Of T As Control)(remplir As Action(Of T)) As Action(Of Form)
+        Return Sub(f)
+                   remplir(UiLibFormRulesTests.Tous(f).OfType(Of T)().First())
+                   DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Runs code that asks a yes/no question and answers Yes; returns the questions.</summary>
+    Private Shared Function Oui(action As Action) As List(Of String)
+        Dim vues As New List(Of String)
+        Using minuterie As New Timer() With {.Interval = 20}
+            AddHandler minuterie.Tick,
+                Sub()
+                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                        vues.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                        f.DialogResult = DialogResult.Yes
+                    Next
+                End Sub
+            minuterie.Start()
+            action()
+        End Using
+        Return vues
+    End Function
+End Class
