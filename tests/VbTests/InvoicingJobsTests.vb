@@ -2,6 +2,7 @@ Imports System.Globalization
 Imports System.Windows.Forms
 Imports galrarix.soltetia.CoreStd
 Imports galrarix.soltetia.Data
+Imports galrarix.soltetia.Printing
 Imports galrarix.soltetia.ServiceStd
 Imports galrarix.soltetia.UiLibForm
 Imports Xunit
@@ -129,30 +130,113 @@ Public Class InvoicingJobsTests
 
     <Fact>
     Public Sub AccountingEntryIsAddedEditedAndDeletedFromItsList()
-        Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Ventes", .CodeJournal = "VE"})
+        Dim ventes = Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Ventes", .CodeJournal = "VE"})
         Dim liste As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
         liste.Performload()
+        Texte(liste, "txtNumFacture", "F-0900")
         liste.ShowEcritureComptables()
         Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlEcritureComptable)(
             Sub(c)
-                Texte(c, "txtLibelle", "Facture F-0100")
+                Membre(c, "CboJournalComptable1").SelectJournalComptableById(ventes)
+                Texte(c, "txtLibelle", "Facture F-0900")
                 Texte(c, "txtNumEcriture", "1")
-                Texte(c, "txtRefPiece", "F-0100")
+                Texte(c, "txtRefPiece", "F-0900")
                 Texte(c, "txtCodeComptable", "411000")
                 Texte(c, "txtDebit", "120")
             End Sub)))
         Dim svc = ServiceFactory.CreateServiceFacture2018()
-        Dim lue = Assert.Single(svc.GetEcritureComptableList())
-        Assert.Equal({"Facture F-0100", "VE", 120D, 0D}, {CObj(lue.LibelleOperation), lue.CodeJournal, lue.Debit, lue.Credit})
+        Dim lue = Assert.Single(Ecritures())
+        Assert.Equal({"Facture F-0900", "VE", 120D, 0D}, {CObj(lue.LibelleOperation), lue.CodeJournal, lue.Debit, lue.Credit})
         liste.ShowEcritureComptables()
         Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlEcritureComptable)(Sub(c) Texte(c, "txtCredit", "20")))
         liste.ShowEcritureComptables()
         Assert.Equal(20D, CDec(Lignes(liste)(0).Credit))
-        Assert.Equal(20D, svc.GetEcritureComptableList()(0).Credit)
+        Assert.Equal(20D, Ecritures()(0).Credit)
         Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
         liste.ShowEcritureComptables()
         Assert.Empty(Lignes(liste))
-        Assert.Empty(svc.GetEcritureComptableList())
+        Assert.Empty(Ecritures())
+    End Sub
+
+    Private Shared Function Ecritures() As List(Of EcritureComptable)
+        Return ServiceFactory.CreateServiceFacture2018().GetEcritureComptableList().Where(Function(e) e.ReferencePiece = "F-0900").ToList()
+    End Function
+
+    <Fact>
+    Public Sub InvoiceListShowsItsTypeFiltersExportsAndDeletes()
+        Dim helper As New Facture2018Helper() With {.AppContext = New ParametrageGeneral()}
+        For Each doc In {("F-0100", FactureTypeEnum.Facture), ("F-0101", FactureTypeEnum.Facture), ("D-0001", FactureTypeEnum.Devis)}
+            helper.SaveFacture(New Facture2018() With {
+                .FactEntete = New FactEntete2018() With {.NumFacture = doc.Item1, .TypeFacture = doc.Item2, .Statut = 1, .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D},
+                .FactPied = New FactPied2018() With {.TotalTTC = 120D, .NetAPayer = 120D},
+                .FactLignes = New FactLigne2018List() From {New FactLigne2018() With {.LibelleLigne = "Location nacelle", .MontantUnitaire = 100D, .Quantite = 1D, .TauxTva = 20D}}})
+        Next
+        ' As Facturation > Factures opens it (MDIPrincipal.2.vb GereFarcturesDepuisMDI).
+        Dim liste As New CtrlFactures With {.TypeFacture = FactureTypeEnum.Facture, .AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        liste.TitreFormulaire = "Gestion des Factures ..."
+        liste.ShowFactEntetes()
+        Dim numeros = Lignes(liste).Cast(Of FactEntete2018)().Select(Function(f) f.NumFacture).ToList()
+        Assert.Contains("F-0100", numeros)
+        Assert.Contains("F-0101", numeros)
+        Assert.DoesNotContain("D-0001", numeros)
+
+        Using hote As New Form()
+            hote.Controls.Add(liste)
+            hote.Show()
+            Texte(liste, "txtNumFacture", "F-0101")
+            DirectCast(Membre(liste, "btnChercher"), Button).PerformClick()
+            Assert.Equal("F-0101", Assert.Single(Lignes(liste).Cast(Of FactEntete2018)()).NumFacture)
+
+            ' The export opens the report window on the searched invoices.
+            DirectCast(Membre(liste, "btnExportViewer"), Button).PerformClick()
+            Using rapport = Application.OpenForms.OfType(Of FrmRapportContainer)().Single()
+                Dim cellules = UiLibFormRulesTests.Tous(rapport).OfType(Of DataGridView)().SelectMany(Function(g) g.Rows.Cast(Of DataGridViewRow)()).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).Select(Function(c) CStr(c.FormattedValue)).ToList()
+                Assert.Contains("F-0101", cellules)
+                Assert.DoesNotContain("F-0100", cellules)
+            End Using
+
+            Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+            Assert.Empty(Lignes(liste))
+        End Using
+        numeros = ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().Select(Function(f) f.NumFacture).ToList()
+        Assert.Equal({True, True, False}, {numeros.Contains("D-0001"), numeros.Contains("F-0100"), numeros.Contains("F-0101")})
+    End Sub
+
+    Private Shared Function Entete(id As Integer) As FactEntete2018
+        Return ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().First(Function(f) f.Id = id)
+    End Function
+
+    <Fact>
+    Public Sub PaymentIsAddedEditedAndDeletedAndTheInvoiceBalanceFollows()
+        Dim svc = ServiceFactory.CreateServiceFacture2018()
+        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0200", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
+            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
+        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        ' The payment is posted on the bank account and journal of its mode.
+        Dim compte = Facture2018Data.InsertCompteComptable(New CompteComptable() With {.CodeComptable = "51200000", .Libelle = "Banque"})
+        Dim journal = Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Banque", .CodeJournal = "BQ"})
+        Facture2018Data.InsertModeReglement(New ModeReglement() With {.Libelle = "Chèque", .LibelleCourt = "CHQ", .IdCompteComptable = compte, .IdJournalComptable = journal})
+        Dim liste As New CtrlReglements With {.TitreFormulaire = "Gestion des Règlements ...", .AppContext = New ParametrageGeneral()}
+        liste.ShowReglements()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlReglement)(
+            Sub(c)
+                Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
+                Texte(c, "txtLibelle", "Acompte")
+                Texte(c, "txtMontant", "50")
+            End Sub)))
+        Assert.Equal(50D, Assert.Single(svc.GetReglementList()).Montant)
+        Assert.Equal(70D, Entete(idEntete).RestantARegler)
+        liste.ShowReglements()
+        Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlReglement)(Sub(c) Texte(c, "txtMontant", "120")))
+        liste.ShowReglements()
+        Assert.Equal(120D, CDec(Lignes(liste)(0).Montant))
+        Assert.Equal(0D, Entete(idEntete).RestantARegler)
+        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        liste.ShowReglements()
+        Assert.Empty(Lignes(liste))
+        Assert.Empty(svc.GetReglementList())
+        Assert.Equal(120D, Entete(idEntete).RestantARegler)
     End Sub
 
     ''' <summary>
