@@ -58,39 +58,39 @@ Partial Public Class MDIPrincipal
     Private m_TimeoutConnectionVPSEnCours As Boolean = False
     Private m_DureeMaxOperationVPS As TimeSpan = New TimeSpan(0, 0, 30)
     Private m_chronoVPS As New Stopwatch()
-    Private m_MasterHostVPS_Principal As String = "203.0.113.1"
-    Private m_MasterHostVPS_Secondaire As String = "203.0.113.2"
-    Private m_MasterHostVPS_Tertiaire As String = "203.0.113.3"
-    Private m_MasterHostSimpleBdd_Secours As String = "203.0.113.4"
-    Private m_MasterConnectionStringVPS_Principal As String = "server=203.0.113.1;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;"
-    Private m_MasterConnectionStringVPS_Secondaire As String = "server=203.0.113.2;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;"
-    Private m_MasterConnectionStringVPS_Tertiaire As String = "server=203.0.113.3;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;"
-    Private m_MasterConnectionStringSimpleBdd_Secours As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_secours2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringSmarterASP As String = "server=mysql.hosting.example;database=YOUR_DATABASE;Uid=YOUR_USER_ID;Pwd=YOUR_PASSWORD;port=3306;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_Principal As String = "203.0.113.4"
-    Private m_HostWWW_Secondaire As String = "203.0.113.4"
-    Private m_ConnectionStringWWW_Image_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Image_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_Image_Principal As String = "203.0.113.4"
-    Private m_HostWWW_Image_Secondaire As String = "203.0.113.4"
-    Private m_ConnectionStringWWW_FichierJoint_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_FichierJoint_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_FichierJoint_Principal As String = "203.0.113.4"
-    Private m_HostWWW_FichierJoint_Secondaire As String = "203.0.113.4"
-    Private m_ConnectionStringWWW_Paiement_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Paiement_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_Paiement_Principal As String = "203.0.113.4"
-    Private m_HostWWW_Paiement_Secondaire As String = "203.0.113.4"
-    Private m_ConnectionStringWWW_Annonce_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Annonce_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_Annonce_Principal As String = "203.0.113.4"
-    Private m_HostWWW_Annonce_Secondaire As String = "203.0.113.4"
-    Private m_ConnectionStringWWW_Geo_Principal As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_geo;convert zero datetime=True;SslMode=none;"
-    Private m_ConnectionStringWWW_Geo_Secondaire As String = "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_geo;convert zero datetime=True;SslMode=none;"
-    Private m_HostWWW_Geo_Principal As String = "203.0.113.4"
-    Private m_HostWWW_Geo_Secondaire As String = "203.0.113.4"
+    Private m_MasterHostVPS_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterHostVPS_Principal"), "203.0.113.1")
+    Private m_MasterHostVPS_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterHostVPS_Secondaire"), "203.0.113.2")
+    Private m_MasterHostVPS_Tertiaire As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterHostVPS_Tertiaire"), "203.0.113.3")
+    Private m_MasterHostSimpleBdd_Secours As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterHostSimpleBdd_Secours"), "203.0.113.4")
+    Private m_MasterConnectionStringVPS_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterConnectionStringVPS_Principal"), "server=203.0.113.1;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;")
+    Private m_MasterConnectionStringVPS_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterConnectionStringVPS_Secondaire"), "server=203.0.113.2;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;")
+    Private m_MasterConnectionStringVPS_Tertiaire As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterConnectionStringVPS_Tertiaire"), "server=203.0.113.3;user id=app_user;password=YOUR_PASSWORD;port=3414;database=locagest2020;Allow User Variables=true;SslMode=none;")
+    Private m_MasterConnectionStringSimpleBdd_Secours As String = If(System.Configuration.ConfigurationManager.AppSettings("MasterConnectionStringSimpleBdd_Secours"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_secours2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringSmarterASP As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringSmarterASP"), "server=mysql.hosting.example;database=YOUR_DATABASE;Uid=YOUR_USER_ID;Pwd=YOUR_PASSWORD;port=3306;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Principal"), "203.0.113.4")
+    Private m_HostWWW_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Secondaire"), "203.0.113.4")
+    Private m_ConnectionStringWWW_Image_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Image_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Image_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Image_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_Image_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Image_Principal"), "203.0.113.4")
+    Private m_HostWWW_Image_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Image_Secondaire"), "203.0.113.4")
+    Private m_ConnectionStringWWW_FichierJoint_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_FichierJoint_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_FichierJoint_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_FichierJoint_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_FichierJoint_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_FichierJoint_Principal"), "203.0.113.4")
+    Private m_HostWWW_FichierJoint_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_FichierJoint_Secondaire"), "203.0.113.4")
+    Private m_ConnectionStringWWW_Paiement_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Paiement_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Paiement_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Paiement_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_Paiement_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Paiement_Principal"), "203.0.113.4")
+    Private m_HostWWW_Paiement_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Paiement_Secondaire"), "203.0.113.4")
+    Private m_ConnectionStringWWW_Annonce_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Annonce_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Annonce_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Annonce_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest2020;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_Annonce_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Annonce_Principal"), "203.0.113.4")
+    Private m_HostWWW_Annonce_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Annonce_Secondaire"), "203.0.113.4")
+    Private m_ConnectionStringWWW_Geo_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Geo_Principal"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_geo;convert zero datetime=True;SslMode=none;")
+    Private m_ConnectionStringWWW_Geo_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("ConnectionStringWWW_Geo_Secondaire"), "server=203.0.113.4;user id=app_user;password=YOUR_PASSWORD;port=3306;database=wwwlocagest_geo;convert zero datetime=True;SslMode=none;")
+    Private m_HostWWW_Geo_Principal As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Geo_Principal"), "203.0.113.4")
+    Private m_HostWWW_Geo_Secondaire As String = If(System.Configuration.ConfigurationManager.AppSettings("HostWWW_Geo_Secondaire"), "203.0.113.4")
     Private m_CurrentMasterHostVPS As String = ""
     Private m_FirstInstallationBddOk As Boolean = False
     Private m_UpdateInstallationBddOk As Boolean = False

@@ -120,6 +120,14 @@ Partial Public Class MDIPrincipal
         pathFileLocalConfig = System.IO.Path.Combine(System.IO.Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData), "LocaPlanning_v5\"), "LocaPlanning.User.Config.xml")
 
         If Not File.Exists(pathFileLocalConfig) OrElse Not CheckPresenceNode(pathFileLocalConfig, "Cg") Then
+            Return Me.AfficheConditionsGeneralesPremierLancement()
+        Else
+            Return Me.GereAcceptConditionGeneral()
+        End If
+    End Function
+
+    ' The terms of use are WPF: in a method of their own so that the start runs where WPF is missing (Mono).
+    Private Function AfficheConditionsGeneralesPremierLancement() As Boolean
 
             Dim ctrlCGWpf As New CtrlWpfConditionUtilisation
             Dim wpfFrm As New WpfContainer(ctrlCGWpf)
@@ -132,9 +140,6 @@ Partial Public Class MDIPrincipal
             Else
                 Return False
             End If
-        Else
-            Return Me.GereAcceptConditionGeneral()
-        End If
     End Function
 
     Private Function GereAcceptConditionGeneral() As Boolean
@@ -148,6 +153,14 @@ Partial Public Class MDIPrincipal
         End If
 
         If Not Me.CheckAccepationCG(_verison) Then
+            Return Me.AfficheConditionsGenerales(_verison)
+        End If
+
+        Return True
+    End Function
+
+    ' The terms of use are WPF: in a method of their own so that the start runs where WPF is missing (Mono).
+    Private Function AfficheConditionsGenerales(ByVal _verison As String) As Boolean
             Dim ctrlCGWpf As New CtrlWpfConditionUtilisation
             Dim frm As New FrmContainerWpf(ctrlCGWpf, False)
             '---------------------
@@ -163,9 +176,6 @@ Partial Public Class MDIPrincipal
             Else
                 Return False
             End If
-
-
-        End If
 
         Return True
     End Function

@@ -2,7 +2,7 @@ namespace galrarix.soltetia.CoreStd
 {
 		/// <summary>
 		/// Holds two sets of SMTP settings, each kept in encrypted form and decrypted through
-		/// CryptoTools on every read.
+		/// CryptoTools on every read. The appSetting "SmtpHost", where present, replaces both hosts.
 		/// </summary>
 		public class ServeurSmtp
 		{
@@ -27,7 +27,7 @@ namespace galrarix.soltetia.CoreStd
 			/// </summary>
 			public string SmtpHost
 			{
-				get { return m_crypto.decryptString(m_SmtpHost); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpHost"] ?? m_crypto.decryptString(m_SmtpHost); }
 				set { m_SmtpHost = value; }
 			}
 			
@@ -55,7 +55,7 @@ namespace galrarix.soltetia.CoreStd
 			/// </summary>
 			public string SmtpHost_2
 			{
-				get { return m_crypto.decryptString(m_SmtpHost_2); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpHost"] ?? m_crypto.decryptString(m_SmtpHost_2); }
 				set { m_SmtpHost_2 = value; }
 			}
 			

@@ -68,8 +68,9 @@ public class VPSHost
 	[DebuggerBrowsable(DebuggerBrowsableState.Never)]
 	private string m_Provider;
 	
+	// Typed object so that the class loads without WPF (Mono): the WPF type stays in the property's methods.
 	[DebuggerBrowsable(DebuggerBrowsableState.Never)]
-	private BitmapImage m_ImageEval;
+	private object m_ImageEval;
 	
 	[DebuggerBrowsable(DebuggerBrowsableState.Never)]
 	private decimal m_PrixMois;
@@ -248,7 +249,7 @@ public class VPSHost
 	/// </summary>
 	public BitmapImage ImageEval
 	{
-	     get { return m_ImageEval; }        
+	     get { return (BitmapImage)m_ImageEval; }        
 	     set { m_ImageEval = value; }
 	}
 	

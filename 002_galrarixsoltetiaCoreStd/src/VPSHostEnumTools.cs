@@ -124,6 +124,7 @@ public class VPSHostEnumTools
 		// a short.
 		_VPSConnectionStringHost.IdServeurVPS = (Int16)IdVPSConnectionStringHost;
 		_VPSConnectionStringHost.ServeurAdress = GetVPSConnectionStringHost(IdVPSConnectionStringHost);
+		_VPSConnectionStringHost.ServeurAdress = System.Configuration.ConfigurationManager.AppSettings[_VPSConnectionStringHost.ServeurAdress] ?? _VPSConnectionStringHost.ServeurAdress;
 
 		return _VPSConnectionStringHost;
 	    }

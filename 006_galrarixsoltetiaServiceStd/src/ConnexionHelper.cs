@@ -22,7 +22,7 @@ namespace galrarix.soltetia.ServiceStd
 
 				try
 				{
-					String host = "www.google.fr";
+					String host = System.Configuration.ConfigurationManager.AppSettings["www.google.fr"] ?? "www.google.fr";
 					reply = myPing.Send(host, 1500);
 					if (reply.Status == IPStatus.Success)
 					{
@@ -35,7 +35,7 @@ namespace galrarix.soltetia.ServiceStd
 
 				try
 				{
-					String host = "www.free.fr";
+					String host = System.Configuration.ConfigurationManager.AppSettings["www.free.fr"] ?? "www.free.fr";
 					reply = myPing.Send(host, 1500);
 					if (reply.Status == IPStatus.Success)
 					{
@@ -50,7 +50,7 @@ namespace galrarix.soltetia.ServiceStd
 
 				try
 				{
-					String host = "203.0.113.10";
+					String host = System.Configuration.ConfigurationManager.AppSettings["203.0.113.10"] ?? "203.0.113.10";
 					reply = myPing.Send(host, 1500);
 					if (reply.Status == IPStatus.Success)
 					{

@@ -6,7 +6,8 @@ Namespace My
     Partial Friend Class MyApplication
 
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
-            MyApplication.CheckForShortcut()
+            ' ClickOnce (System.Deployment) is not on Mono: there the program is not network deployed, as on a plain Windows install.
+            If Type.GetType("System.Deployment.Application.ApplicationDeployment, System.Deployment, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a") IsNot Nothing Then MyApplication.CheckForShortcut()
         End Sub
         Private Shared Sub CheckForShortcut()
 
