@@ -269,6 +269,91 @@ Public Class InvoicingJobsTests
         Assert.Empty(lire())
     End Sub
 
+    ''' <summary>
+    ''' OK on an edit screen left empty: the screen shows its own message on the field, stays
+    ''' open, and the list saves nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub EmptyRequiredFieldShowsTheScreensMessageAndSavesNothing()
+        Dim cautions As New CtrlCautions()
+        cautions.ShowCautions()
+        Assert.Equal("Le montant est obligatoire", Refuse(Of CtrlCaution)(AddressOf cautions.Ajouter, "txtMontant"))
+        Assert.Empty(ServiceFactory.CreateServiceCaution().GetCautionList())
+
+        Dim arrhes As New CtrlArrhess()
+        arrhes.ShowArrhess()
+        Assert.Equal("Le type Arrhes est obligatoire", Refuse(Of CtrlArrhes)(AddressOf arrhes.Ajouter, "CboTypeArrhes1", Sub(c) Membre(c, "CboTypeArrhes1").Unselect()))
+        Assert.Empty(ServiceFactory.CreateServiceArrhes().GetArrhesList())
+
+        Dim depots As New CtrlDepotGaranties()
+        depots.ShowDepotGaranties()
+        Assert.Equal("Le format saisi est incorrect", Refuse(Of CtrlDepotGarantie)(AddressOf depots.Ajouter, "txtMontant", Sub(c) Texte(c, "txtMontant", "-5")))
+        Assert.Empty(ServiceFactory.CreateServiceDepotGarantie().GetDepotGarantieList())
+
+        Dim acomptes As New CtrlAcomptes()
+        acomptes.ShowAcomptes()
+        Assert.Equal("Le montant est obligatoire", Refuse(Of CtrlAcompte)(AddressOf acomptes.Ajouter, "txtMontant"))
+        Assert.Empty(ServiceFactory.CreateServiceAcompte().GetAcompteList())
+
+        Dim periodes As New CtrlPeriodeNonFacturables()
+        periodes.Performload()
+        periodes.ShowPeriodeNonFacturables()
+        Assert.Equal("La date de fin doit être supérieure à la date de début", Refuse(Of CtrlPeriodeNonFacturable)(AddressOf periodes.Ajouter, "CtrlDateTimePikerFin",
+            Sub(c) Membre(c, "CtrlDateTimePikerFin").SetDateTime(Date.Today)))
+        Assert.Empty(ServiceFactory.CreateServicePeriodeNonFacturable().GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre()))
+
+        Dim modeles As New CtrlModeleTarifications(SourceModeleTarificationEnum.Livraison) With {.AppContext = New ParametrageGeneral()}
+        modeles.ShowModeleTarificationsBySourceModele()
+        Assert.Equal("Le libellé est obligatoire", Refuse(Of CtrlModeleTarificationLivraison)(AddressOf modeles.Ajouter, "txtLibelle", Sub(c) Texte(Membre(c, "CtrlTarificationLivraison1"), "txtTotalFixe", "80")))
+        Assert.Empty(ServiceFactory.CreateServiceModeleTarification().GetModeleTarificationListBySourceModele(SourceModeleTarificationEnum.Livraison))
+
+        Dim ecritures As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
+        ecritures.Performload()
+        ecritures.ShowEcritureComptables()
+        Dim avant = ServiceFactory.CreateServiceFacture2018().GetEcritureComptableList().Count
+        Assert.Equal("Le numéro de piece est obligatoire ", Refuse(Of CtrlEcritureComptable)(AddressOf ecritures.Ajouter, "txtRefPiece",
+            Sub(c)
+                Texte(c, "txtLibelle", "Avoir")
+                Texte(c, "txtNumEcriture", "2")
+                Texte(c, "txtCodeComptable", "411000")
+                Texte(c, "txtCredit", "10")
+            End Sub))
+        Assert.Equal(avant, ServiceFactory.CreateServiceFacture2018().GetEcritureComptableList().Count)
+    End Sub
+
+    ''' <summary>
+    ''' A manual line needs a recorded rental: the list says so and opens no edit screen.
+    ''' </summary>
+    <Fact>
+    Public Sub ManualLineForAnUnknownRentalIsRefused()
+        Dim liste As New CtrlLignesComplementFacture()
+        Dim erreur = DirectCast(Membre(liste, "ErrorProvider1"), ErrorProvider)
+        For Each cas In {("", "Le n° de l'évenement est manquant"), ("12a", "Le format du n° de l'évenement est incorrect"), ("99999", "Le n° de l'évenement ne correspond à aucun évenement enregistré")}
+            Texte(liste, "txtNumEvt", cas.Item1)
+            Assert.Empty(Fenetres.Suivre(AddressOf liste.Ajouter))
+            Assert.Equal(cas.Item2, erreur.GetError(Membre(liste, "txtNumEvt")))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Presses OK on the edit screen the action opens, filled by the optional step, and returns the
+    ''' error shown on the field; the window must have stayed open.
+    ''' </summary>
+    Private Shared Function Refuse(Of T As Control)(ajouter As Action, champ As String, Optional remplir As Action(Of Object) = Nothing) As String
+        Dim message As String = Nothing
+        Dim resteOuvert As Boolean
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(ajouter,
+            Sub(f)
+                Dim ecran As Object = UiLibFormRulesTests.Tous(f).OfType(Of T)().First()
+                If remplir IsNot Nothing Then remplir(ecran)
+                DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+                resteOuvert = f.Visible
+                message = DirectCast(Membre(ecran, "ErrorProvider1"), ErrorProvider).GetError(Membre(ecran, champ))
+            End Sub))
+        Assert.True(resteOuvert)
+        Return message
+    End Function
+
     ''' <summary>The rows a list screen shows: its grid's data source.</summary>
     Private Shared Function Lignes(liste As Control) As IList
         Return DirectCast(DirectCast(Membre(liste, "DataGridView1"), DataGridView).DataSource, IList)
