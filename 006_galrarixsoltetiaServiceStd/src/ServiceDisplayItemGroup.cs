@@ -68,7 +68,7 @@ namespace galrarix.soltetia.ServiceStd
         /// <returns></returns>
         int IServiceDisplayItemGroup.GetMaxId()
         {
-            return CautionData.GetMaxId();
+            return DisplayItemGroupData.GetMaxId();
         }
     }
 }

@@ -152,9 +152,16 @@ Public Class InvoicingJobsTests
         liste.ShowEcritureComptables()
         Assert.Equal(20D, CDec(Lignes(liste)(0).Credit))
         Assert.Equal(20D, Ecritures()(0).Credit)
-        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
-        liste.ShowEcritureComptables()
-        Assert.Empty(Lignes(liste))
+        Using hote As New Form()
+            hote.Controls.Add(liste)
+            hote.Show()
+            ' The export report window shows the entries of the searched piece.
+            DirectCast(Membre(liste, "btnExportViewer"), Button).PerformClick()
+            Assert.Contains("F-0900", CellulesDuRapport())
+            Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+            liste.ShowEcritureComptables()
+            Assert.Empty(Lignes(liste))
+        End Using
         Assert.Empty(Ecritures())
     End Sub
 
@@ -190,11 +197,9 @@ Public Class InvoicingJobsTests
 
             ' The export opens the report window on the searched invoices.
             DirectCast(Membre(liste, "btnExportViewer"), Button).PerformClick()
-            Using rapport = Application.OpenForms.OfType(Of FrmRapportContainer)().Single()
-                Dim cellules = UiLibFormRulesTests.Tous(rapport).OfType(Of DataGridView)().SelectMany(Function(g) g.Rows.Cast(Of DataGridViewRow)()).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).Select(Function(c) CStr(c.FormattedValue)).ToList()
-                Assert.Contains("F-0101", cellules)
-                Assert.DoesNotContain("F-0100", cellules)
-            End Using
+            Dim cellules = CellulesDuRapport()
+            Assert.Contains("F-0101", cellules)
+            Assert.DoesNotContain("F-0100", cellules)
 
             Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
             Assert.Empty(Lignes(liste))
@@ -322,6 +327,28 @@ Public Class InvoicingJobsTests
     End Sub
 
     ''' <summary>
+    ''' The accounting article screen (CtrlArticleComptables hosts WPF, so its list is followed in
+    ''' the code): a label and a code no other article has are required before it is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AccountingArticleNeedsALabelAndAFreeCode()
+        Facture2018Data.InsertFamilleComptable(New FamilleComptable() With {.Libelle = "Location"})
+        Facture2018Data.InsertArticleComptable(New ArticleComptable() With {.CodeArticle = "LOC-1", .Libelle = "Location nacelle"})
+        Dim ouvrir As Action = Sub()
+                                   Dim ecran As New CtrlArticleComptable With {.AppContext = New ParametrageGeneral()}
+                                   ecran.PerformLoad()
+                                   Call New FrmContainer(ecran).ShowDialog()
+                               End Sub
+        Assert.Equal("Le libellé est obligatoire ", Refuse(Of CtrlArticleComptable)(ouvrir, "txtLibelle", Sub(c) Texte(c, "txtCodeArticle", "LOC-2")))
+        Assert.Equal("Le code article existe déjà", Refuse(Of CtrlArticleComptable)(ouvrir, "chkGenererCodeArticle",
+            Sub(c)
+                Texte(c, "txtLibelle", "Location groupe")
+                Texte(c, "txtCodeArticle", "LOC-1")
+                Texte(c, "TxtQtyDefaut", "1")
+            End Sub))
+    End Sub
+
+    ''' <summary>
     ''' A manual line needs a recorded rental: the list says so and opens no edit screen.
     ''' </summary>
     <Fact>
@@ -352,6 +379,14 @@ Public Class InvoicingJobsTests
             End Sub))
         Assert.True(resteOuvert)
         Return message
+    End Function
+
+    ''' <summary>The texts of the cells the open report window shows; the window is then closed.</summary>
+    Private Shared Function CellulesDuRapport() As List(Of String)
+        Using rapport = Application.OpenForms.OfType(Of FrmRapportContainer)().Single()
+            Return UiLibFormRulesTests.Tous(rapport).OfType(Of DataGridView)().SelectMany(Function(g) g.Rows.Cast(Of DataGridViewRow)()).
+                SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).Select(Function(c) CStr(c.FormattedValue)).ToList()
+        End Using
     End Function
 
     ''' <summary>The rows a list screen shows: its grid's data source.</summary>
