@@ -44,7 +44,6 @@ Public Class CtrlItemsGrid
     Private m_NomMaxItemVersionGratuite As Short = 8
 
     Private frm As FrmContainer
-    Private frmwpf As galrarix.soltetia.UiLib.WpfContainer
     ''' <summary>
     ''' Hidden from debugger windows. The public properties still show their values.
     ''' </summary>
@@ -538,7 +537,7 @@ Public Class CtrlItemsGrid
         ctrlItem2018.PerformLoad()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        frmwpf = New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018)
+        Dim frmwpf As New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018)
 
         ' A WPF window's ShowDialog returns a nullable Boolean. Only True saves; False and Nothing
         ' both cancel.
@@ -1412,7 +1411,7 @@ Public Class CtrlItemsGrid
         ctrlItem2018.ShowItem2018()
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         frmpg.Hide()
-        frmwpf = New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
+        Dim frmwpf As New galrarix.soltetia.UiLib.WpfContainer(ctrlItem2018, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, False)
 
         If frmwpf.ShowDialog() = True Then
 

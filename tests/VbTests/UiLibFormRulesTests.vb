@@ -188,10 +188,11 @@ End Class
 
 ''' <summary>
 ''' Runs code that opens modal windows, as a user would meet them: each one is noted (a message box
-''' by its text, another window by its type), handed to the reply if any, and closed.
+''' by its text, another window by its type), handed to the reply if any, and closed (a message
+''' box answered Yes when asked).
 ''' </summary>
 Friend Module Fenetres
-    Function Suivre(action As Action, Optional reponse As Action(Of Form) = Nothing) As List(Of String)
+    Function Suivre(action As Action, Optional reponse As Action(Of Form) = Nothing, Optional oui As Boolean = False) As List(Of String)
         Dim vues As New List(Of String)
         Dim vus As New HashSet(Of Form)
         Using minuterie As New Timer() With {.Interval = 50}
@@ -201,7 +202,11 @@ Friend Module Fenetres
                         Dim texte = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                         vues.Add(If(texte Is Nothing, f.GetType().Name, CStr(texte.GetValue(f))))
                         If texte Is Nothing AndAlso reponse IsNot Nothing Then reponse(f)
-                        If f.Visible Then f.Close()
+                        If oui AndAlso texte IsNot Nothing Then
+                            f.DialogResult = DialogResult.Yes
+                        ElseIf f.Visible Then
+                            f.Close()
+                        End If
                     Next
                 End Sub
             minuterie.Start()

@@ -1,0 +1,154 @@
+Imports System.Windows.Forms
+Imports galrarix.soltetia.ServiceStd
+Imports galrarix.soltetia.UI
+Imports galrarix.soltetia.UiLibForm
+Imports Xunit
+
+''' <summary>
+''' Jobs of the Items menu (issue 12), each through its screen as MDIPrincipal opens it, over the
+''' test database: generic items (CtrlItemsGrid group 1), accessories, locations of items.
+''' </summary>
+<Collection("UiLibForm")>
+Public Class ItemsJobsTests
+
+    Private Const Requis As String = "Le libellé est obligatoire"
+
+    <Fact>
+    Public Sub GenericItemIsAddedEditedAndDeletedFromItsList()
+        Dim helper As New ParametrageGeneralHelper()
+        ' Without its settings (Outils > Configuration) the add shows the setup message only.
+        Dim vues = Fenetres.Suivre(AddressOf Grille(helper.GetAppContext(0)).Ajouter)
+        Assert.Single(vues)
+        Assert.StartsWith("Pour utiliser l'élément générique il est necessaire de le configuré.", vues(0))
+        ServiceFactory.CreateServiceGenericItemLibelle().InsertGenericItemLibelle(New GenericItemLibelle() With {.IdConfig = 1, .NomGenericItem = "Tentes"})
+        Dim ctx = helper.GetAppContext(0)
+        Dim avant = Lignes(Grille(ctx), "colLibelleItem")
+
+        ' An empty label keeps the editor open with the screen's message and saves nothing.
+        Dim message As String = Nothing
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf Grille(ctx).Ajouter, Sub(f) message = Valider(f, "txtLibelle", "")))
+        Assert.Equal(Requis, message)
+        Assert.Equal(avant, Lignes(Grille(ctx), "colLibelleItem"))
+
+        Fenetres.Suivre(AddressOf Grille(ctx).Ajouter, Sub(f) Valider(f, "txtLibelle", "Tente 3x3"))
+        Using hote = Montrer(Grille(ctx))
+            Dim grille = DirectCast(hote.Controls(0), CtrlItemsGrid)
+            Assert.Equal(avant.Append("Tente 3x3"), Lignes(grille, "colLibelleItem"))
+            Choisir(grille, "Tente 3x3")
+            Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf grille.Modifier, Sub(f) Valider(f, "txtLibelle", "Tente 4x4")))
+        End Using
+        Using hote = Montrer(Grille(ctx))
+            Dim grille = DirectCast(hote.Controls(0), CtrlItemsGrid)
+            Assert.Equal(avant.Append("Tente 4x4"), Lignes(grille, "colLibelleItem"))
+            Choisir(grille, "Tente 4x4")
+            Assert.Equal({"Confirmez-vous la suppression de l'élément (Tente 4x4)?"}, Fenetres.Suivre(AddressOf grille.Supprimer, oui:=True))
+        End Using
+        Assert.Equal(avant, Lignes(Grille(ctx), "colLibelleItem"))
+        Assert.Equal(avant.Length, ServiceFactory.CreateServiceGenericItem().GetGenericItemList().Count)
+    End Sub
+
+    <Fact>
+    Public Sub AccessoryIsAddedEditedAndDeletedFromItsList()
+        Dim message As String = Nothing
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf Accessoires().Ajouter, Sub(f) message = Valider(f, "txtLibelle", "")))
+        Assert.Equal(Requis, message)
+        Assert.Empty(ServiceFactory.CreateServiceAccessoire().GetAccessoireList())
+
+        Fenetres.Suivre(AddressOf Accessoires().Ajouter, Sub(f) Valider(f, "txtLibelle", "Rallonge"))
+        Using hote = Montrer(Accessoires())
+            Assert.Equal({"Rallonge"}, Lignes(hote.Controls(0)))
+            Fenetres.Suivre(AddressOf Bouton(hote, "btnModifier").PerformClick, Sub(f) Valider(f, "txtLibelle", "Rallonge 25 m"))
+        End Using
+        Using hote = Montrer(Accessoires())
+            Assert.Equal({"Rallonge 25 m"}, Lignes(hote.Controls(0)))
+            Fenetres.Suivre(AddressOf Bouton(hote, "btnSupprimer").PerformClick, oui:=True)
+        End Using
+        Assert.Empty(Lignes(Accessoires()))
+    End Sub
+
+    <Fact>
+    Public Sub ItemLocationIsAddedEditedAndDeletedFromItsList()
+        ServiceFactory.CreateServiceAgence().InsertAgence(New Agence() With {.Libelle = "Agence Nord"})
+        ServiceFactory.CreateServiceGenericItem().InsertGenericItem(New GenericItem() With {.Libelle = "Groupe électrogène", .IdItemGroup = 1})
+        Dim ctx = New ParametrageGeneralHelper().GetAppContext(0)
+
+        Fenetres.Suivre(AddressOf Emplacements(ctx).Ajouter, Sub(f) Valider(f, "txtRemarque", "Au dépôt"))
+        Using hote = Montrer(Emplacements(ctx))
+            Assert.Equal({"Groupe électrogène"}, Lignes(hote.Controls(0), "colIdItem"))
+            Fenetres.Suivre(AddressOf Bouton(hote, "btnModifier").PerformClick, Sub(f) Valider(f, "txtRemarque", "Sur chantier"))
+        End Using
+        Using hote = Montrer(Emplacements(ctx))
+            Dim grille = DirectCast(hote.Controls(0).Controls.Find("DataGridView1", True)(0), DataGridView)
+            Assert.Equal("Sur chantier", grille.Rows(0).Cells("colRemarque").Value)
+            Fenetres.Suivre(AddressOf Bouton(hote, "btnSupprimer").PerformClick, oui:=True)
+        End Using
+        Assert.Empty(ServiceFactory.CreateServiceItem().GetItemEmplacementList(True))
+    End Sub
+
+    ''' <summary>As MDIPrincipal.GereItemGenericDepuisMDI opens the list.</summary>
+    Private Shared Function Grille(ctx As ParametrageGeneral) As CtrlItemsGrid
+        Dim g As New CtrlItemsGrid
+        g.AppContext = ctx
+        g.PerformLoad()
+        g.IdGroupeItem = 1
+        g.ShowItemsByGroupItem(1)
+        Return g
+    End Function
+
+    ''' <summary>As MDIPrincipal.GereAccessoiresDepuisMDI opens the list.</summary>
+    Private Shared Function Accessoires() As CtrlAccessoires
+        Dim a As New CtrlAccessoires With {.AppContext = New ParametrageGeneral()}
+        a.ShowAccessoires()
+        Return a
+    End Function
+
+    ''' <summary>As the Emplacements menu (lorritro MDIPrincipal.2.vb) opens the list.</summary>
+    Private Shared Function Emplacements(ctx As ParametrageGeneral) As CtrlItemEmplacements
+        Dim e As New CtrlItemEmplacements With {.AppContext = ctx}
+        e.Performload()
+        e.ShowItemEmplacements()
+        Return e
+    End Function
+
+    ''' <summary>Shown in a window, so the grid's first row is selected as a user sees it.</summary>
+    Private Shared Function Montrer(ecran As Control) As Form
+        Dim f As New Form()
+        f.Controls.Add(ecran)
+        f.Show()
+        Return f
+    End Function
+
+    Private Shared Function Bouton(hote As Form, nom As String) As Button
+        Return DirectCast(hote.Controls.Find(nom, True)(0), Button)
+    End Function
+
+    Private Shared Function Lignes(ecran As Control, Optional colonne As String = "colLibelle") As String()
+        If ecran.Parent Is Nothing Then Montrer(ecran)
+        Dim grille = DirectCast(ecran.Controls.Find("DataGridView1", True)(0), DataGridView)
+        Return grille.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(colonne).FormattedValue)).ToArray()
+    End Function
+
+    ''' <summary>Clicks the row of the grid that shows this label.</summary>
+    Private Shared Sub Choisir(ecran As CtrlItemsGrid, libelle As String)
+        Dim grille = DirectCast(ecran.Controls.Find("DataGridView1", True)(0), DataGridView)
+        grille.CurrentCell = grille.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("colLibelleItem").Value) = libelle).Cells("colLibelleItem")
+    End Sub
+
+    ''' <summary>Types the text in the edit window, presses OK and returns the error shown on the field.</summary>
+    Private Shared Function Valider(f As Form, champ As String, texte As String) As String
+        Dim boite = f.Controls.Find(champ, True)(0)
+        boite.Text = texte
+        DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+        Return If(f.Visible, ErreurDe(boite), Nothing)
+    End Function
+
+    Private Shared Function ErreurDe(c As Control) As String
+        Dim ecran = c.Parent
+        While TypeOf ecran IsNot IContainable
+            ecran = ecran.Parent
+        End While
+        Dim fournisseur = ecran.GetType().GetProperty("ErrorProvider1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Return DirectCast(fournisseur.GetValue(ecran), ErrorProvider).GetError(c)
+    End Function
+
+End Class
