@@ -554,9 +554,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     ' The shared item list in the context is reloaded so that other screens see
@@ -605,9 +603,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -645,9 +641,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -685,9 +679,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -698,6 +690,16 @@ Partial Public Class MDIPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Asks one child window to reload when it is a planning window. Apart from the item screens'
+    ''' methods because, under Mono, a method naming the WPF-hosting FrmContainerPrincipal2 fails whole.
+    ''' </summary>
+    Private Sub DeclencheRafraichissementPlanning(frmchild As Form)
+        If TypeOf frmchild Is FrmContainerPrincipal2 Then
+            CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
+        End If
     End Sub
 
     Private Sub ToolStripButtonCaution_Click(sender As Object, e As EventArgs)

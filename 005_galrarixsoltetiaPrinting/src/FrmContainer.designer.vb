@@ -70,7 +70,7 @@ Partial Class FrmContainer
         Me.Panel1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel1.AutoSize = True
+        Me.Panel1.AutoSize = False
         Me.Panel1.BackColor = System.Drawing.SystemColors.Control
         Me.Panel1.Location = New System.Drawing.Point(5, 3)
         Me.Panel1.Name = "Panel1"
@@ -82,7 +82,7 @@ Partial Class FrmContainer
         Me.AcceptButton = Me.OK_Button
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoSize = True
+        Me.AutoSize = False
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.CancelButton = Me.Cancel_Button
         Me.ClientSize = New System.Drawing.Size(215, 156)
