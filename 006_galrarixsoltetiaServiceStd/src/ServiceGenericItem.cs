@@ -43,8 +43,8 @@ namespace galrarix.soltetia.ServiceStd
             return galrarix.soltetia.Data.GenericItemData.Delete(_GenericItem);
         }
         /// <summary>
-        /// This maximum id is read from MaterielTPData, not from GenericItemData, so it follows the
-        /// equipment table.
+        /// Read through MaterielTPData: like GenericItemData.GetMaxId it is the largest ID_ITEM of the
+        /// `item` table that every group shares, so a generic item gets the same value.
         /// </summary>
         int IServiceGenericItem.GetMaxId()
         {

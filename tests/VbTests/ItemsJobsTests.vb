@@ -6,7 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Jobs of the Items menu (issue 12), each through its screen as MDIPrincipal opens it, over the
-''' test database: generic items (CtrlItemsGrid group 1), accessories, locations of items.
+''' test database: generic items (CtrlItemsGrid group 1), equipment and property (groups 2 and 3),
+''' accessories, locations of items.
 ''' </summary>
 <Collection("UiLibForm")>
 Public Class ItemsJobsTests
@@ -85,13 +86,67 @@ Public Class ItemsJobsTests
         Assert.Empty(ServiceFactory.CreateServiceItem().GetItemEmplacementList(True))
     End Sub
 
-    ''' <summary>As MDIPrincipal.GereItemGenericDepuisMDI opens the list.</summary>
-    Private Shared Function Grille(ctx As ParametrageGeneral) As CtrlItemsGrid
+    <Fact>
+    Public Sub EquipmentAndPropertyMenusListTheirRowsAndDeleteThem()
+        ServiceFactory.CreateServiceMaterielTP().InsertMaterielTP(New MaterielTP() With {.Libelle = "Mini-pelle", .IdItemGroup = 2})
+        ServiceFactory.CreateServiceBienImmobilier().InsertBienImmobilier(New BienImmobilier() With {.Libelle = "Studio gare", .IdItemGroup = 3})
+        Dim ctx = New ParametrageGeneralHelper().GetAppContext(0)
+        Dim fenetre As New MDIPrincipal() With {.AppContext = ctx}
+        ' Each Items menu opens its list, and closing it (Fermer) ends without an error message.
+        Dim vus As New Dictionary(Of String, String())
+        For Each menu In {"MaterielTPToolStripMenuItem", "ImmobilierToolStripMenuItem", "GenericItemToolStripMenuItem", "Item2018ToolStripMenu"}
+            Dim item = DirectCast(GetType(MDIPrincipal).GetProperty(menu, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(fenetre), ToolStripItem)
+            Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf item.PerformClick, Sub(f) vus(menu) = Lignes(f, "colLibelleItem")))
+        Next
+        Assert.Contains("Mini-pelle", vus("MaterielTPToolStripMenuItem"))
+        Assert.Contains("Studio gare", vus("ImmobilierToolStripMenuItem"))
+        Assert.DoesNotContain("Studio gare", vus("MaterielTPToolStripMenuItem"))
+
+        ' Their edit screens host WPF (followed through the code); deleting is the list's own.
+        For Each ligne In {(2, "Mini-pelle"), (3, "Studio gare")}
+            Using hote = Montrer(Grille(ctx, ligne.Item1))
+                Dim liste = DirectCast(hote.Controls(0), CtrlItemsGrid)
+                Choisir(liste, ligne.Item2)
+                Assert.Equal({String.Format("Confirmez-vous la suppression de l'élément ({0})?", ligne.Item2)}, Fenetres.Suivre(AddressOf liste.Supprimer, oui:=True))
+                Assert.DoesNotContain(ligne.Item2, Lignes(Grille(ctx, ligne.Item1), "colLibelleItem"))
+            End Using
+        Next
+        Assert.Empty(ServiceFactory.CreateServiceMaterielTP().GetMaterielTPList())
+    End Sub
+
+    <Fact>
+    Public Sub FreeVersionRefusesTheNinthItem()
+        Dim svc = ServiceFactory.CreateServiceItem()
+        Dim ajoutes As New List(Of GenericItem)
+        Try
+            While svc.GetItemList(0).Count < 8
+                Dim g As New GenericItem() With {.Libelle = "Lot " & ajoutes.Count, .IdItemGroup = 1}
+                ServiceFactory.CreateServiceGenericItem().InsertGenericItem(g)
+                ajoutes.Add(g)
+            End While
+            Dim ctx = New ParametrageGeneralHelper().GetAppContext(0)
+            Assert.Equal({"Nombre maximum d'élément autorisé par la version gratuite atteint."}, Fenetres.Suivre(AddressOf Grille(ctx).Ajouter))
+            Assert.Equal(8, svc.GetItemList(0).Count)
+        Finally
+            ajoutes.ForEach(Sub(g) ServiceFactory.CreateServiceGenericItem().DeleteGenericItem(g))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LocationWithoutAgencyOrItemIsRefused()
+        ' With no agency or item to pick, both lists stay empty and OK keeps the window open.
+        Dim ecran As New CtrlItemEmplacement()
+        Assert.False(ecran.PerformOK())
+        Assert.Equal({"Cet élément est obligatoire", "Cet élément est obligatoire"}, {ErreurDe(ecran.Controls.Find("CboAgence1", True)(0)), ErreurDe(ecran.Controls.Find("CboItems1", True)(0))})
+    End Sub
+
+    ''' <summary>As MDIPrincipal.GereItemGenericDepuisMDI (and the other groups' menus) open the list.</summary>
+    Private Shared Function Grille(ctx As ParametrageGeneral, Optional groupe As Short = 1) As CtrlItemsGrid
         Dim g As New CtrlItemsGrid
         g.AppContext = ctx
         g.PerformLoad()
-        g.IdGroupeItem = 1
-        g.ShowItemsByGroupItem(1)
+        g.IdGroupeItem = groupe
+        g.ShowItemsByGroupItem(groupe)
         Return g
     End Function
 
@@ -123,7 +178,7 @@ Public Class ItemsJobsTests
     End Function
 
     Private Shared Function Lignes(ecran As Control, Optional colonne As String = "colLibelle") As String()
-        If ecran.Parent Is Nothing Then Montrer(ecran)
+        If ecran.FindForm() Is Nothing Then Montrer(ecran)
         Dim grille = DirectCast(ecran.Controls.Find("DataGridView1", True)(0), DataGridView)
         Return grille.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(colonne).FormattedValue)).ToArray()
     End Function
