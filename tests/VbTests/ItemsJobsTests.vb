@@ -87,23 +87,26 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
-    Public Sub EquipmentAndPropertyMenusListTheirRowsAndDeleteThem()
+    Public Sub EquipmentPropertyAndItems2018MenusListTheirRowsAndDeleteThem()
         ServiceFactory.CreateServiceMaterielTP().InsertMaterielTP(New MaterielTP() With {.Libelle = "Mini-pelle", .IdItemGroup = 2})
         ServiceFactory.CreateServiceBienImmobilier().InsertBienImmobilier(New BienImmobilier() With {.Libelle = "Studio gare", .IdItemGroup = 3})
+        ' What CtrlItemsGrid.AjouteItem2018 saves once the WPF CtrlItem2018 is accepted.
+        ServiceFactory.CreateServiceItem2018().InsertItem2018(New Item2018() With {.Libelle = "Nacelle 12 m", .IdItemGroup = 5})
         Dim ctx = New ParametrageGeneralHelper().GetAppContext(0)
         Dim fenetre As New MDIPrincipal() With {.AppContext = ctx}
         ' Each Items menu opens its list, and closing it (Fermer) ends without an error message.
         Dim vus As New Dictionary(Of String, String())
-        For Each menu In {"MaterielTPToolStripMenuItem", "ImmobilierToolStripMenuItem", "GenericItemToolStripMenuItem", "Item2018ToolStripMenu"}
+        For Each menu In {"MaterielTPToolStripMenuItem", "ImmobilierToolStripMenuItem", "GenericItemToolStripMenuItem", "ElementALouerMenuItem"}
             Dim item = DirectCast(GetType(MDIPrincipal).GetProperty(menu, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(fenetre), ToolStripItem)
             Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf item.PerformClick, Sub(f) vus(menu) = Lignes(f, "colLibelleItem")))
         Next
         Assert.Contains("Mini-pelle", vus("MaterielTPToolStripMenuItem"))
         Assert.Contains("Studio gare", vus("ImmobilierToolStripMenuItem"))
         Assert.DoesNotContain("Studio gare", vus("MaterielTPToolStripMenuItem"))
+        Assert.Equal({"Nacelle 12 m"}, vus("ElementALouerMenuItem"))
 
-        ' Their edit screens host WPF (followed through the code); deleting is the list's own.
-        For Each ligne In {(2, "Mini-pelle"), (3, "Studio gare")}
+        ' Their edit screens are WPF or host it (followed through the code); deleting is the list's own.
+        For Each ligne In {(2, "Mini-pelle"), (3, "Studio gare"), (5, "Nacelle 12 m")}
             Using hote = Montrer(Grille(ctx, ligne.Item1))
                 Dim liste = DirectCast(hote.Controls(0), CtrlItemsGrid)
                 Choisir(liste, ligne.Item2)
@@ -112,6 +115,7 @@ Public Class ItemsJobsTests
             End Using
         Next
         Assert.Empty(ServiceFactory.CreateServiceMaterielTP().GetMaterielTPList())
+        Assert.Empty(ServiceFactory.CreateServiceItem2018().GetItem2018List(0))
     End Sub
 
     <Fact>
@@ -138,6 +142,28 @@ Public Class ItemsJobsTests
         Dim ecran As New CtrlItemEmplacement()
         Assert.False(ecran.PerformOK())
         Assert.Equal({"Cet élément est obligatoire", "Cet élément est obligatoire"}, {ErreurDe(ecran.Controls.Find("CboAgence1", True)(0)), ErreurDe(ecran.Controls.Find("CboItems1", True)(0))})
+    End Sub
+
+    <Fact>
+    Public Sub AttributeGroupsAndDefaultAttributesTheWpfScreensSaveAreReadBack()
+        ' CtrlObjetAttributGroupes and CtrlObjetAttributs are WPF: their saves go through this service.
+        Dim svc = ServiceFactory.CreateServiceObjetAttribut()
+        Dim groupe As New ObjetAttributGroupe() With {.Libelle = "Moteur", .Description = "Motorisation"}
+        groupe.IdGroupe = svc.InsertGroupeAttribut(groupe)
+        Dim attribut As New ObjetAttribut() With {.IdGroupeAttribut = groupe.IdGroupe, .Libelle = "Puissance", .Valeur = "15 kW"}
+        attribut.IdAttribut = svc.InsertObjetAttributBase(attribut)
+        ' The ids come back on a fresh database too, where no item carries an attribute yet.
+        Assert.True(groupe.IdGroupe > 0 AndAlso attribut.IdAttribut > 0)
+        groupe.Libelle = "Moteur thermique"
+        svc.UpdateGroupeAttribut(groupe)
+        Assert.Equal("Moteur thermique", svc.GetGroupeAttributByIdGroupe(groupe.IdGroupe).Libelle)
+        Dim relu = svc.GetObjetAttributBaseByIdAttribut(attribut.IdAttribut)
+        Assert.Equal({"Puissance", "15 kW"}, {relu.Libelle, relu.Valeur})
+        Assert.Equal(groupe.IdGroupe, relu.IdGroupeAttribut)
+        svc.DeleteObjetAttributBase(attribut)
+        svc.DeleteGroupeAttribut(groupe)
+        Assert.DoesNotContain(svc.GetGroupeAttributList(), Function(g) g.IdGroupe = groupe.IdGroupe)
+        Assert.DoesNotContain(svc.GetObjetAttributBaseList(), Function(a) a.IdAttribut = attribut.IdAttribut)
     End Sub
 
     ''' <summary>As MDIPrincipal.GereItemGenericDepuisMDI (and the other groups' menus) open the list.</summary>
