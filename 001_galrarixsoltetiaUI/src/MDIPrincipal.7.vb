@@ -140,8 +140,13 @@ Partial Public Class MDIPrincipal
                     End If
                     googleRequest = map.PrepareRequestGetMapsByAdress(Me.m_AppContext.ClientUserLogiciel.Adresse.Numero + " " + Me.m_AppContext.ClientUserLogiciel.Adresse.AdresseLigne1, Me.m_AppContext.ClientUserLogiciel.Adresse.CodePostal, Me.m_AppContext.ClientUserLogiciel.Adresse.Ville, country)
                 End If
-                ' Process.Start on a URL opens it in the default browser.
-                Process.Start(googleRequest)
+                ' Process.Start on a URL opens it in the default browser. Mono cannot start a URL
+                ' ("Cannot find the specified file"), so there the desktop's opener, xdg-open, is given it.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    Process.Start("xdg-open", """" & googleRequest & """")
+                Else
+                    Process.Start(googleRequest)
+                End If
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)

@@ -106,19 +106,19 @@ namespace galrarix.soltetia.ServiceStd
                         {
                             if (reader.Name == "Name")
                             {
-                                pc.Name = reader.ReadElementString();
+                                pc.Name = reader.ReadString();
                             }
                             else if (reader.Name == "MenuTexte")
                             {
-                                pc.MenuTexte = reader.ReadElementString();
+                                pc.MenuTexte = reader.ReadString();
                             }
                             else if (reader.Name == "Version")
                             {
-                                pc.Version = reader.ReadElementString();
+                                pc.Version = reader.ReadString();
                             }
                             else if (reader.Name == "Description")
                             {
-                                pc.Description = reader.ReadElementString();
+                                pc.Description = reader.ReadString();
                             }
                         }
                     }
