@@ -328,7 +328,11 @@ Partial Public Class MDIPrincipal
     End Sub
 
     Private Sub PrintingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintingToolStripMenuItem.Click
-        GereImpressionFromMDI()
+        Try
+            GereImpressionFromMDI()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
+        End Try
     End Sub
 
     Private Sub PrintPreviewToolStripButton_Click(sender As Object, e As EventArgs)
