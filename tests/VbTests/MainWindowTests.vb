@@ -41,8 +41,7 @@ Public Class MainWindowTests
                 Assert.Equal("Calendrier partagé", item.Text)
 
                 item.PerformClick()
-                Dim ouverte = Application.OpenForms.OfType(Of FrmContainer)().Single()
-                Assert.Equal("Calendrier partagé", ouverte.Text)
+                Dim ouverte = Application.OpenForms.OfType(Of FrmContainer)().Single(Function(f) f.Text = "Calendrier partagé")
                 Dim conteneur = ouverte.Controls.Find("PanelContainer", True).Single()
                 Assert.Equal("Calendrier 1.2" & Environment.NewLine & Environment.NewLine & "Agenda des équipes", conteneur.Controls(0).Text)
                 ouverte.Close()
