@@ -69,7 +69,7 @@ Public Class InvoicingJobsTests
         liste.ShowPeriodeNonFacturables()
         Assert.Equal("Réparée", CStr(Lignes(liste)(0).Remarque))
         Assert.Equal("Réparée", svc.GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre())(0).Remarque)
-        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
         liste.ShowPeriodeNonFacturables()
         Assert.Empty(Lignes(liste))
         Assert.Empty(svc.GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre()))
@@ -95,7 +95,7 @@ Public Class InvoicingJobsTests
         liste.ShowLigneComplementFactures()
         Assert.Equal(50D, CDec(Lignes(liste)(0).TotalHT))
         Assert.Equal(50D, svc.GetLigneComplementFactureListByIdEvt(idEvt)(0).TotalHT)
-        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
         liste.ShowLigneComplementFactures()
         Assert.Empty(Lignes(liste))
         Assert.Empty(svc.GetLigneComplementFactureListByIdEvt(idEvt))
@@ -122,7 +122,7 @@ Public Class InvoicingJobsTests
         liste.ShowModeleTarificationsBySourceModele()
         Assert.Equal("Livraison Rhône", CStr(Lignes(liste)(0).Libelle))
         Assert.Equal(30D, CDec(Lignes(liste)(0).Distance))
-        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
         liste.ShowModeleTarificationsBySourceModele()
         Assert.Empty(Lignes(liste))
         Assert.Empty(svc.GetModeleTarificationListBySourceModele(SourceModeleTarificationEnum.Livraison))
@@ -158,7 +158,7 @@ Public Class InvoicingJobsTests
             ' The export report window shows the entries of the searched piece.
             DirectCast(Membre(liste, "btnExportViewer"), Button).PerformClick()
             Assert.Contains("F-0900", CellulesDuRapport())
-            Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+            Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
             liste.ShowEcritureComptables()
             Assert.Empty(Lignes(liste))
         End Using
@@ -201,7 +201,7 @@ Public Class InvoicingJobsTests
             Assert.Contains("F-0101", cellules)
             Assert.DoesNotContain("F-0100", cellules)
 
-            Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+            Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
             Assert.Empty(Lignes(liste))
         End Using
         numeros = ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().Select(Function(f) f.NumFacture).ToList()
@@ -237,7 +237,7 @@ Public Class InvoicingJobsTests
         liste.ShowReglements()
         Assert.Equal(120D, CDec(Lignes(liste)(0).Montant))
         Assert.Equal(0D, Entete(idEntete).RestantARegler)
-        Oui(Sub() liste.Supprimer(Lignes(liste)(0)))
+        Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)
         liste.ShowReglements()
         Assert.Empty(Lignes(liste))
         Assert.Empty(svc.GetReglementList())
@@ -268,7 +268,7 @@ Public Class InvoicingJobsTests
         Assert.Equal(200D, CDec(Lignes(liste)(0).Montant))
         Assert.Equal(200D, CDec(lire()(0).Montant))
 
-        Assert.StartsWith("Confirmez-vous la suppression de ", Assert.Single(Oui(Sub() liste.Supprimer(Lignes(liste)(0)))))
+        Assert.StartsWith("Confirmez-vous la suppression de ", Assert.Single(Fenetres.Suivre(Sub() liste.Supprimer(Lignes(liste)(0)), oui:=True)))
         montrer()
         Assert.Empty(Lignes(liste))
         Assert.Empty(lire())
@@ -408,22 +408,5 @@ Public Class InvoicingJobsTests
                    remplir(UiLibFormRulesTests.Tous(f).OfType(Of T)().First())
                    DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
                End Sub
-    End Function
-
-    ''' <summary>Runs code that asks a yes/no question and answers Yes; returns the questions.</summary>
-    Private Shared Function Oui(action As Action) As List(Of String)
-        Dim vues As New List(Of String)
-        Using minuterie As New Timer() With {.Interval = 20}
-            AddHandler minuterie.Tick,
-                Sub()
-                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                        vues.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
-                        f.DialogResult = DialogResult.Yes
-                    Next
-                End Sub
-            minuterie.Start()
-            action()
-        End Using
-        Return vues
     End Function
 End Class
