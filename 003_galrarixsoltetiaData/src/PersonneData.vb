@@ -534,121 +534,121 @@ Public Class PersonneData
             cmd.Parameters.AddWithValue("@PRENOM", value.PathImageItem)
             cmd.Parameters.Item("@PRENOM").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ID_FONCTION", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ID_FONCTION", value.IdFonctionPersonne)
             cmd.Parameters.Item("@ID_FONCTION").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DATE_NAISSANCE", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DATE_NAISSANCE", value.DateNaissance)
             cmd.Parameters.Item("@DATE_NAISSANCE").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_LU", value.FR_Lecture_OK)
             cmd.Parameters.Item("@FR_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_ECRIT", value.FR_Ecriture_OK)
             cmd.Parameters.Item("@FR_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_PARLER", value.FR_Parler_OK)
             cmd.Parameters.Item("@FR_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_LU", value.EN_Lecture_OK)
             cmd.Parameters.Item("@EN_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_ECRIT", value.EN_Ecriture_OK)
             cmd.Parameters.Item("@EN_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_PARLER", value.EN_Parler_OK)
             cmd.Parameters.Item("@EN_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_LU", value.ES_Lecture_OK)
             cmd.Parameters.Item("@ES_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_ECRIT", value.ES_Ecriture_OK)
             cmd.Parameters.Item("@ES_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_PARLER", value.ES_Parler_OK)
             cmd.Parameters.Item("@ES_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_LU", value.DE_Lecture_OK)
             cmd.Parameters.Item("@DE_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_ECRIT", value.DE_Ecriture_OK)
             cmd.Parameters.Item("@DE_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_PARLER", value.DE_Parler_OK)
             cmd.Parameters.Item("@DE_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_A", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_A", value.Permis_A_OK)
             cmd.Parameters.Item("@PERMIS_A").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_B", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_B", value.Permis_B_OK)
             cmd.Parameters.Item("@PERMIS_B").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_C", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_C", value.Permis_C_OK)
             cmd.Parameters.Item("@PERMIS_C").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_D", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_D", value.Permis_D_OK)
             cmd.Parameters.Item("@PERMIS_D").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_1", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_1", value.Permis_CACES1_OK)
             cmd.Parameters.Item("@CACES_1").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_2", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_2", value.Permis_CACES2_OK)
             cmd.Parameters.Item("@CACES_2").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_3", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_3", value.Permis_CACES3_OK)
             cmd.Parameters.Item("@CACES_3").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_4", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_4", value.Permis_CACES4_OK)
             cmd.Parameters.Item("@CACES_4").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_5", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_5", value.Permis_CACES5_OK)
             cmd.Parameters.Item("@CACES_5").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_6", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_6", value.Permis_CACES6_OK)
             cmd.Parameters.Item("@CACES_6").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_ATPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_ATPL", value.Permis_Avion_ATPL_OK)
             cmd.Parameters.Item("@VOL_ATPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_PPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_PPL", value.Permis_Avion_PPL_OK)
             cmd.Parameters.Item("@VOL_PPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_CPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_CPL", value.Permis_Avion_CPL_OK)
             cmd.Parameters.Item("@VOL_CPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BAFA", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BAFA", value.BAFA_OK)
             cmd.Parameters.Item("@BAFA").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BAFD", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BAFD", value.BAFD_OK)
             cmd.Parameters.Item("@BAFD").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_COLLEGE", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_COLLEGE", value.NivCollege_OK)
             cmd.Parameters.Item("@NIV_COLLEGE").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_CAP", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_CAP", value.NivCAP_OK)
             cmd.Parameters.Item("@NIV_CAP").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BEP", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BEP", value.NivBEP_OK)
             cmd.Parameters.Item("@NIV_BEP").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BACPRO", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BACPRO", value.NivBACPRO_OK)
             cmd.Parameters.Item("@NIV_BACPRO").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC", value.NivBAC_OK)
             cmd.Parameters.Item("@NIV_BAC").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC2", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC2", value.NivBAC2_OK)
             cmd.Parameters.Item("@NIV_BAC2").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC3", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC3", value.NivBAC3_OK)
             cmd.Parameters.Item("@NIV_BAC3").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC4", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC4", value.NivBAC4_OK)
             cmd.Parameters.Item("@NIV_BAC4").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC5", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC5", value.NivBAC5_OK)
             cmd.Parameters.Item("@NIV_BAC5").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC8", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC8", value.NivBAC8_OK)
             cmd.Parameters.Item("@NIV_BAC8").Direction = ParameterDirection.Input
 
             ' Returns the number of rows inserted: 1 when the row was written.
@@ -766,127 +766,127 @@ Public Class PersonneData
             cmd.Parameters.AddWithValue("@PRENOM", value.PathImageItem)
             cmd.Parameters.Item("@PRENOM").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ID_FONCTION", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ID_FONCTION", value.IdFonctionPersonne)
             cmd.Parameters.Item("@ID_FONCTION").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DATE_NAISSANCE", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DATE_NAISSANCE", value.DateNaissance)
             cmd.Parameters.Item("@DATE_NAISSANCE").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_LU", value.FR_Lecture_OK)
             cmd.Parameters.Item("@FR_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_ECRIT", value.FR_Ecriture_OK)
             cmd.Parameters.Item("@FR_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@FR_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@FR_PARLER", value.FR_Parler_OK)
             cmd.Parameters.Item("@FR_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_LU", value.EN_Lecture_OK)
             cmd.Parameters.Item("@EN_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_ECRIT", value.EN_Ecriture_OK)
             cmd.Parameters.Item("@EN_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@EN_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@EN_PARLER", value.EN_Parler_OK)
             cmd.Parameters.Item("@EN_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_LU", value.ES_Lecture_OK)
             cmd.Parameters.Item("@ES_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_ECRIT", value.ES_Ecriture_OK)
             cmd.Parameters.Item("@ES_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@ES_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@ES_PARLER", value.ES_Parler_OK)
             cmd.Parameters.Item("@ES_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_LU", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_LU", value.DE_Lecture_OK)
             cmd.Parameters.Item("@DE_LU").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_ECRIT", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_ECRIT", value.DE_Ecriture_OK)
             cmd.Parameters.Item("@DE_ECRIT").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@DE_PARLER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@DE_PARLER", value.DE_Parler_OK)
             cmd.Parameters.Item("@DE_PARLER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_A", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_A", value.Permis_A_OK)
             cmd.Parameters.Item("@PERMIS_A").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_B", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_B", value.Permis_B_OK)
             cmd.Parameters.Item("@PERMIS_B").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_C", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_C", value.Permis_C_OK)
             cmd.Parameters.Item("@PERMIS_C").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PERMIS_D", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PERMIS_D", value.Permis_D_OK)
             cmd.Parameters.Item("@PERMIS_D").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_1", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_1", value.Permis_CACES1_OK)
             cmd.Parameters.Item("@CACES_1").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_2", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_2", value.Permis_CACES2_OK)
             cmd.Parameters.Item("@CACES_2").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_3", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_3", value.Permis_CACES3_OK)
             cmd.Parameters.Item("@CACES_3").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_4", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_4", value.Permis_CACES4_OK)
             cmd.Parameters.Item("@CACES_4").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_5", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_5", value.Permis_CACES5_OK)
             cmd.Parameters.Item("@CACES_5").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@CACES_6", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@CACES_6", value.Permis_CACES6_OK)
             cmd.Parameters.Item("@CACES_6").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_ATPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_ATPL", value.Permis_Avion_ATPL_OK)
             cmd.Parameters.Item("@VOL_ATPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_PPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_PPL", value.Permis_Avion_PPL_OK)
             cmd.Parameters.Item("@VOL_PPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@VOL_CPL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@VOL_CPL", value.Permis_Avion_CPL_OK)
             cmd.Parameters.Item("@VOL_CPL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BATEAU_COTIER", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BATEAU_COTIER", value.PermisBateau_Cotier_OK)
             cmd.Parameters.Item("@BATEAU_COTIER").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BATEAU_FLUVIAL", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BATEAU_FLUVIAL", value.PermisBateau_Fluvial_OK)
             cmd.Parameters.Item("@BATEAU_FLUVIAL").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BAFA", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BAFA", value.BAFA_OK)
             cmd.Parameters.Item("@BAFA").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@BAFD", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@BAFD", value.BAFD_OK)
             cmd.Parameters.Item("@BAFD").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_COLLEGE", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_COLLEGE", value.NivCollege_OK)
             cmd.Parameters.Item("@NIV_COLLEGE").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_CAP", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_CAP", value.NivCAP_OK)
             cmd.Parameters.Item("@NIV_CAP").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BEP", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BEP", value.NivBEP_OK)
             cmd.Parameters.Item("@NIV_BEP").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BACPRO", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BACPRO", value.NivBACPRO_OK)
             cmd.Parameters.Item("@NIV_BACPRO").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC", value.NivBAC_OK)
             cmd.Parameters.Item("@NIV_BAC").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC2", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC2", value.NivBAC2_OK)
             cmd.Parameters.Item("@NIV_BAC2").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC3", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC3", value.NivBAC3_OK)
             cmd.Parameters.Item("@NIV_BAC3").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC4", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC4", value.NivBAC4_OK)
             cmd.Parameters.Item("@NIV_BAC4").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC5", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC5", value.NivBAC5_OK)
             cmd.Parameters.Item("@NIV_BAC5").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@NIV_BAC8", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@NIV_BAC8", value.NivBAC8_OK)
             cmd.Parameters.Item("@NIV_BAC8").Direction = ParameterDirection.Input
 
             ' Returns the count MySQL reports for the UPDATE, which is 0 when no row has this

@@ -169,7 +169,7 @@ Public Class UiLibFormRulesTests
         Next
     End Sub
 
-    Private Shared Iterator Function Tous(parent As Control) As IEnumerable(Of Control)
+    Friend Shared Iterator Function Tous(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c
             For Each e In Tous(c)
@@ -179,7 +179,7 @@ Public Class UiLibFormRulesTests
     End Function
 
     ''' <summary>A screen's designer fields are Friend: read them by name.</summary>
-    Private Shared Function Membre(o As Object, nom As String) As Object
+    Friend Shared Function Membre(o As Object, nom As String) As Object
         Dim p = o.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
         Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(o))
     End Function
@@ -191,7 +191,7 @@ End Class
 ''' by its text, another window by its type), handed to the reply if any, and closed.
 ''' </summary>
 Friend Module Fenetres
-    Function Suivre(action As Action, Optional reponse As Action(Of Form) = Nothing) As List(Of String)
+    Function Suivre(action As Action, Optional reponse As Action(Of Form) = Nothing, Optional oui As Boolean = False) As List(Of String)
         Dim vues As New List(Of String)
         Dim vus As New HashSet(Of Form)
         Using minuterie As New Timer() With {.Interval = 50}
@@ -201,6 +201,7 @@ Friend Module Fenetres
                         Dim texte = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                         vues.Add(If(texte Is Nothing, f.GetType().Name, CStr(texte.GetValue(f))))
                         If texte Is Nothing AndAlso reponse IsNot Nothing Then reponse(f)
+                        If texte IsNot Nothing AndAlso oui Then f.DialogResult = DialogResult.Yes
                         If f.Visible Then f.Close()
                     Next
                 End Sub

@@ -1,0 +1,140 @@
+Imports System.Windows.Forms
+Imports galrarix.soltetia.ServiceStd
+Imports galrarix.soltetia.UiLibForm
+Imports galrarix.soltetia.UI
+Imports Xunit
+
+''' <summary>
+''' The jobs of the Planning menu, each through its list screen as the main window opens it, over
+''' the test database: add, reopen, edit, reopen, delete, reopen; then the rules they rest on.
+''' </summary>
+<Collection("UiLibForm")>
+Public Class PlanningJobsTests
+
+    <Fact>
+    Public Sub MessagesAreAddedEditedAndDeletedFromTheirList()
+        Parcourir(Of CtrlMessage)(Function() New CtrlMessages(),
+                                  Sub(l) DirectCast(l, CtrlMessages).ShowMessages(), "Titre",
+                                  {"txtTitre", "Livraison camion 2"}, {"txtTitre", "Livraison camion 3"})
+    End Sub
+
+    <Fact>
+    Public Sub VehiclesAreAddedEditedAndDeletedFromTheirList()
+        Parcourir(Of CtrlVehiculeLivraison)(Function() New CtrlVehiculeLivraisons(),
+                                  Sub(l) DirectCast(l, CtrlVehiculeLivraisons).ShowVehiculeLivraisons(), "Libelle",
+                                  {"txtLibelle", "Camion benne", "txtImmat", "AB-123-CD"}, {"txtLibelle", "Camion plateau"})
+    End Sub
+
+    <Fact>
+    Public Sub WorksitesAreAddedEditedAndDeletedFromTheirList()
+        ' Worksite 1 is the default one every rental starts on (MDIPrincipal.6.vb:188): it stays.
+        If ChantierData.GetChantierByIdChantier(1) Is Nothing OrElse ChantierData.GetChantierByIdChantier(1).IdChantier <> 1 Then
+            ChantierData.Insert(New Chantier() With {.CodeAffaire = "DEFAUT", .Libelle = "Chantier par défaut", .EstActif = True})
+        End If
+        Dim refus = Cliquer(Function() New CtrlChantiers() With {.AppContext = New ParametrageGeneral()},
+                            Sub(l) DirectCast(l, CtrlChantiers).ShowChantiers(""), "btnSupprimer", "DEFAUT", Nothing)
+        Assert.Equal({"Ce chantier peut être modifié mais ne peut pas être supprimé"}, refus)
+        Parcourir(Of CtrlChantier)(Function() New CtrlChantiers() With {.AppContext = New ParametrageGeneral()},
+                                  Sub(l) DirectCast(l, CtrlChantiers).ShowChantiers(""), "CodeAffaire",
+                                  {"txtCodeAffaire", "AFF-01", "txtLibelle", "Gymnase"}, {"txtCodeAffaire", "AFF-02"})
+    End Sub
+
+    <Fact>
+    Public Sub ClientsAreAddedEditedAndDeletedFromTheirList()
+        Parcourir(Of CtrlClient)(Function() New CtrlClients() With {.AppContext = New ParametrageGeneral()},
+                                  Sub(l)
+                                      DirectCast(l, CtrlClients).PerformLoad()
+                                      DirectCast(l, CtrlClients).ShowClients()
+                                  End Sub, "Libelle",
+                                  {"txtLibelleClient", "Mairie de Bron"}, {"txtLibelleClient", "Mairie de Vénissieux"})
+    End Sub
+
+    <Fact>
+    Public Sub AlarmsAreAddedEditedAndDeletedFromTheirList()
+        Parcourir(Of CtrlAlarme)(Function() New CtrlEvenementsGrid() With {.AppContext = New ParametrageGeneral(), .IdEvenementType = 3},
+                                  Sub(l)
+                                      DirectCast(l, CtrlEvenementsGrid).PerformLoad()
+                                      DirectCast(l, CtrlEvenementsGrid).ShowEvenementsByType(3)
+                                  End Sub, "Libelle",
+                                  {"txtTitre", "Rappeler le client"}, {"txtTitre", "Rappeler la mairie"})
+    End Sub
+
+    <Fact>
+    Public Sub EmptyRequiredFieldsShowTheScreensMessagesAndSaveNothing()
+        For Each cas In {(CType(New CtrlMessage(), Control), "txtTitre", "Le titre est obligatoire"),
+                         (CType(New CtrlAlarme(), Control), "txtTitre", "Le titre est obligatoire"),
+                         (CType(New CtrlChantier(), Control), "txtCodeAffaire", "Le code affaire est obligatoire"),
+                         (CType(New CtrlChantier(), Control), "txtLibelle", "Le libellé est obligatoire"),
+                         (CType(New CtrlClient(), Control), "txtLibelleClient", "Le nom du client est obligatoire")}
+            Dim ecran = cas.Item1
+            Dim vues = Fenetres.Suivre(Sub()
+                                           Using f As New FrmContainer(ecran)
+                                               Assert.NotEqual(DialogResult.OK, f.ShowDialog())
+                                           End Using
+                                       End Sub,
+                                       Sub(f) DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick())
+            Assert.Equal(cas.Item3, DirectCast(UiLibFormRulesTests.Membre(ecran, "ErrorProvider1"), ErrorProvider).GetError(UiLibFormRulesTests.Membre(ecran, cas.Item2)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
+    ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
+    ''' </summary>
+    Private Shared Sub Parcourir(Of T As Control)(ouvrir As Func(Of Control), afficher As Action(Of Control), colonne As String,
+                                                 ajout As String(), modif As String())
+        Dim libelles = Function() As List(Of String)
+                           Dim liste = ouvrir()
+                           afficher(liste)
+                           Return Grille(liste).Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(CallByName(r.DataBoundItem, colonne, CallType.Get))).ToList()
+                       End Function
+        Dim avant = libelles().Count
+
+        Assert.Equal({"FrmContainer"}, Cliquer(ouvrir, afficher, "btnAjouter", Nothing, Saisir(Of T)(ajout)))
+        Assert.Contains(ajout(1), libelles())
+        Assert.Equal(avant + 1, libelles().Count)
+
+        Assert.Equal({"FrmContainer"}, Cliquer(ouvrir, afficher, "btnModifier", ajout(1), Saisir(Of T)(modif)))
+        Assert.Contains(modif(1), libelles())
+        Assert.DoesNotContain(ajout(1), libelles())
+
+        Dim vues = Cliquer(ouvrir, afficher, "btnSupprimer", modif(1), Nothing)
+        Assert.Single(vues)
+        Assert.StartsWith("Confirmez-vous la suppression", vues(0))
+        Assert.DoesNotContain(modif(1), libelles())
+        Assert.Equal(avant, libelles().Count)
+    End Sub
+
+    ''' <summary>Opens the list in a window, selects the row showing <paramref name="ligne"/>, clicks the button.</summary>
+    Private Shared Function Cliquer(ouvrir As Func(Of Control), afficher As Action(Of Control), bouton As String, ligne As String, reponse As Action(Of Form)) As List(Of String)
+        Dim liste = ouvrir()
+        Using hote As New Form()
+            liste.Dock = DockStyle.Fill
+            hote.Controls.Add(liste)
+            hote.Show()
+            afficher(liste)
+            Dim g = Grille(liste)
+            If ligne IsNot Nothing Then
+                g.ClearSelection()
+                g.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) ligne.Equals(c.FormattedValue))).Selected = True
+            End If
+            Return Fenetres.Suivre(AddressOf DirectCast(liste.Controls.Find(bouton, True)(0), Button).PerformClick, reponse, oui:=True)
+        End Using
+    End Function
+
+    ''' <summary>Types the values into the named text boxes of the screen the window hosts, then OK.</summary>
+    Private Shared Function Saisir(Of T As Control)(champs As String()) As Action(Of Form)
+        Return Sub(f)
+                   Dim ecran = UiLibFormRulesTests.Tous(f).OfType(Of T)().First()
+                   For i = 0 To champs.Length - 1 Step 2
+                       DirectCast(UiLibFormRulesTests.Membre(ecran, champs(i)), TextBox).Text = champs(i + 1)
+                   Next
+                   DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function Grille(liste As Control) As DataGridView
+        Return DirectCast(liste.Controls.Find("DataGridView1", True)(0), DataGridView)
+    End Function
+
+End Class
