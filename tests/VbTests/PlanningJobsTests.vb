@@ -27,10 +27,7 @@ Public Class PlanningJobsTests
 
     <Fact>
     Public Sub WorksitesAreAddedEditedAndDeletedFromTheirList()
-        ' Worksite 1 is the default one every rental starts on (MDIPrincipal.6.vb:188): it stays.
-        If ChantierData.GetChantierByIdChantier(1) Is Nothing OrElse ChantierData.GetChantierByIdChantier(1).IdChantier <> 1 Then
-            ChantierData.Insert(New Chantier() With {.CodeAffaire = "DEFAUT", .Libelle = "Chantier par défaut", .EstActif = True})
-        End If
+        ChantierParDefaut()
         Dim refus = Cliquer(Function() New CtrlChantiers() With {.AppContext = New ParametrageGeneral()},
                             Sub(l) DirectCast(l, CtrlChantiers).ShowChantiers(""), "btnSupprimer", "DEFAUT", Nothing)
         Assert.Equal({"Ce chantier peut être modifié mais ne peut pas être supprimé"}, refus)
@@ -41,6 +38,10 @@ Public Class PlanningJobsTests
 
     <Fact>
     Public Sub ClientsAreAddedEditedAndDeletedFromTheirList()
+        ' A new user's few clients: the free version's cap (5 listed) is another test's.
+        For Each c As Client In ClientData.GetClientList()
+            ClientData.Delete(c)
+        Next
         Parcourir(Of CtrlClient)(Function() New CtrlClients() With {.AppContext = New ParametrageGeneral()},
                                   Sub(l)
                                       DirectCast(l, CtrlClients).PerformLoad()
@@ -57,6 +58,46 @@ Public Class PlanningJobsTests
                                       DirectCast(l, CtrlEvenementsGrid).ShowEvenementsByType(3)
                                   End Sub, "Libelle",
                                   {"txtTitre", "Rappeler le client"}, {"txtTitre", "Rappeler la mairie"})
+    End Sub
+
+    <Fact>
+    Public Sub RentalsAreListedAndDeletedFromTheirList()
+        Dim ouvrir = Function() New CtrlEvenementsGrid() With {.AppContext = New ParametrageGeneral(), .IdEvenementType = 1}
+        Dim afficher = Sub(l As Control)
+                           DirectCast(l, CtrlEvenementsGrid).PerformLoad()
+                           DirectCast(l, CtrlEvenementsGrid).ShowEvenementsByType(1)
+                       End Sub
+        Dim loc = EcritLocation("Location nacelle")
+        ' Add and edit open the WPF CtrlLocationWpf: followed through the code, not run here.
+        Dim vues = Cliquer(ouvrir, afficher, "btnSupprimer", "Location nacelle", Nothing)
+        Assert.Equal({"Confirmez-vous la suppression de l'élément (Location nacelle)?"}, vues)
+        Dim liste = ouvrir()
+        afficher(liste)
+        Assert.Empty(Grille(liste).Rows.Cast(Of DataGridViewRow)().Where(Function(r) DirectCast(r.DataBoundItem, Evenement).IdEvenement = loc.IdEvenement))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryPlannedFromARentalIsEditedAndDeletedFromTheDeliveriesList()
+        Dim loc = EcritLocation("Location groupe")
+        ' What the rental screens do once a rental is saved (CtrlEvenementsGrid.vb:299): offer a
+        ' delivery, prefilled from the rental.
+        Dim ui As New EvenementHelperUI() With {.AppContext = Contexte()}
+        Dim titre As String = Nothing
+        Dim vues = Fenetres.Suivre(Sub() ui.AddOrUpdateLivraisonFromLocation(0, loc),
+                                   Sub(f)
+                                       Dim ecran = UiLibFormRulesTests.Tous(f).OfType(Of CtrlLivraison)().First()
+                                       titre = DirectCast(UiLibFormRulesTests.Membre(ecran, "txtLibelle"), TextBox).Text
+                                       DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+                                   End Sub, oui:=True)
+        Assert.Equal({"Voulez vous planifier une livraison pour cette location ? ", "FrmContainer"}, vues)
+        Assert.Equal("Livraison location n° " & loc.IdEvenement & "  (Location groupe)", titre)
+
+        Parcourir(Of CtrlLivraison)(Function() New CtrlEvenementsGrid() With {.AppContext = Contexte(), .IdEvenementType = 2},
+                                  Sub(l)
+                                      DirectCast(l, CtrlEvenementsGrid).PerformLoad()
+                                      DirectCast(l, CtrlEvenementsGrid).ShowEvenementsByType(2)
+                                  End Sub, "Libelle", {"txtLibelle", "Livraison location n° " & loc.IdEvenement & "  (Location groupe)"}, {"txtLibelle", "Livraison du groupe"},
+                                  ajoute:=False)
     End Sub
 
     <Fact>
@@ -82,15 +123,18 @@ Public Class PlanningJobsTests
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
     ''' </summary>
     Private Shared Sub Parcourir(Of T As Control)(ouvrir As Func(Of Control), afficher As Action(Of Control), colonne As String,
-                                                 ajout As String(), modif As String())
+                                                 ajout As String(), modif As String(), Optional ajoute As Boolean = True)
         Dim libelles = Function() As List(Of String)
                            Dim liste = ouvrir()
                            afficher(liste)
                            Return Grille(liste).Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(CallByName(r.DataBoundItem, colonne, CallType.Get))).ToList()
                        End Function
         Dim avant = libelles().Count
-
-        Assert.Equal({"FrmContainer"}, Cliquer(ouvrir, afficher, "btnAjouter", Nothing, Saisir(Of T)(ajout)))
+        If ajoute Then
+            Assert.Equal({"FrmContainer"}, Cliquer(ouvrir, afficher, "btnAjouter", Nothing, Saisir(Of T)(ajout)))
+        Else
+            avant -= 1
+        End If
         Assert.Contains(ajout(1), libelles())
         Assert.Equal(avant + 1, libelles().Count)
 
@@ -131,6 +175,34 @@ Public Class PlanningJobsTests
                    Next
                    DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
                End Sub
+    End Function
+
+    ''' <summary>The settings as the main window loads them at start (MDIPrincipal.5.vb:281).</summary>
+    Private Shared Function Contexte() As ParametrageGeneral
+        Return New ParametrageGeneralHelper().GetAppContext(0)
+    End Function
+
+    ''' <summary>Worksite 1 is the default one every rental starts on (MDIPrincipal.6.vb:188).</summary>
+    Private Shared Sub ChantierParDefaut()
+        If ChantierData.GetChantierByIdChantier(1) Is Nothing OrElse ChantierData.GetChantierByIdChantier(1).IdChantier <> 1 Then
+            ChantierData.Insert(New Chantier() With {.CodeAffaire = "DEFAUT", .Libelle = "Chantier par défaut", .EstActif = True})
+        End If
+    End Sub
+
+    ''' <summary>A rental of next week on the default worksite, for a client, renting one item.</summary>
+    Private Shared Function EcritLocation(libelle As String) As Location
+        ChantierParDefaut()
+        Dim idClient = ClientData.Insert(New Client() With {.Libelle = "Client de " & libelle, .TypeClient = 1})
+        Dim loc As New Location() With {.Libelle = libelle, .IdTypeEvenement = 1, .IdClientAFacturer = idClient, .IdChantier = 1,
+            .DateDebut = Date.Today.AddDays(3).AddHours(8), .DateFin = Date.Today.AddDays(5).AddHours(8)}
+        loc.IdEvenement = LocationData.Insert(loc)
+        ' An item of the 2018 kind, the group the delivery tree shows (ItemGroupTypeEnumTools.GetItemGroupTypes).
+        Dim it As New Item() With {.Libelle = "Article de " & libelle, .IdItemGroup = ItemGroupTypeEnum.Item2018, .StockQty = 5}
+        ItemData.Insert(it)
+        ' The item screens put each new item on the default worksite (CtrlItemsGrid.vb:334).
+        LienChantierItemData.Insert(New LienChantierItem() With {.IdChantier = 1, .IdItem = it.IdItem})
+        LienItemAccessoireEventData.Insert(New LienItemAccessoireChantierEtapeEvent() With {.IdItem = it.IdItem, .IdEvenement = loc.IdEvenement, .QtyItemLouerInEvt = 1})
+        Return loc
     End Function
 
     Private Shared Function Grille(liste As Control) As DataGridView
