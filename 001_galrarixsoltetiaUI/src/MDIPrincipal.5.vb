@@ -636,12 +636,7 @@ Partial Public Class MDIPrincipal
             If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
-                Dim mdiChildFrm As Form
-                For Each mdiChildFrm In Me.MdiChildren
-                    If mdiChildFrm IsNot Nothing AndAlso TypeOf mdiChildFrm Is FrmContainerPrincipal2 Then
-                        ctrlEvenementsGrid.DebutPeriodePlanning = CType(mdiChildFrm, FrmContainerPrincipal2).MSCAlendarSelectionStart
-                    End If
-                Next
+                AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
                 ctrlEvenementsGrid.IdEvenementType = 1
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des locations ..."
@@ -654,12 +649,7 @@ Partial Public Class MDIPrincipal
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
-                    Dim mdiChildFrmRefresh As Form
-                    For Each mdiChildFrmRefresh In Me.MdiChildren
-                        If mdiChildFrmRefresh IsNot Nothing AndAlso TypeOf mdiChildFrmRefresh Is FrmContainerPrincipal2 Then
-                            CType(mdiChildFrmRefresh, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
@@ -692,12 +682,7 @@ Partial Public Class MDIPrincipal
 
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
-                Dim mdiChildFrm As Form
-                For Each mdiChildFrm In Me.MdiChildren
-                    If mdiChildFrm IsNot Nothing AndAlso TypeOf mdiChildFrm Is FrmContainerPrincipal2 Then
-                        ctrlEvenementsGrid.DebutPeriodePlanning = CType(mdiChildFrm, FrmContainerPrincipal2).MSCAlendarSelectionStart
-                    End If
-                Next
+                AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
                 ctrlEvenementsGrid.IdEvenementType = 2
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des livraisons ..."
@@ -710,12 +695,7 @@ Partial Public Class MDIPrincipal
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
-                    Dim mdiChildFrmRefresh As Form
-                    For Each mdiChildFrmRefresh In Me.MdiChildren
-                        If mdiChildFrmRefresh IsNot Nothing AndAlso TypeOf mdiChildFrmRefresh Is FrmContainerPrincipal2 Then
-                            CType(mdiChildFrmRefresh, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
@@ -734,12 +714,7 @@ Partial Public Class MDIPrincipal
 
                 Dim ctrlEvenementsGrid As New CtrlEvenementsGrid
 
-                Dim mdiChildFrm As Form
-                For Each mdiChildFrm In Me.MdiChildren
-                    If mdiChildFrm IsNot Nothing AndAlso TypeOf mdiChildFrm Is FrmContainerPrincipal2 Then
-                        ctrlEvenementsGrid.DebutPeriodePlanning = CType(mdiChildFrm, FrmContainerPrincipal2).MSCAlendarSelectionStart
-                    End If
-                Next
+                AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
                 ctrlEvenementsGrid.IdEvenementType = 3
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des alarmes ..."
@@ -753,12 +728,7 @@ Partial Public Class MDIPrincipal
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
-                    Dim mdiChildFrmRefresh As Form
-                    For Each mdiChildFrmRefresh In Me.MdiChildren
-                        If mdiChildFrmRefresh IsNot Nothing AndAlso TypeOf mdiChildFrmRefresh Is FrmContainerPrincipal2 Then
-                            CType(mdiChildFrmRefresh, FrmContainerPrincipal2).DeclencheRaffraichissementMessageFromMDI()
-                        End If
-                    Next
+                    DeclencheRaffraichissementMessageFromMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))

@@ -298,14 +298,41 @@ Partial Public Class MDIPrincipal
     Public Sub DeclencheRafraichissementPlanningDepuisMDI()
         ' Only FrmContainerPrincipal2 children react. Other MDI children are skipped.
         If Me.MdiChildren IsNot Nothing AndAlso Me.MdiChildren.Count > 0 Then
-            For Each frmchild As Form In Me.MdiChildren
-                If frmchild IsNot Nothing Then
-                    If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                        CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                    End If
-                End If
-            Next
+            RafraichitPlanningsOuverts()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The planning window hosts WPF, a type Mono can't load: the lines that name it stand in
+    ''' methods of their own, run only where such a window can be open.
+    ''' </summary>
+    Private Sub RafraichitPlanningsOuverts()
+        For Each frmchild As Form In Me.MdiChildren
+            If frmchild IsNot Nothing Then
+                If TypeOf frmchild Is FrmContainerPrincipal2 Then
+                    CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Starts an events list at the selection of the open planning window (the last one when
+    ''' several are open); without one, the list keeps its own default.
+    ''' </summary>
+    Private Sub AppliqueDebutPeriodePlanning(userCtrl1 As CtrlEvenementsGrid)
+        If Me.MdiChildren.Count = 0 Then Exit Sub
+        AppliqueDebutPeriodePlanningOuverte(userCtrl1)
+    End Sub
+
+    Private Sub AppliqueDebutPeriodePlanningOuverte(userCtrl1 As CtrlEvenementsGrid)
+        For Each frmchild As Form In Me.MdiChildren
+            If frmchild IsNot Nothing Then
+                If TypeOf frmchild Is FrmContainerPrincipal2 Then
+                    userCtrl1.DebutPeriodePlanning = CType(frmchild, FrmContainerPrincipal2).MSCAlendarSelectionStart
+                End If
+            End If
+        Next
     End Sub
 
     Private Sub PrintToolStripButton_Click(sender As Object, e As EventArgs) Handles PrintToolStripButton.Click
@@ -372,13 +399,7 @@ Partial Public Class MDIPrincipal
                 ' The planning is refreshed only when the dialog closes with Cancel. Any other
                 ' result leaves the open planning windows unchanged.
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(21))
@@ -403,13 +424,7 @@ Partial Public Class MDIPrincipal
                 ' When several planning windows are open, the last one in MdiChildren sets the
                 ' start date. When none is open, DebutPeriodePlanning keeps the control's own
                 ' default.
-                For Each frmchild As Form In Me.MdiChildren
-                    If frmchild IsNot Nothing Then
-                        If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                            userCtrl1.DebutPeriodePlanning = CType(frmchild, FrmContainerPrincipal2).MSCAlendarSelectionStart
-                        End If
-                    End If
-                Next
+                AppliqueDebutPeriodePlanning(userCtrl1)
                 userCtrl1.AppContext = Me.AppContext
                 ' The same type id is passed again to ShowEvenementsByType below, so the two must
                 ' stay equal.
@@ -422,14 +437,8 @@ Partial Public Class MDIPrincipal
 
                 Dim result = frm1.ShowDialog()
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRaffraichissementMessageFromMDI()
-                            End If
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
+                    DeclencheRaffraichissementMessageFromMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))
@@ -451,13 +460,7 @@ Partial Public Class MDIPrincipal
             If Me.m_userDroitHelper.IsAutoriser(9, Me.m_AppContext) Then
 
                 Dim userCtrl1 As New CtrlEvenementsGrid
-                For Each frmchild As Form In Me.MdiChildren
-                    If frmchild IsNot Nothing Then
-                        If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                            userCtrl1.DebutPeriodePlanning = CType(frmchild, FrmContainerPrincipal2).MSCAlendarSelectionStart
-                        End If
-                    End If
-                Next
+                AppliqueDebutPeriodePlanning(userCtrl1)
                 userCtrl1.AppContext = Me.AppContext
                 ' Keep this equal to the id passed to ShowEvenementsByType.
                 userCtrl1.IdEvenementType = 2
@@ -471,14 +474,7 @@ Partial Public Class MDIPrincipal
                 ' For deliveries only the messages are refreshed. For locations, both the planning
                 ' and the messages are refreshed.
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRaffraichissementMessageFromMDI()
-                            End If
-                        End If
-                    Next
+                    DeclencheRaffraichissementMessageFromMDI()
                 End If
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))

@@ -71,6 +71,9 @@ Public Class FrmContainer
         Me.SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, True)
         'Permet d'ajouter un control limitant le redimensionnement
         Me.MinimumSize = _ctrl.Size + New Size(6, 70)
+        ' Mono doesn't grow the anchored panel with the form: the panel takes the control's size,
+        ' so a docked control keeps its own size, not the designer's panel's.
+        Me.Panel1.Size = _ctrl.Size
         'Ajout de mon contrôle 
         Me.InnerControl = _ctrl
         ' Only this constructor places the control in Panel1. Assigning InnerControl later does

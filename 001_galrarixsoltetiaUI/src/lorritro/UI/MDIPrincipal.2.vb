@@ -78,6 +78,11 @@ Partial Public Class MDIPrincipal
     ''' refreshed.
     ''' </summary>
     Public Sub DeclencheRaffraichissementMessageFromMDI()
+        ' The planning window hosts WPF, a type Mono can't load: its lines stand apart.
+        If MdiChildren.Length > 0 Then RafraichitMessagesOuverts()
+    End Sub
+
+    Private Sub RafraichitMessagesOuverts()
         Dim frm As Form
         For Each frm In MdiChildren
             ' MdiChildren can be walked while a child is being torn down, so empty entries are
