@@ -255,7 +255,7 @@ Public Class AlarmeData
                 Dim obj As Evenement = DirectCast(value, Evenement)
                 If obj IsNot Nothing AndAlso obj.IdEvenement > 0 Then
                     Dim res As Integer = EvenementData.Delete(obj)
-                    Dim resDetail As Integer = DeleteDetail(value.IdEvenement)
+                    Dim resDetail As Integer = DeleteByIdEvt(value.IdEvenement)
                     Return res + resDetail
                 End If
             End If

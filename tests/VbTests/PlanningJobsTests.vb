@@ -58,6 +58,11 @@ Public Class PlanningJobsTests
                                       DirectCast(l, CtrlEvenementsGrid).ShowEvenementsByType(3)
                                   End Sub, "Libelle",
                                   {"txtTitre", "Rappeler le client"}, {"txtTitre", "Rappeler la mairie"})
+        ' The alarm's own row goes with its event.
+        Using c As New MySql.Data.MySqlClient.MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base)
+            c.Open()
+            Assert.Equal(0L, CLng(New MySql.Data.MySqlClient.MySqlCommand("SELECT COUNT(*) FROM alarme WHERE ID_EVT NOT IN (SELECT ID_EVT FROM evenement)", c).ExecuteScalar()))
+        End Using
     End Sub
 
     <Fact>
