@@ -17,20 +17,7 @@ Partial Public Class MDIPrincipal
         Try
             If m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowClient, m_AppContext) Then
 
-                Dim ctrlClients As New CtrlClientsWpf
-                ' The context is set before PerformLoad so the control loads against the current
-                ' session settings.
-                ctrlClients.AppContext = m_AppContext
-                ctrlClients.PerformLoad()
-                ctrlClients.ShowClients()
-                ' The minimum size matches the initial size, 1100 x 500, so the window can grow
-                ' but never shrink below its opening size.
-                ctrlClients.MinWidth = 1100
-                ctrlClients.MinHeight = 500
-                ctrlClients.Width = 1100
-                ctrlClients.Height = 500
-                Dim frmC As New WpfContainer(ctrlClients)
-                frmC.Show()
+                AfficheClientsWpf()
 
 
             Else
@@ -44,6 +31,27 @@ Partial Public Class MDIPrincipal
             ' never reaches the menu.
             MessageBox.Show(ex.Message.ToString)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The WPF clients screen, in a method of its own: where WPF can't load (Mono) the failure
+    ''' reaches the caller's Try and ends in the program's message.
+    ''' </summary>
+    Private Sub AfficheClientsWpf()
+        Dim ctrlClients As New CtrlClientsWpf
+        ' The context is set before PerformLoad so the control loads against the current
+        ' session settings.
+        ctrlClients.AppContext = m_AppContext
+        ctrlClients.PerformLoad()
+        ctrlClients.ShowClients()
+        ' The minimum size matches the initial size, 1100 x 500, so the window can grow
+        ' but never shrink below its opening size.
+        ctrlClients.MinWidth = 1100
+        ctrlClients.MinHeight = 500
+        ctrlClients.Width = 1100
+        ctrlClients.Height = 500
+        Dim frmC As New WpfContainer(ctrlClients)
+        frmC.Show()
     End Sub
 
     ''' <summary>
