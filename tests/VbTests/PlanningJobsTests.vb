@@ -8,8 +8,8 @@ Imports Xunit
 ''' The jobs of the Planning menu, each through its list screen as the main window opens it, over
 ''' the test database: add, reopen, edit, reopen, delete, reopen; then the rules they rest on.
 ''' </summary>
-<Collection("UiLibForm")>
 Public Class PlanningJobsTests
+    Implements IClassFixture(Of TestDatabase)
 
     <Fact>
     Public Sub MessagesAreAddedEditedAndDeletedFromTheirList()

@@ -5,7 +5,7 @@ Imports MySql.Data.MySqlClient
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Makes the test user on the local MariaDB (as root over the unix socket), points the user's
+''' Drops the test database and makes the test user on the local MariaDB (as root over the unix socket), points the user's
 ''' settings file at the test database through the program's own InstallerData code, then creates
 ''' the database and loads the shipped schema the way the program's first install does.
 ''' </summary>
@@ -17,7 +17,7 @@ Public Class TestDatabase
     Public Sub New()
         Using root As New MySqlConnection("Server=/run/mysqld/mysqld.sock;Protocol=unix;Uid=root;SslMode=none;")
             root.Open()
-            Call New MySqlCommand("CREATE USER IF NOT EXISTS 'galtest'@'localhost' IDENTIFIED BY 'galtest'; GRANT ALL ON `" & Base & "`.* TO 'galtest'@'localhost';", root).ExecuteNonQuery()
+            Call New MySqlCommand("DROP DATABASE IF EXISTS `" & Base & "`; CREATE USER IF NOT EXISTS 'galtest'@'localhost' IDENTIFIED BY 'galtest'; GRANT ALL ON `" & Base & "`.* TO 'galtest'@'localhost';", root).ExecuteNonQuery()
         End Using
 
         ' The settings live under LocalApplicationData, which Mono takes from XDG_DATA_HOME: a
