@@ -27,7 +27,6 @@ Public Class PlanningJobsTests
 
     <Fact>
     Public Sub WorksitesAreAddedEditedAndDeletedFromTheirList()
-        ChantierParDefaut()
         Dim refus = Cliquer(Function() New CtrlChantiers() With {.AppContext = New ParametrageGeneral()},
                             Sub(l) DirectCast(l, CtrlChantiers).ShowChantiers(""), "btnSupprimer", "DEFAUT", Nothing)
         Assert.Equal({"Ce chantier peut être modifié mais ne peut pas être supprimé"}, refus)
@@ -188,15 +187,9 @@ Public Class PlanningJobsTests
     End Function
 
     ''' <summary>Worksite 1 is the default one every rental starts on (MDIPrincipal.6.vb:188).</summary>
-    Private Shared Sub ChantierParDefaut()
-        If ChantierData.GetChantierByIdChantier(1) Is Nothing OrElse ChantierData.GetChantierByIdChantier(1).IdChantier <> 1 Then
-            ChantierData.Insert(New Chantier() With {.CodeAffaire = "DEFAUT", .Libelle = "Chantier par défaut", .EstActif = True})
-        End If
-    End Sub
 
     ''' <summary>A rental of next week on the default worksite, for a client, renting one item.</summary>
     Private Shared Function EcritLocation(libelle As String) As Location
-        ChantierParDefaut()
         Dim idClient = ClientData.Insert(New Client() With {.Libelle = "Client de " & libelle, .TypeClient = 1})
         Dim loc As New Location() With {.Libelle = libelle, .IdTypeEvenement = 1, .IdClientAFacturer = idClient, .IdChantier = 1,
             .DateDebut = Date.Today.AddDays(3).AddHours(8), .DateFin = Date.Today.AddDays(5).AddHours(8)}

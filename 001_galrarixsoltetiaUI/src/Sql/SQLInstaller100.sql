@@ -1703,6 +1703,8 @@ INSERT IGNORE INTO `parametrage_general` (`ID_PARAM`, `NB_HEURE_JOUR`, `NB_JOUR_
   1, 1, 1, 1, 1, 0, 0,
   1, 3, 20, 1, 1, 2, 1);
 INSERT IGNORE INTO `jeu_couleur` (`id`) VALUES (1);
+-- The default worksite every new item and rental is put on (ID_CHANTIER = 1).
+INSERT IGNORE INTO `chantier` (`ID_CHANTIER`, `CODE_AFFAIRE`, `LIBELLE`, `EST_ACTIF`) VALUES (1, 'DEFAUT', 'Chantier par défaut', 1);
 -- The one item group the settings screen offers (ItemGroupTypeEnum.Item2018 = 5), shown.
 INSERT IGNORE INTO `display_item_group` (`ID_GROUP`, `DISPLAY`) VALUES (5, 1);
 
