@@ -312,7 +312,7 @@ Partial Public Class MDIPrincipal
     Public Function EnvoiBugTracking(_mess As CoreStd.SuiviSoft) As Boolean
 
         ' When the port test fails, no worker is started and only the error message is shown.
-        If TestOuverturePort("SSL0.OVH.NET", 587) Then
+        If TestOuverturePort(If(Configuration.ConfigurationManager.AppSettings("SmtpHost"), "SSL0.OVH.NET"), 587) Then
             BackgroundWorkerMDI.WorkerReportsProgress = True
             BackgroundWorkerMDI.WorkerSupportsCancellation = True
             ToolStripStatusLabel.Visible = True

@@ -2,7 +2,8 @@ namespace galrarix.soltetia.CoreStd
 {
 		/// <summary>
 		/// Holds two sets of SMTP settings, each kept in encrypted form and decrypted through
-		/// CryptoTools on every read.
+		/// CryptoTools on every read. The appSettings "SmtpHost", "SmtpPort" and "SmtpLogin", where present,
+		/// replace the host, port and login (the sender) of both sets.
 		/// </summary>
 		public class ServeurSmtp
 		{
@@ -27,13 +28,13 @@ namespace galrarix.soltetia.CoreStd
 			/// </summary>
 			public string SmtpHost
 			{
-				get { return m_crypto.decryptString(m_SmtpHost); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpHost"] ?? m_crypto.decryptString(m_SmtpHost); }
 				set { m_SmtpHost = value; }
 			}
 			
 			public string SmtpLogin
 			{
-				get { return m_crypto.decryptString(m_SmtpLogin); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpLogin"] ?? m_crypto.decryptString(m_SmtpLogin); }
 				set { m_SmtpLogin = value; }
 			}
 			
@@ -45,7 +46,7 @@ namespace galrarix.soltetia.CoreStd
 			
 			public string SmtpPort
 			{
-				get { return m_crypto.decryptString(m_SmtpPort); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpPort"] ?? m_crypto.decryptString(m_SmtpPort); }
 				set { m_SmtpPort = value; }
 			}
 			
@@ -55,13 +56,13 @@ namespace galrarix.soltetia.CoreStd
 			/// </summary>
 			public string SmtpHost_2
 			{
-				get { return m_crypto.decryptString(m_SmtpHost_2); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpHost"] ?? m_crypto.decryptString(m_SmtpHost_2); }
 				set { m_SmtpHost_2 = value; }
 			}
 			
 			public string SmtpLogin_2
 			{
-				get { return m_crypto.decryptString(m_SmtpLogin_2); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpLogin"] ?? m_crypto.decryptString(m_SmtpLogin_2); }
 				set { m_SmtpLogin_2 = value; }
 			}
 			
@@ -73,7 +74,7 @@ namespace galrarix.soltetia.CoreStd
 			
 			public string SmtpPort_2
 			{
-				get { return m_crypto.decryptString(m_SmtpPort_2); }
+				get { return System.Configuration.ConfigurationManager.AppSettings["SmtpPort"] ?? m_crypto.decryptString(m_SmtpPort_2); }
 				set { m_SmtpPort_2 = value; }
 			}
 		}
