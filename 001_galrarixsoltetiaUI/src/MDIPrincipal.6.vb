@@ -328,7 +328,11 @@ Partial Public Class MDIPrincipal
     End Sub
 
     Private Sub PrintingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintingToolStripMenuItem.Click
-        GereImpressionFromMDI()
+        Try
+            GereImpressionFromMDI()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
+        End Try
     End Sub
 
     Private Sub PrintPreviewToolStripButton_Click(sender As Object, e As EventArgs)
@@ -554,9 +558,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     ' The shared item list in the context is reloaded so that other screens see
@@ -605,9 +607,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -645,9 +645,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -685,9 +683,7 @@ Partial Public Class MDIPrincipal
                 If result = Windows.Forms.DialogResult.Cancel Then
                     For Each frmchild As Form In Me.MdiChildren
                         If frmchild IsNot Nothing Then
-                            If TypeOf frmchild Is FrmContainerPrincipal2 Then
-                                CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                            End If
+                            DeclencheRafraichissementPlanning(frmchild)
                         End If
                     Next
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -698,6 +694,16 @@ Partial Public Class MDIPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Asks one child window to reload when it is a planning window. Apart from the item screens'
+    ''' methods because, under Mono, a method naming the WPF-hosting FrmContainerPrincipal2 fails whole.
+    ''' </summary>
+    Private Sub DeclencheRafraichissementPlanning(frmchild As Form)
+        If TypeOf frmchild Is FrmContainerPrincipal2 Then
+            CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
+        End If
     End Sub
 
     Private Sub ToolStripButtonCaution_Click(sender As Object, e As EventArgs)
