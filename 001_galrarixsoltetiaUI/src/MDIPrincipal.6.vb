@@ -298,6 +298,12 @@ Partial Public Class MDIPrincipal
     Public Sub DeclencheRafraichissementPlanningDepuisMDI()
         ' Only FrmContainerPrincipal2 children react. Other MDI children are skipped.
         If Me.MdiChildren IsNot Nothing AndAlso Me.MdiChildren.Count > 0 Then
+            RafraichitPlanningsOuverts()
+        End If
+    End Sub
+
+    ' The planning windows host WPF: in a method of their own so that Refresh runs where WPF is missing (Mono).
+    Private Sub RafraichitPlanningsOuverts()
             For Each frmchild As Form In Me.MdiChildren
                 If frmchild IsNot Nothing Then
                     If TypeOf frmchild Is FrmContainerPrincipal2 Then
@@ -305,7 +311,6 @@ Partial Public Class MDIPrincipal
                     End If
                 End If
             Next
-        End If
     End Sub
 
     Private Sub PrintToolStripButton_Click(sender As Object, e As EventArgs) Handles PrintToolStripButton.Click

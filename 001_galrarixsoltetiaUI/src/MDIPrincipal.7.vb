@@ -266,15 +266,7 @@ Partial Public Class MDIPrincipal
                     frmMAJ.Dispose()
                     ' Every planning child receives the new context, colour set and a refresh, so
                     ' none keeps the previous settings.
-                    For Each c As Form In Me.MdiChildren
-                        If c IsNot Nothing AndAlso TypeOf (c) Is FrmContainerPrincipal2 Then
-                            DirectCast(c, FrmContainerPrincipal2).AppContext = Me.AppContext
-                            DirectCast(c, FrmContainerPrincipal2).CurrentJeuCouleur = Me.m_AppContext.JeuCouleur
-                            DirectCast(c, FrmContainerPrincipal2).ShowJeuCouleur()
-                            DirectCast(c, FrmContainerPrincipal2).RefreshInfosInCtrlOngletSansFireEvent()
-                            DirectCast(c, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-                        End If
-                    Next
+                    If Me.MdiChildren.Count > 0 Then TransmetParametrageAuxPlannings()
 
                 Else
                     ' On cancel, if user management is enabled but its setup is not complete, it
@@ -290,6 +282,18 @@ Partial Public Class MDIPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         End Try
+    End Sub
+    ' The planning windows host WPF: in a method of their own so that the settings screen runs where WPF is missing (Mono).
+    Private Sub TransmetParametrageAuxPlannings()
+                    For Each c As Form In Me.MdiChildren
+                        If c IsNot Nothing AndAlso TypeOf (c) Is FrmContainerPrincipal2 Then
+                            DirectCast(c, FrmContainerPrincipal2).AppContext = Me.AppContext
+                            DirectCast(c, FrmContainerPrincipal2).CurrentJeuCouleur = Me.m_AppContext.JeuCouleur
+                            DirectCast(c, FrmContainerPrincipal2).ShowJeuCouleur()
+                            DirectCast(c, FrmContainerPrincipal2).RefreshInfosInCtrlOngletSansFireEvent()
+                            DirectCast(c, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
+                        End If
+                    Next
     End Sub
     Private Sub ToolStripButtonSuivi_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonMailBugTracking.Click
         ContactSupportFromMDI()
