@@ -116,7 +116,7 @@ Public Class ToolsJobsTests
         ' The setting (App.config) sends it to this machine, where the stand-in keeps it.
         Assert.Equal("localhost", New ServeurSmtp().SmtpHost)
         Dim dossier = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "-smtp")
-        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}""") With {.UseShellExecute = False})
+        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
         Try
             Threading.Thread.Sleep(2000)
             Assert.True(New EmailHelper().EnvoiEmail(mail, New ServeurSmtp()))
