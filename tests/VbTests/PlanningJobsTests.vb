@@ -126,7 +126,7 @@ Public Class PlanningJobsTests
     ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
     ''' </summary>
-    Private Shared Sub Parcourir(Of T As Control)(ouvrir As Func(Of Control), afficher As Action(Of Control), colonne As String,
+    Friend Shared Sub Parcourir(Of T As Control)(ouvrir As Func(Of Control), afficher As Action(Of Control), colonne As String,
                                                  ajout As String(), modif As String(), Optional ajoute As Boolean = True)
         Dim libelles = Function() As List(Of String)
                            Dim liste = ouvrir()

@@ -1,0 +1,115 @@
+Imports System.Globalization
+Imports System.Threading
+Imports System.Windows.Forms
+Imports galrarix.soltetia.ServiceStd
+Imports galrarix.soltetia.UiLibForm
+Imports Xunit
+
+''' <summary>
+''' The list/edit pairs of Outils > Configuration (invoicing settings' buttons, agencies, users),
+''' each opened as CtrlParamFacturation / CtrlOngletParametrageGeneral open it, over the test
+''' database: add, reopen, edit, reopen, delete, reopen (PlanningJobsTests.Parcourir); then the
+''' edit screens' required fields.
+''' </summary>
+Public Class ConfigurationListsTests
+    Implements IClassFixture(Of TestDatabase)
+
+    Public Sub New()
+        ' The rows an installed program holds, which the delete checks keep (journals 1-4,
+        ' accounts below 20, VAT rates 1-3, families 1-2, one payment mode, agency 1, user 1):
+        ' the shipped schema has none of them.
+        Dim svc = ServiceFactory.CreateServiceFacture2018()
+        If svc.GetJournalComptableList().Count > 0 Then Return
+        For i = 1 To 19
+            If i <= 4 Then svc.InsertJournalComptable(New JournalComptable() With {.Libelle = "Journal " & i, .CodeJournal = "J" & i})
+            If i <= 3 Then svc.InsertTauxTva(New TauxTVA() With {.Libelle = "TVA " & i, .Taux = 20D})
+            svc.InsertCompteComptable(New CompteComptable() With {.Libelle = "Compte " & i, .CodeComptable = CStr(470 + i)})
+        Next
+        For i = 1 To 2
+            svc.InsertFamilleComptable(New FamilleComptable() With {.Libelle = "Famille " & i, .IdTypeOperationComptable = 1, .IdCompteComptable = 1, .IdTauxTva = 1, .IdJournal = 1})
+        Next
+        svc.InsertModeReglement(New ModeReglement() With {.Libelle = "Chèque", .LibelleCourt = "CHQ", .IdCompteComptable = 1, .IdJournalComptable = 1})
+        ServiceFactory.CreateServiceAgence().InsertAgence(New Agence() With {.Libelle = "Agence principale"})
+        ServiceFactory.CreateServiceUtilisateur().InsertUtilisateur(New Utilisateur() With {.Login = "admin", .Nom = "Administrateur"}, False)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentModesAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlModeReglement)(Function() New CtrlModeReglements() With {.AppContext = Contexte()},
+                                  Sub(l) DirectCast(l, CtrlModeReglements).ShowModeReglements(), "Libelle",
+                                  {"txtLibelle", "Virement", "txtLibelleCourt", "VIR"}, {"txtLibelle", "Virement SEPA"})
+    End Sub
+
+    <Fact>
+    Public Sub VatRatesAreAddedEditedAndDeletedFromTheirList()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
+        PlanningJobsTests.Parcourir(Of CtrlTauxTVA)(Function() New CtrlTauxTVAs() With {.AppContext = Contexte()},
+                                  Sub(l) DirectCast(l, CtrlTauxTVAs).ShowTauxTVAs(), "Libelle",
+                                  {"txtLibelle", "TVA réduite", "txtTaux", "5,5"}, {"txtLibelle", "TVA intermédiaire", "txtTaux", "10"})
+    End Sub
+
+    <Fact>
+    Public Sub AccountsAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlCompteComptable)(Function() New CtrlCompteComptables() With {.AppContext = Contexte()},
+                                  Sub(l) DirectCast(l, CtrlCompteComptables).ShowCompteComptables(), "Libelle",
+                                  {"txtLibelle", "Ventes locations", "txtCodeComptable", "706100"}, {"txtLibelle", "Ventes prestations"})
+    End Sub
+
+    <Fact>
+    Public Sub FamiliesAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlFamilleComptable)(Function() New CtrlFamilleComptables() With {.AppContext = Contexte()},
+                                  Sub(l) DirectCast(l, CtrlFamilleComptables).ShowFamilleComptables(), "Libelle",
+                                  {"txtLibelle", "Location matériel"}, {"txtLibelle", "Location véhicules"})
+    End Sub
+
+    <Fact>
+    Public Sub JournalsAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlJournalComptable)(Function() New CtrlJournalComptables() With {.AppContext = Contexte()},
+                                  Sub(l) DirectCast(l, CtrlJournalComptables).ShowJournalComptables(), "Libelle",
+                                  {"txtLibelle", "Journal des ventes", "txtCodeJournal", "VT"}, {"txtLibelle", "Journal des achats"})
+    End Sub
+
+    <Fact>
+    Public Sub AgenciesAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlAgence)(Function() New CtrlAgences() With {.AppContext = Contexte()},
+                                  Sub(l)
+                                      DirectCast(l, CtrlAgences).Performload()
+                                      DirectCast(l, CtrlAgences).ShowAgences()
+                                  End Sub, "Libelle",
+                                  {"txtLibelleAgence", "Agence de Lyon"}, {"txtLibelleAgence", "Agence de Villeurbanne"})
+    End Sub
+
+    <Fact>
+    Public Sub UsersAreAddedEditedAndDeletedFromTheirList()
+        PlanningJobsTests.Parcourir(Of CtrlUtilisateur)(Function() New CtrlUtilisateurs(),
+                                  Sub(l) DirectCast(l, CtrlUtilisateurs).ShowUtilisateurs(), "Login",
+                                  {"txtLogin", "jdupont", "txtNomPrenom", "Jean Dupont", "txtPassword", "secret"}, {"txtLogin", "jdupont2"})
+    End Sub
+
+    <Fact>
+    Public Sub EmptyRequiredFieldsShowTheScreensMessagesAndSaveNothing()
+        For Each cas In {(CType(New CtrlModeReglement(), Control), "txtLibelle", "Le libellé est obligatoire "),
+                         (CType(New CtrlModeReglement(), Control), "txtLibelleCourt", "Le libellé court est obligatoire "),
+                         (CType(New CtrlTauxTVA(), Control), "txtLibelle", "Le libellé est obligatoire "),
+                         (CType(New CtrlCompteComptable(), Control), "txtLibelle", "Le libellé est obligatoire "),
+                         (CType(New CtrlFamilleComptable(), Control), "txtLibelle", "Le libellé est obligatoire "),
+                         (CType(New CtrlJournalComptable(), Control), "txtLibelle", "Le libellé est obligatoire "),
+                         (CType(New CtrlJournalComptable(), Control), "txtCodeJournal", "Le code journal est obligatoire "),
+                         (CType(New CtrlAgence() With {.AppContext = Contexte()}, Control), "txtLibelleAgence", "Vous devez donner un nom à votre agence"),
+                         (CType(New CtrlUtilisateur(), Control), "txtNomPrenom", "Le nom est obligatoire")}
+            Dim ecran = cas.Item1
+            Dim vues = Fenetres.Suivre(Sub()
+                                           Using f As New FrmContainer(ecran)
+                                               Assert.NotEqual(DialogResult.OK, f.ShowDialog())
+                                           End Using
+                                       End Sub,
+                                       Sub(f) DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick())
+            Assert.Equal(cas.Item3, DirectCast(UiLibFormRulesTests.Membre(ecran, "ErrorProvider1"), ErrorProvider).GetError(UiLibFormRulesTests.Membre(ecran, cas.Item2)))
+        Next
+    End Sub
+
+    ''' <summary>The settings as the main window loads them at start (MDIPrincipal.5.vb:281).</summary>
+    Private Shared Function Contexte() As ParametrageGeneral
+        Return New ParametrageGeneralHelper().GetAppContext(0)
+    End Function
+End Class
