@@ -14,25 +14,6 @@ Imports Xunit
 Public Class ConfigurationListsTests
     Implements IClassFixture(Of TestDatabase)
 
-    Public Sub New()
-        ' The rows an installed program holds, which the delete checks keep (journals 1-4,
-        ' accounts below 20, VAT rates 1-3, families 1-2, one payment mode, agency 1, user 1):
-        ' the shipped schema has none of them.
-        Dim svc = ServiceFactory.CreateServiceFacture2018()
-        If svc.GetJournalComptableList().Count > 0 Then Return
-        For i = 1 To 19
-            If i <= 4 Then svc.InsertJournalComptable(New JournalComptable() With {.Libelle = "Journal " & i, .CodeJournal = "J" & i})
-            If i <= 3 Then svc.InsertTauxTva(New TauxTVA() With {.Libelle = "TVA " & i, .Taux = 20D})
-            svc.InsertCompteComptable(New CompteComptable() With {.Libelle = "Compte " & i, .CodeComptable = CStr(470 + i)})
-        Next
-        For i = 1 To 2
-            svc.InsertFamilleComptable(New FamilleComptable() With {.Libelle = "Famille " & i, .IdTypeOperationComptable = 1, .IdCompteComptable = 1, .IdTauxTva = 1, .IdJournal = 1})
-        Next
-        svc.InsertModeReglement(New ModeReglement() With {.Libelle = "Chèque", .LibelleCourt = "CHQ", .IdCompteComptable = 1, .IdJournalComptable = 1})
-        ServiceFactory.CreateServiceAgence().InsertAgence(New Agence() With {.Libelle = "Agence principale"})
-        ServiceFactory.CreateServiceUtilisateur().InsertUtilisateur(New Utilisateur() With {.Login = "admin", .Nom = "Administrateur"}, False)
-    End Sub
-
     <Fact>
     Public Sub PaymentModesAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlModeReglement)(Function() New CtrlModeReglements() With {.AppContext = Contexte()},
@@ -59,14 +40,14 @@ Public Class ConfigurationListsTests
     Public Sub FamiliesAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlFamilleComptable)(Function() New CtrlFamilleComptables() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlFamilleComptables).ShowFamilleComptables(), "Libelle",
-                                  {"txtLibelle", "Location matériel"}, {"txtLibelle", "Location véhicules"})
+                                  {"txtLibelle", "Location outillage"}, {"txtLibelle", "Location véhicules"})
     End Sub
 
     <Fact>
     Public Sub JournalsAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlJournalComptable)(Function() New CtrlJournalComptables() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlJournalComptables).ShowJournalComptables(), "Libelle",
-                                  {"txtLibelle", "Journal des ventes", "txtCodeJournal", "VT"}, {"txtLibelle", "Journal des achats"})
+                                  {"txtLibelle", "Journal des achats", "txtCodeJournal", "HA"}, {"txtLibelle", "Journal des opérations diverses"})
     End Sub
 
     <Fact>

@@ -1707,5 +1707,45 @@ INSERT IGNORE INTO `jeu_couleur` (`id`) VALUES (1);
 INSERT IGNORE INTO `chantier` (`ID_CHANTIER`, `CODE_AFFAIRE`, `LIBELLE`, `EST_ACTIF`) VALUES (1, 'DEFAUT', 'Chantier par défaut', 1);
 -- The one item group the settings screen offers (ItemGroupTypeEnum.Item2018 = 5), shown.
 INSERT IGNORE INTO `display_item_group` (`ID_GROUP`, `DISPLAY`) VALUES (5, 1);
+-- Accounting rows the program treats as its own (Facture2018Helper.CheckIfSuppression…: "créé
+-- automatiquement par le logiciel"). Accounts below 20 are built-in; the entries name 2, 6, 7, 9, 10
+-- with their codes (Facture2018Helper.cs:2323-2360, 2755; MDIPrincipal.8.vb PatchTvaCodeComptable).
+INSERT IGNORE INTO `fact2018_compte` (`ID`, `LIBELLE`, `CODE_COMPTABLE`) VALUES
+  (1, 'Compte 1', NULL),
+  (2, 'Ventes', '70700000'),
+  (3, 'Compte 3', NULL),
+  (4, 'Compte 4', NULL),
+  (5, 'Compte 5', NULL),
+  (6, 'Clients', '41100000'),
+  (7, 'Banque', '51200000'),
+  (8, 'Compte 8', NULL),
+  (9, 'TVA collectée', '44571000'),
+  (10, 'Ports et frais accessoires', '70850000'),
+  (11, 'Compte 11', NULL),
+  (12, 'Compte 12', NULL),
+  (13, 'Compte 13', NULL),
+  (14, 'Compte 14', NULL),
+  (15, 'Compte 15', NULL),
+  (16, 'Compte 16', NULL),
+  (17, 'Compte 17', NULL),
+  (18, 'Compte 18', NULL),
+  (19, 'Compte 19', NULL);
+-- Journal 1 "VE" (sales entries), 3 "BQ" (bank, payments).
+INSERT IGNORE INTO `fact2018_journal` (`ID`, `LIBELLE`, `CODE_JOURNAL`) VALUES
+  (1, 'Journal des ventes', 'VE'), (2, 'Journal 2', 'J2'), (3, 'Journal de banque', 'BQ'), (4, 'Journal 4', 'J4');
+-- VAT rates 1-3, on account 9 / 44571000 (PatchTvaCodeComptable, CtrlTauxTVA).
+INSERT IGNORE INTO `fact2018_tva` (`ID`, `LIBELLE`, `TAUX`, `ID_COMPTE`, `CODE_COMPTABLE`) VALUES
+  (1, 'TVA 20 %', 20, 9, '44571000'), (2, 'TVA 10 %', 10, 9, '44571000'), (3, 'TVA 5,5 %', 5.5, 9, '44571000');
+-- Families of the items' default articles: 1 equipment (generic, MaterielTP), 2 property (Facture2018Helper.cs:100-113).
+INSERT IGNORE INTO `fact2018_famille` (`ID`, `LIBELLE`, `ID_TYPE_OP_COMPTABLE`, `SENS_OP_COMPTABLE`, `ID_COMPTE_COMPTABLE`, `ID_TAUX_TVA`, `ID_JOURNAL`) VALUES
+  (1, 'Location matériel', 2, 2, '2', 1, 1), (2, 'Location immobilier', 2, 2, '2', 1, 1);
+-- Built-in articles 1, 2, 4; 4 is the deposit line of an earnest-money invoice (Facture2018Helper.cs:1720).
+INSERT IGNORE INTO `fact2018_article` (`ID_ARTICLE`, `CODE_ARTICLE`, `LIBELLE`, `ID_FAMILLE`) VALUES
+  (1, 'art-0001', 'Article 1', 1), (2, 'art-0002', 'Article 2', 1), (4, 'art-0004', 'Versement d''acompte', 1);
+-- At least one payment mode must remain; payments post to account 7 / journal 3 (Facture2018Helper.cs:2750-2760).
+INSERT IGNORE INTO `fact2018_mode_reglement` (`ID`, `LIBELLE`, `LIBELLE_COURT`, `ID_COMPTE_COMPTABLE`, `ID_JOURNAL_COMPTABLE`) VALUES (1, 'Chèque', 'Cheque', '7', '3');
+-- Agency 1, the main agency, never deleted (ctrlAgences.vb Supprimer); user 1, the administrator login (CtrlUtilisateur.vb).
+INSERT IGNORE INTO `agence` (`ID_AGENCE`, `LIBELLE`) VALUES (1, 'Agence principale');
+INSERT IGNORE INTO `user` (`ID_USER`, `NOM`, `LOGIN`) VALUES (1, 'Administrateur', 'admin');
 
 UPDATE `parametrage_installer` SET `VERSION_SQL` = '100' WHERE `ID_PARAM` = 1;
