@@ -552,11 +552,7 @@ Partial Public Class MDIPrincipal
 
                 Dim result = frm1.ShowDialog()
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            DeclencheRafraichissementPlanning(frmchild)
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                     ' The shared item list in the context is reloaded so that other screens see
                     ' items added or changed in the dialog.
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
@@ -601,11 +597,7 @@ Partial Public Class MDIPrincipal
 
                 Dim result = frm1.ShowDialog()
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            DeclencheRafraichissementPlanning(frmchild)
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
@@ -639,11 +631,7 @@ Partial Public Class MDIPrincipal
 
                 Dim result = frm1.ShowDialog()
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            DeclencheRafraichissementPlanning(frmchild)
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
@@ -677,11 +665,7 @@ Partial Public Class MDIPrincipal
 
                 Dim result = frm1.ShowDialog()
                 If result = Windows.Forms.DialogResult.Cancel Then
-                    For Each frmchild As Form In Me.MdiChildren
-                        If frmchild IsNot Nothing Then
-                            DeclencheRafraichissementPlanning(frmchild)
-                        End If
-                    Next
+                    DeclencheRafraichissementPlanningDepuisMDI()
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
@@ -690,16 +674,6 @@ Partial Public Class MDIPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
-    End Sub
-
-    ''' <summary>
-    ''' Asks one child window to reload when it is a planning window. Apart from the item screens'
-    ''' methods because, under Mono, a method naming the WPF-hosting FrmContainerPrincipal2 fails whole.
-    ''' </summary>
-    Private Sub DeclencheRafraichissementPlanning(frmchild As Form)
-        If TypeOf frmchild Is FrmContainerPrincipal2 Then
-            CType(frmchild, FrmContainerPrincipal2).DeclencheRafraichissementPlanningDepuisMDI()
-        End If
     End Sub
 
     Private Sub ToolStripButtonCaution_Click(sender As Object, e As EventArgs)
