@@ -452,8 +452,10 @@ Public Class ItemEmplacementData
             cmd.Parameters.AddWithValue("@REMARQUE", value.Remarque)
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
-            ' Returns the number of rows inserted, not the new ID.
-            Return cmd.ExecuteNonQuery
+            cmd.ExecuteNonQuery()
+
+            ' LAST_INSERT_ID is kept per connection, so the new ID is read on the insert's own one.
+            Return InstallerData.GetLastInsertId(conn, m_NomTable1)
 
         Catch myException As MySqlException
             Throw New System.Exception("Error request inserting emplacement to Database: " & myException.Message)

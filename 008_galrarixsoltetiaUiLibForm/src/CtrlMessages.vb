@@ -122,7 +122,7 @@ Public Class CtrlMessages
 
     End Sub
     Sub Supprimer(tmpMessage As galrarix.soltetia.CoreStd.Message)
-        Dim msg As String = String.Format("Confirmez-vous la suppression de la Caution sélectionnée ({0})?", tmpMessage.Titre)
+        Dim msg As String = String.Format("Confirmez-vous la suppression du Message sélectionné ({0})?", tmpMessage.Titre)
         ' Button2 (No) is the default, so pressing Enter does not delete.
         If MessageBox.Show(msg, "Supprimer?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
             ' The service delete comes first. If it throws, the row stays in the list.

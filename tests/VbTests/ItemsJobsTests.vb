@@ -68,22 +68,30 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
-    Public Sub ItemLocationIsAddedEditedAndDeletedFromItsList()
-        ServiceFactory.CreateServiceAgence().InsertAgence(New Agence() With {.Libelle = "Agence Nord"})
+    Public Sub ItemLocationsOfferTheSeededAgencyAndActOnTheirOwnRow()
+        ' No agency is added: the fresh database's own "Agence principale" must be offered.
         ServiceFactory.CreateServiceGenericItem().InsertGenericItem(New GenericItem() With {.Libelle = "Groupe électrogène", .IdItemGroup = 1})
         Dim ctx = New ParametrageGeneralHelper().GetAppContext(0)
-
-        Fenetres.Suivre(AddressOf Emplacements(ctx).Ajouter, Sub(f) Valider(f, "txtRemarque", "Au dépôt"))
+        Dim agences As String() = Nothing
         Using hote = Montrer(Emplacements(ctx))
-            Assert.Equal({"Groupe électrogène"}, Lignes(hote.Controls(0), "colIdItem"))
-            Fenetres.Suivre(AddressOf Bouton(hote, "btnModifier").PerformClick, Sub(f) Valider(f, "txtRemarque", "Sur chantier"))
-        End Using
-        Using hote = Montrer(Emplacements(ctx))
-            Dim grille = DirectCast(hote.Controls(0).Controls.Find("DataGridView1", True)(0), DataGridView)
-            Assert.Equal("Sur chantier", grille.Rows(0).Cells("colRemarque").Value)
+            Dim ecran = DirectCast(hote.Controls(0), CtrlItemEmplacements)
+            Fenetres.Suivre(AddressOf ecran.Ajouter,
+                            Sub(f)
+                                Dim cbo = DirectCast(f.Controls.Find("CboAgence1", True)(0).Controls.Find("cbo", True)(0), ComboBox)
+                                agences = cbo.Items.Cast(Of Object)().Select(Function(a) cbo.GetItemText(a)).ToArray()
+                                Valider(f, "txtRemarque", "Au dépôt")
+                            End Sub)
+            Fenetres.Suivre(AddressOf ecran.Ajouter, Sub(f) Valider(f, "txtRemarque", "Sur chantier"))
+            ' The second location, just added in this same screen, is edited and then deleted.
+            Dim grille = DirectCast(ecran.Controls.Find("DataGridView1", True)(0), DataGridView)
+            grille.CurrentCell = grille.Rows(1).Cells("colRemarque")
+            Fenetres.Suivre(AddressOf Bouton(hote, "btnModifier").PerformClick, Sub(f) Valider(f, "txtRemarque", "Déplacé"))
             Fenetres.Suivre(AddressOf Bouton(hote, "btnSupprimer").PerformClick, oui:=True)
         End Using
-        Assert.Empty(ServiceFactory.CreateServiceItem().GetItemEmplacementList(True))
+        Assert.Contains("Agence principale", agences)
+        Dim restes = ServiceFactory.CreateServiceItem().GetItemEmplacementList(True)
+        Assert.Equal({"Au dépôt"}, restes.Select(Function(l) l.Remarque).ToArray())
+        Assert.Equal(1, restes(0).IdAgence)
     End Sub
 
     <Fact>

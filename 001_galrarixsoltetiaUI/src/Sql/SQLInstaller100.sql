@@ -1746,6 +1746,8 @@ INSERT IGNORE INTO `fact2018_article` (`ID_ARTICLE`, `CODE_ARTICLE`, `LIBELLE`, 
 INSERT IGNORE INTO `fact2018_mode_reglement` (`ID`, `LIBELLE`, `LIBELLE_COURT`, `ID_COMPTE_COMPTABLE`, `ID_JOURNAL_COMPTABLE`) VALUES (1, 'Chèque', 'Cheque', '7', '3');
 -- Agency 1, the main agency, never deleted (ctrlAgences.vb Supprimer); user 1, the administrator login (CtrlUtilisateur.vb).
 INSERT IGNORE INTO `agence` (`ID_AGENCE`, `LIBELLE`) VALUES (1, 'Agence principale');
+-- Its address row: the agency lists join `adresse` (AgenceData.GetAgenceList).
+INSERT INTO `adresse` (`ID_AGENCE`) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `adresse` WHERE `ID_AGENCE` = 1);
 INSERT IGNORE INTO `user` (`ID_USER`, `NOM`, `LOGIN`) VALUES (1, 'Administrateur', 'admin');
 
 UPDATE `parametrage_installer` SET `VERSION_SQL` = '100' WHERE `ID_PARAM` = 1;
