@@ -213,8 +213,8 @@ Public Class PrintingTests
 End Class
 
 ''' <summary>
-''' Answers the program's modal dialogs while an action runs, as a user would: the save dialog
-''' gets the file name and Save; any other dialog (a message box) fails the test with its text.
+''' Answers the program's modal dialogs while an action runs, as a user would (Fenetres.Suivre):
+''' the save dialog gets the file name and Save; a message box fails the test with its text.
 ''' Mono opens documents through xdg-open: a stand-in first on the PATH notes the file it is
 ''' given instead of starting a viewer. Returns the file opened.
 ''' </summary>
@@ -231,27 +231,17 @@ Public Class Dialogues
             Environment.SetEnvironmentVariable("PATH", dossier & ":" & Environment.GetEnvironmentVariable("PATH"))
         End If
 
-        Dim messages As New List(Of String)
-        Dim t As New Timer() With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   Dim nom = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                   If nom IsNot Nothing AndAlso TypeOf f.AcceptButton Is Button Then
+        ' Only the save dialog may open: any other window stays in the list, a message box by its text.
+        Dim enregistrements As New List(Of String)
+        Dim vues = Fenetres.Suivre(action,
+                                   Sub(f)
+                                       Dim nom = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                       If nom Is Nothing OrElse TypeOf f.AcceptButton IsNot Button Then Return
+                                       enregistrements.Add(f.GetType().Name)
                                        nom.Text = fichier
                                        CType(f.AcceptButton, Button).PerformClick()
-                                   Else
-                                       messages.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)))
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-        End Try
-        Assert.True(messages.Count = 0, String.Join(vbLf, messages))
+                                   End Sub)
+        Assert.True(vues.SequenceEqual(enregistrements), String.Join(vbLf, vues))
 
         For i As Integer = 1 To 50
             If File.Exists(note) Then Exit For
