@@ -410,6 +410,7 @@ namespace galrarix.soltetia.CoreStd
 	/// Records an item and event pair that has already been placed on a duplicate line, so it is
 	/// not output a second time.
 	/// </summary>
+	[Serializable]
 	public class EvtDejaInLigneDoublon
 	{
 
@@ -468,6 +469,7 @@ namespace galrarix.soltetia.CoreStd
 	}
 
 
+	[Serializable]
 	public class EvtDejaInLigneDoublonList : List<EvtDejaInLigneDoublon>
 	{
 		#region Constructeurs
