@@ -38,70 +38,72 @@ namespace galrarix.soltetia.CoreStd
                         || (f.HasRestrictionByNumFacture())
                         || (f.HasRestrictionByStatut())
                         || (f.HasRestrictionByIdMasterEvt())
-                        ||(f.HasRestrictionByPeriodeCreation()))
+                        ||(f.HasRestrictionByPeriodeCreation())
+                        || (f.HasRestrictionByPeriodeEcheance()))
                     {
-                        // Each criterion is tested on its own, and every criterion that matches
-                        // adds the header to the result.
+                        // A header is added once, and only when it matches every criterion
+                        // that is set.
                         foreach (var by in this)
                         {
                             if (f.HasRestrictionByIdEntete())
                             {
-                                if (by.Id == f.IdEntete)
+                                if (!(by.Id == f.IdEntete))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByIdClientFacturer())
                             {
-                                if ((by.IdClientFacturer == f.IdClientFacturer))
+                                if (!(by.IdClientFacturer == f.IdClientFacturer))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByIdAgenceVendeur())
                             {
-                                if ((by.IdAgenceVendeur == f.IdAgenceVendeur))
+                                if (!(by.IdAgenceVendeur == f.IdAgenceVendeur))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByIdMasterEvt())
                             {
-                                if ((by.IdMasterEvt == f.IdMasterEvt))
+                                if (!(by.IdMasterEvt == f.IdMasterEvt))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByNumFacture())
                             {
-                                if (by.NumFacture == f.NumFacture)
+                                if (!(by.NumFacture == f.NumFacture))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByStatut())
                             {
-                                if ((by.Statut == f.Statut))
+                                if (!(by.Statut == f.Statut))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByPeriodeCreation())
                             {
                                 // Lifted comparison with nullable bounds: both bounds are
                                 // inclusive, so a date equal to either bound matches.
-                                if ((by.DateCreation >= f.DateDebutPeriode) && (by.DateCreation <= f.DateFinPeriode))
+                                if (!((by.DateCreation >= f.DateDebutPeriode) && (by.DateCreation <= f.DateFinPeriode)))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
                             if (f.HasRestrictionByPeriodeEcheance())
                             {
-                                if ((by.DateEcheance >= f.DateDebutPeriode) && (by.DateEcheance <= f.DateFinPeriode))
+                                if (!((by.DateEcheance >= f.DateDebutPeriode) && (by.DateEcheance <= f.DateFinPeriode)))
                                 {
-                                    v.Add(by);
+                                    continue;
                                 }
                             }
+                            v.Add(by);
                         }
                     }
                     else
