@@ -36,7 +36,7 @@ namespace galrarix.soltetia.CoreStd
         public string LibelleCbo
         {
             get { return m_Libelle; }
-            set { m_Libelle = value; }
+            set { m_LibelleCbo = value; }
         }
 
         [DebuggerBrowsable(DebuggerBrowsableState.Never)]
