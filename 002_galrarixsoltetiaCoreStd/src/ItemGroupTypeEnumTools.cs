@@ -7,7 +7,7 @@ namespace galrarix.soltetia.CoreStd {
     /// </summary>
     public static class ItemGroupTypeEnumTools {
         /// <summary>
-        /// Shared field that is overwritten with a new list on each call to the builder methods.
+        /// Shared field; the builder methods build each list in a local and do not write it.
         /// </summary>
         private static ItemGroupTypeList m_ItemGroupTypes;
 
@@ -82,7 +82,7 @@ namespace galrarix.soltetia.CoreStd {
         /// category offered.
         /// </summary>
         public static ItemGroupTypeList GetItemGroupTypes() {
-            m_ItemGroupTypes = new ItemGroupTypeList();
+            ItemGroupTypeList m_ItemGroupTypes = new ItemGroupTypeList();
             m_ItemGroupTypes.Add(CreateItemGroupType(ItemGroupTypeEnum.TousLesTypes));
             m_ItemGroupTypes.Add(CreateItemGroupType(ItemGroupTypeEnum.Item2018));
             return m_ItemGroupTypes;
@@ -92,7 +92,7 @@ namespace galrarix.soltetia.CoreStd {
         /// Same as GetItemGroupTypes but without the all-types entry.
         /// </summary>
         public static ItemGroupTypeList GetItemGroupTypesWithoutTousLesElements() {
-            m_ItemGroupTypes = new ItemGroupTypeList();
+            ItemGroupTypeList m_ItemGroupTypes = new ItemGroupTypeList();
             m_ItemGroupTypes.Add(CreateItemGroupType(ItemGroupTypeEnum.Item2018));
             return m_ItemGroupTypes;
         }
