@@ -39,9 +39,8 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public static MessageTypeEnum GetValue(short? value)
         {
-            if (value != null)
-                if (Enum.IsDefined(typeof(MessageTypeEnum), value.Value) == false)
-                    return (MessageTypeEnum)Enum.ToObject(typeof(MessageTypeEnum), 0);
+            if (value == null || Enum.IsDefined(typeof(MessageTypeEnum), value.Value) == false)
+                return (MessageTypeEnum)Enum.ToObject(typeof(MessageTypeEnum), 0);
             return (MessageTypeEnum)Enum.ToObject(typeof(MessageTypeEnum), value.Value);
         }
 
