@@ -54,6 +54,8 @@ namespace galrarix.soltetia.CoreStd
                     return "Désactivée";
                 case StatutFactureEnum.FactureAcompteIntegreeEtDeduite:
                     return "Intégrée";
+                case StatutFactureEnum.FactureAcompteIntegreeAvantCbo:
+                    return "Intégrée";
                 case StatutFactureEnum.FactureAcompteEditeeEtUtilisee:
                     return "Utilisée";
                 case StatutFactureEnum.AvoirBrouillon:
@@ -110,6 +112,8 @@ namespace galrarix.soltetia.CoreStd
                 case 9:
                     return "Désactivée";
                 case 6:
+                    return "Intégrée";
+                case 17:
                     return "Intégrée";
                 case 16:
                     return "Utilisée";
