@@ -93,6 +93,9 @@ public class VPSPuissanceEnumTools
 
 		    // The cached list holds only the entries added here; other enum members are not in it.
 		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance1U));
+		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance2U));
+		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance3U));
+		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance4U));
 		    }
 
 		return m_VPSUserConfigTypes;
