@@ -522,6 +522,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update Blockchain -> Update_Chaine : " + exp.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(conn);
+                }
             }
             return iNumber;
         }
@@ -578,6 +582,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update Blockchain -> Update_Block : " + exp.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(conn);
+                }
             }
             return iNumber;
         }
@@ -629,6 +637,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd delete DeleteBlockChainByIdChain : " + exp.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(conn);
+                }
             }
             return iNumber;
         }
@@ -671,6 +683,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd delete DeleteBlockByIdChain : " + exp.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(conn);
+                }
             }
             return iNumber;
         }
@@ -712,6 +728,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception exp)
                 {
                     throw new Exception("Error Bdd delete DeleteBlockByIdBlock : " + exp.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(conn);
                 }
             }
             return iNumber;
