@@ -114,14 +114,14 @@ namespace galrarix.soltetia.DataStd
                 string[] splitTabConnectionString = _connectString.Split(';');
                 foreach (string sep in splitTabConnectionString)
                 {
-                    // The match is ordinal and case-sensitive on the segment start, so "Server="
-                    // or " server=" after a space is not found and the result is empty.
-                    if (sep.StartsWith("server=", StringComparison.Ordinal))
+                    // The match ignores case and surrounding spaces on the segment, so "Server="
+                    // or " server=" after a space is found too.
+                    string seg = sep.Trim();
+                    if (seg.StartsWith("server=", StringComparison.OrdinalIgnoreCase))
                     {
-                        // For example "server=db01;port=3306;database=soltetia" gives "db01". Replace
-                        // removes every occurrence of "server=" in the segment, not only the
-                        // prefix.
-                        return sep.Replace("server=", "");
+                        // For example "server=db01;port=3306;database=soltetia" gives "db01". Only
+                        // the prefix is removed from the segment.
+                        return seg.Substring("server=".Length);
                     }
                 }
             }
@@ -380,7 +380,7 @@ namespace galrarix.soltetia.DataStd
                     _dr = ExecuteSelectRequete(CreateCommande(_conn, _strSql));
                     while (_dr.Read())
                     {
-                        _value = _dr.GetInt32("MAX_ID");
+                        _value = GetSafeIntegerNullValue(_dr, "MAX_ID");
                     }
                 }
             }
