@@ -502,10 +502,10 @@ namespace galrarix.soltetia.DataStd
                         {
                             tempStr += " | " + rechResult.Evt.Libelle.Trim();
                         }
-                        // hh gives a 12-hour clock with no AM/PM marker, so 14:30 and 02:30 are
-                        // both shown as 02:30:00.
-                        tempStr += " | Début :" + rechResult.Evt.DateDebut.ToString("dd/MM/yyyy hh:mm:ss");
-                        tempStr += " | Fin :" + rechResult.Evt.DateFin.ToString("dd/MM/yyyy hh:mm:ss");
+                        // HH gives a 24-hour clock, so 14:30 and 02:30 are shown as 14:30:00 and
+                        // 02:30:00.
+                        tempStr += " | Début :" + rechResult.Evt.DateDebut.ToString("dd/MM/yyyy HH:mm:ss");
+                        tempStr += " | Fin :" + rechResult.Evt.DateFin.ToString("dd/MM/yyyy HH:mm:ss");
                         // The billed customer is shown only for ids above zero, so zero or a
                         // negative id leaves that part out.
                         if (rechResult.Evt.IdClientAFacturer > 0)
@@ -597,8 +597,8 @@ namespace galrarix.soltetia.DataStd
                         {
                             tempStr += " | " + rechResult.Evt.Libelle.Trim();
                         }
-                        tempStr += " | Début :" + rechResult.Evt.DateDebut.ToString("dd/MM/yyyy hh:mm:ss");
-                        tempStr += " | Fin :" + rechResult.Evt.DateFin.ToString("dd/MM/yyyy hh:mm:ss");
+                        tempStr += " | Début :" + rechResult.Evt.DateDebut.ToString("dd/MM/yyyy HH:mm:ss");
+                        tempStr += " | Fin :" + rechResult.Evt.DateFin.ToString("dd/MM/yyyy HH:mm:ss");
                         if (rechResult.Evt.IdClientAFacturer > 0)
                         {
                             tempStr += " | client n° " + rechResult.Evt.IdClientAFacturer.ToString();
