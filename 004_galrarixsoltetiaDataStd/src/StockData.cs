@@ -359,6 +359,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception eEx)
                 {
                     throw new Exception("Error Bdd insert mouvement stock : " + eEx.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(cnx);
                 }                
             }
             else
@@ -425,6 +429,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update mouvement stock : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(cnx);
+                }
             }
 
             return liRetour;
@@ -472,6 +480,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete mouvement stock : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(cnx);
                 }
             }
 
