@@ -210,6 +210,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert forfait : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             else
             {
@@ -270,6 +274,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete master tarification : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             return retour;
@@ -380,11 +388,11 @@ namespace galrarix.soltetia.DataStd
             System.Text.StringBuilder result = new System.Text.StringBuilder();
             if (_filtre.HasRestrictionByIdForfait())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_FORFAIT` = @ID_FORFAIT");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_FORFAIT` = @ID_FORFAIT");
             }
             if (_filtre.HasRestrictionByTypeForfait())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`TYPE_FORFAIT` = @TYPE_FORFAIT");
+                ConnectManager.WHERE_AND_Condition(result, " `TYPE_FORFAIT` = @TYPE_FORFAIT");
             }
             return result.ToString();
         }
@@ -501,6 +509,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert forfait : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             else
             {
@@ -560,6 +572,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update forfait : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
 
@@ -602,6 +618,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete forfait : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             return retour;
@@ -758,22 +778,22 @@ namespace galrarix.soltetia.DataStd
             System.Text.StringBuilder result = new System.Text.StringBuilder();
             if (_filtre.HasRestrictionByIdLigne())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_LIGNE` = @ID_LIGNE");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_LIGNE` = @ID_LIGNE");
             }
 
             if (_filtre.HasRestrictionByIdForfait())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_FORFAIT` = @ID_FORFAIT");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_FORFAIT` = @ID_FORFAIT");
             }
 
             if (_filtre.HasRestrictionByIdArticleComptable())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_ARTICLE_COMPTABLE` = @ID_ARTICLE_COMPTABLE");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_ARTICLE_COMPTABLE` = @ID_ARTICLE_COMPTABLE");
             }
 
             if (_filtre.HasRestrictionByIdEvenement())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_EVT` = @ID_EVT");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_EVT` = @ID_EVT");
             }
             return result.ToString();
         }
@@ -933,7 +953,21 @@ namespace galrarix.soltetia.DataStd
                 }
                 catch (Exception e)
                 {
+                    if (transaction != null)
+                    {
+                        try
+                        {
+                            transaction.Rollback();
+                        }
+                        catch (Exception)
+                        {
+                        }
+                    }
                     throw new Exception("Error Bdd insert forfait : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             else
@@ -1014,6 +1048,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update forfait : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
 
@@ -1057,6 +1095,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd delete ligne forfait : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
         }
@@ -1096,6 +1138,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete ligne forfait : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             return retour;
@@ -1249,22 +1295,22 @@ namespace galrarix.soltetia.DataStd
             System.Text.StringBuilder result = new System.Text.StringBuilder();
             if (_filtre.HasRestrictionByIdTarification())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_TARIFICATION` = @ID_TARIFICATION");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_TARIFICATION` = @ID_TARIFICATION");
             }
 
             if (_filtre.HasRestrictionByTypeElementTarifier())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`TYPE_ELEMENT_TARIFER` = @TYPE_ELEMENT_TARIFER");
+                ConnectManager.WHERE_AND_Condition(result, " `TYPE_ELEMENT_TARIFER` = @TYPE_ELEMENT_TARIFER");
             }
 
             if (_filtre.HasRestrictionByIdEvt())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_EVT` = @ID_EVT");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_EVT` = @ID_EVT");
             }
 
             if (_filtre.HasRestrictionByIdMasterTarification())
             {
-                ConnectManager.WHERE_AND_Condition(result, " S.`ID_MASTER_TARIFICATION` = @ID_MASTER_TARIFICATION");
+                ConnectManager.WHERE_AND_Condition(result, " `ID_MASTER_TARIFICATION` = @ID_MASTER_TARIFICATION");
             }
             return result.ToString();
         }
@@ -1421,6 +1467,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert tarification : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             else
             {
@@ -1499,6 +1549,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update tarification : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
 
@@ -1542,6 +1596,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete tarification : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             return retour;
@@ -1685,10 +1743,6 @@ namespace galrarix.soltetia.DataStd
             }
             return listTarification;
         }
-        /// <summary>
-        /// Unlike the other condition builders, these terms name the columns without a table
-        /// prefix.
-        /// </summary>
         private static string GetSqlConditionTarificationLigne(Tarification2018LigneFiltre _filtre)
         {
             System.Text.StringBuilder result = new System.Text.StringBuilder();
@@ -1867,6 +1921,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert tarification : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             else
             {
@@ -1946,6 +2004,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update tarification : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
         }
@@ -1988,6 +2050,10 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd delete ligne tarification : " + e.Message);
                 }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
+                }
             }
             return retour;
         }
@@ -2027,6 +2093,10 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception e)
                 {
                     throw new Exception("Error Bdd delete ligne tarification : " + e.Message);
+                }
+                finally
+                {
+                    ConnectManager.FermeConnection(mySqlConnection);
                 }
             }
             return retour;
