@@ -417,6 +417,11 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert Geopoint : " + Ex.Message);
                 }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
+                }
             }
             return result;
         }
@@ -515,6 +520,11 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd update GeoPoint : " + Ex.Message);
                 }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
+                }
             }
             return result;
         }
@@ -563,6 +573,11 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception Ex)
                 {
                     throw new Exception("Error Bdd delete GeoPoint : " + Ex.Message);
+                }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
                 }
             }
             // The method always returns 0, even when no row matched.
@@ -1225,6 +1240,11 @@ namespace galrarix.soltetia.DataStd
                 {
                     throw new Exception("Error Bdd insert TravelEtape : " + Ex.Message);
                 }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
+                }
             }
             // This returns 0 when _value is null, and otherwise the generated id.
             return result;
@@ -1372,6 +1392,11 @@ namespace galrarix.soltetia.DataStd
                     // Only the message of the original exception is passed on.
                     throw new Exception("Error Bdd update TravelEtape : " + Ex.Message);
                 }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
+                }
             }
             // The method always returns 0, whether or not a row was updated.
             return result;
@@ -1422,6 +1447,11 @@ namespace galrarix.soltetia.DataStd
                 catch (Exception Ex)
                 {
                     throw new Exception("Error Bdd delete TravelEtape by id : " + Ex.Message);
+                }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
                 }
             }
             // The method always returns 0, whatever number of rows was deleted.
@@ -1475,6 +1505,11 @@ namespace galrarix.soltetia.DataStd
                     // The message prefix names the column used, which separates this failure from
                     // the by-id delete.
                     throw new Exception("Error Bdd delete TravelEtape by ID_MASTER_LOC : " + Ex.Message);
+                }
+                finally
+                {
+                    // peu importe l Erreur ou le resultat fermeture de la connexion
+                    ConnectManager.FermeConnection(Connect);
                 }
             }
             // The method always returns 0, even when several legs were removed.
