@@ -147,10 +147,8 @@ namespace galrarix.soltetia.ServiceStd
             objLigne.PourcentageRemise = objLigneGrille.PourcentageReduction;
             objLigne.PrixUnitaireHT = objLigneGrille.MontantBaseForLigneContrat;
             objLigne.TauxTVA = objLigneGrille.TauxTvaLigne;
-            // The report total spreads the base over the rented items. For example, a base of 300
-            // with 3 entries in ListItemLouer gives 100. An empty list makes this decimal division
-            // throw DivideByZeroException.
-            objLigne.TotalLigneHT = objLigneGrille.MontantBaseForLigneContrat / _contrat.ListItemLouer.Count *
+            // The report total is the base amount times the line quantity, as for the first rent.
+            objLigne.TotalLigneHT = objLigneGrille.MontantBaseForLigneContrat *
                                     objLigneGrille.QtyForLigneContrat;
             // The same discount rule as the first rent applies: only when strictly between 0 and
             // 100.
