@@ -215,18 +215,18 @@ namespace galrarix.soltetia.ServiceStd
             if (_contrat.Location.DateDebut.Date != _contrat.Location.DateFin.Date)
             {
                 // date de début du dernier jour de facturation de la journée
-                DateTime dtStartRental = new DateTime(_contrat.Location.DateDebut.Year,
-                                     _contrat.Location.DateDebut.Month,
-                                     _contrat.Location.DateDebut.Day,
+                DateTime dtStartRental = new DateTime(_contrat.Location.DateFin.Year,
+                                     _contrat.Location.DateFin.Month,
+                                     _contrat.Location.DateFin.Day,
                                     _options.HeureDebutFacturationJour.Value.Hour,
                                     _options.HeureDebutFacturationJour.Value.Minute, 0);
 
 
 
                 // date de fin du derniée jour de facturation de la journée
-                DateTime dtEndRental = new DateTime(_contrat.Location.DateDebut.Year,
-                                                    _contrat.Location.DateDebut.Month,
-                                                    _contrat.Location.DateDebut.Day,
+                DateTime dtEndRental = new DateTime(_contrat.Location.DateFin.Year,
+                                                    _contrat.Location.DateFin.Month,
+                                                    _contrat.Location.DateFin.Day,
                                                     _options.HeureFinFacturationJour.Value.Hour,
                                                     _options.HeureFinFacturationJour.Value.Minute, 0);
 
@@ -247,18 +247,25 @@ namespace galrarix.soltetia.ServiceStd
                 // gives 5 hours and a split at 13:00.
                 double half = tsBrut.TotalHours / 2;
 
+                // An end at 00:00 runs through the whole last day, as in GetTimeSpanDernierJourLoc.
+                DateTime dtFin = _contrat.Location.DateFin;
+                if (dtFin.Hour == 0 && dtFin.Minute == 0 && dtFin.Second == 0)
+                {
+                    dtFin = dtFin.AddDays(1);
+                }
+
                 // forcer l'intervalle du premier jour de location
                 // entre l'heure de début de facturation
                 // et l'heure de fin de facturation
                 if (_contrat.Location.DateDebut < dtStartRental.AddHours(half)
                       &&
-                    _contrat.Location.DateFin > dtStartRental.AddHours(half))
+                    dtFin > dtStartRental.AddHours(half))
                 {
                     return 2;
                 }
                 else if (
-                         _contrat.Location.DateFin >= dtStartRental &&
-                         _contrat.Location.DateFin <= dtStartRental.AddHours(half))
+                         dtFin >= dtStartRental &&
+                         dtFin <= dtStartRental.AddHours(half))
                 {
                     return 1;
                 }
@@ -311,10 +318,9 @@ namespace galrarix.soltetia.ServiceStd
 
             double dNbHeureTotaleNonFacturees = 0;
 
-            // The loop steps a full day from the start timestamp and keeps its time of day, so it
-            // runs once per day of the rental; the end date is reached only when its time matches
-            // the start's time.
-            while (dtStart <= dtEnd)
+            // The loop steps a full day from the start timestamp and compares dates only, so it
+            // runs once per calendar day of the rental, the end date included.
+            while (dtStart.Date <= dtEnd.Date)
             {
                 //verifier si la date en cours appartient à une peridode de non facturation
                 if (!CurrentDateEstDansPeriodeNonFacturable(dtStart, _contrat, _it))
@@ -369,7 +375,7 @@ namespace galrarix.soltetia.ServiceStd
 
         /// <summary>
         /// Hours a given day would bill: first-day hours for day 1, last-day hours when the current
-        /// timestamp equals the end exactly, and a full day's maximum otherwise.
+        /// date is the end date, and a full day's maximum otherwise.
         /// </summary>
         private double GetNombreHeureDuJour(ContratLocation _contrat, OptionsPrinting _options, int _CompteurJour, double _nbHeureJour1, double _nbHeureDernierJour, DateTime _CurrentDate, DateTime _EndDate)
         {
@@ -379,7 +385,7 @@ namespace galrarix.soltetia.ServiceStd
                 // counted.
                 return _nbHeureJour1;
             }
-            else if (_CurrentDate == _EndDate)
+            else if (_CurrentDate.Date == _EndDate.Date)
             {
                 return _nbHeureDernierJour;
             }
@@ -461,7 +467,7 @@ namespace galrarix.soltetia.ServiceStd
 
             int NbTotalDemiJourneeNonFacturees = 0;
 
-            while (dtStart <= dtEnd)
+            while (dtStart.Date <= dtEnd.Date)
             {
                 //verifier si la date en cours appartient à une peridode de non facturation
                 if (!CurrentDateEstDansPeriodeNonFacturable(dtStart, _contrat, _it))
@@ -524,7 +530,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 return _nbDemiJourneeJour1;
             }
-            else if (_CurrentDate == _EndDate)
+            else if (_CurrentDate.Date == _EndDate.Date)
             {
                 return _nbDemiJourneeDernierJour;
             }
@@ -545,7 +551,7 @@ namespace galrarix.soltetia.ServiceStd
 
             int CompteurJourFacturableInWeekend = 0;
 
-            while (dtStart <= dtEnd)
+            while (dtStart.Date <= dtEnd.Date)
             {
                 //verifier si la date en cours appartient à une peridode de non facturation
                 if (!CurrentDateEstDansPeriodeNonFacturable(dtStart, _contrat, _it))
