@@ -429,6 +429,10 @@ namespace galrarix.soltetia.ServiceStd
                     // stops the invoice from recomputing it from the net and the rate, which could
                     // differ by rounding after the division.
                     ligneGrille.TotalLigneTTC_A_Respecter = MontantTotalTTCEtape;// si tarif_TTC >0 on enregistre la valeur tel quel dans facture ( au lieu de recalculer )
+                    if (_etape.PourcentageReduction > 0 && _etape.PourcentageReduction < 100)
+                    {
+                        ligneGrille.TotalLigneTTC_A_Respecter = MontantTotalTTCEtape * (1 - _etape.PourcentageReduction / 100m);
+                    }
                 }
                 ligneGrille.TauxTvaLigne = _etape.TauxTva;
 
@@ -460,6 +464,10 @@ namespace galrarix.soltetia.ServiceStd
                     // The contract line keeps the exact gross for the same reason as the invoice
                     // line. The net and tax computed just below are still shown next to it.
                     ligneRapport.TotalLigneTTC_A_Respecter = MontantTotalTTCEtape;// si tarif_TTC >0 on envoi le montant tel quel vers le contrat ( au lieu de recalculer )
+                    if (ligneRapport.PourcentageRemise > 0 && ligneRapport.PourcentageRemise < 100)
+                    {
+                        ligneRapport.TotalLigneTTC_A_Respecter = MontantTotalTTCEtape * (1 - ligneRapport.PourcentageRemise / 100m);
+                    }
                 }
                 // The discount applies only strictly between 0 and 100 percent. At 0 or 100 and
                 // above the net is left undiscounted. With a net of 200 and 10 percent off, the
