@@ -106,10 +106,10 @@ namespace galrarix.soltetia.ServiceStd
                     ligneRegroupee.TotalLigneHT += ligne.TotalLigneHT ; 
                 }
 
-                // The unit price is derived from the summed total minus the discount, e.g. 270
-                // with 10 % gives 243. The quantity stays 1.
+                // The unit price is derived from the summed total before the discount, e.g. 270
+                // with 10 % gives 300. The quantity stays 1.
                 if (ligneRegroupee.PourcentageRemise > 0 && ligneRegroupee.PourcentageRemise < 100)
-                    ligneRegroupee.PrixUnitaireHT = ligneRegroupee.TotalLigneHT - (((ligneRegroupee.TotalLigneHT * ligneRegroupee.PourcentageRemise) / 100)) ; 
+                    ligneRegroupee.PrixUnitaireHT = ligneRegroupee.TotalLigneHT / (1 - (ligneRegroupee.PourcentageRemise / 100)) ; 
                 else
                     ligneRegroupee.PrixUnitaireHT = ligneRegroupee.TotalLigneHT ;
 
@@ -318,6 +318,10 @@ namespace galrarix.soltetia.ServiceStd
                     else if (_contrat.Livraison.DateFin.Second == 59)
                     {
                         DateLivraisonRetour = (_contrat.Livraison.DateFin.AddSeconds(1)).ToString();
+                    }
+                    else
+                    {
+                        DateLivraisonRetour = _contrat.Livraison.DateFin.ToString();
                     }
                 }
                 
