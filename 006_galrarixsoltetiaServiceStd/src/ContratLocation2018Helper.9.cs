@@ -352,10 +352,9 @@ namespace galrarix.soltetia.ServiceStd
                                                 lignerap = new LigneRapport();
 
                                                 // When prices are hidden, the report line's amounts
-                                                // are zero. Because the totals below add the report
-                                                // line's values, a hidden manual line contributes
-                                                // nothing to the contract or master totals, unlike
-                                                // the insurance lines.
+                                                // are zero. The totals below are taken from the grid
+                                                // line, so a hidden manual line still contributes its
+                                                // real amount, like the insurance lines.
                                                 if (_options.AfficherTarif)
                                                 {
                                                     lignerap.TypeLigneRapport = ligne.TypeLigneGrille;
@@ -382,10 +381,12 @@ namespace galrarix.soltetia.ServiceStd
                                                     lignerap.TotalLigneTva = 0;
                                                 }
                                                 _lstLigneRapport.Add(lignerap);
-                                                _contrat.ToTalHTBloComplement += lignerap.TotalLigneHT;
-                                                _contrat.TotalTvaComplement += lignerap.TotalLigneTva;
-                                                _MasterContrat.ToTalHTBlocComplement += lignerap.TotalLigneHT;
-                                                _MasterContrat.TotalTvaComplement += lignerap.TotalLigneTva;
+                                                Decimal totalHT = ligne.MontantBaseForLigneContrat * ligne.QtyForLigneContrat;
+                                                Decimal totalTva = totalHT * ligne.TauxTvaLigne / 100;
+                                                _contrat.ToTalHTBloComplement += totalHT;
+                                                _contrat.TotalTvaComplement += totalTva;
+                                                _MasterContrat.ToTalHTBlocComplement += totalHT;
+                                                _MasterContrat.TotalTvaComplement += totalTva;
                                                 break;
                                             }
                                     }
@@ -409,9 +410,10 @@ namespace galrarix.soltetia.ServiceStd
                 {
                     if (_contrat.Tarification_2018 != null && _contrat.Tarification_2018.ModeTarification > 0 && _contrat.Tarification_2018.ModeTarification != Tarification_2018.TYPE_TARIFICATION_2018.TARIF_LOC_IMMO)
                     {
-                        // The total is reset so that the per-item method, which uses +=, starts
+                        // The totals are reset so that the methods using += start
                         // from zero on each rebuild.
                         _contrat.TotalAssuranceLoc = 0;
+                        _contrat.TotalTvaAssurance = 0;
 
                         if (_lstLigneRapport != null)
                         {
@@ -445,8 +447,8 @@ namespace galrarix.soltetia.ServiceStd
                 // For example, a rental block of 500.00 at a 5 % insurance rate gives 25.00 net.
                 // With 20 % VAT, 5.00 is added to TotalTvaAssurance.
                 _contrat.TotalAssuranceLoc = _contrat.TotalHTBlocLoc * _contrat.Tarification_2018.TarificationLocationAuto.TauxAssurance / 100;
-                // TVA is added with += onto whatever TotalTvaAssurance already holds. Unlike
-                // TotalAssuranceLoc, the caller does not reset it.
+                // TVA is added with += onto whatever TotalTvaAssurance already holds. Like
+                // TotalAssuranceLoc, the caller resets it.
                 _contrat.TotalTvaAssurance += _contrat.TotalAssuranceLoc * _contrat.Tarification_2018.TarificationLocationAuto.TauxTVA / 100;
 
                 LigneGrille ligne = new LigneGrille();
