@@ -220,13 +220,13 @@ namespace galrarix.soltetia.ServiceStd
         /// <summary>
         /// Order matters here: the delivery items, the delivery contact and the delivery tariff all
         /// read the Livraison set by the caller, and the non-billable periods read the location
-        /// dates. The deposit guarantee is not loaded in this sequence, so the master deposit total
-        /// only counts contracts whose DepotGarantie was set elsewhere.
+        /// dates. The deposit guarantee is loaded alongside the caution and the arrhes.
         /// </summary>
         private void GetSuiteInfosContratLocation(ContratLocation _contrat)
         {
             GetCaution(_contrat);
             GetArrhes(_contrat);
+            GetDepotGarantie(_contrat);
             GetAcompte(_contrat);
             GetListItemAccessoireLouer(_contrat);
             GetListItemAccessoireALivrer(_contrat);
