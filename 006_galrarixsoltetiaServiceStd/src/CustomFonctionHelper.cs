@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Globalization;
 using System.Text.RegularExpressions;
 
 namespace galrarix.soltetia.ServiceStd
@@ -199,9 +200,10 @@ namespace galrarix.soltetia.ServiceStd
 
             if (_strDecimal != "")
             {
-                // Dots become commas before Parse, which uses the current culture. "1.5" reads as
-                // 1.5 only where the comma is the decimal separator.
-                _strDecimal = _strDecimal.Replace(".", ",");
+                // Dots and commas become the current culture's decimal separator before Parse, which
+                // uses the current culture. "1.5" and "1,5" both read as 1.5 whatever the culture.
+                string separateur = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator;
+                _strDecimal = _strDecimal.Replace(".", separateur).Replace(",", separateur);
                 return decimal.Parse(_strDecimal);
             }
             else
