@@ -178,6 +178,7 @@ namespace galrarix.soltetia.ServiceStd
                 else //on doit volontairement scinder les lignes de locations en fct idChantier
                 {
                     List<int> lstIddItem = new List<int>();
+                    if (_loc.LstItemAccessoireChantierLouer != null)
                     foreach (LienItemAccessoireChantierEtapeEvent liA in _loc.LstItemAccessoireChantierLouer)
                     {
                         if (!lstIddItem.Contains(liA.IdItem))
@@ -553,7 +554,7 @@ namespace galrarix.soltetia.ServiceStd
                         _tarification2018.IdTarification2018 = m_helpTarif2018.CreateTarification2018(_tarification2018);
 
                         //check s'il faut mettre à jour le gloabal sur le masterloc
-                        if (_tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
+                        if (tmpMaster != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
                         {
                             tmpMaster.IdTarification2018Globale = _tarification2018.IdTarification2018;
                             svcMasterLocation.UpdateMasterLocation(tmpMaster);
@@ -767,9 +768,8 @@ namespace galrarix.soltetia.ServiceStd
                 //TARIF 2018
                 if (_tarification2018 != null && _tarification2018.IdTarification2018 > 0)
                 {
-                    // _masterLoc is dereferenced without a null check whenever a 2018 tariff with
-                    // an id is passed.
-                    if (_masterLoc.IdTarification2018Globale > 0)
+                    // Without _masterLoc, the 2018 tariff is handled as a per-rental one.
+                    if (_masterLoc != null && _masterLoc.IdTarification2018Globale > 0)
                     {
                         // Only the tariff that is the master's global one is updated. Any other
                         // per-rental tariff is deleted, because the global one takes over.
@@ -795,7 +795,7 @@ namespace galrarix.soltetia.ServiceStd
                             , _IdTarification2018BeforeUpdate, _IdTarificationBeforeUpdate);
 
                         //check s'il faut mettre à jour le gloabal sur le masterloc
-                        if (_tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
+                        if (_masterLoc != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
                         {
                             _masterLoc.IdTarification2018Globale = _tarification2018.IdTarification2018;
                             svcMasterLocation.UpdateMasterLocation(_masterLoc);
@@ -1247,7 +1247,6 @@ namespace galrarix.soltetia.ServiceStd
 
             string messErreurLoc = "";          
             Dictionary<int, int> lstItemToCumul = new Dictionary<int, int>();
-            List<int> lstIdEvtScan = new List<int>();
 
             if (_liEvtAccItemEnConflit != null && _liEvtAccItemEnConflit.Count > 0)
             {
@@ -1271,21 +1270,15 @@ namespace galrarix.soltetia.ServiceStd
                         // at all.
                         if (liEvtAccItemArecupererAuparavant.IdEvenement != currentLoc.IdEvenement && currentLoc.IdEvenement > 0)
                         {
-                            // Only the first qualifying line of each event is summed. A second
-                            // line of the same event, even for another item, is ignored because
-                            // its event id is already in lstIdEvtScan.
-                            if (!lstIdEvtScan.Contains(liEvtAccItemArecupererAuparavant.IdEvenement))
+                            // Every qualifying line is summed, whatever its event.
+                            if (lstItemToCumul.ContainsKey(liEvtAccItemArecupererAuparavant.IdItem))
                             {
-                                lstIdEvtScan.Add(liEvtAccItemArecupererAuparavant.IdEvenement);
-                                if (lstItemToCumul.ContainsKey(liEvtAccItemArecupererAuparavant.IdItem))
-                                {
-                                    int qtyAN = lstItemToCumul[liEvtAccItemArecupererAuparavant.IdItem];
-                                    lstItemToCumul[liEvtAccItemArecupererAuparavant.IdItem] = qtyAN + liEvtAccItemArecupererAuparavant.QtyItemLouerInEvt;
-                                }
-                                else
-                                {
-                                    lstItemToCumul.Add(liEvtAccItemArecupererAuparavant.IdItem, liEvtAccItemArecupererAuparavant.QtyItemLouerInEvt);
-                                }
+                                int qtyAN = lstItemToCumul[liEvtAccItemArecupererAuparavant.IdItem];
+                                lstItemToCumul[liEvtAccItemArecupererAuparavant.IdItem] = qtyAN + liEvtAccItemArecupererAuparavant.QtyItemLouerInEvt;
+                            }
+                            else
+                            {
+                                lstItemToCumul.Add(liEvtAccItemArecupererAuparavant.IdItem, liEvtAccItemArecupererAuparavant.QtyItemLouerInEvt);
                             }
                         }
                     }
