@@ -55,7 +55,7 @@ namespace galrarix.soltetia.ServiceStd
         /// </summary>
         private void Timer1_Elapsed()
         {
-            if (m_Thread1.ThreadState == System.Threading.ThreadState.Running)
+            if (m_Thread1.IsAlive)
             {
                 m_Thread1.Abort(); //arrête le thread
                 m_Timer1.Enabled = false; //arrête le timer
@@ -71,7 +71,7 @@ namespace galrarix.soltetia.ServiceStd
         {
             if (m_Timer1 != null)
             {
-                if (m_Thread1.ThreadState == System.Threading.ThreadState.Running)
+                if (m_Thread1.IsAlive)
                 {
                     m_Thread1.Abort(); //arrête le thread
                 }
