@@ -1158,9 +1158,8 @@ namespace galrarix.soltetia.ServiceStd
 		}
 
 		/// <summary>
-		/// Marks a credit note as cancelled (status 14, type 2). It then calls the credit-note
-		/// generator, not GenereFactureForDescativeFactureAvoir, so the new document is of
-		/// credit-note type.
+		/// Marks a credit note as cancelled (status 14, type 2). It then calls
+		/// GenereFactureForDescativeFactureAvoir, so the new document is a reversing invoice.
 		/// </summary>
 		public bool DesactiveAvoirWithFacture(int _identete)
 		{
@@ -1173,7 +1172,7 @@ namespace galrarix.soltetia.ServiceStd
 					oF.FactEntete.TypeFacture = 2;
 					oF.FactEntete.RestantARegler = 0;
 					m_svcFact2018.UpdateFactEntete(oF.FactEntete);
-					GenereAvoirForDescativeFacture(oF);
+					GenereFactureForDescativeFactureAvoir(oF);
 				}
 			}
 			return true;
