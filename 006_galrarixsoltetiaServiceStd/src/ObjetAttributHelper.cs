@@ -454,6 +454,7 @@ namespace galrarix.soltetia.ServiceStd {
                     attrTrouve.IdGroupeAttribut = 1;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Portée à plat";
+                    attrTrouve.Valeur = _it.PorteeAPlat;
                     attrTrouve.ShowInAnnonceInternet = true;
                     attrTrouve.ShowInDescriptionRapide = true;
                     retour.Add(attrTrouve);
