@@ -184,6 +184,7 @@ namespace galrarix.soltetia.ServiceStd
                 _request.Timeout = _dureeTimeOut;
                 HttpWebResponse response = null;
                 response = (HttpWebResponse)_request.GetResponse();
+                response.Close();
                 return true;
             }
             catch (System.TimeoutException ex)
