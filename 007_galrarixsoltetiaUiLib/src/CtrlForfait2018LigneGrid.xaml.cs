@@ -463,6 +463,7 @@ namespace galrarix.soltetia.UiLib
         {
             try
             {
+                if (e.EditAction != DataGridEditAction.Commit) return;
                 //Toute les autres colonne sont uniquement calculer au niveau de la ligne
                 if (e.Column.DisplayIndex == colLibelle.DisplayIndex)
                 {
@@ -487,10 +488,13 @@ namespace galrarix.soltetia.UiLib
                         // When CellEditEnding fires, the edit has not yet been committed through
                         // the binding. The typed value is therefore written to the row here so the
                         // totals below can use it. An empty numeric cell is stored as 0.
-                        textBox.Text = textBox.Text.Replace(",", "");
-                        // Commas are stripped first, then dots become commas before parsing with
-                        // the current culture. For example, "1,234.5" becomes "1234.5" and then
-                        // "1234,5".
+                        if (textBox.Text.Contains("."))
+                        {
+                            textBox.Text = textBox.Text.Replace(",", "");
+                        }
+                        // Commas are stripped first when a dot is also present, then dots become
+                        // commas before parsing with the current culture. For example, "1,234.5"
+                        // becomes "1234.5" and then "1234,5".
                         wRowObject.MontantUnitaire = Convert.ToDecimal(textBox.Text.Replace(".", ","));
                     }
                     else
@@ -504,7 +508,7 @@ namespace galrarix.soltetia.UiLib
                 {
                     Forfait2018Ligne wRowObject = dataGridForfaitLigne.SelectedItem as Forfait2018Ligne;
                     TextBox textBox = e.EditingElement as TextBox;
-                    textBox.Text = textBox.Text.Replace(",", "");
+                    if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
                         wRowObject.PourcentageReduction = Convert.ToDecimal(textBox.Text.Replace(".", ","));
@@ -519,7 +523,7 @@ namespace galrarix.soltetia.UiLib
                 {
                     Forfait2018Ligne wRowObject = dataGridForfaitLigne.SelectedItem as Forfait2018Ligne;
                     TextBox textBox = e.EditingElement as TextBox;
-                    textBox.Text = textBox.Text.Replace(",", "");
+                    if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
                         wRowObject.Quantite = Convert.ToDecimal(textBox.Text.Replace(".", ","));
@@ -535,7 +539,7 @@ namespace galrarix.soltetia.UiLib
                 {
                     Forfait2018Ligne wRowObject = dataGridForfaitLigne.SelectedItem as Forfait2018Ligne;
                     TextBox textBox = e.EditingElement as TextBox;
-                    textBox.Text = textBox.Text.Replace(",", "");
+                    if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
                         wRowObject.TauxTva = Convert.ToDecimal(textBox.Text.Replace(".", ","));
