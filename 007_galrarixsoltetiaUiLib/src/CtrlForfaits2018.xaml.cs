@@ -422,7 +422,7 @@ namespace galrarix.soltetia.UiLib {
         /// </summary>
         private void DataGridView1_CellEditEnding(object sender, DataGridCellEditEndingEventArgs e) {
             try {
-                if (e.Column.DisplayIndex == colLibelle.DisplayIndex) {
+                if (e.EditAction == DataGridEditAction.Commit && e.Column.DisplayIndex == colLibelle.DisplayIndex) {
                     Forfait2018 _ft = this.DataGridView1.SelectedItem as Forfait2018;
                     TextBox newval = e.EditingElement as TextBox;
                     if (_ft != null && newval != null && newval.Text != "") {
