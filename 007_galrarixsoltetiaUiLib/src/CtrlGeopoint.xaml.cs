@@ -94,10 +94,11 @@ namespace galrarix.soltetia.UiLib
         throw new NullReferenceException("Aucun point assigné au control");
       if (m_CurrentGeopoint != null)
       {
-        // An id of 0 or less leaves TxtId as it was, so UpdateGeopoint reads whatever it already
-        // held.
+        // An id of 0 or less empties TxtId, so UpdateGeopoint reads id 0.
         if (m_CurrentGeopoint.IdGeoPoint > 0)
           TxtId.Text = m_CurrentGeopoint.IdGeoPoint.ToString();
+        else
+          TxtId.Text = string.Empty;
         // Null fields leave the text box untouched. Showing a second point on the same control can
         // keep text from the first.
         if (m_CurrentGeopoint.Libelle != null)
