@@ -407,9 +407,9 @@ namespace galrarix.soltetia.UiLib
             txtImmat.Text = m_CurrentItem2018.Immatriculation;
             txtCodeBarre.Text = m_CurrentItem2018.CodeBarre;
             TxtRemarque.Text = m_CurrentItem2018.Remarque;
-            // The "0" format rounds off the fractional part, so a stock of 2.6 shows as "3".
-            // Saving the form without editing then stores 3.
-            TxtQtyStock.Text = string.Format("{0:0}", m_CurrentItem2018.StockQty);
+            // The stock is shown with its fractional part, so a stock of 2.6 shows as 2.6.
+            // Saving the form without editing then stores 2.6.
+            TxtQtyStock.Text = string.Format("{0}", m_CurrentItem2018.StockQty);
 
             // PathImageItem must not be null here, because Trim is called on it. An empty or blank
             // path keeps the default picture set by PerformLoad.
@@ -785,10 +785,12 @@ namespace galrarix.soltetia.UiLib
             if (TxtQtyStock.Text != "")
             {
                 TxtQtyStock.Text = TxtQtyStock.Text.Replace(".", ",");
-                // decimal.Parse reads with the current culture, so "2,5" gives 2.5 only where that
-                // culture uses a comma as decimal separator. Text that does not parse throws
-                // FormatException here, and an empty box yields 1.
-                return decimal.Parse(TxtQtyStock.Text);
+                // decimal.Parse reads the comma as the decimal separator whatever the culture, so
+                // "2,5" gives 2.5. Text that does not parse throws FormatException here, and an
+                // empty box yields 1.
+                System.Globalization.NumberFormatInfo nfi = (System.Globalization.NumberFormatInfo)System.Globalization.CultureInfo.CurrentCulture.NumberFormat.Clone();
+                nfi.NumberDecimalSeparator = ",";
+                return decimal.Parse(TxtQtyStock.Text, System.Globalization.NumberStyles.Number & ~System.Globalization.NumberStyles.AllowThousands, nfi);
             }
             else
             {
