@@ -799,19 +799,27 @@ namespace galrarix.soltetia.UiLib
                 _bOK = _bOK && mvOk;
             }
 
-            if (txtTarifHonorairesAgence.Text != "")
+            if (txt1erLoyer.Text != "")
             {
-                txtTarifHonorairesAgence.Text = txtTarifHonorairesAgence.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifHonorairesAgence.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifHonorairesAgence);
+                txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", ",");
+                mvOk = CheckRegexDecimal(txt1erLoyer.Text);
+                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txt1erLoyer);
                 _bOK = _bOK && mvOk;
             }
 
-            if (txtTarifHonorairesAgence.Text != "")
+            if (txtLoyerSuivant.Text != "")
             {
-                txtTarifHonorairesAgence.Text = txtTarifHonorairesAgence.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifHonorairesAgence.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifHonorairesAgence);
+                txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", ",");
+                mvOk = CheckRegexDecimal(txtLoyerSuivant.Text);
+                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtLoyerSuivant);
+                _bOK = _bOK && mvOk;
+            }
+
+            if (txtOptionAchat.Text != "")
+            {
+                txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", ",");
+                mvOk = CheckRegexDecimal(txtOptionAchat.Text);
+                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtOptionAchat);
                 _bOK = _bOK && mvOk;
             }
 
