@@ -966,7 +966,7 @@ namespace galrarix.soltetia.UiLib
                     // lstIdEvtDejaSom on its first link, so later links of the same event are not
                     // summed. The current location is skipped so it never conflicts with itself.
                     if (liEvtAccItemEnConflit.IdEvenement > 0 && liEvtAccItemEnConflit.IdItem > 0 &&
-                        liEvtAccItemEnConflit.QtyItemLouerInEvt > 0 && liEvtAccItemEnConflit.IdEvenement != m_CurrentLocation.IdEvenement
+                        liEvtAccItemEnConflit.QtyItemLouerInEvt > 0 && (m_CurrentLocation == null || liEvtAccItemEnConflit.IdEvenement != m_CurrentLocation.IdEvenement)
                         && !lstIdEvtDejaSom.Contains(liEvtAccItemEnConflit.IdEvenement))
                     {
                         lstIdEvtDejaSom.Add(liEvtAccItemEnConflit.IdEvenement);
