@@ -382,7 +382,7 @@ namespace galrarix.soltetia.UiLib
         /// </summary>
         private void DataGrid_CellEditEnding(object sender, DataGridCellEditEndingEventArgs e)
         {
-            if (((e.Column.DisplayIndex == this.m_col1.DisplayIndex) && (e.EditingElement != null)))
+            if (((e.EditAction == DataGridEditAction.Commit) && (e.Column.DisplayIndex == this.m_col1.DisplayIndex) && (e.EditingElement != null)))
             {
                 // A DataGridTextColumn edits through a TextBox, so the cast holds for both columns
                 // built here.
@@ -410,7 +410,7 @@ namespace galrarix.soltetia.UiLib
                     }
                 }
             }
-            if (((e.Column.DisplayIndex == this.m_col2.DisplayIndex) && (e.EditingElement != null)))
+            if (((e.EditAction == DataGridEditAction.Commit) && (e.Column.DisplayIndex == this.m_col2.DisplayIndex) && (e.EditingElement != null)))
             {
                 TextBox textBox2 = (TextBox)e.EditingElement;
                 if ((textBox2 != null))
