@@ -868,6 +868,8 @@ namespace galrarix.soltetia.UiLib
                             // only when the article sheet insurance is not used.
                             ChkUseAssuranceFicheItem.IsChecked = m_CurrentTarification.TarificationLocationAuto.UseAssuranceDefinieInFicheItem;
 
+                            this.TxtRemarque.Text = this.m_CurrentTarification.TarificationLocationAuto.Remarque;
+
                             if (this.m_CurrentTarification.TarificationLocationAuto.TauxAssurance > 0 && !m_CurrentTarification.TarificationLocationAuto.UseAssuranceDefinieInFicheItem)
                             {
                                 if (m_AppContext.LimiteA2Decimal)
