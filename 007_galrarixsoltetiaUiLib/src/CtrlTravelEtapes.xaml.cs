@@ -581,7 +581,7 @@ namespace galrarix.soltetia.UiLib
             {
                 // Only the label column is saved. Columns are compared by display index, so
                 // reordering columns changes which one matches.
-                if (e.Column.DisplayIndex == colLibelle.DisplayIndex)
+                if (e.EditAction == DataGridEditAction.Commit && e.Column.DisplayIndex == colLibelle.DisplayIndex)
                 {
                     // The edited row is taken from SelectedItem. SelectionMode is Single, so it is
                     // the row being edited.
