@@ -130,7 +130,7 @@ namespace galrarix.soltetia.UiLib
         {
             this.m_SelectedObjetAttributGroupe = (ObjetAttributGroupe )this.Cbo.SelectedItem;
 
-            GroupeAttributSelected.Invoke(this, new galrarix.soltetia.CoreStd.EventSimpleIntegerEventArgs(Cbo.SelectedIndex));
+            GroupeAttributSelected?.Invoke(this, new galrarix.soltetia.CoreStd.EventSimpleIntegerEventArgs(Cbo.SelectedIndex));
         }
         #endregion
 
