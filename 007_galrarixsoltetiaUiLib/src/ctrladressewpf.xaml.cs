@@ -355,6 +355,7 @@ namespace galrarix.soltetia.UiLib
             m_CurrentAdresse.Tel1 = txtTel1.Text;
             m_CurrentAdresse.Tel2 = txtTel2.Text;
             m_CurrentAdresse.tel3 = txtTel3.Text;
+            m_CurrentAdresse.Fax = txtFax.Text;
             m_CurrentAdresse.Email1 = txtMail1.Text;
             m_CurrentAdresse.Email2 = txtMail2.Text;
             m_CurrentAdresse.SiteWeb = txtSite.Text;
