@@ -532,6 +532,15 @@ namespace galrarix.soltetia.UiLib
 
             isOk = isOk & montantValidate;
 
+            // 5 bis
+            montantValidate = CustomFonctionHelper.CheckFormatDecimal_FromString(TxtTarifArticleSuivant_TTC.Text);
+            if (montantValidate == false)
+            {
+                m_ErrorHelper.SetBorderAddErreur(TxtTarifArticleSuivant_TTC);
+            }
+
+            isOk = isOk & montantValidate;
+
             // 6
             montantValidate = CustomFonctionHelper.CheckFormatDecimal_FromString(TxtTarifChauffeur_HT.Text);
             if (montantValidate == false)
@@ -564,6 +573,15 @@ namespace galrarix.soltetia.UiLib
             if (montantValidate == false)
             {
                 m_ErrorHelper.SetBorderAddErreur(TxtTarifVehicule_TTC);
+            }
+
+            isOk = isOk & montantValidate;
+
+            // 10
+            montantValidate = CustomFonctionHelper.CheckFormatDecimal_FromString(TxtCoeffTrajetRetour.Text);
+            if (montantValidate == false)
+            {
+                m_ErrorHelper.SetBorderAddErreur(TxtCoeffTrajetRetour);
             }
 
             isOk = isOk & montantValidate;
@@ -760,7 +778,7 @@ namespace galrarix.soltetia.UiLib
 
         private void TxtCoeffTrajetRetour_TextChanged(object sender, TextChangedEventArgs e)
         {
-            if (isFormLoaded) { m_ErrorHelper.SetCrontrolRemoveErreur(TxtTarifVehicule_TTC); }
+            if (isFormLoaded) { m_ErrorHelper.SetCrontrolRemoveErreur(TxtCoeffTrajetRetour); }
         }
 
         private void RadioTrajetAutre_Unchecked(object sender, RoutedEventArgs e)
