@@ -62,13 +62,13 @@ namespace galrarix.soltetia.CoreStd
         }
 
         /// <summary>
-        /// Builds a fresh list on every call and overwrites the static field, so earlier callers
-        /// keep their own copies. The order here is the display order, not the order of the enum
+        /// Builds a fresh list in a local on every call and does not write the static field, so
+        /// each caller gets its own copy. The order here is the display order, not the order of the enum
         /// values.
         /// </summary>
         public static RechercheResultTypeList GetRechercheResultTypes()
         {
-            m_RechercheResultTypes = new RechercheResultTypeList();
+            RechercheResultTypeList m_RechercheResultTypes = new RechercheResultTypeList();
             m_RechercheResultTypes.Add(CreateRechercheResultType((int)RechercheResultTypeEnum.Item));
             m_RechercheResultTypes.Add(CreateRechercheResultType((int)RechercheResultTypeEnum.ItemGenerique));
             m_RechercheResultTypes.Add(CreateRechercheResultType((int)RechercheResultTypeEnum.BienImmobilier));
