@@ -12,8 +12,7 @@ namespace galrarix.soltetia.CoreStd
 		#region Variables Privees
 		
 		/// <summary>
-		/// Replaced by a new list on every call to GetPermisConduires; it is never reused between
-		/// calls.
+		/// Not written by GetPermisConduires, which builds each list in a local.
 		/// </summary>
 		static PermisConduireList m_PermisConduires ;
 		#endregion Variables Privees
@@ -133,7 +132,7 @@ namespace galrarix.soltetia.CoreStd
 		/// </summary>
 		public static PermisConduireList GetPermisConduires()
 		{
-			m_PermisConduires = new PermisConduireList() ;
+			PermisConduireList m_PermisConduires = new PermisConduireList() ;
 			m_PermisConduires.Add(CreatePermisConduire(PermisConduireEnum.Permis_A));
 			m_PermisConduires.Add(CreatePermisConduire(PermisConduireEnum.Permis_B));
 			m_PermisConduires.Add(CreatePermisConduire(PermisConduireEnum.Permis_C));
