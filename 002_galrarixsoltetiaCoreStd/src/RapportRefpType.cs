@@ -126,9 +126,7 @@ namespace galrarix.soltetia.CoreStd
         }
 
         /// <summary>
-        /// This one shared field is replaced with a new list by each Get method below. A caller
-        /// keeps its own reference, but two threads calling at the same time can overwrite each
-        /// other's list in this field.
+        /// Shared field; the Get methods below build each list in a local and do not write it.
         /// </summary>
         private static EditionTypeList m_RapportTypes;
 
@@ -138,7 +136,7 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public static EditionTypeList GetRapportTypes()
         {
-            m_RapportTypes = new EditionTypeList();
+            EditionTypeList m_RapportTypes = new EditionTypeList();
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.PlanningGraphique));
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.ListeDesLocations));
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.ListeDesLocationAvecDetailClient));
@@ -155,7 +153,7 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public static EditionTypeList GetModelesFactures()
         {
-            m_RapportTypes = new EditionTypeList();
+            EditionTypeList m_RapportTypes = new EditionTypeList();
 
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Facture2018_v1));
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Facture2018_v2));
@@ -167,7 +165,7 @@ namespace galrarix.soltetia.CoreStd
 
         public static EditionTypeList GetModelesAvoirs()
         {
-            m_RapportTypes = new EditionTypeList();
+            EditionTypeList m_RapportTypes = new EditionTypeList();
 
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Avoir2018_v1));
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Avoir2018_v2));
@@ -179,7 +177,7 @@ namespace galrarix.soltetia.CoreStd
 
         public static EditionTypeList GetModelesDevis()
         {
-            m_RapportTypes = new EditionTypeList();
+            EditionTypeList m_RapportTypes = new EditionTypeList();
 
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Devis2018_v1));
             m_RapportTypes.Add(CreateRapportType(EditionTypeEnum.Devis2018_v2));
