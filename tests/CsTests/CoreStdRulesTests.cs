@@ -28,6 +28,19 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void InvoiceFilterKeepsHeadersThatMatchEveryCriterion()
+        {
+            var entetes = new FactEntete2018List
+            {
+                new FactEntete2018 { Id = 1, IdClientFacturer = 7, Statut = (short)StatutFactureEnum.FactureEditee },
+                new FactEntete2018 { Id = 2, IdClientFacturer = 7, Statut = (short)StatutFactureEnum.FactureBrouillon },
+                new FactEntete2018 { Id = 3, IdClientFacturer = 8, Statut = (short)StatutFactureEnum.FactureEditee },
+            };
+            var filtre = new FactEntete2018Filtre { IdClientFacturer = 7, Statut = (short)StatutFactureEnum.FactureEditee };
+            Assert.Equal(new[] { 1 }, entetes.GetByFiltre(filtre).Select(e => e.Id));
+        }
+
+        [Fact]
         public void CryptoToolsRoundTripsAndReportsBadInput()
         {
             var crypto = new CryptoTools();
