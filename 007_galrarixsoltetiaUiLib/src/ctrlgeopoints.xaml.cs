@@ -399,7 +399,7 @@ namespace galrarix.soltetia.UiLib
           // Matches by display index, so a column reorder (DataGrid allows user reordering by
           // default) moves the check with it; the libellé column is the only editable one, as the
           // others are read-only.
-          if (e.Column.DisplayIndex == colLibelle.DisplayIndex)
+          if (e.EditAction == DataGridEditAction.Commit && e.Column.DisplayIndex == colLibelle.DisplayIndex)
           {
             // Uses the selected row rather than e.Row.Item; with SelectionMode="Single" the edited
             // row is normally the selected one.
