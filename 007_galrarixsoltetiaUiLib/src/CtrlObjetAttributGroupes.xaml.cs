@@ -272,6 +272,8 @@ namespace galrarix.soltetia.UiLib
             // and warns an unauthorised user before any cell can enter edit mode.
             if (!m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanUpdateItem, m_AppContext))
                 return;
+            if (e.EditAction != DataGridEditAction.Commit)
+                return;
             //Libelle
             if (e.Column.DisplayIndex == colLibelle.DisplayIndex)
             {
