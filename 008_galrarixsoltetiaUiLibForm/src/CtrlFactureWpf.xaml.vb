@@ -520,6 +520,7 @@ Public Class CtrlFactureWpf
 
     Private Sub dataGridFactLigne_CellEditEnding(sender As Object, e As DataGridCellEditEndingEventArgs) Handles dataGridFactLigne.CellEditEnding
         Try
+            If e.EditAction <> DataGridEditAction.Commit Then Return
             ' Columns are matched by DisplayIndex. This holds only because the grid sets
             ' CanUserReorderColumns to False.
             If e.Column.DisplayIndex = colLibelle.DisplayIndex Then
@@ -536,10 +537,10 @@ Public Class CtrlFactureWpf
                 Dim _ligne As FactLigne2018 = TryCast(dataGridFactLigne.SelectedItem, FactLigne2018)
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    ' Commas are dropped as grouping characters and a dot becomes the decimal
-                    ' comma before the implicit conversion to the line property. For example,
-                    ' "1,234.50" becomes "1234,50".
-                    _TextBox.Text = _TextBox.Text.Replace(",", "")
+                    ' When a dot is present, commas are dropped as grouping characters; the dot
+                    ' then becomes the decimal comma before the implicit conversion to the line
+                    ' property. For example, "1,234.50" becomes "1234,50" and "12,5" stays.
+                    If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                     _ligne.MontantUnitaire = _TextBox.Text.Replace(".", ",")
                 Else
                     _ligne.MontantUnitaire = 0
@@ -549,7 +550,7 @@ Public Class CtrlFactureWpf
             If e.Column.DisplayIndex = colReduc.DisplayIndex Then
                 Dim _ligne As FactLigne2018 = TryCast(dataGridFactLigne.SelectedItem, FactLigne2018)
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
-                _TextBox.Text = _TextBox.Text.Replace(",", "")
+                If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
                     _ligne.PourcentageReduction = _TextBox.Text.Replace(".", ",")
                 Else
@@ -560,7 +561,7 @@ Public Class CtrlFactureWpf
             If e.Column.DisplayIndex = colQty.DisplayIndex Then
                 Dim _ligne As FactLigne2018 = TryCast(dataGridFactLigne.SelectedItem, FactLigne2018)
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
-                _TextBox.Text = _TextBox.Text.Replace(",", "")
+                If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
                     _ligne.Quantite = _TextBox.Text.Replace(".", ",")
                 Else
@@ -571,7 +572,7 @@ Public Class CtrlFactureWpf
             If e.Column.DisplayIndex = colTva.DisplayIndex Then
                 Dim _ligne As FactLigne2018 = TryCast(dataGridFactLigne.SelectedItem, FactLigne2018)
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
-                _TextBox.Text = _TextBox.Text.Replace(",", "")
+                If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
                     _ligne.TauxTva = _TextBox.Text.Replace(".", ",")
                 Else
