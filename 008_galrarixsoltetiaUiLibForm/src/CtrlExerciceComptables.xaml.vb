@@ -295,6 +295,7 @@ Public Class CtrlExerciceComptables
     Private Sub DataGridView1_CellEditEnding(sender As Object, e As DataGridCellEditEndingEventArgs) Handles DataGridView1.CellEditEnding
 
         Try
+            If e.EditAction <> DataGridEditAction.Commit Then Return
 
             ' The edited row is taken from the grid selection, not from the event's row, so the
             ' edit applies to the selected item.
@@ -365,7 +366,7 @@ Public Class CtrlExerciceComptables
 
                 End If
 
-                ' The update is sent after any cell edit ends, including Id edits and rejected
+                ' The update is sent after any committed cell edit, including Id edits and rejected
                 ' dates, with whatever the object holds at that point.
                 m_svcFact2018.UpdateExerciceComptable(tmpExerciceComptable)
 
