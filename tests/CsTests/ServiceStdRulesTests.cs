@@ -116,5 +116,31 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(1m, qty(366, (short)FrequenceTarificationEnum.Annee));
             Assert.Equal(0m, qty(3, 0));
         }
+
+        [Fact]
+        public void TheLastDayOfTheRentalIsBilledByItsOwnHours()
+        {
+            var helper = new Contrat2018();
+            var o = new OptionsPrinting
+            {
+                HeureDebutFacturationJour = new DateTime(2000, 1, 1, 8, 0, 0),
+                HeureFinFacturationJour = new DateTime(2000, 1, 1, 18, 0, 0)
+            };
+            short demiJour = (short)FrequenceTarificationEnum.Demi_Journee, heure = (short)FrequenceTarificationEnum.Heure;
+
+            // Monday 08:00 to Wednesday 12:00: two half-days, two, then the Wednesday morning.
+            Assert.Equal(5m, helper.Qty(Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 4, 12, 0, 0), demiJour), o));
+            // A midnight end runs through the Wednesday, so it bills its two half-days.
+            Assert.Equal(6m, helper.Qty(Contrat(new DateTime(2026, 3, 2, 8, 0, 0), new DateTime(2026, 3, 4), demiJour), o));
+
+            o.SamediEstAFacturer = false;
+            o.DimancheEstAFacturer = false;
+            // Friday 08:00 to Saturday 12:00: the Friday's 10 hours, not the Saturday's 4.
+            Assert.Equal(10m, helper.Qty(Contrat(new DateTime(2026, 3, 6, 8, 0, 0), new DateTime(2026, 3, 7, 12, 0, 0), heure), o));
+            // Friday to Sunday through the Sunday: only the Friday's two half-days.
+            Assert.Equal(2m, helper.Qty(Contrat(new DateTime(2026, 3, 6), new DateTime(2026, 3, 8), demiJour), o));
+            // Friday 10:00 to Sunday 09:00 takes the Saturday and the Sunday: one weekend.
+            Assert.Equal(1m, helper.Qty(Contrat(new DateTime(2026, 3, 6, 10, 0, 0), new DateTime(2026, 3, 8, 9, 0, 0), (short)FrequenceTarificationEnum.Weekend), o));
+        }
     }
 }
