@@ -154,6 +154,7 @@ namespace galrarix.soltetia.ServiceStd
                     // The rental HT total and client discount are reset per contract before lines
                     // are added, so a second call does not double them.
                     contrat.TotalHTBlocLoc = 0;
+                    contrat.TotalTvaLoc = 0;
                     contrat.TotalReducClientLoc = 0;
 
                     if (contrat != null)
