@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 using galrarix.soltetia.CoreStd;
+using galrarix.soltetia.Data;
 using galrarix.soltetia.DataStd;
 using galrarix.soltetia.ServiceStd;
 using Xunit;
@@ -64,6 +65,56 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(74m, r.TotalTTC);
             Assert.Equal(40m, r.AcompteAhrresDejaVerser);
             Assert.Equal(500m, r.Caution);
+        }
+
+        [Fact]
+        public void ManualLinesCountInTheTotalsWhenPricesAreHidden()
+        {
+            MasterContratLocation mc = MasterForfait(503);
+            new ContratLocation2018Helper().PreparePrintableContratLoc(mc, new StringBuilder(), 0, new OptionsPrinting { AfficherTarif = false });
+            // The reduction of 10 beside the 5 of insurance, as when prices are shown.
+            Assert.Equal(-5m, mc.ToTalHTBlocComplement);
+            Assert.Equal(-1m, mc.TotalTvaComplement);
+        }
+
+        [Fact]
+        public void FollowingLongTermRentsBillEachItemAtItsRateTimesItsUnits()
+        {
+            ContratLocation c = MasterForfait(504).lstContratLoc[0];
+            c.Tarification_2018.TarificationLocationAuto.TypeTotal = 4;
+            c.Tarification_2018.TarificationLocationAuto.TauxAssurance = 0m;
+            c.ListLigneComplementFacture = null;
+            c.ListItemLouer = new List<Item>();
+            foreach (decimal loyer in new[] { 150m, 40m })
+            {
+                int id = db.Exec("INSERT INTO item (LIBELLE, ID_GROUP) VALUES ('Chargeuse', @p0)", (int)ItemGroupTypeEnum.Item2018);
+                db.Exec("INSERT INTO item_2018 (ID_ITEM) VALUES (@p0)", id);
+                db.Exec("INSERT INTO tarif_base_item (ID_ITEM, LLD_LOYER_SUIVANT) VALUES (@p0, @p1)", id, loyer);
+                c.ListItemLouer.Add(new Item { IdItem = id, IdItemGroup = (int)ItemGroupTypeEnum.Item2018, Libelle = "Chargeuse" });
+                c.DicoQtyItemLouer[id] = loyer == 150m ? 2 : 1;
+            }
+            var mc = new MasterContratLocation { NumMasterContrat = 504 };
+            mc.lstContratLoc.Add(c);
+
+            RapportData r = new ContratLocation2018Helper().PreparePrintableContratLoc(mc, new StringBuilder(), 0,
+                new OptionsPrinting { LLD_TypeLoyerFacturer = (short)EnumTypeTotalTarification.LLD_LoyerSuivant });
+
+            Assert.Equal(new[] { 300m, 40m }, r.ListLigneContratLoc_Location.Skip(1).Select(l => l.TotalLigneHT));
+            Assert.Equal(340m, r.TotalHT);
+        }
+
+        [Fact]
+        public void ContractShowsTheDepositGuaranteeOfItsRental()
+        {
+            int depot = db.Exec("INSERT INTO depot_garantie (MONTANT) VALUES (250)");
+            int master = MasterLocationData.Insert(new MasterLocation { ContratLoc_Date = new DateTime(2026, 3, 1) });
+            int evt = LocationData.Insert(new Location { Libelle = "Chantier", IdTypeEvenement = 1, IdMasterLocation = master, IdDepotGarantie = depot,
+                DateDebut = new DateTime(2026, 3, 2, 8, 0, 0), DateFin = new DateTime(2026, 3, 5, 8, 0, 0) });
+            var helper = new ContratLocation2018Helper { AppContext = new ParametrageGeneral() };
+
+            RapportData r = helper.PreparePrintableContratLoc(helper.CreateMasterContratLocation(evt), new StringBuilder(), 0, new OptionsPrinting());
+
+            Assert.Equal(250m, r.DepotGarantie);
         }
 
         [Fact]
