@@ -946,7 +946,6 @@ namespace galrarix.soltetia.UiLib
             List<int> lstIdAccItemTmp = new List<int>();
             Evenement evt = null;
             Dictionary<int, int> previouslyInEvt = new Dictionary<int, int>();
-            List<int> lstIdEvtDejaSom = new List<int>();
             if (_liEvtAccItemEnConflit != null && _liEvtAccItemEnConflit.Count > 0)
             {
                 // The item list may still be empty if PerformLoad has not run, so it is loaded on
@@ -962,15 +961,11 @@ namespace galrarix.soltetia.UiLib
 
                 foreach (var liEvtAccItemEnConflit in _liEvtAccItemEnConflit)
                 {
-                    // Each other event adds its quantity only once. The event id goes into
-                    // lstIdEvtDejaSom on its first link, so later links of the same event are not
-                    // summed. The current location is skipped so it never conflicts with itself.
+                    // Every link of another event adds its quantity. The current location is
+                    // skipped so it never conflicts with itself.
                     if (liEvtAccItemEnConflit.IdEvenement > 0 && liEvtAccItemEnConflit.IdItem > 0 &&
-                        liEvtAccItemEnConflit.QtyItemLouerInEvt > 0 && (m_CurrentLocation == null || liEvtAccItemEnConflit.IdEvenement != m_CurrentLocation.IdEvenement)
-                        && !lstIdEvtDejaSom.Contains(liEvtAccItemEnConflit.IdEvenement))
+                        liEvtAccItemEnConflit.QtyItemLouerInEvt > 0 && (m_CurrentLocation == null || liEvtAccItemEnConflit.IdEvenement != m_CurrentLocation.IdEvenement))
                     {
-                        lstIdEvtDejaSom.Add(liEvtAccItemEnConflit.IdEvenement);
-
                         if (previouslyInEvt.ContainsKey(liEvtAccItemEnConflit.IdItem))
                         {
                             var valeur = previouslyInEvt[liEvtAccItemEnConflit.IdItem];
