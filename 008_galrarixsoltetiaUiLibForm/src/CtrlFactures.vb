@@ -715,11 +715,11 @@ Public Class CtrlFactures
     End Sub
 
     Private Sub DesactiveAvoir(ByVal _idEntete As Integer)
-        ' Deactivating an avoir uses the same helper call as an invoice, but its payments are
-        ' neither listed nor deleted.
+        ' Deactivating an avoir generates the invoice that cancels it; its payments are neither
+        ' listed nor deleted.
         If _idEntete > 0 Then
             ' On desactive l'avoir
-            m_helperFact2018.DesactiveFactureWithAvoir(_idEntete)
+            m_helperFact2018.DesactiveAvoirWithFacture(_idEntete)
 
         End If
 
