@@ -260,7 +260,7 @@ Partial Public Class MDIPrincipal
          request.Timeout = 60 * 1000
          request.Method = "HEAD"
          Try
-            request.GetResponse()
+            request.GetResponse().Close()
             If (Not request Is Nothing) Then
                ReponseOK = True
             End If
