@@ -1,5 +1,7 @@
 using System;
+using System.Globalization;
 using System.Text;
+using System.Threading;
 using galrarix.soltetia.CoreStd;
 using galrarix.soltetia.ServiceStd;
 using Xunit;
@@ -7,8 +9,8 @@ using Xunit;
 namespace galrarix.soltetia.Tests
 {
     /// <summary>
-    /// Rules of the 006 helpers that need no database: rights, edit dates of events and the
-    /// billed quantity of a rental contract.
+    /// Rules of the 006 helpers that need no database: rights, edit dates of events, decimal text
+    /// and the billed quantity of a rental contract.
     /// </summary>
     public class ServiceStdRulesTests
     {
@@ -49,6 +51,25 @@ namespace galrarix.soltetia.Tests
             evt.AppContext = new ParametrageGeneral { AutoriseModifEvtEnCours = true, AutoriseModifEvtAnterieur = false };
             Assert.True(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-1), now.AddDays(1), ref err));
             Assert.False(evt.CheckAutorisationModifEvtByAppContext(now.AddDays(-3), now.AddDays(-2), ref err));
+        }
+
+        [Fact]
+        public void DecimalTextReadsTheSameWithADotOrACommaInEveryCulture()
+        {
+            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            try
+            {
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US");
+                Assert.Equal(1.5m, CustomFonctionHelper.GetDecimalValue_FromString("1,5"));
+                Assert.Equal(1.5m, CustomFonctionHelper.GetDecimalValue_FromString("1.5"));
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("fr-FR");
+                Assert.Equal(1.5m, CustomFonctionHelper.GetDecimalValue_FromString("1.5"));
+                Assert.Equal(1234.56m, CustomFonctionHelper.GetDecimalValue_FromString("1 234,56"));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
         }
 
         /// <summary>Reaches the protected quantity rule of the contract helper.</summary>
