@@ -205,6 +205,22 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void RentalConflictsCountEveryLineOfAnOverlappingBooking()
+        {
+            int item = db.Exec("INSERT INTO item (LIBELLE, ID_GROUP, STOCK_QTY) VALUES ('Étai', 1, 10)");
+            int dejaLoue = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('C', 1, '2026-07-01', '2026-07-10')");
+            db.Exec("INSERT INTO lien_item_accessoire_evt (ID_ITEM, ID_EVT, QTY_ITEM_LOUER) VALUES (@p0, @p1, 4)", item, dejaLoue);
+            db.Exec("INSERT INTO lien_item_accessoire_evt (ID_ITEM, ID_EVT, QTY_ITEM_LOUER) VALUES (@p0, @p1, 3)", item, dejaLoue);
+            int nouvelle = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('D', 1, '2026-07-05', '2026-07-08')");
+            db.Exec("INSERT INTO lien_item_accessoire_evt (ID_ITEM, ID_EVT, QTY_ITEM_LOUER) VALUES (@p0, @p1, 4)", item, nouvelle);
+            var loc = new Location { IdEvenement = nouvelle, DateDebut = new DateTime(2026, 7, 5), DateFin = new DateTime(2026, 7, 8) };
+
+            var err = new StringBuilder();
+            Assert.False(new EvenementHelper { AppContext = new ParametrageGeneral() }.CheckConflitLocation(loc, ref err));
+            Assert.Contains("Étai : Stock insufisant (3 en stock)", err.ToString());
+        }
+
+        [Fact]
         public void SearchFindsItemsRentalsAndClientsByKeywordInThatOrder()
         {
             db.Exec("INSERT INTO item (LIBELLE, ID_GROUP) VALUES ('Grand VAN 9', @p0)", (short)ItemGroupTypeEnum.MaterielTP);
