@@ -208,6 +208,20 @@ Public Class InvoicingJobsTests
         Assert.Equal({True, True, False}, {numeros.Contains("D-0001"), numeros.Contains("F-0100"), numeros.Contains("F-0101")})
     End Sub
 
+    <Fact>
+    Public Sub CancellingAPostedCreditNoteFromTheListGeneratesTheReversingInvoice()
+        Dim idAvoir = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "AV-0300", .TypeFacture = FactureTypeEnum.Avoir, .Statut = 13,
+            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 60D, .NetAPayer = 60D})
+        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idAvoir, .TotalHT = 50D, .TotalTTC = 60D, .NetAPayer = 60D})
+        Dim liste As New CtrlFactures With {.TypeFacture = FactureTypeEnum.Avoir, .AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        ' Delete, then yes to "Voulez-vous générer automatiquement une facture pour annuler cet avoir ?".
+        Fenetres.Suivre(Sub() liste.Supprimer(Entete(idAvoir)), oui:=True)
+        Assert.Equal({14S, CShort(FactureTypeEnum.Avoir)}, {Entete(idAvoir).Statut, Entete(idAvoir).TypeFacture})
+        Dim annulation = Assert.Single(ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().Where(Function(f) f.Statut = 10 OrElse f.Statut = 15))
+        Assert.Equal({10S, CShort(FactureTypeEnum.Facture)}, {annulation.Statut, annulation.TypeFacture})
+    End Sub
+
     Private Shared Function Entete(id As Integer) As FactEntete2018
         Return ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().First(Function(f) f.Id = id)
     End Function
