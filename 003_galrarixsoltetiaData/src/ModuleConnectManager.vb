@@ -378,13 +378,11 @@ Public Class ModuleConnectManager
             Dim tabEltConstring As String() = _connectString.Split(";"c)
             Dim eltCherchehost As String
             For Each elt As String In tabEltConstring
-                eltCherchehost = elt
-                ' Only a segment that begins with lowercase "server=" is matched, with no leading
-                ' space. For example, "server=db01;port=3306;database=soltetia" gives "db01", but
-                ' "Server=db01" or "host=db01" gives an empty string, and the ping check then
-                ' fails.
-                If eltCherchehost.Length >= 7 AndAlso eltCherchehost.Substring(0, 7) = "server=" Then
-                    eltCherchehost = eltCherchehost.Replace("server=", "")
+                eltCherchehost = elt.Trim()
+                ' The match ignores case and surrounding spaces on the segment. For example,
+                ' "server=db01;port=3306;database=soltetia" or " Server=db01" gives "db01".
+                If eltCherchehost.StartsWith("server=", StringComparison.OrdinalIgnoreCase) Then
+                    eltCherchehost = eltCherchehost.Substring("server=".Length)
                     Return eltCherchehost
                 End If
             Next
