@@ -54,7 +54,7 @@ namespace galrarix.soltetia.Tests
         public void ConnectionStringHostIsTakenFromTheServerPart()
         {
             Assert.Equal("db01", ConnectManager.ExtraitHostUrl("database=x;server=db01;port=3306"));
-            Assert.Equal("", ConnectManager.ExtraitHostUrl("Server=db01;port=3306"));
+            Assert.Equal("db01", ConnectManager.ExtraitHostUrl("Server=db01;port=3306"));
             Assert.Equal("", ConnectManager.ExtraitHostUrl(null));
         }
 
