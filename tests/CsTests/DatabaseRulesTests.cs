@@ -6,12 +6,13 @@ using galrarix.soltetia.CoreStd;
 using galrarix.soltetia.Data;
 using galrarix.soltetia.DataStd;
 using galrarix.soltetia.ServiceStd;
+using MySql.Data.MySqlClient;
 using Xunit;
 
 namespace galrarix.soltetia.Tests
 {
     /// <summary>
-    /// Rules of the 006 helpers and of 004's search that need the test database. One class, so
+    /// Rules of the 006 helpers and of 004's data access that need the test database. One class, so
     /// these tests run one after another on the one database.
     /// </summary>
     public class DatabaseRulesTests : IClassFixture<TestDatabase>
@@ -236,6 +237,65 @@ namespace galrarix.soltetia.Tests
             Assert.EndsWith(" | Grand VAN 9", res[0].Libelle);
             Assert.Equal(loc, res[1].Evt.IdEvenement);
             Assert.EndsWith(" | Vanille SARL", res[2].Libelle);
+        }
+
+        [Fact]
+        public void SearchShowsRentalTimesOnATwentyFourHourClock()
+        {
+            db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT, DATE_DEBUT, DATE_FIN) VALUES ('Chapiteau', 1, '2026-06-01 14:30', '2026-06-02 09:00')");
+
+            var filtre = new RechercheResultFiltre { RechercheInEvt = true, MotCle = "Chapiteau" };
+            RechercheResult r = Assert.Single(RechercheData.GetRechercheResultListByFiltre(filtre, TestDatabase.Complete));
+            Assert.Contains("Début :01/06/2026 14:30:00 | Fin :02/06/2026 09:00:00", r.Libelle);
+        }
+
+        [Fact]
+        public void PackageAndPricingFiltersFindTheirRows()
+        {
+            int forfait = db.Exec("INSERT INTO forfait2018 (LIBELLE, TYPE_FORFAIT) VALUES ('Week-end', 1)");
+            int ligne = db.Exec("INSERT INTO forfait2018_ligne (ID_FORFAIT, LIBELLE_LIGNE) VALUES (@p0, 'Samedi')", forfait);
+            int tarif = db.Exec("INSERT INTO tarification2018 (TYPE_ELEMENT_TARIFER) VALUES (1)");
+
+            Assert.Equal("Week-end", Assert.Single(Tarification2018Data.GetForfaitListByFiltre(new Forfait2018Filtre { IdForfait = forfait }, TestDatabase.Complete)).LibelleForfait);
+            Assert.Equal(ligne, Assert.Single(Tarification2018Data.GetListLigneForfaitByFiltre(new Forfait2018LigneFiltre { IdForfait = forfait }, TestDatabase.Complete)).IdLigne);
+            Assert.Equal(tarif, Assert.Single(Tarification2018Data.GetTarificationListByFiltre(new Tarification2018Filtre { IdTarification = tarif }, TestDatabase.Complete)).IdTarification2018);
+        }
+
+        /// <summary>
+        /// Each write gives its connection back, so a pool of one connection opens again at once.
+        /// The collection before it keeps the finalizer from closing a forgotten connection in
+        /// between.
+        /// </summary>
+        [Fact]
+        public void WritesGiveTheirConnectionBackToThePool()
+        {
+            string unSeul = TestDatabase.Complete + "Max Pool Size=1;Connection Timeout=1;";
+            int evt = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT) VALUES ('Stock', 1)");
+            int mouvement = db.Exec("INSERT INTO stock_mouvement (ID_EVT, ID_ITEM, QTY_ENTREE_STOCK) VALUES (@p0, 1, 1)", evt);
+            int geopoint = db.Exec("INSERT INTO geopoint (LIBELLE) VALUES ('Dépôt')");
+            int ligne = db.Exec("INSERT INTO forfait2018_ligne (LIBELLE_LIGNE) VALUES ('Samedi')");
+            int block = db.Exec("INSERT INTO blockchain_block (ID_CHAINE) VALUES (1)");
+            var ecritures = new Action[]
+            {
+                () => StockData.UpdateMouvement(new MouvementStock { IdMouvement = mouvement, IdEvt = evt, IdItem = 1, QtyEntreeStock = 5 }, unSeul),
+                () => TravelData.DeleteGeoPoint(geopoint, unSeul),
+                () => Tarification2018Data.DeleteLigneForfaitByIdLigne(ligne, unSeul),
+                () => BlockChainData.DeleteBlockByIdBlock(block, unSeul)
+            };
+
+            foreach (Action ecriture in ecritures)
+            {
+                GC.Collect();
+                GC.WaitForPendingFinalizers();
+                ecriture();
+                using (var conn = new MySqlConnection(unSeul))
+                {
+                    conn.Open();
+                }
+            }
+            Assert.Equal(5f, StockData.GetMouvementById(mouvement, TestDatabase.Complete).QtyEntreeStock);
+            Assert.Null(TravelData.GetGeoPointById(geopoint, TestDatabase.Complete));
+            Assert.Null(Tarification2018Data.GetLigneForfaitById(ligne, TestDatabase.Complete));
         }
     }
 }
