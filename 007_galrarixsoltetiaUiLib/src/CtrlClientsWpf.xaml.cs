@@ -198,7 +198,7 @@ namespace galrarix.soltetia.UiLib
         {
             DataGridTextColumn col = new DataGridTextColumn();
             col.Binding = new Binding(boundProperty);
-            col.Binding.StringFormat = "dd/MM/yyyy hh:mm";
+            col.Binding.StringFormat = "dd/MM/yyyy HH:mm";
             col.Header = headerText;
             return col;
         }

@@ -279,9 +279,8 @@ namespace galrarix.soltetia.UiLib
         {
             var col = new DataGridTextColumn();
             col.Binding = new Binding(boundProperty);
-            // "hh" is the 12-hour clock with no AM/PM marker. For example, 14:30 is shown as
-            // 02:30.
-            col.Binding.StringFormat = "dd/MM/yyyy hh:mm";
+            // "HH" is the 24-hour clock. For example, 14:30 is shown as 14:30.
+            col.Binding.StringFormat = "dd/MM/yyyy HH:mm";
             col.Header = headerText;
 
             return col;

@@ -194,8 +194,8 @@ namespace galrarix.soltetia.UiLib {
         public DataGridTextColumn CreateShortDateTimeColumn(string headerText, string boundProperty) {
             DataGridTextColumn dateCol = new DataGridTextColumn();
             dateCol.Binding = new Binding(boundProperty);
-            // "hh" is the 12-hour clock with no AM/PM marker, so 14:05 displays as 02:05.
-            dateCol.Binding.StringFormat = "dd/MM/yyyy hh:mm";
+            // "HH" is the 24-hour clock, so 14:05 displays as 14:05.
+            dateCol.Binding.StringFormat = "dd/MM/yyyy HH:mm";
             dateCol.Header = headerText;
 
             return dateCol;

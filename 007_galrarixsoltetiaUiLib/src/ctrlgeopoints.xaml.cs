@@ -272,8 +272,8 @@ namespace galrarix.soltetia.UiLib
         {
             DataGridTextColumn colDate = new DataGridTextColumn();
             colDate.Binding = new System.Windows.Data.Binding(boundProperty);
-            // hh is the 12-hour clock with no AM/PM marker, so 14:30 is shown as 02:30.
-            colDate.Binding.StringFormat = "dd/MM/yyyy hh:mm";
+            // HH is the 24-hour clock, so 14:30 is shown as 14:30.
+            colDate.Binding.StringFormat = "dd/MM/yyyy HH:mm";
             colDate.Header = headerText;
             return colDate;
         }
