@@ -1,6 +1,6 @@
 #!/bin/bash
 # STAND-IN loader: puts local stand-ins of the vendor's remote databases into the local MariaDB,
-# under the names the program's connection strings use (001 MDIPrincipal.2.vb):
+# under the names the program's connection strings use (001 MDIPrincipal.InitialisationReseau.vb):
 #   master (licence, sign-in, version): locagest2020 and wwwlocagest_secours2020 <- master.sql
 #   web (ads, images, files, payments): wwwlocagest2020                       <- www.sql
 #   geo (towns, countries):             wwwlocagest_geo                       <- geo.sql

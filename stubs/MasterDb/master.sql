@@ -167,7 +167,7 @@ CREATE TRIGGER IF NOT EXISTS `standin_no_token` BEFORE INSERT ON `user_licence_t
 CREATE TRIGGER IF NOT EXISTS `standin_no_vps` BEFORE INSERT ON `user_vps` FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'stand-in master: no account';
 CREATE TRIGGER IF NOT EXISTS `standin_no_api` BEFORE INSERT ON `user_api` FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'stand-in master: no account';
 
--- The version row the start reads (MDIPrincipal.5.vb: GetParamVersionLogicielInMaster(2, "")).
+-- The version row the start reads (MDIPrincipal.ChargementEtConditionsGenerales.vb: GetParamVersionLogicielInMaster(2, "")).
 -- load.sh puts the version being built in place of BUILD_VERSION, so no update is offered.
 DELETE FROM `versions_logiciel` WHERE `ID` = 2;
 INSERT INTO `versions_logiciel` (`ID`, `VERSION_MAJEUR`, `VERSION_ACTUEL`, `VERSION_MINI`, `URL_DOWNLOAD`, `HASH`) VALUES (2, 'BUILD_MAJOR', 'BUILD_VERSION', 'BUILD_VERSION', '', '');

@@ -89,7 +89,8 @@ Public Class ConfigurationListsTests
         Next
     End Sub
 
-    ''' <summary>The settings as the main window loads them at start (MDIPrincipal.5.vb:281).</summary>
+    ''' <summary>The settings as the main window loads them at start (MDIPrincipal_Load, in
+    ''' MDIPrincipal.ChargementEtConditionsGenerales.vb).</summary>
     Private Shared Function Contexte() As ParametrageGeneral
         Return New ParametrageGeneralHelper().GetAppContext(0)
     End Function

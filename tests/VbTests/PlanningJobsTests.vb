@@ -181,12 +181,14 @@ Public Class PlanningJobsTests
                End Sub
     End Function
 
-    ''' <summary>The settings as the main window loads them at start (MDIPrincipal.5.vb:281).</summary>
+    ''' <summary>The settings as the main window loads them at start (MDIPrincipal_Load, in
+    ''' MDIPrincipal.ChargementEtConditionsGenerales.vb).</summary>
     Private Shared Function Contexte() As ParametrageGeneral
         Return New ParametrageGeneralHelper().GetAppContext(0)
     End Function
 
-    ''' <summary>Worksite 1 is the default one every rental starts on (MDIPrincipal.6.vb:188).</summary>
+    ''' <summary>Worksite 1 is the default one every rental starts on (AddLocationFromMDI, in
+    ''' MDIPrincipal.BarreOutils.vb).</summary>
 
     ''' <summary>A rental of next week on the default worksite, for a client, renting one item.</summary>
     Private Shared Function EcritLocation(libelle As String) As Location

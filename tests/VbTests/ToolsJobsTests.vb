@@ -15,8 +15,8 @@ Public Class ToolsJobsTests
 
     <Fact>
     Public Sub ConfigurationSavedIsReadBackByTheNextLoad()
-        ' What GereParametrageDepuisMDI (MDIPrincipal.7.vb:181) does: load, show, OK, update, save;
-        ' the hours are typed as a French user has them.
+        ' What GereParametrageDepuisMDI (MDIPrincipal.BarreOutilsSupportLicence.vb) does: load, show, OK,
+        ' update, save; the hours are typed as a French user has them.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
         Dim ecran = OuvreParametrage()
         ecran.CtrlParamFacturation1.txtNbHeureParJour.Text = "7.5"

@@ -89,7 +89,8 @@ Public Class UiLibFormRulesTests
         Assert.True(ecran.PerformOK())
         Assert.Equal("server=127.0.0.1;user id=galtest;password=galtest;port=3306;SslMode=none;", ecran.ConnectionStringLight)
 
-        ' What the start (MDIPrincipal.3.vb:152, .6.vb:140) does with it after OK.
+        ' What the start (GereInstallationAvecParametrageAccesBdd, in MDIPrincipal.InstallationBdd.vb;
+        ' ConnexionBddToolStripMenuItem_Click, in MDIPrincipal.BarreOutils.vb) does with it after OK.
         Dim svc = ServiceFactory.CreateServiceInstaller()
         svc.UpdateConnectionStringLight(ecran.ConnectionStringLight)
         svc.UpdateConnectionStringComplete(ecran.ConnectionStringLight, ecran.txtBddName.Text)

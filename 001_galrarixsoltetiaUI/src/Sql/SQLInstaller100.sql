@@ -1709,7 +1709,7 @@ INSERT IGNORE INTO `chantier` (`ID_CHANTIER`, `CODE_AFFAIRE`, `LIBELLE`, `EST_AC
 INSERT IGNORE INTO `display_item_group` (`ID_GROUP`, `DISPLAY`) VALUES (5, 1);
 -- Accounting rows the program treats as its own (Facture2018Helper.CheckIfSuppression…: "créé
 -- automatiquement par le logiciel"). Accounts below 20 are built-in; the entries name 2, 6, 7, 9, 10
--- with their codes (Facture2018Helper.cs:2323-2360, 2755; MDIPrincipal.8.vb PatchTvaCodeComptable).
+-- with their codes (Facture2018Helper.cs:2323-2360, 2755; MDIPrincipal.PluginsPatchsMaj.vb PatchTvaCodeComptable).
 INSERT IGNORE INTO `fact2018_compte` (`ID`, `LIBELLE`, `CODE_COMPTABLE`) VALUES
   (1, 'Compte 1', NULL),
   (2, 'Ventes', '70700000'),
