@@ -1685,7 +1685,7 @@ CREATE TABLE IF NOT EXISTS `vehicule_livraison` (
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
--- InstallerData.Insert and Update (InstallerData.8.vb) write four columns into parametrage_installer.
+-- InstallerData.Insert and Update (InstallerData.SqlEtParametres.vb) write four columns into parametrage_installer.
 ALTER TABLE `parametrage_installer`
   ADD COLUMN IF NOT EXISTS `LI_KEY` varchar(255) NULL DEFAULT NULL,
   ADD COLUMN IF NOT EXISTS `LAST_PROLONGATION_LOC` datetime NULL DEFAULT NULL;
