@@ -178,7 +178,7 @@ Public Class InvoicingJobsTests
                 .FactPied = New FactPied2018() With {.TotalTTC = 120D, .NetAPayer = 120D},
                 .FactLignes = New FactLigne2018List() From {New FactLigne2018() With {.LibelleLigne = "Location nacelle", .MontantUnitaire = 100D, .Quantite = 1D, .TauxTva = 20D}}})
         Next
-        ' As Facturation > Factures opens it (MDIPrincipal.2.vb GereFarcturesDepuisMDI).
+        ' As Facturation > Factures opens it (MDIPrincipal.Menus.vb GereFarcturesDepuisMDI).
         Dim liste As New CtrlFactures With {.TypeFacture = FactureTypeEnum.Facture, .AppContext = New ParametrageGeneral()}
         liste.Performload()
         liste.TitreFormulaire = "Gestion des Factures ..."

@@ -191,7 +191,7 @@ Public Class ItemsJobsTests
         Return a
     End Function
 
-    ''' <summary>As the Emplacements menu (lorritro MDIPrincipal.2.vb) opens the list.</summary>
+    ''' <summary>As the Emplacements menu (MDIPrincipal.Menus.vb) opens the list.</summary>
     Private Shared Function Emplacements(ctx As ParametrageGeneral) As CtrlItemEmplacements
         Dim e As New CtrlItemEmplacements With {.AppContext = ctx}
         e.Performload()
