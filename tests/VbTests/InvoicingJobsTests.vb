@@ -8,7 +8,7 @@ Imports galrarix.soltetia.UiLibForm
 Imports Xunit
 
 ''' <summary>
-''' The jobs of the Invoicing menu (issue 13) through the screens the menu opens: each list adds,
+''' The jobs of the Invoicing menu through the screens the menu opens: each list adds,
 ''' edits and deletes through its own edit screen over the test database, as a user does it.
 ''' Amounts are typed as a French user types them.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports galrarix.soltetia.UiLibForm
 Imports Xunit
 
 ''' <summary>
-''' Jobs of the Items menu (issue 12), each through its screen as MDIPrincipal opens it, over the
+''' Jobs of the Items menu, each through its screen as MDIPrincipal opens it, over the
 ''' test database: generic items (CtrlItemsGrid group 1), equipment and property (groups 2 and 3),
 ''' accessories, locations of items.
 ''' </summary>

@@ -7,7 +7,7 @@ Imports galrarix.soltetia.UiLibForm
 Imports Xunit
 
 ''' <summary>
-''' The menu events of the main window (issue 10), through the real MDIPrincipal. Its Load is the
+''' The menu events of the main window, through the real MDIPrincipal. Its Load is the
 ''' program's start (master database, licence, planning window): the window here is shown without
 ''' it, and gets what the start would have given it.
 ''' </summary>

@@ -8,7 +8,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' The start (job 1): the installer path that creates the program's database, the settings file a first
+''' The start: the installer path that creates the program's database, the settings file a first
 ''' install gets, the trial counter. They rewrite the shared settings file and put it back.
 ''' </summary>
 <Collection("UiLibForm")>

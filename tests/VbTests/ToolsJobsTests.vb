@@ -7,7 +7,7 @@ Imports galrarix.soltetia.UiLibForm
 Imports Xunit
 
 ''' <summary>
-''' Jobs of the Tools menu and tool bar (issue 14), through the screens the main window opens,
+''' Jobs of the Tools menu and tool bar, through the screens the main window opens,
 ''' over the test database.
 ''' </summary>
 <Collection("UiLibForm")>
