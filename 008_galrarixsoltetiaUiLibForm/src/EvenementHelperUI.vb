@@ -52,7 +52,7 @@ Public Class EvenementHelperUI
 
             Dim result As DialogResult
 
-            If CType(tmpLivraison, Evenement).IdChantier <> CType(_tmpLocation, Evenement).IdChantier Then
+            If tmpLivraison.IdChantier <> _tmpLocation.IdChantier Then
                 result = DialogResult.Yes
             Else
                 result = MessageBox.Show("Voulez-vous également modifier la livraison de cette location ? ", "Plannification livraison", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
@@ -60,17 +60,17 @@ Public Class EvenementHelperUI
 
             If result = DialogResult.Yes Then
                 tmpContainer3.Show()
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
+                ctrlProgress2.ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = tmpLivraison
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
+                ctrlProgress2.ProgressBar1.Value = 6
                 ctrlLivraison.ParentIsLocation = True
-                ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
-                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
+                ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
+                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
+                ctrlProgress2.ProgressBar1.Value = 8
                 ctrlLivraison.PerformLoad()
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
+                ctrlProgress2.ProgressBar1.Value = 9
                 ctrlLivraison.ShowLivraison()
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
+                ctrlProgress2.ProgressBar1.Value = 10
                 tmpContainer3.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 If LivraisonContainer.ShowDialog() = DialogResult.OK Then
@@ -83,20 +83,20 @@ Public Class EvenementHelperUI
 
             If result = DialogResult.Yes Then
                 tmpContainer3.Show()
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
+                ctrlProgress2.ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = Nothing
                 ctrlLivraison.ParentIsLocation = True
-                ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
-                ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & CType(_tmpLocation, Evenement).IdEvenement & "  (" & CType(_tmpLocation, Evenement).Libelle & ")"
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
-                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
-                ctrlLivraison.CtrlDateTimeAller.SetDateTime(CType(_tmpLocation, Evenement).DateDebut)
-                ctrlLivraison.CtrlDateTimeRetour.SetDateTime(CType(_tmpLocation, Evenement).DateFin)
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-                ctrlLivraison.IdClientDeLaLocation = CType(_tmpLocation, Evenement).IdClientAFacturer
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
+                ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
+                ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & _tmpLocation.IdEvenement & "  (" & _tmpLocation.Libelle & ")"
+                ctrlProgress2.ProgressBar1.Value = 6
+                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
+                ctrlLivraison.CtrlDateTimeAller.SetDateTime(_tmpLocation.DateDebut)
+                ctrlLivraison.CtrlDateTimeRetour.SetDateTime(_tmpLocation.DateFin)
+                ctrlProgress2.ProgressBar1.Value = 8
+                ctrlLivraison.IdClientDeLaLocation = _tmpLocation.IdClientAFacturer
+                ctrlProgress2.ProgressBar1.Value = 9
                 ctrlLivraison.PerformLoad()
-                CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
+                ctrlProgress2.ProgressBar1.Value = 10
                 tmpContainer3.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 If LivraisonContainer.ShowDialog() = DialogResult.OK Then
