@@ -42,7 +42,7 @@ Partial Public Class MDIPrincipal
     Private m_IsPortOpen587 As Boolean = False
     Private m_userDroitHelper As New UtilisateurDroitHelper()
     Private m_LibelleCurrentServeurBdd As String = ""
-    Private m_ModeAffichageCalendrier As Int16 = 3
+    Private m_ModeAffichageCalendrier As Int16 = ModeAffichagePlanningEnum.MensuelMulti
     Private m_conditionGeneraleAccepteeEnAttente As Boolean = False
     Private m_ShowTableauBordInDemarrage As Boolean = False
     Private m_NbMoisAbonnementAcheter As Integer = 1
