@@ -251,24 +251,24 @@ Public Class ModuleConnectManager
 
 
     Public Shared Function CreateAdapter(_cmd As MySqlCommand, _type As CoreStd.EnumTypeCommand) As MySqlDataAdapter
-        Dim adaptphone As New MySqlDataAdapter()
-        adaptphone = New MySqlDataAdapter()
+        Dim adapter As New MySqlDataAdapter()
+        adapter = New MySqlDataAdapter()
         ' Only one of the four adapter commands is set. An enum value not listed here leaves all
         ' four empty.
         Select Case _type
             Case CoreStd.EnumTypeCommand.insertCommand
-                adaptphone.InsertCommand = _cmd
+                adapter.InsertCommand = _cmd
             Case CoreStd.EnumTypeCommand.selectCommand
-                adaptphone.SelectCommand = _cmd
+                adapter.SelectCommand = _cmd
             Case CoreStd.EnumTypeCommand.updateCommand
-                adaptphone.UpdateCommand = _cmd
+                adapter.UpdateCommand = _cmd
             Case CoreStd.EnumTypeCommand.deleteCommand
-                adaptphone.DeleteCommand = _cmd
+                adapter.DeleteCommand = _cmd
         End Select
         ' The builder registers with the adapter. At Update time it can generate the missing
         ' insert, update and delete commands from SelectCommand.
-        CreateCommandBuilder(adaptphone)
-        Return adaptphone
+        CreateCommandBuilder(adapter)
+        Return adapter
     End Function
 
     Public Shared Sub CreateCommandBuilder(_adapt As MySqlDataAdapter)
