@@ -152,10 +152,10 @@ namespace galrarix.soltetia.CoreStd
 
         private static FrequenceTarification CreateFrequenceTarification(FrequenceTarificationEnum IdFrequenceTarification)
         {
-            FrequenceTarification ftnt = new FrequenceTarification();
-            ftnt.id = (short)IdFrequenceTarification;
-            ftnt.Libelle = GetLibelle(IdFrequenceTarification);
-            return ftnt;
+            FrequenceTarification frequence = new FrequenceTarification();
+            frequence.id = (short)IdFrequenceTarification;
+            frequence.Libelle = GetLibelle(IdFrequenceTarification);
+            return frequence;
         }
 
         /// <summary>
