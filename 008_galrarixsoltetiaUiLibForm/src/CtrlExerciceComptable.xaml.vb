@@ -65,13 +65,13 @@ Partial Public Class CtrlExerciceComptable
     ''' </summary>
     Public Function checkValues() As Boolean
         Dim iseverythingok = True
-        Dim mystbuiserror As New Text.StringBuilder("Certains champs contiennent des erreurs :" & Environment.NewLine & Environment.NewLine)
+        Dim sbErreurs As New Text.StringBuilder("Certains champs contiennent des erreurs :" & Environment.NewLine & Environment.NewLine)
         ' VB "And" does not short-circuit, so every check runs and all errors are listed and
         ' highlighted together. AndAlso would stop at the first failure.
-        iseverythingok = iseverythingok And CheckLibelle(mystbuiserror)
-        iseverythingok = iseverythingok And CheckDate(mystbuiserror)
+        iseverythingok = iseverythingok And CheckLibelle(sbErreurs)
+        iseverythingok = iseverythingok And CheckDate(sbErreurs)
         If iseverythingok = False Then
-            System.Windows.MessageBox.Show(mystbuiserror.ToString)
+            System.Windows.MessageBox.Show(sbErreurs.ToString)
         End If
         Return (iseverythingok)
     End Function
