@@ -30,6 +30,7 @@ Public Class CtrlChiffreAffaire
         End Get
         Set(ByVal value As ParametrageGeneral)
             m_AppContext = value
+            m_HelperFact2018.AppContext = value
         End Set
     End Property
 
@@ -45,7 +46,7 @@ Public Class CtrlChiffreAffaire
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
         Me.DataContext = m_CA
         ' The helper receives m_AppContext as it is during construction; a later assignment to
-        ' AppContext is not passed on to it here.
+        ' AppContext passes it on through the setter.
         m_HelperFact2018.AppContext = m_AppContext
 
     End Sub
@@ -71,10 +72,10 @@ Public Class CtrlChiffreAffaire
         ' Show is non-modal, so loading continues on this same thread while the window is up.
         lobjForm1.Show()
 
-
+        Try
         lobjCtrlProgressBarSimple.ProgressBar1.Value = 4
 
-        ' Nothing closes the progress window if an exception is thrown from here on.
+        ' The progress window is closed in the Finally block even if an exception is thrown from here on.
         m_CA = m_HelperFact2018.GetChiffreAffaire(_PeriodeDebut, _PeriodeFin, _CompteComptable)
 
         lobjCtrlProgressBarSimple.ProgressBar1.Value = 7
@@ -99,8 +100,10 @@ Public Class CtrlChiffreAffaire
         lobjCtrlProgressBarSimple.ProgressBar1.Value = 10
 
         ' The window is closed before the chart is drawn.
-        lobjForm1.Hide()
-        lobjForm1.Close()
+        Finally
+            lobjForm1.Hide()
+            lobjForm1.Close()
+        End Try
 
         ChartCA.ShowGraphique()
 
