@@ -173,9 +173,9 @@ Public Class CtrlContainerPrincipal
             If e.ModeAffichagePlanning = 3 OrElse e.ModeAffichagePlanning = 1 Then
 
 
-                ' The field is set directly rather than through ModeAffichagePlanning, so
-                ' CtrlImgPlanning.ModeAffichagePlanning is not changed here.
-                m_ModeAffichagePlanning = 3
+                ' The mode is set through ModeAffichagePlanning, so
+                ' CtrlImgPlanning.ModeAffichagePlanning follows it here.
+                ModeAffichagePlanning = 3
                 ctrlcalandarwpf1.ModeAffichagePlanning = 3
                 CtrlImgPlanning.HauteurLigneItem = e.HauteurLigne
                 CtrlImgPlanning.RestrictionAffichageIdAgence = e.IdAgence
