@@ -92,12 +92,17 @@ Partial Public Class CtrlImgPlanningAbstract
             e.CurrentDrawToolTipEventArgs.DrawBorder()
             e.CurrentDrawToolTipEventArgs.Graphics.DrawRectangle(_LargePen, e.CurrentDrawToolTipEventArgs.Bounds)
             e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Aucune information disponible", _myFont, Brushes.DarkBlue, rect, format)
+            format.Dispose()
+            _LargePen.Dispose()
+            _myFont.Dispose()
         End If
 
 
         ' The globe icon is drawn in every case, after the branch, so it stays on top of
         ' whatever the branch painted.
-        e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(My.Resources.terre_2_16px, 19, 19)
+        Using _imgTerre As Bitmap = My.Resources.terre_2_16px
+            e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(_imgTerre, 19, 19)
+        End Using
         ' Resets the group id once each tooltip is drawn.
         IdGroupForItemClicked = 0
 
