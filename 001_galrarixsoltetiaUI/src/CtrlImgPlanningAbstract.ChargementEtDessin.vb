@@ -538,6 +538,7 @@ Partial Public Class CtrlImgPlanningAbstract
             g.FillRectangle(m_BrushForRemplissageCaseSelected, New Rectangle(CInt(_infoCase.XDebutCase + 2), CInt(_infoCase.YDebutCase + 2), CInt(_infoCase.XFinCase - _infoCase.XDebutCase - 2), CInt(_infoCase.YFinCase - _infoCase.YDebutCase - 2)))
 
         End If
+        g.Dispose()
         PictureBoxCal1Vierge.Invalidate()   'redessine automatiquement
     End Sub
 
@@ -572,6 +573,8 @@ Partial Public Class CtrlImgPlanningAbstract
         ' bar.
         Dim rect As Rectangle = New Rectangle(_XDebutLoc + 10, _YDebutLoc + 5, _XFinLoc - 10, _YFinLoc)
         g.DrawString(_LibelleBarre, FontForLocationSelected, BrushForTexteLocationSelected, rect)
+        path.Dispose()
+        g.Dispose()
 
     End Sub
 
@@ -605,9 +608,11 @@ Partial Public Class CtrlImgPlanningAbstract
         If e.Delta < 0 Then
             Position.Y = Position.Y + 50
             SplitContainer1.Panel1.AutoScrollPosition = Position
+            Position.Y = -SplitContainer1.Panel1.AutoScrollPosition.Y
         ElseIf e.Delta > 0 Then
             Position.Y = Position.Y - 50
             SplitContainer1.Panel1.AutoScrollPosition = Position
+            Position.Y = -SplitContainer1.Panel1.AutoScrollPosition.Y
         End If
     End Sub
 End Class
