@@ -614,10 +614,9 @@ Partial Public Class CtrlImgPlanningAbstract
 
                 For Each oLoc As Location In _Chantier.ParamCal1.LocationList
 
-                    ' The comparisons are strict. A booking that starts exactly at the slot start
-                    ' only matches if it also ends strictly inside the slot. One whose bounds
-                    ' equal the slot bounds matches none of the three cases.
-                    If (oLoc.DateDebut > dtJourDebutEnCours And oLoc.DateDebut < dtJourFinEnCours) Or (oLoc.DateFin > dtJourDebutEnCours And oLoc.DateFin < dtJourFinEnCours) Or (oLoc.DateDebut < dtJourDebutEnCours And oLoc.DateFin > dtJourFinEnCours) Then
+                    ' A booking that starts exactly at the slot start or ends exactly at the slot
+                    ' end is inside the slot. One whose bounds equal the slot bounds matches.
+                    If (oLoc.DateDebut >= dtJourDebutEnCours And oLoc.DateDebut < dtJourFinEnCours) Or (oLoc.DateFin > dtJourDebutEnCours And oLoc.DateFin <= dtJourFinEnCours) Or (oLoc.DateDebut < dtJourDebutEnCours And oLoc.DateFin > dtJourFinEnCours) Then
                         If oLoc.LstItemLouer IsNot Nothing Then
                             'cas 1  : 1ère date de loc dans la bonne période
                             'cas 2  : 2ème date de loc dans la bonne période
