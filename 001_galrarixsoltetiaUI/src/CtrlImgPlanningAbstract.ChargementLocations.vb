@@ -23,9 +23,8 @@ Partial Public Class CtrlImgPlanningAbstract
         Dim oEcartheure As Double = 24 / m_AppContext.NbPeriodeInJour
         Dim oDateDebCase As Date
         Dim oDateFinCase As Date
-        ' This list spans the whole scan and is never cleared. An event/item pair is therefore
-        ' flagged only in the first slot where it collides, although later slots still count
-        ' it through oListTempExtraction.
+        ' This list spans the whole scan and is never cleared, so an event/item pair is stored
+        ' once. It does not keep the item out of the duplicates of later slots.
         Dim oListeCoupleEvtItem As New CoupleEvtItemEnDoubleInPlanningList
         Dim oListTempExtraction As New Dictionary(Of Integer, Integer)
 
@@ -39,12 +38,11 @@ Partial Public Class CtrlImgPlanningAbstract
 
             'la condition teste si la Location est comprise entre deux dates pour traitement est validé si elle correspond à la colonne
             For Each oLoc As Location In _Chantier.ParamCal2.LocationList
-                ' All bounds are strict. A location whose start or end falls exactly on a slot
-                ' boundary is caught only by one of the other tests, and one whose start and
-                ' end both equal the slot bounds matches none of the three.
-                If (((oLoc.DateDebut > oDateDebCase AndAlso oLoc.DateDebut < oDateFinCase) _
-                    Or (oLoc.DateFin > oDateDebCase AndAlso oLoc.DateFin < oDateFinCase) _
-                    Or (oLoc.DateDebut < oDateDebCase AndAlso oLoc.DateFin > oDateFinCase))) Then
+                ' A start equal to the slot start, an end equal to the slot end, or a location
+                ' covering the whole slot all count as falling in the slot.
+                If (((oLoc.DateDebut >= oDateDebCase AndAlso oLoc.DateDebut < oDateFinCase) _
+                    Or (oLoc.DateFin > oDateDebCase AndAlso oLoc.DateFin <= oDateFinCase) _
+                    Or (oLoc.DateDebut <= oDateDebCase AndAlso oLoc.DateFin >= oDateFinCase))) Then
 
                     'compte le nombre de fois que l'item apparait
                     For Each oItem As Item In oLoc.LstItemLouer
@@ -59,19 +57,19 @@ Partial Public Class CtrlImgPlanningAbstract
                         End If
 
                         'test si l'item est déjà present dans la liste des doublons pour la meme journée, si il ne l'est pas on le rajoute
-                        If Not oListeCoupleEvtItem.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) Then
-                            'Si l'item en cours est deja present dans la liste, 
-                            'on le rajoute dans la liste des doublons detecté sur la journée et on rajoute l'evt/item dans la liste des couple Evt/Item
-                            If oListTemp.Contains(oItem.IdItem) Then
-                                ' An item seen three times in one slot is added twice. This
-                                ' does no harm because the dictionary update below only keeps
-                                ' the highest count.
-                                oListeItemsEnDoublonDeLaJournee.Add(oItem)
+                        'Si l'item en cours est deja present dans la liste, 
+                        'on le rajoute dans la liste des doublons detecté sur la journée et on rajoute l'evt/item dans la liste des couple Evt/Item
+                        If oListTemp.Contains(oItem.IdItem) Then
+                            ' An item seen three times in one slot is added twice. This
+                            ' does no harm because the dictionary update below only keeps
+                            ' the highest count.
+                            oListeItemsEnDoublonDeLaJournee.Add(oItem)
+                            If Not oListeCoupleEvtItem.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) Then
                                 oListeCoupleEvtItem.Add(New CoupleEvtItemEnDoubleInPlanning(oLoc.IdEvenement, oItem.IdItem))
-                            Else
-                                'sinon on l'ajoute à la liste temporaire des items traités
-                                oListTemp.Add(oItem.IdItem)
                             End If
+                        Else
+                            'sinon on l'ajoute à la liste temporaire des items traités
+                            oListTemp.Add(oItem.IdItem)
                         End If
 
                     Next
