@@ -117,6 +117,9 @@ Partial Public Class CtrlImgPlanningAbstract
         ' the master is handed to the printers; the single contract is used only to check that the
         ' event exists.
         masterContratLoc = facturationHelper.CreateMasterContratLocation(m_IdEventSelected)
+        If masterContratLoc Is Nothing Then
+            Exit Sub
+        End If
         masterContratLoc.AppContext = Me.AppContext
 
         contratLoc = facturationHelper.CreateContratLocation(m_IdEventSelected)
@@ -220,9 +223,10 @@ Partial Public Class CtrlImgPlanningAbstract
         frm.FormBorderStyle = FormBorderStyle.FixedDialog
 
         ' Shown modeless so the steps below run while it is visible. It is hidden only after the
-        ' report is displayed. Every earlier exit (no location, no master, no master contract)
-        ' leaves it open with its close button as the only way out.
+        ' report is displayed. Every exit, including the earlier ones (no location, no master,
+        ' no master contract), closes it.
         frm.Show()
+        Try
         'recupère le control
         CType(frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
 
@@ -384,6 +388,9 @@ Partial Public Class CtrlImgPlanningAbstract
             End If
 
         End If
+        Finally
+            frm.Close()
+        End Try
 
     End Sub
 
@@ -720,8 +727,8 @@ Partial Public Class CtrlImgPlanningAbstract
     End Sub
 
     Private Sub ItinéraireLivraisonToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ItineraireLivraisonToolStripMenuItem.Click
-        ' The whole handler, rights check included, is inside a Try with an empty Catch, so any
-        ' exception ends the action without a message.
+        ' The whole handler, rights check included, is inside a Try whose Catch shows the
+        ' exception message.
         Try
             ToolTipBarreEvt.Hide(PictureBoxCal1Vierge)
 
@@ -751,7 +758,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message.ToString)
         End Try
 
     End Sub
