@@ -47,6 +47,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
+            MessageBox.Show("Erreur :" & ex.Message.ToString)
         End Try
     End Sub
 
@@ -62,7 +63,8 @@ Partial Public Class CtrlImgPlanningAbstract
         If Me.m_IdNomItemSelectedInImage > 0 Then
             ' The group of the clicked item is kept in IdGroupForItemClicked. It is reset to 0
             ' when no item is selected.
-            Me.IdGroupForItemClicked = Me.svcItem.GetItemById(Me.m_IdNomItemSelectedInImage).IdItemGroup
+            Dim tmpItemClicked As Item = Me.svcItem.GetItemById(Me.m_IdNomItemSelectedInImage)
+            Me.IdGroupForItemClicked = If(IsNothing(tmpItemClicked), 0, tmpItemClicked.IdItemGroup)
             infos = CStr(Me.m_IdNomItemSelectedInImage)
         Else
             Me.IdGroupForItemClicked = 0
@@ -124,6 +126,7 @@ Partial Public Class CtrlImgPlanningAbstract
                         CtrlEmplacement.m_IdItemSelectedInImagePlanning = Me.m_IdNomItemSelectedInImage
                         CtrlEmplacement.PerformLoad()
                         Dim FrmEmplacementContainer As New FrmContainer(CtrlEmplacement)
+                        Try
                         If FrmEmplacementContainer.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                             FrmConteneur.Show()
                             CType(FrmConteneur.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
@@ -143,6 +146,10 @@ Partial Public Class CtrlImgPlanningAbstract
                             CType(FrmConteneur.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                             FrmConteneur.Hide()
                         End If
+                        Finally
+                            FrmConteneur.Dispose()
+                            FrmEmplacementContainer.Dispose()
+                        End Try
                     End If
                 End If
             Else
@@ -376,6 +383,7 @@ Partial Public Class CtrlImgPlanningAbstract
             ' The progress form is shown while the WPF control loads, climbing to 10 of 10. It is
             ' hidden, not closed, before the booking window opens.
             FrmConteneur.Show()
+            Try
             CType(FrmConteneur.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
             Dim CtrlLocation As New CtrlLocationWpf
             CtrlLocation.AppContext = Me.AppContext
@@ -538,6 +546,9 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' save.
                 RaiseEvent DeclencheRaffraichissementMessage(Me, EventArgs.Empty)
             End If
+            Finally
+                FrmConteneur.Dispose()
+            End Try
         Else
             MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
         End If
