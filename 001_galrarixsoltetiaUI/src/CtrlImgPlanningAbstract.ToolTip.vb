@@ -210,6 +210,10 @@ Partial Public Class CtrlImgPlanningAbstract
 
         ' On dessine la remarque de l'Item
         DessineInfosRemarqueItem2018(e, _tmpIt2018, fntText, posHauteur, posNbLignes)
+        fntLib.Dispose()
+        fntText.Dispose()
+        fntTextButton.Dispose()
+        p.Dispose()
 
     End Sub
 
@@ -248,6 +252,10 @@ Partial Public Class CtrlImgPlanningAbstract
 
         ' on dessine l'image si elle existe
         DessineimageItemMatTP(e, _tmpMat, fntText, posHauteur, posNbLignes)
+        fntLib.Dispose()
+        fntText.Dispose()
+        fntTextButton.Dispose()
+        p.Dispose()
 
     End Sub
 
@@ -321,12 +329,12 @@ Partial Public Class CtrlImgPlanningAbstract
         If _tmpGenericItem.Champ7Libelle <> String.Empty Then
             posNbLignes += 1
             Y = posHauteur * posNbLignes + 10
-            e.CurrentDrawToolTipEventArgs.Graphics.DrawString(_tmpGenericItem.Champ8Libelle & " : " & _tmpGenericItem.Champ5Value, fntText, Brushes.DarkBlue, New System.Drawing.Point(40, Y))
+            e.CurrentDrawToolTipEventArgs.Graphics.DrawString(_tmpGenericItem.Champ7Libelle & " : " & _tmpGenericItem.Champ7Value, fntText, Brushes.DarkBlue, New System.Drawing.Point(40, Y))
         End If
         If _tmpGenericItem.Champ8Libelle <> String.Empty Then
             posNbLignes += 1
             Y = posHauteur * posNbLignes + 10
-            e.CurrentDrawToolTipEventArgs.Graphics.DrawString(_tmpGenericItem.Champ7Libelle & " : " & _tmpGenericItem.Champ6Value, fntText, Brushes.DarkBlue, New System.Drawing.Point(40, Y))
+            e.CurrentDrawToolTipEventArgs.Graphics.DrawString(_tmpGenericItem.Champ8Libelle & " : " & _tmpGenericItem.Champ8Value, fntText, Brushes.DarkBlue, New System.Drawing.Point(40, Y))
         End If
         ' The reference row is always drawn, whatever fields come before it.
         If True Then
@@ -379,6 +387,10 @@ Partial Public Class CtrlImgPlanningAbstract
             e.CurrentDrawToolTipEventArgs.Graphics.DrawString(_tmpGenericItem.Remarque, fntText, Brushes.DarkBlue, New System.Drawing.Point(40, Y))
 
         End If
+        fntLib.Dispose()
+        fntText.Dispose()
+        fntTextButton.Dispose()
+        p.Dispose()
 
 
     End Sub
@@ -429,6 +441,10 @@ Partial Public Class CtrlImgPlanningAbstract
 
         ' on dessine l'image s'il y en a une...
         DessineimageItemBienImmo(e, _tmpImmo, fntText, posHauteur, posNbLignes)
+        fntLib.Dispose()
+        fntText.Dispose()
+        fntTextButton.Dispose()
+        p.Dispose()
 
     End Sub
 
