@@ -153,6 +153,7 @@ Public Class CtrlImgPlanningJournalier
                 DirectCast(_frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                 EffaceImgSelection()
             End If
+            _frm.Dispose()
 
             InitialisePanneauMobile()
             MyBase.OnImagePlanningLoaded()
@@ -514,6 +515,7 @@ Public Class CtrlImgPlanningJournalier
             CoteCinquiemeX = CoteSeptiemeX
             CoteCinquiemeY = _objParamCal.MargeX + _objParamCal.LargeurCaseItem
         Next
+        _g.Dispose()
     End Sub
 
     ''' <summary>
@@ -537,6 +539,10 @@ Public Class CtrlImgPlanningJournalier
         _g.FillRectangle(BroBeige, CaseJour)
         ' The minute is shown, so each hour reads 0, 15, 30, 45.
         _g.DrawString(_dateCase.Minute.ToString, m_FontForJourCaseTravail, BrushForJourCaseTravail, CaseJour, m_FormatTextMiddleAndCenter)
+        BroBeige.Dispose()
+        BroJaune.Dispose()
+        BroJauneJaune.Dispose()
+        PenForJourCaseDeTravail.Dispose()
 
     End Sub
 
@@ -734,7 +740,7 @@ Public Class CtrlImgPlanningJournalier
                     For Each Loc As Location In _objParamCal.LocationList
                         ' Coverage includes both ends: a cell starting exactly at DateFin is still
                         ' collected.
-                        If cor.DateCase >= Loc.DateDebut AndAlso cor.DateCase <= Loc.DateFin Then
+                        If cor.DateCase.AddMinutes(_objParamCal.AmplitudeMinuteCase) > Loc.DateDebut AndAlso cor.DateCase <= Loc.DateFin Then
                             If Loc.LstItemLouer IsNot Nothing AndAlso Loc.LstItemLouer.Count > 0 Then
                                 For Each it As Item In Loc.LstItemLouer
                                     If it.IdItem = cor.IdItem Then
@@ -763,8 +769,8 @@ Public Class CtrlImgPlanningJournalier
     Private Sub ConfigureCaseCoordonneeTemp(_objParamCal As ParametrageCalendrier, cor As CoordonneeCalendrier, Loc As Location, it As Item)
         Dim datecorTemp As Date
 
-        ' ChercheCaseUtilisee only passes cells at or after DateDebut, so this test holds only
-        ' when the cell starts exactly at DateDebut.
+        ' ChercheCaseUtilisee only passes cells ending after DateDebut, so this test holds only
+        ' for the cell containing DateDebut.
         If cor.DateCase <= Loc.DateDebut Then
             datecorTemp = cor.DateCase
             If datecorTemp.AddMinutes(_objParamCal.AmplitudeMinuteCase) > Loc.DateDebut Then
@@ -1032,6 +1038,10 @@ fin:
         End If
         g.DrawString(_LibelleBarre, m_FontForBarreEvent, BroTexte, LocationDuplicate)
         BroLocSelection.Dispose()
+        BroTexte.Dispose()
+        couleurAgenceDebut.Dispose()
+        couleurAgenceFin.Dispose()
+        g.Dispose()
     End Sub
 
     ''' <summary>
@@ -1051,6 +1061,7 @@ fin:
             Next
         End If
 
+        g.Dispose()
         PictureBoxCal1Vierge.Invalidate()
     End Sub
 
