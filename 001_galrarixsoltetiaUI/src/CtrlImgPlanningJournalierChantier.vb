@@ -329,7 +329,7 @@ Partial Public Class CtrlImgPlanningJournalierChantier
 
         'Dessine ligne chantier
         DessineRectangleAvantHeureJour(g, _objParamCal, lxDebutRectangleAvantHeureJour, lyDebutRectangleAvantHeureJour, llargeurRectangleAvantHeureJour, lHauteurRectangleAvantHeureJour)
-        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, lIdCase, lxDebutRectangleAvantHeureJour, lyDebutRectangleAvantHeureJour, llargeurRectangleAvantHeureJour, lHauteurRectangleAvantHeureJour, New Date(1900, 1, 1), False, False, True)
+        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, lIdCase, lxDebutRectangleAvantHeureJour, lyDebutRectangleAvantHeureJour, lxDebutRectangleAvantHeureJour + llargeurRectangleAvantHeureJour, lyDebutRectangleAvantHeureJour + lHauteurRectangleAvantHeureJour, New Date(1900, 1, 1), False, False, True)
 
         ' Dessin des heures de jour
         DessineLigneHeureJour(g, _objParamCal, lxDebutHeureJour, lyDebutHeureJour, llargeurHeureJour, lHauteurHeureJour)
@@ -383,6 +383,7 @@ Partial Public Class CtrlImgPlanningJournalierChantier
             ' The row is finished, so x returns to the first cell column.
             lxDebutCalendrier = _objParamCal.MargeX + _objParamCal.LargeurCaseItem
         Next
+        g.Dispose()
 
 
     End Sub
@@ -398,8 +399,8 @@ Partial Public Class CtrlImgPlanningJournalierChantier
 
         Dim lRectangle As Rectangle = New Rectangle(CInt(_xDebutCase), CInt(_yDebutCase), CInt(_largeurCase), CInt(_hauteurCase))
         'Dessine le rectangle
-        _g.DrawRectangle(Me.PenForJourCaseDeTravail, lRectangle)
         _g.FillRectangle(Me.BrushForRemplissageJourNormalInCaseTravail, lRectangle)
+        _g.DrawRectangle(Me.PenForJourCaseDeTravail, lRectangle)
 
         'Dessine le libellé
         Dim lHeure As Date = _dateCase
@@ -891,6 +892,7 @@ label:
             End If
         End If
 
+        g.Dispose()
     End Sub
     Private Sub DessineBarreEvent(ByVal _objParamCal As galrarix.soltetia.CoreStd.ParametrageCalendrier,
                                   ByVal _couleurBarre As String,
@@ -926,6 +928,9 @@ label:
         g.DrawString(_LibelleBarre, Me.m_FontForBarreEvent, Me.m_BrushForTexteBarreEvent, lDimension)
 
         lCouleur.Dispose()
+        lPenAgenceDebut.Dispose()
+        lPenAgenceFin.Dispose()
+        g.Dispose()
 
 
     End Sub
@@ -951,6 +956,7 @@ label:
 
         ' Selections are drawn on their own bitmap, and this repaints the picture box that shows
         ' them.
+        g.Dispose()
         PictureBoxCal1Vierge.Invalidate()
 
     End Sub
