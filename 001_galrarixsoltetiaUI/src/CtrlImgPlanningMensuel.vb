@@ -70,7 +70,7 @@ Public Class CtrlImgPlanningMensuel
         m_BrushForRemplissageCaseSelected = New SolidBrush(Color.FromArgb(40, 0, 0, 255))
         m_BrushForRemplissageCodeChantier = New SolidBrush(Color.Silver)
         
-        m_FontForLettreJourNormal = New Font("Courrier New", 8, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForLettreJourNormal = New Font("Courier New", 8, FontStyle.Regular, GraphicsUnit.Point)
         ' FontStyle.Regular is 0, so this style is just Bold.
         m_FontForLettreJourWeekEnd = New Font("Courrier New", 8, FontStyle.Bold Or FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Point)
 
@@ -286,7 +286,7 @@ Public Class CtrlImgPlanningMensuel
         RenseigneListeCoordoneeCalendrier(_objParamCal, 0, NumColonne, XLc, YLc, XFinc, YFinC, New Date(1900, 1, 1), False, False, False)
 
         DessineRectangleAvantJourSemaine(g, _objParamCal, XLCodeChantier, YLCodeChantier, LCodeChantier, HCodeChantier)
-        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, NumColonne, XLCodeChantier, YLCodeChantier, LCodeChantier, HCodeChantier, New Date(1900, 1, 1), False, False, True)
+        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, NumColonne, XLCodeChantier, YLCodeChantier, XLCodeChantier + LCodeChantier, YLCodeChantier + HCodeChantier, New Date(1900, 1, 1), False, False, True)
 
         'DessineLigneLettreJourSemaine
         DessineLigneLettreJourSemaine(g, _objParamCal, XLj, YLj, Lj, Hj)
@@ -311,7 +311,7 @@ Public Class CtrlImgPlanningMensuel
             ' this order.
             For NumJour = 1 To _objParamCal.NbJourDansMois
                 NumColonne = NumJour
-                DateCase = CDate(NumJour & "/" & _objParamCal.MoisCourant & "/" & _objParamCal.AnneeCourante)
+                DateCase = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, NumJour)
                 ' Right edge of day NumColonne. Day 5 in the example above ends at 260 + 100 =
                 ' 360.
                 XFinc = _objParamCal.MargeX + _objParamCal.LargeurCaseItem + (NumColonne * _objParamCal.LargeurCaseJour)
@@ -325,6 +325,7 @@ Public Class CtrlImgPlanningMensuel
             _yCase = YLItem
             _xCase = _objParamCal.MargeX + _objParamCal.LargeurCaseItem
         Next
+        g.Dispose()
     End Sub
 
     ''' <summary>
@@ -358,6 +359,10 @@ Public Class CtrlImgPlanningMensuel
         End If
         ' The day number is drawn after the fill so that it stays visible.
         _g.DrawString(NumJour.ToString, m_FontForJourCaseTravail, BrushRemplissageJourWeekendSelect, RectangleCase, m_FormatTextMiddleAndCenter)
+        BrushRemplissageJourNormal.Dispose()
+        BrushRemplissageJourWeekend.Dispose()
+        BrushRemplissageJourWeekendSelect.Dispose()
+        PenForJourCaseDeTravail.Dispose()
   
     End Sub
     Private Sub DessineLigneLettreJourSemaine(ByVal _g As Graphics, ByVal _objParamCal As ParametrageCalendrier, ByVal _xDebutCase As Single, ByVal _yDebutCase As Single, ByVal _largeurCase As Single, ByVal _hauteurCase As Single)
@@ -376,7 +381,7 @@ Public Class CtrlImgPlanningMensuel
         For index As Integer = 1 To _objParamCal.NbJourDansMois
             Dim RectangleCaseLettreJour As New Rectangle(_xDebutCase, _yDebutCase, _largeurCase, _hauteurCase)
             NumColonne = NumColonne + 1
-            DateCase = NumColonne & "/" & _objParamCal.MoisCourant & "/" & _objParamCal.AnneeCourante
+            DateCase = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, NumColonne)
             ' Uses the same shading rule as the day cells, so the letters line up with the shaded
             ' columns.
             If m_AppContext.SamediEstJourOuvrer = False And m_AppContext.DimancheEstJourOuvrer = False Then
@@ -632,6 +637,9 @@ Public Class CtrlImgPlanningMensuel
         g.FillRectangle(Brushloc, RectLOc)
         g.DrawString(_LibelleBarre, m_FontForBarreEvent, BrushForTexteBarreEvent, RectLOc)
         Brushloc.Dispose()
+        PenForBarreEvent.Dispose()
+        BrushForTexteBarreEvent.Dispose()
+        g.Dispose()
     End Sub
     Private Sub DessineCaseEvtMultipleCalendrier1()
         For Each UnChantier As Chantier In ListChantier
