@@ -134,9 +134,10 @@ Public Class CtrlImgPlanningMensuelMulti
                     If m_NbPlanningAAfficher = 2 Then AligneBarreLocationDoublonItem()
                     If m_NbPlanningAAfficher = 2 Then ChercheCaseUtiliseeCalendrier2()
 
-                    ' The two regroupings run at the same time, one per calendar. Each one draws
+                    ' The two regroupings run one after the other, one per calendar. Each one draws
                     ' on its own bitmap through its own Graphics.
-                    Parallel.Invoke(New Action() {AddressOf RegroupeCaseUtiliseeCalendrier1, AddressOf RegroupeCaseUtiliseeCalendrier2})
+                    RegroupeCaseUtiliseeCalendrier1()
+                    RegroupeCaseUtiliseeCalendrier2()
 
                     CType(_frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
 
@@ -155,6 +156,8 @@ Public Class CtrlImgPlanningMensuelMulti
                     EffaceImgSelection()
                 End If
             End If
+
+            _frm.Dispose()
 
             InitialisePanneauMobile()
             MyBase.OnImagePlanningLoaded()
@@ -561,7 +564,7 @@ Public Class CtrlImgPlanningMensuelMulti
         RenseigneListeCoordoneeCalendrier(_objParamCal, 0, Nothing, XDebutCaseNomMois, YDebutCaseNomMois, XFinCaseColone, YFinCaseColone, #1/1/1900#, False, False, False, 1)
 
         DessineRectangleAvantJourSemaine(_g, _objParamCal, XDebutCaseJourSemaine, YDebutCaseJourSemaine, LargeurCaseJourSemaine, HauteurCaseJourSemaine)
-        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, Nothing, XDebutCaseJourSemaine, YDebutCaseJourSemaine, LargeurCaseJourSemaine, HauteurCaseJourSemaine, #1/1/1900#, False, False, True, 1)
+        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, Nothing, XDebutCaseJourSemaine, YDebutCaseJourSemaine, XDebutCaseJourSemaine + LargeurCaseJourSemaine, YDebutCaseJourSemaine + HauteurCaseJourSemaine, #1/1/1900#, False, False, True, 1)
 
         DessineLigneLettreJourSemaine(_g, _objParamCal, XDebutCaseNomJour, YDebutCaseNomJour, LargeurCaseNomjour, HauteurCaseNomJour)
 
@@ -614,7 +617,7 @@ Public Class CtrlImgPlanningMensuelMulti
                     JourCourant = JourCouran1
 
                     ''Calcul de la date du jour courant
-                    DateTraite = JourCourant & "/" & _objParamCal.MoisCourant & "/" & _objParamCal.AnneeCourante
+                    DateTraite = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, JourCourant)
 
                     XFinCaseColone = _objParamCal.MargeX + _objParamCal.LargeurCaseItem + (JourCourant * _objParamCal.LargeurCaseJour)
                     YFinCaseColone = _objParamCal.MargeY + _objParamCal.HauteurLigneNomMois + _objParamCal.HauteurLignejourSemaine + (_objParamCal.HauteurLigne * numLigneDoublonLoc)
@@ -632,6 +635,8 @@ Public Class CtrlImgPlanningMensuelMulti
                 XDebutCaseDeTravail = _objParamCal.MargeX + _objParamCal.LargeurCaseItem
             Next
         Next
+
+        _g.Dispose()
 
     End Sub
 
@@ -698,6 +703,14 @@ Public Class CtrlImgPlanningMensuelMulti
             End If
         Next
 
+        SolidBrushDuJourOuvre.Dispose()
+        SolidBrushDuWeekEnd.Dispose()
+        SolidBrushTexte.Dispose()
+        PenDuCadreNormalSansDoublon.Dispose()
+        PenDuTraitHorizontalDoublon.Dispose()
+        PenDuTraitVertDoublon.Dispose()
+        PenDuTraitVertBasDoublon.Dispose()
+
     End Sub
 
     Private Sub DessineLigneLettreJourSemaine(ByVal _g As Graphics, ByVal _objParamCal As ParametrageCalendrier, ByVal _xDebutCase As Single, ByVal _yDebutCase As Single,
@@ -720,7 +733,7 @@ Public Class CtrlImgPlanningMensuelMulti
             Cadre = New Rectangle(_xDebutCase, _yDebutCase, _largeurCase, _hauteurCase)
 
             JourTraite += 1
-            DateTraite = JourTraite & "/" & _objParamCal.MoisCourant & "/" & _objParamCal.AnneeCourante
+            DateTraite = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, JourTraite)
 
             ' This uses the same shading rule as the day cells, so the header letters and the
             ' cells below them match.
@@ -1414,6 +1427,8 @@ Public Class CtrlImgPlanningMensuelMulti
         'fin agence
         g.DrawLine(PenFinDeLoc, New Point(_XDebutLoc + _XFinLoc - margeDX, _YDebutLoc + margeHY), New Point(_XDebutLoc + _XFinLoc - margeDX, _YDebutLoc + _YFinLoc - margeHY))
 
+        SolidBrushTexteBarre.Dispose()
+
         ' The text is white when at least two of R, G and B are 50 or less, which makes the fill
         ' dark. Otherwise the text is black.
         If SolidBrushCouleurDeLaBarre.Color.R >= 0 AndAlso SolidBrushCouleurDeLaBarre.Color.R <= 50 AndAlso SolidBrushCouleurDeLaBarre.Color.G >= 0 AndAlso
@@ -1435,6 +1450,12 @@ Public Class CtrlImgPlanningMensuelMulti
         g.DrawString(_LibelleBarre, m_FontForBarreEvent, SolidBrushTexteBarre, RectangleNomEvent)
 
         SolidBrushCouleurDeLaBarre.Dispose()
+        SolidBrushTexteBarre.Dispose()
+        PenduCadre.Dispose()
+        PenDebutDeLoc.Dispose()
+        PenFinDeLoc.Dispose()
+        gp.Dispose()
+        g.Dispose()
 
     End Sub
 
@@ -1505,6 +1526,7 @@ Public Class CtrlImgPlanningMensuelMulti
 
         g.DrawImage(m_ImageCalendrierViergeCal1, 0, 0)
         g.DrawImage(m_ImageCalendrierViergeCal2, 0, 0)
+        g.Dispose()
 
     End Sub
 
@@ -1529,6 +1551,7 @@ Public Class CtrlImgPlanningMensuelMulti
             Next
 
         End If
+        g.Dispose()
         PictureBoxCal1Vierge.Invalidate()
     End Sub
 
