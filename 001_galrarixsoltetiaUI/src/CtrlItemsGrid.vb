@@ -297,6 +297,7 @@ Public Class CtrlItemsGrid
 
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
+        Try
         Dim ctrltp As New CtrlMaterielTPBase
         ctrltp.AppContext = Me.AppContext
         ctrltp.CurrentMaterielTP = New MaterielTP
@@ -385,6 +386,21 @@ Public Class CtrlItemsGrid
                     ' the False set after the failed ad.
                     svcGrosMatTP.UpdateMaterielTP(materieltp)
                 End If
+            Else
+                If materieltp.ListImageItem Is Nothing = False Then
+                    If materieltp.ListImageItem.Count > 0 Then
+                        For Each img As ImageStored In materieltp.ListImageItem
+                            img.IdPetiteAnnonce = 0 'Non Publié
+                            img.IdItem = materieltp.IdItem 'Permet au SQL de faire une contrainte d'integrite
+                            If m_AppContext.CurrentUserRegister IsNot Nothing AndAlso m_AppContext.CurrentUserRegister.IdUserRegister > 0 Then
+                                img.IdUserRegister = m_AppContext.CurrentUserRegister.IdUserRegister
+                            Else
+                                img.IdUserRegister = 1
+                            End If
+                            svcImageStored.UpdateImageStored(img)
+                        Next
+                    End If
+                End If
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
@@ -399,6 +415,10 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        Finally
+            frmpg.Dispose()
+            If Frm IsNot Nothing Then Frm.Dispose()
+        End Try
     End Sub
 
     Private Sub AjouteGenericItem()
@@ -641,7 +661,7 @@ Public Class CtrlItemsGrid
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-            m_ItemsAll.Add(CType(item2018, Item))
+            If item2018.IdItem > 0 Then m_ItemsAll.Add(CType(item2018, Item))
             m_IdGroupeItem = item2018.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ReloadGrid(m_IdGroupeItem)
@@ -1099,6 +1119,7 @@ Public Class CtrlItemsGrid
                         Dim tmp As New GenericItem
                         tmp = svcGenericItem.GetGenericItemByIdItem(m_ItemTmp.IdItem)
                         SupprimerGenericItem(tmp)
+                        If m_ItemsAll.Contains(m_ItemTmp) Then Exit Sub
                         'Suppression de l'item  dans la liste des chantier
                         SupprimeLienItemChantier(m_ItemTmp)
                         ' Maj de  la facture 2018 même si cela ne peut pas encore servir pour les élément génerique  car on ne pourra jamais de ventes d'element visant l'acheteur final mais pas uniquement une entreprise
@@ -1110,6 +1131,7 @@ Public Class CtrlItemsGrid
                         Dim tmp As New MaterielTP
                         tmp = svcGrosMatTP.GetMaterielTPByIdItem(m_ItemTmp.IdItem)
                         SupprimerMaterielTP(tmp)
+                        If m_ItemsAll.Contains(m_ItemTmp) Then Exit Sub
                         'Suppression de l'item  dans la liste des chantier
                         SupprimeLienItemChantier(m_ItemTmp)
                         ' Maj de  la facture 2018 
@@ -1119,6 +1141,7 @@ Public Class CtrlItemsGrid
                         Dim tmp As New BienImmobilier
                         tmp = svcBienImmo.GetBienImmobilierByIdItem(m_ItemTmp.IdItem)
                         SupprimerBienImmo(tmp)
+                        If m_ItemsAll.Contains(m_ItemTmp) Then Exit Sub
                         'Suppression de l'item  dans la liste des chantier
                         SupprimeLienItemChantier(m_ItemTmp)
                         ' Maj de  la facture 2018 
@@ -1128,6 +1151,7 @@ Public Class CtrlItemsGrid
                         Dim tmp As New Item2018
                         tmp = svcItem2018.GetItem2018ByIdItem(m_ItemTmp.IdItem)
                         SupprimerItem2018(tmp)
+                        If m_ItemsAll.Contains(m_ItemTmp) Then Exit Sub
                         'Suppression de l'item  dans la liste des chantier
                         SupprimeLienItemChantier(m_ItemTmp)
                         ' Maj de  la facture 2018 
@@ -1503,7 +1527,7 @@ Public Class CtrlItemsGrid
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-            m_ItemsAll.Add(CType(item2018, Item))
+            If item2018.IdItem > 0 Then m_ItemsAll.Add(CType(item2018, Item))
             m_IdGroupeItem = item2018.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ReloadGrid(m_IdGroupeItem)
@@ -1606,6 +1630,7 @@ Public Class CtrlItemsGrid
 
                 Else
                     ' Persists the copy after the ad could not be added.
+                    materieltp.PublierSurInternet = False
                     svcGrosMatTP.UpdateMaterielTP(materieltp)
                 End If
             Else
