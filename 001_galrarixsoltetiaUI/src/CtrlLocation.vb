@@ -612,7 +612,7 @@ Public Class CtrlLocation
 
         '################## Tarification ########################
         m_CurrentTarification = svcTarification.GetTarificationByIdTarification(m_CurrentLocation.IdTarification)
-        _IdTarificationBeforUpdate = m_CurrentTarification.IdTarification
+        _IdTarificationBeforUpdate = If(m_CurrentTarification Is Nothing, 0, m_CurrentTarification.IdTarification)
 
     End Sub
 #End Region
@@ -910,7 +910,7 @@ Public Class CtrlLocation
         ' A stored title is kept unless it is empty, equals the default "Location", or this is a
         ' linked rental being added. Otherwise an existing rental gets "Location n°" plus its id,
         ' for example "Location n°42".
-        If m_CurrentLocation.Libelle IsNot Nothing AndAlso m_CurrentLocation.Libelle <> "Location" AndAlso _EstAjoutLocLiee = False Then
+        If Not String.IsNullOrEmpty(m_CurrentLocation.Libelle) AndAlso m_CurrentLocation.Libelle <> "Location" AndAlso _EstAjoutLocLiee = False Then
             txtLibelle.Text = m_CurrentLocation.Libelle
         Else
             If m_CurrentLocation.IdEvenement > 0 Then
