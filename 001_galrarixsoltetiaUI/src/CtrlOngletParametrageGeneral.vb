@@ -136,6 +136,7 @@ Public Class CtrlOngletParametrageGeneral
     Public Sub ShowAppContext()
         If AppContext Is Nothing Then
             RempliAvecValeurParDefaut()
+            Return
         End If
         ShowParamFacturation()
         ShowParamGeneral()
@@ -319,6 +320,7 @@ Public Class CtrlOngletParametrageGeneral
 
     Private Function CheckParamFacturation() As Boolean
         Dim bRes As Boolean = True
+        Dim iCompteur As Integer
         If Me.CtrlParamFacturation1.txtLibelleTarif1.Text = "" Then
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtLibelleTarif1, "Vous devez saisir un libellé")
             bRes = False
@@ -339,7 +341,7 @@ Public Class CtrlOngletParametrageGeneral
             Me.CtrlParamFacturation1.txtCompteurFactureProd.Text = CStr(m_AppContext.CompteurFacture.CompteurFactureProd)
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurFactureProd, "Le champ ne peut pas être vide, l'ancienne valeur a été remise")
             bRes = False
-        ElseIf Not IsNumeric(Me.CtrlParamFacturation1.txtCompteurFactureProd.Text) Then
+        ElseIf Not Integer.TryParse(Me.CtrlParamFacturation1.txtCompteurFactureProd.Text, iCompteur) Then
             Me.CtrlParamFacturation1.txtCompteurFactureProd.Text = CStr(m_AppContext.CompteurFacture.CompteurFactureProd)
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurFactureProd, "Le format est incorrect, l'ancienne valeur a été remise")
             bRes = False
@@ -374,7 +376,7 @@ Public Class CtrlOngletParametrageGeneral
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurFactureProforma, "Le champ ne peut pas être vide, l'ancienne valeur a été remise")
             bRes = False
 
-        ElseIf Not IsNumeric(Me.CtrlParamFacturation1.txtCompteurFactureProforma.Text) Then
+        ElseIf Not Integer.TryParse(Me.CtrlParamFacturation1.txtCompteurFactureProforma.Text, iCompteur) Then
             Me.CtrlParamFacturation1.txtCompteurFactureProforma.Text = CStr(m_AppContext.CompteurFacture.CompteurFactureProforma)
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurFactureProforma, "Le format est incorrect, l'ancienne valeur a été remise")
             bRes = False
@@ -519,6 +521,7 @@ Public Class CtrlOngletParametrageGeneral
             ' Image.FromFile throws OutOfMemoryException for a file that is not a readable image
             ' format, which is how non-images are detected here.
             img = Drawing.Image.FromFile(_path)
+            img.Dispose()
         Catch ex As System.OutOfMemoryException
             bRes = False
             Return bRes
