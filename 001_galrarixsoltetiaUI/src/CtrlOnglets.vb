@@ -104,7 +104,7 @@ Public Class CtrlOnglets
         RaiseEvent ctrlOngletInfosEvtClicked(Me, System.EventArgs.Empty)
     End Sub
 
-    Private Sub CtrlOnglets_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TabIndexChanged
+    Private Sub CtrlOnglets_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         ' Stored before raising, so handlers reading OngletActif see the new index.
         m_OngletActif = Me.TabControl1.SelectedIndex
         RaiseEvent SelectedOngletChanged(Me, System.EventArgs.Empty)
