@@ -14,8 +14,7 @@ Public Class FrmContainerPrincipal2
         End Get
         Set(value As Int16)
             m_ModeAffichagePlanning = value
-            ' The child is Nothing until InitializeComponent runs, as in the constructor taking a
-            ' mode.
+            ' The child is Nothing until InitializeComponent runs.
             If Me.CtrlContainerPrincipal1 IsNot Nothing Then
                 Me.CtrlContainerPrincipal1.ModeAffichagePlanning = m_ModeAffichagePlanning
             End If
@@ -56,7 +55,7 @@ Public Class FrmContainerPrincipal2
         End Get
         Set(ByVal value As CoreStd.JeuCouleur)
             If Me.CtrlContainerPrincipal1 IsNot Nothing Then
-                CtrlContainerPrincipal1.ctrlonglets1.CtrlParamAffichagePlanning1.CtrJeuCouleurs1.CurrentJeuCouleur = m_AppContext.JeuCouleur
+                CtrlContainerPrincipal1.ctrlonglets1.CtrlParamAffichagePlanning1.CtrJeuCouleurs1.CurrentJeuCouleur = value
             End If
             m_CurrentJeuCouleur = value
         End Set
@@ -73,14 +72,13 @@ Public Class FrmContainerPrincipal2
 
     End Sub
     ''' <summary>
-    ''' The mode is set before InitializeComponent, so the setter only stores it in the field; the
-    ''' child control does not receive it here.
+    ''' The mode is set after InitializeComponent, so the child control receives it here.
     ''' </summary>
     Public Sub New(ByVal _modeaffichagePlanning As Int16)
 
         ' Cet appel est requis par le concepteur.
-        ModeAffichagePlanning = _modeaffichagePlanning
         InitializeComponent()
+        ModeAffichagePlanning = _modeaffichagePlanning
     End Sub
     Private m_CurrentJeuCouleur As CoreStd.JeuCouleur
     'Permet de déclendencher promatement la mise à jour de la grille des messages qui s'abonnent à cet event
