@@ -362,7 +362,7 @@ Partial Public Class MDIPrincipal
 
 
             Dim fct As Form = New FrmContainer(ctrlInstallerModeNetworkVPS)
-            fct.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+            fct.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
 
             Dim result As DialogResult = fct.ShowDialog()
 
@@ -611,7 +611,7 @@ Partial Public Class MDIPrincipal
 
 
         Catch ex As Exception
-            ShowMsgProblemeAbonnementCompte()
+            MessageBox.Show("Une erreur s'est produite lors du changement du mode de connexion : " & ex.Message)
         End Try
 
     End Sub
