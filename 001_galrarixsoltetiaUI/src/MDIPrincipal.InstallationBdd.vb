@@ -336,6 +336,8 @@ Partial Public Class MDIPrincipal
    Return True
   Catch ex As Exception
    Return False
+  Finally
+   NewClient.Close()
   End Try
  End Function
 
@@ -584,13 +586,16 @@ Partial Public Class MDIPrincipal
      resultTestConnectionBdd = m_svcInstaller.ExectureRequeteSimple(_resourcesLib.GetString("SQLInstaller" & _I))
     End If
 
-    ' A failed step runs SQLInstaller_INV with the same number. If that succeeds, _I and
-    ' numInstall are both decreased so that Next brings the loop back to the same version and the
-    ' forward script runs again. While the _INV script keeps failing, the user is asked to retry
-    ' or cancel.
+    ' A failed step runs SQLInstaller_INV with the same number. If that succeeds and the user
+    ' chooses to retry, _I and numInstall are both decreased so that Next brings the loop back to
+    ' the same version and the forward script runs again. While the _INV script keeps failing, the
+    ' user is asked to retry or cancel.
     If resultTestConnectionBdd = False Then
      resultTestConnectionBdd = m_svcInstaller.ExectureRequeteSimple(_resourcesLib.GetString("SQLInstaller_INV" & _I))
      If resultTestConnectionBdd = True Then
+      If MessageBox.Show("La mise à jour de la base de données a échoué. Voulez vous réessayer ?", "Erreur mise à jour bdd", MessageBoxButtons.RetryCancel, MessageBoxIcon.Question) <> System.Windows.Forms.DialogResult.Retry Then
+       Throw New Exception
+      End If
       numInstall -= 1
       _I = _I - 1
      End If
@@ -634,6 +639,7 @@ Partial Public Class MDIPrincipal
    strRapport.Append("Erreur catch lors update bdd (bgw_doWork) => BgwDoWorkUpdateBddInstall")
    strRapport.AppendLine()
    strRapport.AppendLine()
+   Throw
   End Try
  End Sub
 
