@@ -189,7 +189,7 @@ Partial Public Class MDIPrincipal
 
             If Not File.Exists(FichierAICal) Then
                 'on crée le fichier ics
-                File.Create(FichierAICal)
+                File.Create(FichierAICal).Dispose()
             End If
 
             ' An existing GUID file is never replaced. It is only patched, and only when the app
@@ -253,7 +253,7 @@ Partial Public Class MDIPrincipal
                 System.Console.WriteLine("Création clé ie emulation 64 bit")
                 x64RegKeyPath = "SOFTWARE\Wow6432Node\Microsoft\Internet Explorer\MAIN\FeatureControl\FEATURE_BROWSER_EMULATION"
                 registerIeLocPresent = VerifiePresenceRegKey("LocaPlanning.exe", x86RegKeyPath)
-                registerIeLocPresent = VerifiePresenceRegKey("LocaPlanning.exe", x64RegKeyPath)
+                registerIeLocPresent = registerIeLocPresent AndAlso VerifiePresenceRegKey("LocaPlanning.exe", x64RegKeyPath)
             Else
                 System.Console.WriteLine("Création clé ie emulation 32 bit")
                 x86RegKeyPath = "SOFTWARE\Microsoft\Internet Explorer\MAIN\FeatureControl\FEATURE_BROWSER_EMULATION"
@@ -276,14 +276,15 @@ Partial Public Class MDIPrincipal
 
             ' Reads from the 64-bit-independent HKLM view of the process; the key is opened
             ' read-only.
-            Dim RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey(_KeyPath, RegistryKeyPermissionCheck.ReadSubTree)
-            If Not RootKey Is Nothing Then
-                Return VerifiePresenceRegKeySuite(RootKey, _keyName)
-            Else
-                ' A missing FEATURE_BROWSER_EMULATION key counts as present, so the helper program
-                ' is not started. An exception returns False and does start it.
-                Return True
-            End If
+            Using RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey(_KeyPath, RegistryKeyPermissionCheck.ReadSubTree)
+                If Not RootKey Is Nothing Then
+                    Return VerifiePresenceRegKeySuite(RootKey, _keyName)
+                Else
+                    ' A missing FEATURE_BROWSER_EMULATION key counts as present, so the helper program
+                    ' is not started. An exception returns False and does start it.
+                    Return True
+                End If
+            End Using
         Catch ex As Exception
         End Try
 
@@ -365,7 +366,7 @@ Partial Public Class MDIPrincipal
 
     ''' <summary>
     ''' Returns True once a match is killed. It returns False when no process matches or when
-    ''' listing or killing throws. Kill does not wait for the process to exit.
+    ''' listing or killing throws. It waits for the killed process to exit.
     ''' </summary>
     Public Function Killprocess(ByVal processname As String) As Boolean
         Try
@@ -374,6 +375,7 @@ Partial Public Class MDIPrincipal
             For i = 0 To p.GetUpperBound(0)
                 If p(i).ProcessName = processname Then
                     p(i).Kill()
+                    p(i).WaitForExit()
                     Return True
                 End If
             Next
@@ -726,9 +728,10 @@ Partial Public Class MDIPrincipal
             Dim ProcessToCope As String = Path.Combine(pathAppData, m_NomDossierRacine & "\MySqlLocalServer\mysql_stop.bat")
 
             If File.Exists(ProcessToCope) Then
-                ' Runs the stop script without waiting for it to finish; a missing script or an
+                ' Runs the stop script and waits for it to finish; a missing script or an
                 ' exception returns False.
-                Shell(ProcessToCope, AppWinStyle.MinimizedFocus)
+                Shell(ProcessToCope, AppWinStyle.MinimizedFocus, True)
+                Return True
             Else
                 strRapport.Append("Erreur: Le serveur local Mysql n'a pas pu etre coupé, celui ci est toujours en fonction")
                 strRapport.AppendLine()
