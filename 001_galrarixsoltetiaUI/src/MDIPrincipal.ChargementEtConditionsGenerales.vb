@@ -227,6 +227,8 @@ Partial Public Class MDIPrincipal
 
     Private m_CurrentUserRegisterTmp As UserRegister
 
+    Private m_MajObligatoireRefusee As Boolean
+
 
     Private Sub MDIPrincipal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -280,6 +282,8 @@ Partial Public Class MDIPrincipal
 
 
                 Me.Close()
+            ElseIf Me.m_MajObligatoireRefusee Then
+                frmSplashScreen.Close()
             Else
                 'Mais si c'est un lancement "normal" on regarde si MaJ clickOnce ?? dispo
                 If Me.GereUpdateSoftware() Then
@@ -363,6 +367,7 @@ Partial Public Class MDIPrincipal
                                     ' On ne lance plus le logiciel à moins de quitter et de réaliser la mise à jour
                                     '-------------------------------------------------------
                                     MessageBox.Show("Cette mise à jour logiciel est obligatoire, merci d'installer la dernière version du logiciel pour continuer", "Mise a jour logiciel", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    Me.m_MajObligatoireRefusee = True
                                     Me.Close()
 
                                 End If
@@ -647,6 +652,7 @@ Partial Public Class MDIPrincipal
 
                 Dim ret As DialogResult
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
+                frmCtrlEvenementsGrid.Dispose()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
                     DeclencheRafraichissementPlanningDepuisMDI()
