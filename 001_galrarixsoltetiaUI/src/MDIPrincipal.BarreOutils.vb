@@ -172,23 +172,26 @@ Partial Public Class MDIPrincipal
         CtrlProgressBarSimple1.AfficheUniquementBoutonFermer = True
 
         ' The progress window is non-modal, so loading continues below while it is visible. It is
-        ' hidden, not closed, before the rental dialog opens.
+        ' closed before the rental dialog opens.
         Dim _frmSimpleProgressBar = New FrmContainer(CtrlProgressBarSimple1) With {.StartPosition = FormStartPosition.CenterScreen, .FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog}
         _frmSimpleProgressBar.Show()
 
-
-        ' The bar maximum is 10, so the values 4, 7 and 10 mark the loading steps as 40%, 70% and
-        ' 100%.
-        DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
         Dim CtrlLocationWPf1 As New galrarix.soltetia.UiLib.CtrlLocationWpf
-        CtrlLocationWPf1.TitreForm = "Création location"
-        CtrlLocationWPf1.AppContext = Me.AppContext
-        CtrlLocationWPf1.CurrentLocation = New Location()
-        DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 7
-        CtrlLocationWPf1.IdChantierDeImagePlanning = 1
-        CtrlLocationWPf1.PerformLoad()
-        DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
-        _frmSimpleProgressBar.Hide()
+        Try
+            ' The bar maximum is 10, so the values 4, 7 and 10 mark the loading steps as 40%, 70% and
+            ' 100%.
+            DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
+            CtrlLocationWPf1.TitreForm = "Création location"
+            CtrlLocationWPf1.AppContext = Me.AppContext
+            CtrlLocationWPf1.CurrentLocation = New Location()
+            DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 7
+            CtrlLocationWPf1.IdChantierDeImagePlanning = 1
+            CtrlLocationWPf1.PerformLoad()
+            DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
+        Finally
+            _frmSimpleProgressBar.Close()
+            _frmSimpleProgressBar.Dispose()
+        End Try
         Dim frm As New galrarix.soltetia.UiLib.WpfContainer(CtrlLocationWPf1)
         Dim Resultat As Boolean
         ' The WPF ShowDialog returns a Nullable Boolean, and only an explicit True counts as
