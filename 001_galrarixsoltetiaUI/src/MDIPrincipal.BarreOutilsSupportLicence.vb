@@ -208,22 +208,26 @@ Partial Public Class MDIPrincipal
                 ctrlInfoMaj.AfficheUniquementBoutonFermer = True
 
 
-                Dim frmLoad As New FrmContainer(ctrlInfoLoad) With {.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
                 Dim frmMajInit As New FrmContainer(ctrlInfoLoad) With {.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
-                frmLoad.Show()
-                DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
-
-
+                Dim frmLoad As New FrmContainer(ctrlInfoLoad) With {.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
                 Dim ctrlOngletParam As New CtrlOngletParametrageGeneral
-                ctrlOngletParam.AppContext = m_AppContext
-                ctrlOngletParam.PerformLoad()
-                DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-                ctrlOngletParam.ShowAppContext()
-                DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
-                ' The loading window is hidden and disposed before the modal settings dialog
-                ' opens.
-                frmLoad.Hide()
-                frmLoad.Dispose()
+                frmLoad.Show()
+                Try
+                    DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
+
+
+                    ctrlOngletParam.AppContext = m_AppContext
+                    ctrlOngletParam.PerformLoad()
+                    DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
+                    ctrlOngletParam.ShowAppContext()
+                    DirectCast(frmLoad.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
+                Finally
+                    ' The loading window is hidden and disposed before the modal settings dialog
+                    ' opens, and also when loading fails.
+                    frmLoad.Hide()
+                    frmLoad.Dispose()
+                    frmMajInit.Dispose()
+                End Try
                 Dim frmGereParam As New FrmContainer(ctrlOngletParam)
                 If frmGereParam.ShowDialog() = DialogResult.OK Then
 
@@ -349,9 +353,9 @@ Partial Public Class MDIPrincipal
     Private Sub BgwDoWorkSimulBugTrackingSendMail(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
         Dim helper As New ServeurSmtp
         Dim _msg As CoreStd.SuiviSoft = CType(e.Argument, SuiviSoft)
+        Dim mailMsg As System.Net.Mail.MailMessage = Nothing
         Try
             'Configure MailMessage structure
-            Dim mailMsg As New System.Net.Mail.MailMessage
             mailMsg = New MailMessage()
             Dim addressTo As MailAddress
             Dim addressFrom As MailAddress
@@ -423,14 +427,15 @@ Partial Public Class MDIPrincipal
                 mailMsg.From = addressFrom
 
 
-                Dim mysmtpClient As SmtpClient
-                mysmtpClient = New SmtpClient(helper.SmtpHost, CInt(helper.SmtpPort))
-                ' SmtpClient only does explicit TLS (STARTTLS), which matches a submission port
-                ' such as 587.
-                mysmtpClient.EnableSsl = True
-                Dim ntwrkCre As New System.Net.NetworkCredential(helper.SmtpLogin, helper.SmtpPassword)
-                mysmtpClient.Credentials = ntwrkCre
-                mysmtpClient.Send(mailMsg)
+                Using mysmtpClient As New SmtpClient(helper.SmtpHost, CInt(helper.SmtpPort))
+                    ' SmtpClient only does explicit TLS (STARTTLS), which matches a submission port
+                    ' such as 587.
+                    mysmtpClient.EnableSsl = True
+                    Dim ntwrkCre As New System.Net.NetworkCredential(helper.SmtpLogin, helper.SmtpPassword)
+                    mysmtpClient.Credentials = ntwrkCre
+                    mysmtpClient.Send(mailMsg)
+                End Using
+                e.Result = True
 
             ElseIf TestOuverturePort(helper.SmtpHost_2, CInt(helper.SmtpPort_2)) Then
 
@@ -438,12 +443,13 @@ Partial Public Class MDIPrincipal
                 mailMsg.From = addressFrom
 
 
-                Dim mysmtpClient As SmtpClient
-                mysmtpClient = New SmtpClient(helper.SmtpHost_2, CInt(helper.SmtpPort_2))
-                mysmtpClient.EnableSsl = True
-                Dim ntwrkCre As New System.Net.NetworkCredential(helper.SmtpLogin_2, helper.SmtpPassword_2)
-                mysmtpClient.Credentials = ntwrkCre
-                mysmtpClient.Send(mailMsg)
+                Using mysmtpClient As New SmtpClient(helper.SmtpHost_2, CInt(helper.SmtpPort_2))
+                    mysmtpClient.EnableSsl = True
+                    Dim ntwrkCre As New System.Net.NetworkCredential(helper.SmtpLogin_2, helper.SmtpPassword_2)
+                    mysmtpClient.Credentials = ntwrkCre
+                    mysmtpClient.Send(mailMsg)
+                End Using
+                e.Result = True
 
             End If
         Catch ex As Exception
@@ -462,6 +468,10 @@ Partial Public Class MDIPrincipal
             _message.AppendLine()
             _message.Append("Si vous n'arrivez pas à résoudre le problème, vous pouvez également envoyer votre demande avec votre logiciel d'envoi d'email classique à l'adresse ""contact@editeur-logiciel.example"" ")
             MessageBox.Show(_message.ToString, "Echec envoi du message", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Finally
+            If mailMsg IsNot Nothing Then
+                mailMsg.Dispose()
+            End If
         End Try
 
     End Sub
@@ -471,13 +481,21 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Private Sub BgwRunWorkerCompletedBugTrackingSendMail(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         StatutBarreProgressBar.Value = 100
-        ToolStripStatusLabel.Text = "Message transmis avec succès   "
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing AndAlso CBool(e.Result) Then
+            ToolStripStatusLabel.Text = "Message transmis avec succès   "
+        Else
+            ToolStripStatusLabel.Text = "Echec envoi du message   "
+        End If
+        RemoveHandler BackgroundWorkerMDI2.DoWork, AddressOf BgwDoWorkSimulBugTrackingSendMail2
+        RemoveHandler BackgroundWorkerMDI2.RunWorkerCompleted, AddressOf BgwRunWorkerCompletedBugTrackingSendMail2
         AddHandler BackgroundWorkerMDI2.DoWork, AddressOf BgwDoWorkSimulBugTrackingSendMail2
         AddHandler BackgroundWorkerMDI2.RunWorkerCompleted, AddressOf BgwRunWorkerCompletedBugTrackingSendMail2
-        BackgroundWorkerMDI2.RunWorkerAsync(Nothing)
+        If Not BackgroundWorkerMDI2.IsBusy Then
+            BackgroundWorkerMDI2.RunWorkerAsync(Nothing)
+        End If
     End Sub
     Private Sub BgwDoWorkSimulBugTrackingSendMail2(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
-        ' 100000 ms, so the success text stays in the status bar for 100 seconds before the reset
+        ' 100000 ms, so the result text stays in the status bar for 100 seconds before the reset
         ' below.
         System.Threading.Thread.Sleep(100000)
     End Sub
@@ -582,8 +600,10 @@ Partial Public Class MDIPrincipal
         ctrl.PerformLoad()
         Dim ecran As WpfContainer
         ecran = New WpfContainer(ctrl)
+        Dim frame As New System.Windows.Threading.DispatcherFrame()
+        AddHandler ecran.Closed, Sub(s As Object, a As EventArgs) frame.Continue = False
         ecran.Show()
-        System.Windows.Threading.Dispatcher.Run()
+        System.Windows.Threading.Dispatcher.PushFrame(frame)
 
     End Sub
     Private Sub ToolStripButtonStock_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonStock.Click
