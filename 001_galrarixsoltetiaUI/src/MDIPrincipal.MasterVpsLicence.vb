@@ -210,13 +210,14 @@ Partial Public Class MDIPrincipal
 
     Private Function CheckForVpsMasterHostConnection(ByVal _MasterVpsHostUrl As String) As Boolean
         Try
-            Dim _MyPing As New System.Net.NetworkInformation.Ping
-            Dim _response As System.Net.NetworkInformation.PingReply = _MyPing.Send(_MasterVpsHostUrl, 1500)
-            If _response.Status = System.Net.NetworkInformation.IPStatus.Success Then
-                Return True
-            Else
-                Return False
-            End If
+            Using _MyPing As New System.Net.NetworkInformation.Ping
+                Dim _response As System.Net.NetworkInformation.PingReply = _MyPing.Send(_MasterVpsHostUrl, 1500)
+                If _response.Status = System.Net.NetworkInformation.IPStatus.Success Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch ex As Exception
             Return False
         End Try
