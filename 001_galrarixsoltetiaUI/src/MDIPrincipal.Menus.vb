@@ -455,6 +455,7 @@ Partial Public Class MDIPrincipal
                 ' TypeFacture must be in place before Performload so the load fetches the right
                 ' kind of document.
                 ctrl.TypeFacture = FactureTypeEnum.Devis
+                ctrl.AppContext = m_AppContext
                 ctrl.Performload()
 
                 ctrl.TitreFormulaire = "Gestion des Devis ..."
