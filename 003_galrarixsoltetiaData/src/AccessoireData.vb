@@ -34,11 +34,8 @@ Public Class AccessoireData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' CreateListObjAccessoire returns Nothing instead of throwing if mapping fails, so
-            ' callers can receive Nothing here.
+            ' CreateListObjAccessoire rethrows if mapping fails.
             accessoirelist = CreateListObjAccessoire(dr)
-
-            Call CloseDataReader(dr)
 
             GetAccessoireList = accessoirelist
 
@@ -48,6 +45,9 @@ Public Class AccessoireData
             ' through unchanged.
             Throw New System.Exception("Error getAccessoireList to Database: " & ex.Message)
 
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -72,14 +72,15 @@ Public Class AccessoireData
             ' check idAcccessoire to tell "not found" apart from a real row.
             accessoire = CreateSingleObjAccessoire(dr)
 
-            Call CloseDataReader(dr)
-
             GetAccessoireById = accessoire
 
         Catch ex As MySqlException
 
             Throw New System.Exception("Error getAccessoireById to Database: " & ex.Message)
 
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -125,7 +126,7 @@ Public Class AccessoireData
             End If
             CreateListObjAccessoire = accessoireList
         Catch ex As System.Exception
-            CreateListObjAccessoire = Nothing
+            Throw
         End Try
 
     End Function
@@ -167,7 +168,7 @@ Public Class AccessoireData
             End If
             CreateSingleObjAccessoire = accessoire
         Catch ex As System.Exception
-            CreateSingleObjAccessoire = Nothing
+            Throw
         End Try
 
     End Function
@@ -198,9 +199,8 @@ Public Class AccessoireData
 
             cmd.ExecuteNonQuery()
 
-            ' The new id is taken as the largest ID_ACCESSOIRE in the table. An insert by another
-            ' session between these two statements would return that row's id instead.
-            value.idAcccessoire = GetMaxId()
+            ' The new id is the one the database assigned to this command's insert.
+            value.idAcccessoire = CInt(cmd.LastInsertedId)
 
             ' The id is written back into the passed object as well as returned.
             Insert = value.idAcccessoire
@@ -300,6 +300,9 @@ Public Class AccessoireData
 
             Throw New System.Exception("Error request getmaxid to Database: " & ex.ToString)
 
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
 
     End Function
