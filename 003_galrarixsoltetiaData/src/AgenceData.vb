@@ -296,9 +296,9 @@ Public Class AgenceData
         Catch ex As Exception
 
             ' Any error while reading, including a NULL in one of the columns read with GetInt32
-            ' or GetInt16 without a DBNull check, makes the whole result Nothing rather than a
-            ' partial list.
-            Return Nothing
+            ' or GetInt16 without a DBNull check, is passed on to the caller rather than
+            ' returning a partial list.
+            Throw
 
         End Try
 
@@ -502,9 +502,9 @@ Public Class AgenceData
 
         Catch ex As Exception
 
-            ' As in the list version, any read error gives Nothing, while no matching row gives an
-            ' empty Agence; callers must handle both cases.
-            Return Nothing
+            ' As in the list version, any read error is passed on to the caller, while no matching
+            ' row gives an empty Agence.
+            Throw
 
         End Try
 
@@ -526,7 +526,7 @@ Public Class AgenceData
             cmd = CreateCommande(conn, Sql)
 
             ' No key value is given here; the number the new row receives is read back afterwards
-            ' with GetMaxId instead of being known up front.
+            ' from the command instead of being known up front.
             cmd.Parameters.AddWithValue("@ID_AGENCE", Nothing)
             cmd.Parameters("@ID_AGENCE").Direction = ParameterDirection.Input
 
@@ -547,10 +547,10 @@ Public Class AgenceData
 
             cmd.ExecuteNonQuery()
 
-            ' The highest ID_AGENCE is taken as the key of the row just inserted, and
+            ' The key generated for the row just inserted is read from the command, and
             ' InsertAdresse uses it to link the address, so this must run after ExecuteNonQuery
             ' and before InsertAdresse.
-            value.IdAgence = GetMaxId()
+            value.IdAgence = CInt(cmd.LastInsertedId)
 
             InsertAdresse(value)
 
@@ -576,11 +576,8 @@ Public Class AgenceData
 
                 value.Adresse.IdAgence = value.IdAgence
 
-                AdresseData.Insert(value.Adresse)
-
-                'Récuperer l'ID de la dernière adresse crée
-
-                value.Adresse.IdAdresse = GetMaxId()
+                ' AdresseData.Insert gives back the id the database assigned to this address.
+                value.Adresse.IdAdresse = AdresseData.Insert(value.Adresse)
             End If
 
             ' When IdAgence is not positive nothing is inserted, and the address number already
@@ -726,8 +723,8 @@ Public Class AgenceData
         Dim listIdMax As Integer
 
         Try
-            ' This uses conn2, cmd2 and dr2 rather than the shared conn, cmd and dr because Insert
-            ' still holds conn open when it calls this, and reusing those fields would replace its
+            ' This uses conn2, cmd2 and dr2 rather than the shared conn, cmd and dr because a caller
+            ' may still hold conn open when it calls this, and reusing those fields would replace its
             ' connection.
             conn2 = InitialiseConnectionInXmlFile(True)
             cmd2 = CreateCommande(conn2, Sql)
