@@ -52,8 +52,8 @@ Public Class ArrhesData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' CreateListObjArrhes returns Nothing if reading any row fails, so this method can
-            ' return Nothing as well as an empty list.
+            ' CreateListObjArrhes passes on any error while reading a row, so this method returns a
+            ' list, which may be empty.
             ArrhesListe = CreateListObjArrhes(dr)
             ' The reader is closed here, before the Finally block closes its connection. The
             ' Finally block still runs after the Return.
@@ -93,7 +93,7 @@ Public Class ArrhesData
             dr = ExecuteSelectRequete(cmd)
 
             ' If no row has this id, the result is a new Arrhes with default values, not Nothing.
-            ' Nothing comes back only when reading the row fails.
+            ' An error while reading the row reaches the caller.
             arrhesToGet = CreateSingleObjArrhes(dr)
             CloseDataReader(dr)
             Return arrhesToGet
@@ -106,7 +106,7 @@ Public Class ArrhesData
 
     ''' <summary>
     ''' Builds one Arrhes per row. A Nothing reader gives an empty list, while any exception while
-    ''' reading gives Nothing and drops the rows already read.
+    ''' reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjArrhes(_dr As MySqlDataReader) As ArrhesList
         Try
@@ -137,7 +137,7 @@ Public Class ArrhesData
             End If
             Return results
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -170,7 +170,7 @@ Public Class ArrhesData
             End If
             Return uneArrhes
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -211,9 +211,8 @@ Public Class ArrhesData
             cmd.Parameters.AddWithValue("@REMARQUE", value.Remarque)
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The id given back is the highest ID_ARRHES once the insert is done, read by a second
-            ' query. It is not taken from this command.
-            value.IdArrhes = GetMaxId()
+            ' The id given back is the one generated for this insert, taken from this command.
+            value.IdArrhes = CInt(cmd.LastInsertedId)
             Return value.IdArrhes
 
         Catch ex As MySqlException
@@ -324,9 +323,11 @@ Public Class ArrhesData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, sql)
             dr = ExecuteSelectRequete(cmd)
-            ' The loop reads that single row. resultat stays 0 only if no row is read at all.
+            ' The loop reads that single row. resultat stays 0 if no row is read or the maximum is NULL.
             While dr.Read()
-                resultat = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    resultat = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return resultat
         Catch ex As MySqlException
