@@ -46,7 +46,7 @@ Public Class BienImmobilierData
 
     ''' <summary>
     ''' Returns every property whose item row is in group 3, with its detail, base tariffs and
-    ''' address, sorted by ORDRE_AFFICHAGE. It returns Nothing when the row loader fails on any row.
+    ''' address, sorted by ORDRE_AFFICHAGE. It throws when the row loader fails on any row.
     ''' </summary>
     Public Shared Function GetBienImmobilierList() As BienImmobilierList
         Sql = "SELECT * FROM " & m_NomTable1
@@ -68,8 +68,7 @@ Public Class BienImmobilierData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
             ' The loader reads every row before the reader is closed, so the list is complete
-            ' here. If the loader hits an error it returns Nothing, and that Nothing is what this
-            ' method returns.
+            ' here. If the loader hits an error it throws, and the exception leaves this method.
             Dim ret As BienImmobilierList = CreateListObjBienImmobilier(dr)
             ' The reader is closed before Return. If the loader itself throws, this line is
             ' skipped and only the connection is closed in Finally.
@@ -149,13 +148,13 @@ Public Class BienImmobilierData
     ''' <summary>
     ''' Builds one BienImmobilier per joined row. Columns read without a DBNull check must be
     ''' non-null in the data. Any read that throws, whether from a NULL, a missing column or a value
-    ''' that does not fit its getter, ends the whole call with Nothing instead of a partial list.
+    ''' that does not fit its getter, ends the whole call with that exception instead of a partial list.
     ''' </summary>
     Private Shared Function CreateListObjBienImmobilier(ByVal _dr As MySqlDataReader) As BienImmobilierList
         Try
             Dim obj As BienImmobilierList = New BienImmobilierList
-            ' A Nothing reader gives an empty list, not Nothing. Callers can therefore see Nothing
-            ' only when a read failed.
+            ' A Nothing reader gives an empty list, not Nothing. Callers therefore never see
+            ' Nothing from this loader.
             If Not _dr Is Nothing Then
                 ' Each joined row becomes its own object. No deduplication is done, so a property
                 ' that joins to several address or tariff rows is added several times.
@@ -185,7 +184,7 @@ Public Class BienImmobilierData
                     ' A NULL rental state is read as False, the same as an explicit false.
                     If _dr.Item("ETAT_LOC") IsNot DBNull.Value Then newObj.EtatLocation = _dr.GetBoolean("ETAT_LOC") Else newObj.EtatLocation = False
                     ' ORDRE_AFFICHAGE is read without a NULL check. A NULL here makes the whole
-                    ' loader return Nothing.
+                    ' loader throw.
                     newObj.OrdreAffichage = _dr.GetInt32("ORDRE_AFFICHAGE")
                     ' PathImageItem is assigned again from CHEMIN_PHOTO further down. That later
                     ' value is the one kept and the one checked on disk.
@@ -231,7 +230,7 @@ Public Class BienImmobilierData
                     newObj.NbLit2P = _dr.GetInt16("NB_LIT_2P")
                     newObj.NbLitBebe = _dr.GetInt16("NB_LIT_BEBE")
                     ' The equipment, service and proximity flags are read with GetBoolean and no
-                    ' NULL check. A NULL in any flag column makes the whole call return Nothing.
+                    ' NULL check. A NULL in any flag column makes the whole call throw.
                     newObj.CaveOK = _dr.GetBoolean("CAVE")
                     newObj.BalconOK = _dr.GetBoolean("BALCON")
                     newObj.AscenseurOK = _dr.GetBoolean("ASCENSEUR")
@@ -384,7 +383,7 @@ Public Class BienImmobilierData
                     If System.IO.File.Exists(newObj.PathImageItem) Then
                         ' Image.FromFile keeps the file open until the Image is disposed. A file
                         ' that exists but is not a readable image throws, and the catch below
-                        ' turns that into Nothing for the whole list.
+                        ' passes that on to the caller.
                         newObj.ImageItem = Image.FromFile(newObj.PathImageItem)
                     Else
                         newObj.ImageItem = Nothing
@@ -489,8 +488,8 @@ Public Class BienImmobilierData
                     If _dr.Item("LLD_LOYER_SUIVANT") IsNot DBNull.Value Then newObj.TarifBaseItem.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT") Else newObj.TarifBaseItem.LLD_LoyerSuivant = 0
                     ' The count is stored as a decimal and rounded to Int16 by Convert.ToInt16,
                     ' which rounds halves to the even neighbour: 2.5 gives 2, 3.5 gives 4. A value
-                    ' above 32767 throws OverflowException, and the catch below turns that into
-                    ' Nothing for the whole list.
+                    ' above 32767 throws OverflowException, and the catch below passes it on to the
+                    ' caller.
                     If _dr.Item("LLD_NB_LOYER") IsNot DBNull.Value Then newObj.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER")) Else newObj.TarifBaseItem.LLD_NbLoyer = 0
                     If _dr.Item("LLD_OPTION_ACHAT") IsNot DBNull.Value Then newObj.TarifBaseItem.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT") Else newObj.TarifBaseItem.LLD_OptionAchat = 0
                     ' Third read of REMARQUE. It leaves Remarque with the value it already had.
@@ -501,14 +500,14 @@ Public Class BienImmobilierData
             ' An empty result set gives an empty list.
             Return obj
         Catch ex As Exception
-            ' Every exception, not only database ones, is swallowed here. The caller gets Nothing
-            ' with no error detail.
-            Return Nothing
+            ' Every exception, not only database ones, is passed on to the caller with its
+            ' detail.
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' Fills a single object from the reader. It has the same column rules as the list loader:
-    ''' columns read without a NULL check must be non-null, and any failure gives Nothing.
+    ''' columns read without a NULL check must be non-null, and any failure is thrown to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjBienImmobilier(ByVal _dr As MySqlDataReader) As BienImmobilier
         Try
@@ -692,7 +691,7 @@ Public Class BienImmobilierData
                     ' CHEMIN_PHOTO wins over PATH_IMG. NULL gives an empty string.
                     If _dr.Item("CHEMIN_PHOTO") IsNot DBNull.Value Then obj.PathImageItem = _dr.GetString("CHEMIN_PHOTO") Else obj.PathImageItem = ""
                     ' An empty or unreachable path leaves ImageItem as Nothing. An existing file
-                    ' that is not a readable image throws and makes the method return Nothing.
+                    ' that is not a readable image throws out of the method.
                     If System.IO.File.Exists(obj.PathImageItem) Then
                         ' The loaded Image holds its file open until it is disposed.
                         obj.ImageItem = Image.FromFile(obj.PathImageItem)
@@ -711,6 +710,7 @@ Public Class BienImmobilierData
                     obj.AdresseBien.Civilite = _dr.GetInt16("CIVILITE")
                     If _dr.Item("NOM") IsNot DBNull.Value Then obj.AdresseBien.Nom = _dr.GetString("NOM") Else obj.AdresseBien.Nom = Nothing
                     If _dr.Item("PRENOM") IsNot DBNull.Value Then obj.AdresseBien.Prenom = _dr.GetString("PRENOM") Else obj.AdresseBien.Prenom = Nothing
+                    If _dr.Item("NUMERO") IsNot DBNull.Value Then obj.AdresseBien.Numero = _dr.GetString("NUMERO") Else obj.AdresseBien.Numero = Nothing
                     If _dr.Item("ADRESSE1") IsNot DBNull.Value Then obj.AdresseBien.AdresseLigne1 = _dr.GetString("ADRESSE1") Else obj.AdresseBien.AdresseLigne1 = Nothing
                     If _dr.Item("ADRESSE2") IsNot DBNull.Value Then obj.AdresseBien.AdresseLigne2 = _dr.GetString("ADRESSE2") Else obj.AdresseBien.AdresseLigne2 = Nothing
                     If _dr.Item("CP") IsNot DBNull.Value Then obj.AdresseBien.CodePostal = _dr.GetString("CP") Else obj.AdresseBien.CodePostal = Nothing
@@ -785,7 +785,7 @@ Public Class BienImmobilierData
                     If _dr.Item("LLD_LOYER_1") IsNot DBNull.Value Then obj.TarifBaseItem.LLD_1erLoyer = _dr.GetDecimal("LLD_LOYER_1") Else obj.TarifBaseItem.LLD_1erLoyer = 0
                     If _dr.Item("LLD_LOYER_SUIVANT") IsNot DBNull.Value Then obj.TarifBaseItem.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT") Else obj.TarifBaseItem.LLD_LoyerSuivant = 0
                     ' Rounded half to even: 4.5 gives 4, 5.5 gives 6. A value outside the Int16
-                    ' range throws, and the method then returns Nothing.
+                    ' range throws out of the method.
                     If _dr.Item("LLD_NB_LOYER") IsNot DBNull.Value Then obj.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER")) Else obj.TarifBaseItem.LLD_NbLoyer = 0
                     If _dr.Item("LLD_OPTION_ACHAT") IsNot DBNull.Value Then obj.TarifBaseItem.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT") Else obj.TarifBaseItem.LLD_OptionAchat = 0
 
@@ -795,8 +795,8 @@ Public Class BienImmobilierData
             ' Returns the filled object, or the unfilled one when the reader gave no row.
             Return obj
         Catch ex As Exception
-            ' Any exception is reduced to Nothing with no detail kept.
-            Return Nothing
+            ' Any exception is passed on to the caller with its detail.
+            Throw
         End Try
     End Function
 
