@@ -10,17 +10,17 @@ Public Class BienImmobilierTypeData
 
     Private Const m_NomTable As String = "`bien_immo_type`"
 
-    Private Shared Sql, sql2 As String
+    <ThreadStatic> Private Shared Sql, sql2 As String
 
-    Private Shared conn, conn2 As MySqlConnection
+    <ThreadStatic> Private Shared conn, conn2 As MySqlConnection
 
-    Private Shared cmd, cmd2 As MySqlCommand
+    <ThreadStatic> Private Shared cmd, cmd2 As MySqlCommand
 
     Private Shared ad As MySqlDataAdapter
 
     Private Shared ds As DataSet
 
-    Private Shared dr, dr2 As MySqlDataReader
+    <ThreadStatic> Private Shared dr, dr2 As MySqlDataReader
 
 #End Region
 
