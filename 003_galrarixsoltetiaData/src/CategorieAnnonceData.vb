@@ -75,7 +75,10 @@ Public Class CategorieAnnonceData
     End Function
 
     Public Shared Function GetCategorieAnnonceList () As CategorieAnnonceList
-        Sql = "SELECT * FROM " & m_NomTable
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
+        Dim dr As MySqlDataReader
+        Dim Sql As String = "SELECT * FROM " & m_NomTable
 
         ' Categories come back by display order, smallest first. Rows with the same order value
         ' have no fixed order.
@@ -105,7 +108,10 @@ Public Class CategorieAnnonceData
     End Function
 
     Public Shared Function GetCategorieAnnonceById (_idCategorieAnnonce As Integer) As CategorieAnnonce
-        Sql = "SELECT * FROM " & m_NomTable & "WHERE `id_cat` = @id_cat "
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
+        Dim dr As MySqlDataReader
+        Dim Sql As String = "SELECT * FROM " & m_NomTable & "WHERE `id_cat` = @id_cat "
         Dim oCategorieAnnonce As New CategorieAnnonce
 
         Try
@@ -132,7 +138,7 @@ Public Class CategorieAnnonceData
 
     ''' <summary>
     ''' A missing reader or no rows gives an empty list. Any exception while reading, such as an
-    ''' ordre_affichage that can't be read as Int16, returns Nothing instead of a partial list.
+    ''' ordre_affichage that can't be read as Int16, is raised to the caller instead of a partial list.
     ''' </summary>
     Private Shared Function CreateListObjCategorieAnnonce (ByVal _dr As MySqlDataReader) As CategorieAnnonceList
         Try
@@ -156,14 +162,14 @@ Public Class CategorieAnnonceData
             Return categorieListe
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
     End Function
 
     ''' <summary>
     ''' Every row is read and the last one wins. With no row, a new CategorieAnnonce with default
-    ''' values is returned, not Nothing. Any read error returns Nothing.
+    ''' values is returned, not Nothing. Any read error is raised to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjCategorieAnnonce (ByVal _dr As MySqlDataReader) As CategorieAnnonce
         Try
@@ -183,7 +189,7 @@ Public Class CategorieAnnonceData
             Return annonce
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
     End Function
@@ -191,7 +197,9 @@ Public Class CategorieAnnonceData
     Public Shared Function Insert (ByVal value As CategorieAnnonce) As Integer
         ' There is no column list, so the table must have exactly three columns in the order
         ' id_cat, libelle, ordre_affichage.
-        Sql = "INSERT INTO " & m_NomTable & " VALUES (@id_cat,@libelle,@ordre_affichage)"
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
+        Dim Sql As String = "INSERT INTO " & m_NomTable & " VALUES (@id_cat,@libelle,@ordre_affichage)"
 
         Try
             ' Create Instance of Connection and Command Object
@@ -220,7 +228,9 @@ Public Class CategorieAnnonceData
     End Function
 
     Public Shared Function Update (ByVal value As CategorieAnnonce) As Integer
-        Sql = "UPDATE " & m_NomTable & " SET `libelle` = @libelle,`ordre_affichage` = @ordre_affichage WHERE `id_cat` = @id_cat"
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
+        Dim Sql As String = "UPDATE " & m_NomTable & " SET `libelle` = @libelle,`ordre_affichage` = @ordre_affichage WHERE `id_cat` = @id_cat"
 
         Try
             ' Create Instance of Connection and Command Object
@@ -247,6 +257,8 @@ Public Class CategorieAnnonceData
     Public Shared Function Delete (ByVal value As CategorieAnnonce) As Integer
         ' This local Sql hides the shared field of the same name.
         Dim Sql As String = "DELETE FROM " & m_NomTable & " WHERE `id_cat` = @id_cat "
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
 
         Try
             ' Create Instance of Connection and Command Object
@@ -267,6 +279,9 @@ Public Class CategorieAnnonceData
 
     Public Shared Function GetMaxId () As Integer
         Dim Sql As String = "SELECT MAX(`id_cat`) AS MAX_ID FROM " & m_NomTable
+        Dim conn As MySqlConnection = Nothing
+        Dim cmd As MySqlCommand
+        Dim dr As MySqlDataReader
         Dim id As Integer
 
         Try
