@@ -14,8 +14,7 @@ Public Class CautionData
     Private Shared Sql As String
     ''' <summary>
     ''' These shared fields are reassigned by every call. A method's conn, cmd and dr are valid
-    ''' only until the next call into this class, including nested calls such as GetMaxId from
-    ''' Insert.
+    ''' only until the next call into this class.
     ''' </summary>
     Private Shared conn As MySqlConnection
     Private Shared cmd As MySqlCommand
@@ -148,7 +147,7 @@ Public Class CautionData
             End If
             Return obj
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -175,9 +174,8 @@ Public Class CautionData
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The returned ID is the highest ID in the table after the insert, read on a
-            ' second connection. This call also reassigns the shared conn and cmd.
-            value.IdCaution = GetMaxId()
+            ' The returned ID is the one generated for this insert on this connection.
+            value.IdCaution = CInt(cmd.LastInsertedId)
 
             Return value.IdCaution
 
