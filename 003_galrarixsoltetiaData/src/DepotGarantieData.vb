@@ -52,8 +52,8 @@ Public Class DepotGarantieData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' When a row fails to read, CreateListObjDepotGarantie gives Nothing, so callers must
-            ' handle Nothing as well as an empty list.
+            ' When a row fails to read, CreateListObjDepotGarantie passes the exception on, so
+            ' callers receive either a list or that exception.
             DepotGarantieListe = CreateListObjDepotGarantie(dr)
             ' The reader is closed before the Finally block closes the connection it reads from.
             CloseDataReader(dr)
@@ -105,7 +105,7 @@ Public Class DepotGarantieData
 
     ''' <summary>
     ''' One DepotGarantie per row. A Nothing reader yields an empty list, and an exception during
-    ''' reading yields Nothing, discarding rows already built.
+    ''' reading is passed on to the caller, discarding rows already built.
     ''' </summary>
     Private Shared Function CreateListObjDepotGarantie(_dr As MySqlDataReader) As DepotGarantieList
         Try
@@ -136,7 +136,7 @@ Public Class DepotGarantieData
             End If
             Return results
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -169,7 +169,7 @@ Public Class DepotGarantieData
             End If
             Return uneDepotGarantie
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -210,9 +210,8 @@ Public Class DepotGarantieData
             cmd.Parameters.AddWithValue("@REMARQUE", value.Remarque)
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The returned id is whatever GetMaxId reads as the highest ID_DEPOT_GARANTIE after
-            ' the insert. The insert command itself does not supply it.
-            value.IdDepotGarantie = GetMaxId()
+            ' The returned id is the one generated for the row added by this insert command.
+            value.IdDepotGarantie = CInt(cmd.LastInsertedId)
             Return value.IdDepotGarantie
 
         Catch ex As MySqlException
@@ -325,7 +324,9 @@ Public Class DepotGarantieData
             dr = ExecuteSelectRequete(cmd)
             ' Only one row can come back. If none were read, resultat would keep its initial 0.
             While dr.Read()
-                resultat = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    resultat = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return resultat
         Catch ex As MySqlException
