@@ -12,16 +12,16 @@ Public Class EvenementData
 
     Private Const m_NomTable As String = "`evenement`"
 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Private Shared InfoConn As InfoConnection = New InfoConnection
@@ -567,7 +567,7 @@ Public Class EvenementData
             cmd.Parameters.AddWithValue("@ID_AGENCE_SUPPRIMER", _idAgenceSupprimer)
             cmd.Parameters("@ID_AGENCE_SUPPRIMER").Direction = ParameterDirection.Input
             Dim retour2 As Integer = cmd.ExecuteNonQuery()
-            Return retour1 & retour2
+            Return retour1 + retour2
         Catch myerror As MySqlException
             Throw New System.Exception("Error request update to Database: " & myerror.ToString)
         Finally
@@ -720,9 +720,8 @@ Public Class EvenementData
             If _filtre.HasRestrictionByListIItemsLier AndAlso _filtre.ListIdItemsLier.Count > 0 Then
                 Dim cpt As Integer = 0
                 Dim conditionItemsLier As String = " ("
-                ' Each Integer id is converted to Short. An id above 32767 throws
-                ' OverflowException and escapes the method's catch.
-                For Each _shortId As Short In _filtre.ListIdItemsLier
+                ' Each Integer id is used as is.
+                For Each _shortId As Integer In _filtre.ListIdItemsLier
 
                     ' The ids are written into the SQL text. FIND_IN_SET searches the comma list
                     ' stored by ConvertiListShortToString, which contains no spaces. For
