@@ -179,9 +179,9 @@ Partial Public Class Facture2018Data
 
             cmd.ExecuteNonQuery()
 
-            ' The returned id is the highest ID in fact2018_pied after the insert, read by a
-            ' separate query. It is not an id taken from this command.
-            value.Id = GetMaxIdPied()
+            ' The returned id is the one MySQL generated for this insert, taken from this
+            ' command.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
 
         Catch ex As MySqlException
@@ -624,8 +624,8 @@ Partial Public Class Facture2018Data
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
 
-            ' ID is given no value. The id returned comes from GetMaxIdEcritureComptable after the
-            ' insert.
+            ' ID is given no value. The id returned is the one MySQL generated for this insert,
+            ' taken from this command.
             cmd.Parameters.AddWithValue("@ID", Nothing)
             cmd.Parameters("@ID").Direction = ParameterDirection.Input
 
@@ -670,7 +670,7 @@ Partial Public Class Facture2018Data
 
             cmd.ExecuteNonQuery()
 
-            value.Id = GetMaxIdEcritureComptable()
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
 
         Catch ex As MySqlException
