@@ -10,13 +10,13 @@ Partial Public Class Facture2018Data
 
     Private Shared Function CreateListObjJournal(ByVal _dr As MySqlDataReader) As JournalComptableList
         ' Maps each row of the reader to a JournalComptable. An empty result gives an empty list.
-        ' Any failure while reading makes the whole result Nothing, never a partial list.
+        ' Any failure while reading is rethrown to the caller, never a partial list.
         Try
             Dim value As New JournalComptableList
             If _dr IsNot Nothing Then
                 While _dr.Read()
                     Dim itemJournal As New JournalComptable
-                    ' Journal IDs are read as Int16, so an ID above 32767 makes the list Nothing.
+                    ' Journal IDs are read as Int16, so an ID above 32767 makes the read fail.
                     itemJournal.Id = _dr.GetInt16("ID")
                     If _dr("LIBELLE") IsNot DBNull.Value Then itemJournal.Libelle = _dr.GetString("LIBELLE") Else itemJournal.Libelle = Nothing
                     If _dr("CODE_JOURNAL") IsNot DBNull.Value Then itemJournal.CodeJournal = _dr.GetString("CODE_JOURNAL") Else itemJournal.CodeJournal = Nothing
@@ -25,13 +25,13 @@ Partial Public Class Facture2018Data
             End If
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
     Private Shared Function CreateSingleObjJournal(ByVal _dr As MySqlDataReader) As JournalComptable
         ' Reads every row but keeps only the last row's values. With no matching row the caller
-        ' gets a new JournalComptable with default fields. Nothing only signals a read error.
+        ' gets a new JournalComptable with default fields. A read error is rethrown.
         Try
             Dim itemJournal As New JournalComptable
             If _dr IsNot Nothing Then
@@ -43,7 +43,7 @@ Partial Public Class Facture2018Data
             End If
             Return itemJournal
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -64,9 +64,9 @@ Partial Public Class Facture2018Data
             cmd.Parameters.AddWithValue("@CODE_JOURNAL", value.CodeJournal)
             cmd.Parameters("@CODE_JOURNAL").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The identifier returned is MAX(ID) read on a fresh connection after the insert. It
-            ' is the new row's ID only if no higher ID was written in between.
-            value.Id = GetMaxIdJournalComptable()
+            ' The identifier returned is the one the server generated for this insert on this
+            ' command's connection.
+            value.Id = cmd.LastInsertedId
             Return value.Id
         Catch ex As MySqlException
             ' Only MySqlException is rewrapped, keeping its Message. Other exceptions propagate
@@ -153,8 +153,8 @@ Partial Public Class Facture2018Data
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' The mapper returns Nothing instead of throwing when a row cannot be read, so callers
-            ' must check for Nothing as well as catch.
+            ' The mapper rethrows an error when a row cannot be read, so callers must catch it
+            ' as well.
             value = CreateListObjModeReglement(dr)
             ' The reader is closed only after the mapper has consumed it, because the mapper reads
             ' its rows from dr. Closing first would leave nothing to read.
@@ -162,6 +162,9 @@ Partial Public Class Facture2018Data
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementList() to Database: " & ex.Message)
+        Finally
+            If dr IsNot Nothing Then CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -174,13 +177,15 @@ Partial Public Class Facture2018Data
             cmd.Parameters.AddWithValue("@ID", _id)
             cmd.Parameters("@ID").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            ' An ID with no row yields a new ModeReglement with default fields. Nothing means a
-            ' read error.
+            ' An ID with no row yields a new ModeReglement with default fields. A read error is
+            ' rethrown.
             value = CreateSingleObjModeReglement(dr)
             CloseDataReader(dr)
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -203,13 +208,13 @@ Partial Public Class Facture2018Data
             End If
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
     ''' <summary>
     ''' Same rules as the journal single mapper: the last row wins, no row gives default fields, and
-    ''' any read error gives Nothing.
+    ''' any read error is rethrown.
     ''' </summary>
     Private Shared Function CreateSingleObjModeReglement(ByVal _dr As MySqlDataReader) As ModeReglement
         Try
@@ -225,7 +230,7 @@ Partial Public Class Facture2018Data
             End If
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -236,8 +241,7 @@ Partial Public Class Facture2018Data
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
-            ' NULL is sent for ID, and the value is read back afterwards through
-            ' GetMaxIdModeReglement.
+            ' NULL is sent for ID, and the generated value is read back from this command.
             cmd.Parameters.AddWithValue("@ID", Nothing)
             cmd.Parameters("@ID").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@LIBELLE", value.Libelle)
@@ -249,9 +253,9 @@ Partial Public Class Facture2018Data
             cmd.Parameters.AddWithValue("@ID_JOURNAL_COMPTABLE", value.IdJournalComptable)
             cmd.Parameters("@ID_JOURNAL_COMPTABLE").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The returned ID is the table maximum after the insert, read on a separate
-            ' connection.
-            value.Id = GetMaxIdModeReglement()
+            ' The returned ID is the one the server generated for this insert on this
+            ' command's connection.
+            value.Id = cmd.LastInsertedId
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request InsertModeReglement to Database: " & ex.Message)
@@ -334,7 +338,7 @@ Partial Public Class Facture2018Data
 #Region "TAUX_TVA"
 
     ''' <summary>
-    ''' Only MySqlException is rewrapped here. A Nothing returned by the mapper is passed on to the
+    ''' Only MySqlException is rewrapped here. A read error in the mapper is passed on to the
     ''' caller unchanged.
     ''' </summary>
     Public Shared Function GetTauxTVAList() As TauxTVAList
@@ -349,11 +353,13 @@ Partial Public Class Facture2018Data
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetTauxTvaList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
     ''' <summary>
-    ''' A missing ID yields a TauxTVA with default fields. Nothing means a read error.
+    ''' A missing ID yields a TauxTVA with default fields. A read error is rethrown.
     ''' </summary>
     Public Shared Function GetTauxTvaById(_id As Integer) As TauxTVA
         Sql = "SELECT * FROM `fact2018_tva` WHERE `ID` = @ID "
@@ -369,6 +375,8 @@ Partial Public Class Facture2018Data
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetTauxTvaById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -378,11 +386,11 @@ Partial Public Class Facture2018Data
             If _dr IsNot Nothing Then
                 While _dr.Read()
                     Dim itemTauxTva As New TauxTVA
-                    ' VAT rate IDs are read as Int16, so an ID above 32767 makes the list Nothing.
+                    ' VAT rate IDs are read as Int16, so an ID above 32767 makes the read fail.
                     itemTauxTva.Id = _dr.GetInt16("ID")
                     If _dr("LIBELLE") IsNot DBNull.Value Then itemTauxTva.Libelle = _dr.GetString("LIBELLE") Else itemTauxTva.Libelle = Nothing
                     ' TAUX and ID_COMPTE are read without a DBNull check. A NULL in either column
-                    ' makes the whole list Nothing.
+                    ' makes the read fail.
                     itemTauxTva.Taux = _dr.GetDecimal("TAUX")
                     itemTauxTva.IdCompteComptable = _dr.GetInt16("ID_COMPTE")
                     If _dr("CODE_COMPTABLE") IsNot DBNull.Value Then itemTauxTva.CodeComptable = _dr.GetString("CODE_COMPTABLE") Else itemTauxTva.CodeComptable = Nothing
@@ -391,7 +399,7 @@ Partial Public Class Facture2018Data
             End If
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -402,7 +410,7 @@ Partial Public Class Facture2018Data
                 While _dr.Read()
                     itemTauxTva.Id = _dr.GetInt16("ID")
                     If _dr("LIBELLE") IsNot DBNull.Value Then itemTauxTva.Libelle = _dr.GetString("LIBELLE") Else itemTauxTva.Libelle = Nothing
-                    ' A NULL in TAUX or ID_COMPTE makes this return Nothing rather than a partly
+                    ' A NULL in TAUX or ID_COMPTE makes the read fail rather than return a partly
                     ' filled TauxTVA.
                     itemTauxTva.Taux = _dr.GetDecimal("TAUX")
                     itemTauxTva.IdCompteComptable = _dr.GetInt16("ID_COMPTE")
@@ -411,7 +419,7 @@ Partial Public Class Facture2018Data
             End If
             Return itemTauxTva
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -434,8 +442,9 @@ Partial Public Class Facture2018Data
             cmd.Parameters.AddWithValue("@CODE_COMPTABLE", value.CodeComptable)
             cmd.Parameters("@CODE_COMPTABLE").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The returned ID is the table maximum after the insert, so it must also fit in Int16.
-            value.Id = GetMaxIdTauxTva()
+            ' The returned ID is the one the server generated for this insert on this
+            ' command's connection.
+            value.Id = cmd.LastInsertedId
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request InsertTauxTva to Database: " & ex.Message)
@@ -533,6 +542,8 @@ Partial Public Class Facture2018Data
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetFamilleComptableList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
