@@ -341,8 +341,8 @@ Partial Public Class Facture2018Data
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
 
-            ' ID is sent as Nothing so the database supplies it. The generated ID is not read from
-            ' this command but looked up afterwards.
+            ' ID is sent as Nothing so the database supplies it. The generated ID is read from
+            ' this command after the insert.
             cmd.Parameters.AddWithValue("@ID", Nothing)
             cmd.Parameters("@ID").Direction = ParameterDirection.Input
 
@@ -386,10 +386,10 @@ Partial Public Class Facture2018Data
             cmd.Parameters("@ID_ARTICLE_COMPTABLE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The returned number is the table's highest ID at the moment of the lookup. It is
+            ' The returned number is the ID generated for this insert. It is
             ' also written back into the caller's object, so the passed LigneContrat is changed as
             ' a side effect.
-            value.Id = GetMaxIdLigneContrat()
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
