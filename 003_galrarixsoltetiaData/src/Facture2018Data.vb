@@ -5,13 +5,13 @@ Imports galrarix.soltetia.CoreStd
 Partial Public Class Facture2018Data
 
     ''' <summary>
-    ''' Every method below reassigns these shared fields, so two calls that overlap in time replace
-    ''' each other's connection, command and reader.
+    ''' Every method below reassigns these shared fields. Each thread keeps its own copy, so calls
+    ''' on different threads do not replace each other's connection, command and reader.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
-    Private Shared dr As MySqlDataReader
+    <ThreadStatic> Private Shared Sql As String
+    <ThreadStatic> Private Shared conn As MySqlConnection
+    <ThreadStatic> Private Shared cmd As MySqlCommand
+    <ThreadStatic> Private Shared dr As MySqlDataReader
 
 #Region "FactEntete"
 
@@ -27,10 +27,12 @@ Partial Public Class Facture2018Data
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, sqlGetMaxId)
             dr = ExecuteSelectRequete(cmd)
-            ' MAX yields a single row, so this loop runs at most once; with no row the result
-            ' stays 0.
+            ' MAX yields a single row, so this loop runs at most once; on an empty table MAX is
+            ' NULL and the result stays 0.
             Do While dr.Read()
-                result = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    result = dr.GetInt32("MAX_ID")
+                End If
             Loop
             Return result
 
@@ -53,12 +55,13 @@ Partial Public Class Facture2018Data
         ' loop keeps the last one, and an empty header table gives 0.
         Dim sqlGetLastId As String = "SELECT LAST_INSERT_ID() AS LAST_ID FROM `fact2018_entete`"
         Dim result As Integer
+        Dim drLast As MySqlDataReader = Nothing
         Try
             If _conn IsNot Nothing Then
                 cmd = CreateCommande(_conn, sqlGetLastId)
-                dr = ExecuteSelectRequete(cmd)
-                Do While dr.Read
-                    result = dr.GetInt32("LAST_ID")
+                drLast = ExecuteSelectRequete(cmd)
+                Do While drLast.Read
+                    result = drLast.GetInt32("LAST_ID")
                 Loop
             End If
 
@@ -66,8 +69,8 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error request GetLastInsertEnteteId to Database: " & ex.ToString)
         Finally
-            ' This closes the shared field conn, not the _conn passed in.
-            FermeConnection(conn)
+            ' This closes only the reader; the _conn passed in stays open for the caller.
+            If drLast IsNot Nothing Then drLast.Close()
         End Try
     End Function
 
@@ -91,8 +94,8 @@ Partial Public Class Facture2018Data
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' The mapper returns Nothing on any read error, so this call can return Nothing
-            ' instead of throwing.
+            ' A read error in the mapper passes up, so this call throws instead of returning
+            ' Nothing.
             Dim lst As FactLigne2018List = CreateListObjFactLigne(dr)
 
             CloseDataReader(dr)
@@ -102,6 +105,8 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error GetFactLigne2018List() To Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -144,6 +149,8 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error GetListFactLigne2018ByFiltre to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -151,8 +158,7 @@ Partial Public Class Facture2018Data
     ''' <summary>
     ''' Builds one FactLigne2018 per row; an empty reader gives an empty list and a Nothing reader
     ''' also gives an empty list. Only the text columns checked below may be NULL. A NULL or a
-    ''' missing name in any other column raises an exception, and the catch turns the whole result
-    ''' into Nothing.
+    ''' missing name in any other column raises an exception, which passes up to the caller.
     ''' </summary>
     Private Shared Function CreateListObjFactLigne(_dr As MySqlDataReader) As FactLigne2018List
         Try
@@ -205,7 +211,7 @@ Partial Public Class Facture2018Data
             End If
             Return ls
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -300,9 +306,8 @@ Partial Public Class Facture2018Data
             cmd.Parameters.AddWithValue("@ORDRE", value.OrdreLigneSurFacture)
             cmd.Parameters("@ORDRE").Direction = System.Data.ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The ID is taken as the table's highest ID right after the insert, read through a
-            ' separate connection.
-            value.Id = GetMaxIdLigne()
+            ' The ID is the one the server generated for this insert, read from the same command.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
@@ -486,7 +491,7 @@ Partial Public Class Facture2018Data
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' As with the lines, the mapper can return Nothing here instead of throwing.
+            ' As with the lines, a read error in the mapper passes up to the caller.
             Dim lst As FactPied2018List = CreateListObjFactPied(dr)
 
             CloseDataReader(dr)
@@ -496,6 +501,8 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error GetFactPied2018List() to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -527,13 +534,15 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error GetFactPied2018ListByFiltre to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
 
     ''' <summary>
     ''' Builds one FactPied2018 per row. Only the four texts and ID_FACT_ACOMPTE may be NULL; a NULL
-    ''' in any amount column raises an exception, which turns the whole result into Nothing.
+    ''' in any amount column raises an exception, which passes up to the caller.
     ''' </summary>
     Private Shared Function CreateListObjFactPied(_dr As MySqlDataReader) As FactPied2018List
         Try
@@ -583,7 +592,7 @@ Partial Public Class Facture2018Data
             End If
             Return ls
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
