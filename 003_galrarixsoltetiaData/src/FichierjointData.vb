@@ -30,9 +30,9 @@ Public Class FichierjointData
     '===========================================================================
     ' MEMBRES
     '===========================================================================
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     ' Used for additionnal connexions
     Private Shared sql2 As String
@@ -41,7 +41,7 @@ Public Class FichierjointData
 
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As System.Data.DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 
@@ -355,7 +355,7 @@ Public Class FichierjointData
             Return FichierjointList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -456,7 +456,7 @@ Public Class FichierjointData
 
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -689,7 +689,9 @@ Public Class FichierjointData
 
             ' An aggregate without GROUP BY yields one row, so the loop runs once.
             While dr.Read()
-                vMaxId = dr.GetInt32("MAX_ID")
+                If (dr("MAX_ID") IsNot DBNull.Value) Then
+                    vMaxId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return vMaxId
