@@ -18,23 +18,23 @@ Public Class GenericItemData
 
     Private Const m_NomTable3 As String = "`tarif_base_item`"
 
-    Private Shared Sql As String
+    <ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
+    <ThreadStatic> Private Shared conn As MySqlConnection
 
-    Private Shared cmd As MySqlCommand
+    <ThreadStatic> Private Shared cmd As MySqlCommand
 
-    Private Shared sql2 As String
+    <ThreadStatic> Private Shared sql2 As String
 
-    Private Shared conn2 As MySqlConnection
+    <ThreadStatic> Private Shared conn2 As MySqlConnection
 
-    Private Shared cmd2 As MySqlCommand
+    <ThreadStatic> Private Shared cmd2 As MySqlCommand
 
-    Private Shared ad As MySqlDataAdapter
+    <ThreadStatic> Private Shared ad As MySqlDataAdapter
 
-    Private Shared ds As DataSet
+    <ThreadStatic> Private Shared ds As DataSet
 
-    Private Shared dr, dr2 As MySqlDataReader
+    <ThreadStatic> Private Shared dr, dr2 As MySqlDataReader
 
     Private Shared InfoConn As New InfoConnection
 #End Region
@@ -1105,10 +1105,10 @@ Public Class GenericItemData
 
                     If (value.IdItem > 0) Then
                         InsertTarifBase(value)
-                        ' The insert does not hand back the new tarif id. It is read back as the
-                        ' highest ID_TARIF_BASE in the table, so this line must stay after
-                        ' InsertTarifBase, whose row is the one it expects to find.
-                        value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                        ' The insert does not hand back the new tarif id. It is read back by the
+                        ' new item id, so this line must stay after InsertTarifBase, whose row is
+                        ' the one it expects to find.
+                        value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(value.IdItem)
                         ' The generic_item row is stored under the same ID_ITEM as the item row
                         ' written above.
                         InsertDetail(value)
@@ -1139,6 +1139,33 @@ Public Class GenericItemData
         End If
 
         Return 0
+    End Function
+
+    Private Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
+        Dim returnvalue As Integer = 0
+
+        Dim _sql As String = "SELECT `ID_TARIF_BASE` FROM `tarif_base_item` WHERE `ID_ITEM` = @ID_ITEM"
+
+        Try
+            conn = InitialiseConnectionInXmlFile(True)
+
+            cmd = CreateCommande(conn, _sql)
+
+            cmd.Parameters.AddWithValue("@ID_ITEM", _idItem)
+            cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
+
+            dr = ExecuteSelectRequete(cmd)
+
+            While dr.Read()
+                returnvalue = dr.GetInt32("ID_TARIF_BASE")
+            End While
+
+            CloseDataReader(dr)
+
+            Return returnvalue
+        Finally
+            FermeConnection(conn)
+        End Try
     End Function
 
     Private Shared Function InsertDetail(ByVal value As GenericItem) As Integer
@@ -1466,7 +1493,7 @@ Public Class GenericItemData
     End Function
 
     ''' <summary>
-    ''' Insert reads this value as the id of the tarif row it has just written.
+    ''' Returns the highest ID_TARIF_BASE in the tarif table.
     ''' </summary>
     Public Shared Function GetMaxIdTarifBase() As Integer
         Dim returnvalue As Integer = 0
