@@ -15,20 +15,20 @@ Partial Public Class ImageStoredData
   Private Shared m_HostBddWWW_Secondaire As String
 
   ''' <summary>
-  ''' These connection, command and reader fields are shared by every method of the class, so each
-  ''' call overwrites what the previous call left in them.
+  ''' These connection, command and reader fields are kept per thread, so each call overwrites
+  ''' what the previous call on the same thread left in them.
   ''' </summary>
-  Private Shared Sql As String
-  Private Shared conn As MySqlConnection
-  Private Shared cmd As MySqlCommand
-  Private Shared sql2 As String
-  Private Shared conn2 As MySqlConnection
-  Private Shared cmd2 As MySqlCommand
+  <System.ThreadStatic()> Private Shared Sql As String
+  <System.ThreadStatic()> Private Shared conn As MySqlConnection
+  <System.ThreadStatic()> Private Shared cmd As MySqlCommand
+  <System.ThreadStatic()> Private Shared sql2 As String
+  <System.ThreadStatic()> Private Shared conn2 As MySqlConnection
+  <System.ThreadStatic()> Private Shared cmd2 As MySqlCommand
 
-  Private Shared ad As MySqlDataAdapter
-  Private Shared ds As DataSet
-  Private Shared dr As MySqlDataReader
-  Private Shared dr2 As MySqlDataReader
+  <System.ThreadStatic()> Private Shared ad As MySqlDataAdapter
+  <System.ThreadStatic()> Private Shared ds As DataSet
+  <System.ThreadStatic()> Private Shared dr As MySqlDataReader
+  <System.ThreadStatic()> Private Shared dr2 As MySqlDataReader
   ''' <summary>
   ''' Every successful Definit call appends to one of these lists, so calling twice with the same
   ''' string lists it twice.
