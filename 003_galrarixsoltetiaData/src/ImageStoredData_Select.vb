@@ -48,7 +48,7 @@ Partial Public Class ImageStoredData
 
       dr = ExecuteSelectRequete(cmd)
 
-      ' The mapper returns Nothing, not a list, if reading a row throws.
+      ' The mapper rethrows any exception raised while reading a row.
       lResult = CreateListObjImageStored(dr)
 
       ' The reader is closed here only on success; on an exception, closing is left to
@@ -112,7 +112,7 @@ Partial Public Class ImageStoredData
   ''' <returns>Object ImagestoredList</returns>
   Private Shared Function CreateListObjImageStored(ByVal _dr As MySqlDataReader) As ImageStoredList
     ' GetInt32 and GetBoolean are called without a DBNull check, so a NULL in those columns throws
-    ' and the method returns Nothing instead of a partial list.
+    ' and the exception is passed on to the caller instead of a partial list.
     Try
 
       Dim lResult As New ImageStoredList
@@ -200,7 +200,7 @@ Partial Public Class ImageStoredData
       Return lResult
 
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
@@ -211,7 +211,7 @@ Partial Public Class ImageStoredData
   ''' <param name="_dr">MySQLDataReader</param>
   ''' <returns>Object ImageStored</returns>
   Private Shared Function CreateSingleObjImageStored(ByVal _dr As MySqlDataReader) As ImageStored
-    ' Same column mapping as CreateListObjImageStored, with the same Nothing-on-exception rule.
+    ' Same column mapping as CreateListObjImageStored, with the same rethrow-on-exception rule.
     Try
 
       Dim lResult As New ImageStored
@@ -282,7 +282,7 @@ Partial Public Class ImageStoredData
       Return lResult
 
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
