@@ -73,12 +73,11 @@ Partial Public Class ImageStoredData
       cmd.Parameters.AddWithValue("@ftp_password", value.ServeurFTP_Password)
       cmd.Parameters("@ftp_password").Direction = ParameterDirection.Input
 
-      ' GetMaxId reassigns the shared conn and cmd fields, so the Finally below closes the
-      ' connection GetMaxId left in conn.
+      ' The Finally below closes the connection opened for this insert.
       cmd.ExecuteNonQuery()
-      ' value.IdImage is overwritten with the table's highest id, and that number is returned. For
-      ' example, after a row with id 12 is inserted and 12 is the highest id, both hold 12.
-      value.IdImage = GetMaxId()
+      ' value.IdImage takes the id this insert stored when the server reports one, and that number
+      ' is returned. For example, after a row with id 12 is inserted, both hold 12.
+      If cmd.LastInsertedId > 0 Then value.IdImage = CInt(cmd.LastInsertedId)
       Return value.IdImage
 
     Catch ex As MySqlException
