@@ -466,7 +466,7 @@ Partial Public Class InstallerData
             If Not System.IO.File.Exists(cheminConfig) Then
                 Return False
             End If
-            Dim xmlr As New XmlTextReader(cheminConfig)
+            Using xmlr As New XmlTextReader(cheminConfig)
             xmlr.XmlResolver = Nothing
             Do While (xmlr.Read())
                 If xmlr.NodeType = XmlNodeType.Element Then
@@ -478,6 +478,7 @@ Partial Public Class InstallerData
                 End If
             Loop
             xmlr.Close()
+            End Using
             Return bVersion
         Catch ex As Exception
             Return False
@@ -519,7 +520,7 @@ Partial Public Class InstallerData
             If Not System.IO.File.Exists(cheminConfig) Then
                 Return False
             End If
-            Dim xmlr As New XmlTextReader(cheminConfig)
+            Using xmlr As New XmlTextReader(cheminConfig)
             xmlr.XmlResolver = Nothing
             Do While (xmlr.Read())
                 If xmlr.NodeType = XmlNodeType.Element Then
@@ -531,6 +532,7 @@ Partial Public Class InstallerData
                 End If
             Loop
             xmlr.Close()
+            End Using
             Return bShow
         Catch ex As Exception
             Return False
