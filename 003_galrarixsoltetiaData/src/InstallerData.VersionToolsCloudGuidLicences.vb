@@ -58,6 +58,7 @@ Partial Public Class InstallerData
             End If
 
             xmlTextReader = New XmlTextReader(xmlUserFile)
+            Try
 
             While xmlTextReader.Read()
 
@@ -69,7 +70,9 @@ Partial Public Class InstallerData
 
             End While
 
-            xmlTextReader.Close()
+            Finally
+                xmlTextReader.Close()
+            End Try
             Return Version
         Catch ex As Exception
             Return String.Empty
@@ -274,6 +277,7 @@ Partial Public Class InstallerData
             End If
 
             Dim xmlTextReader As New XmlTextReader(easyGuidLocaFile)
+            Try
 
             While xmlTextReader.Read()
 
@@ -291,9 +295,11 @@ Partial Public Class InstallerData
 
             End While
 
-            If Not xmlTextReader Is Nothing Then
-                xmlTextReader.Close()
-            End If
+            Finally
+                If Not xmlTextReader Is Nothing Then
+                    xmlTextReader.Close()
+                End If
+            End Try
 
             Return resp
 
