@@ -132,6 +132,7 @@ Partial Public Class InstallerData
         ' Returns the decrypted CustomerVPSKey as an integer. It returns 0 when the file has no
         ' such element, and -1 when the value does not parse as an integer after decryption or
         ' when any read fails. If several CustomerVPSKey elements exist, the last one read wins.
+        Dim reader As XmlTextReader = Nothing
         Try
 
             Dim cryptoTool = New CryptoTools()
@@ -144,7 +145,6 @@ Partial Public Class InstallerData
             Dim xmlUserKeyInt As Integer = 0
             Dim eachLine As String
             Dim customerKey As Integer
-            Dim reader As XmlTextReader
 
             'Si le fichier local n'existe pas, lecture du fichier du dossier d'installation
             If Not File.Exists(pathXmlLocalFile) Then
@@ -181,6 +181,9 @@ Partial Public Class InstallerData
             Return xmlUserKeyInt
 
         Catch Exp As Exception
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
             Return -1
         End Try
     End Function
@@ -565,6 +568,7 @@ Partial Public Class InstallerData
     ''' </summary>
     Public Shared Function GetVPSUserConfigLightById(_idVpsHost As Integer, _estmodeApi As Boolean) As VPSUserConfigLight
 
+        Dim conn As MySqlConnection = Nothing
         Try
 
             'Ouverture de la connetion CONNECT IF NOT ALREADY STATUS OPEN AND CONN OBJ
@@ -573,7 +577,6 @@ Partial Public Class InstallerData
             While estRetryConnection
 
                 estRetryConnection = False
-                Dim conn As MySqlConnection = Nothing
 
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
 
@@ -614,6 +617,7 @@ Partial Public Class InstallerData
                             Return _userVps
 
                         Else
+                            FermeConnection(conn)
                             If _estmodeApi Then
                                 estRetryConnection = False
                             Else
