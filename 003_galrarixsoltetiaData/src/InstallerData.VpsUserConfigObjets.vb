@@ -23,8 +23,6 @@ Partial Public Class InstallerData
 
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Dim sqlReq As String = "SELECT * FROM `user_vps`"
                         sqlReq &= " INNER JOIN `serveur_vps` ON `serveur_vps`.`ID_SERVEUR` = `user_vps`.`ID_SERVEUR_VPS` "
                         sqlReq &= " WHERE ((`user_vps`.`email` = @email "
@@ -51,6 +49,8 @@ Partial Public Class InstallerData
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
 
+                            m_nbTentativeConnection = 0
+
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             Dim infosUserVpsListe As VPSUserConfigList = CreateListObjVPSUserConfig(dr)
                             errorConnexion = False
@@ -63,6 +63,8 @@ Partial Public Class InstallerData
 
                         Else
 
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             errorConnexion = True
 
                         End If
@@ -112,8 +114,6 @@ Partial Public Class InstallerData
 
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Dim sqlReq As String = "SELECT * FROM `user_vps`"
                         sqlReq &= " INNER JOIN `serveur_vps` ON `serveur_vps`.`ID_SERVEUR` = `user_vps`.`ID_SERVEUR_VPS` "
                         sqlReq &= " WHERE ((`user_vps`.`email` = @email "
@@ -145,6 +145,8 @@ Partial Public Class InstallerData
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
 
+                            m_nbTentativeConnection = 0
+
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             Dim infosUserVpsListe As VPSUserConfigList = CreateListObjVPSUserConfig(dr)
                             errorConnexion = False
@@ -157,6 +159,8 @@ Partial Public Class InstallerData
 
                         Else
 
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             errorConnexion = True
 
                         End If
@@ -516,7 +520,7 @@ Partial Public Class InstallerData
             Return lstInfosUserVPS
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
