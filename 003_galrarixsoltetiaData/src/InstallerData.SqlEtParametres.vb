@@ -230,6 +230,7 @@ Partial Public Class InstallerData
                         Sql = "SELECT * FROM `parametrage_installer`" & _
                                 "WHERE `ID_PARAM` = @ID_PARAM "
 
+                        ModuleConnectManager.FermeConnection(conn)
                         conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
                         cmd = ModuleConnectManager.CreateCommande(conn, Sql)
                         cmd.Parameters.AddWithValue("@ID_PARAM", _idInstallerParam)
@@ -527,8 +528,8 @@ Partial Public Class InstallerData
     End Function
 
     ''' <summary>
-    ''' Returns the highest ID_PARAM, or -1 if the user declines to retry. MAX always yields exactly
-    ''' one row, and that row is NULL when the table is empty.
+    ''' Returns the highest ID_PARAM, 0 when the table is empty, or -1 if the user declines to
+    ''' retry. MAX always yields exactly one row, and that row is NULL when the table is empty.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim __maxId As Integer = -1
@@ -545,7 +546,11 @@ Partial Public Class InstallerData
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
-                                __maxId = dr.GetInt32("MAX_ID")
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    __maxId = dr.GetInt32("MAX_ID")
+                                Else
+                                    __maxId = 0
+                                End If
                             End While
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
@@ -594,7 +599,11 @@ Partial Public Class InstallerData
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
-                                __maxId = dr.GetInt32("MAX_ID")
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    __maxId = dr.GetInt32("MAX_ID")
+                                Else
+                                    __maxId = 0
+                                End If
                             End While
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
@@ -642,7 +651,11 @@ Partial Public Class InstallerData
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
-                                __maxId = dr.GetInt32("MAX_ID")
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    __maxId = dr.GetInt32("MAX_ID")
+                                Else
+                                    __maxId = 0
+                                End If
                             End While
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
@@ -696,13 +709,14 @@ Partial Public Class InstallerData
                 While __tempdr.Read()
                     __LastId = __tempdr.GetInt32("LAST_ID")
                 End While
+                ModuleConnectManager.CloseDataReader(__tempdr)
             End If
 
             Return __LastId
         Catch ex As MySqlException
             Throw New Exception("Error request GetLastInsertEnteteId to Database: " & ex.ToString)
         Finally
-            ModuleConnectManager.FermeConnection(conn)
+            ModuleConnectManager.FermeConnection(_conn)
         End Try
     End Function
 
