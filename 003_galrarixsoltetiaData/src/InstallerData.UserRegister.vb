@@ -25,8 +25,9 @@ Partial Public Class InstallerData
                 i_retry = False
 
                 ' The attempt counter is shared by insert and update. Below the maximum, each
-                ' failed open adds one. At the maximum, DemandeRetryTestConnexionBdd decides
-                ' whether to reset it to 0 and start again, or to leave the loop without writing.
+                ' failed open or failed check adds one. At the maximum,
+                ' DemandeRetryTestConnexionBdd decides whether to reset it to 0 and start again,
+                ' or to leave the loop without writing.
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then  ' si premiere tentative on essaie de se connecter
 
                     ' initialisation de la connection
@@ -35,7 +36,7 @@ Partial Public Class InstallerData
                     If IsNothing(conn) = False AndAlso conn.State = ConnectionState.Open Then
                         ' connection ok
 
-                        m_nbTentativeConnection = 0  ' reinitialisation de tentative
+                        ModuleConnectManager.FermeConnection(conn)
                         conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)   ' force premier element de la liste de connection dont on est sur
 
                         ' No column list is given, so the 27 values bind by position and must
@@ -134,10 +135,11 @@ Partial Public Class InstallerData
                         cmd.Parameters("@password_api").Direction = ParameterDirection.Input
 
 
-                        ' When this check fails, the loop starts over without adding to the
-                        ' attempt counter, which was reset to 0 just above.
+                        ' When this check fails, the connection is closed, the attempt counter
+                        ' grows by one and the loop starts over.
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
                             ' Connexion OK
+                            m_nbTentativeConnection = 0  ' reinitialisation de tentative
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             ' The insert runs through the select helper, and its reader is closed
                             ' at once. That leaves no open reader on the connection when
@@ -151,6 +153,8 @@ Partial Public Class InstallerData
                         Else
                             ' probléme de connection
                             ' onretente la connection 
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             i_retry = True
                         End If
                     Else
@@ -161,7 +165,7 @@ Partial Public Class InstallerData
 
                         m_nbTentativeConnection = m_nbTentativeConnection + 1
 
-                        ' With a maximum of N, N failed opens in a row lead to the
+                        ' With a maximum of N, N failed attempts in a row lead to the
                         ' DemandeRetryTestConnexionBdd branch on the next pass.
                         i_retry = True
                     End If
@@ -485,12 +489,12 @@ Partial Public Class InstallerData
     ''' throws, so an absent field and a failure look alike.
     ''' </summary>
     Public Shared Function GetGenericXMLChampString(_nomChamp As String) As String
+        Dim xmlReader As XmlTextReader = Nothing
         Try
             Dim currentCryptoTools As New galrarix.soltetia.CoreStd.CryptoTools
 
 
             Dim LocalUserConfigXmlPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData), "LocaPlanning_v5\LocaPlanning.User.Config.xml")
-            Dim xmlReader As XmlTextReader
 
             Dim valueCryptly As String = String.Empty
             Dim value As String = String.Empty
@@ -519,6 +523,9 @@ Partial Public Class InstallerData
             Return value
 
         Catch ex As Exception
+            If Not xmlReader Is Nothing Then
+                xmlReader.Close()
+            End If
             Return String.Empty
 
         End Try
