@@ -21,13 +21,13 @@ Public Class Item2018Data
     Private Const m_NomTableTarif As String = "`tarif_base_item`"
 
     ''' <summary>
-    ''' Every method keeps its SQL, connection, command and reader in these shared fields. A Finally
-    ''' block therefore closes whatever conn the most recent method assigned, which may be a nested
-    ''' call's connection.
+    ''' Every method keeps its SQL, connection, command and reader in these per-thread shared fields.
+    ''' A Finally block therefore closes whatever conn the most recent method on the same thread
+    ''' assigned, which may be a nested call's connection.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <ThreadStatic()> Private Shared Sql As String
+    <ThreadStatic()> Private Shared conn As MySqlConnection
+    <ThreadStatic()> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -35,7 +35,7 @@ Public Class Item2018Data
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <ThreadStatic()> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #End Region
@@ -126,7 +126,7 @@ Public Class Item2018Data
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
-            ' Nothing is returned only when reading throws. A missing item gives an empty object.
+            ' A missing item gives an empty object.
             l_Item2018 = CreateSingleObjItem2018(dr)
 
             ' IdActiviteType is positive only when both ID_ACTIVITE and ID_GROUP were positive.
@@ -185,14 +185,14 @@ Public Class Item2018Data
                     l_item.IdItem = _dr.GetInt32("ID_ITEM")
 
                     ' Both columns are read without a DBNull check, and `And` evaluates both. A
-                    ' NULL in either throws into the catch, and a value of 0 in either zeroes both
-                    ' fields.
+                    ' NULL in either throws into the catch, and a value of 0 in either zeroes
+                    ' IdActiviteType.
                     If _dr.GetInt16("ID_ACTIVITE") > 0 And _dr.GetInt16("ID_GROUP") > 0 Then
                         l_item.IdActiviteType = _dr.GetInt16("ID_ACTIVITE")
                         l_item.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     Else
                         l_item.IdActiviteType = 0
-                        l_item.IdItemGroup = 0
+                        l_item.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     End If
 
                     ' These identity text columns map NULL to Nothing. The description and remark
@@ -802,7 +802,7 @@ Public Class Item2018Data
                         l_item2018.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     Else
                         l_item2018.IdActiviteType = 0
-                        l_item2018.IdItemGroup = 0
+                        l_item2018.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     End If
 
                     If _dr.Item("LIBELLE") IsNot DBNull.Value Then
@@ -1364,8 +1364,8 @@ Public Class Item2018Data
 
         Catch ex As Exception
 
-            ' Any read failure, including a NULL in an unchecked column, returns Nothing here.
-            CreateSingleObjItem2018 = Nothing
+            ' Any read failure, including a NULL in an unchecked column, is passed on to the caller.
+            Throw
 
         End Try
 
@@ -1406,12 +1406,11 @@ Public Class Item2018Data
             If value.IdItem > 0 Then
 
                 ' The price row is written before the detail row. Its own return value is not
-                ' used; the id comes from GetMaxIdTarifBase below.
+                ' used; the id comes from GetIdTarifBaseByIdItem below.
                 InsertTarifBase(value)
-                ' The new price id is read back as the highest ID_TARIF_BASE in the whole table.
-                ' It matches the row InsertTarifBase just wrote only when no other insert into
-                ' tarif_base_item ran in between.
-                value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                ' The new price id is read back as the highest ID_TARIF_BASE among the rows that
+                ' carry this new item's ID_ITEM.
+                value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(CType(value.IdItem, Integer))
 
                 InsertDetail(value)
 
@@ -1860,6 +1859,34 @@ Public Class Item2018Data
         Catch ex As MySqlException
 
             Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
+
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
+
+        End Try
+
+    End Function
+
+    Private Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
+
+        Dim ID As Integer = 0
+
+        Dim sql As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM " & m_NomTableTarif & " WHERE `ID_ITEM` = @ID_ITEM"
+
+        Try
+
+            conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
+            cmd = ModuleConnectManager.CreateCommande(conn, sql)
+            cmd.Parameters.AddWithValue("@ID_ITEM", _idItem)
+            dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
+
+            While (dr.Read)
+                If dr.Item("MAX_ID") IsNot DBNull.Value Then
+                    ID = dr.GetInt32("MAX_ID")
+                End If
+            End While
+
+            Return ID
 
         Finally
             ModuleConnectManager.FermeConnection(conn)
