@@ -1,8 +1,8 @@
 Imports System.Text
 Imports MySql.Data.MySqlClient
 ''' <summary>
-''' Every member is Shared. Most methods reuse the Shared Sql, conn, cmd and dr fields, so each call
-''' overwrites what the previous one left there.
+''' Every member is Shared. Most methods reuse the Shared Sql, conn, cmd and dr fields, which are
+''' per thread, so each call overwrites what the previous call on that thread left there.
 ''' </summary>
 Public Class ItemData
 
@@ -10,16 +10,16 @@ Public Class ItemData
     ''' This backquoted table name is concatenated into every statement.
     ''' </summary>
     Private Const m_NomTable As String = "`item`"
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <ThreadStatic()> Private Shared Sql As String
+    <ThreadStatic()> Private Shared conn As MySqlConnection
+    <ThreadStatic()> Private Shared cmd As MySqlCommand
     Private Shared InfoConn As New CoreStd.InfoConnection
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <ThreadStatic()> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Public Sub New()
@@ -481,15 +481,15 @@ Public Class ItemData
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function CreateListObjItem(ByVal _dr As MySqlDataReader) As CoreStd.ItemList
-        ' Any exception while reading drops every row mapped so far and yields an empty list,
-        ' which looks the same as a query with no match.
+        ' Any exception while reading is passed on to the caller rather than returning a
+        ' partial or empty list.
         Try
             Dim lst As New CoreStd.ItemList
             If _dr IsNot Nothing Then
                 Do While _dr.Read
                     Dim item As New CoreStd.Item
                     ' A NULL in ID_ITEM, ID_GROUP, ID_ACTIVITE, ORDRE_AFFICHAGE or
-                    ' STOCK_ALLOW_NEGATIF throws here and empties the whole result.
+                    ' STOCK_ALLOW_NEGATIF throws here and the exception reaches the caller.
                     item.IdItem = _dr.GetInt32("ID_ITEM")
                     If _dr("LIBELLE") IsNot DBNull.Value Then
                         item.Libelle = _dr.GetString("LIBELLE")
@@ -549,7 +549,7 @@ Public Class ItemData
             End If
             Return lst
         Catch ex As Exception
-            Return New CoreStd.ItemList
+            Throw
         End Try
     End Function
 
