@@ -95,6 +95,7 @@ Public Class ItemEmplacementData
 
         Sql = "SELECT * FROM " & m_NomTable1
         Sql &= " WHERE `ID_AGENCE` = @ID_AGENCE"
+        If _uniquementRetourCreerManuellement Then Sql &= " AND `TYPE` = " & 2
         Sql &= " ORDER BY `DATE_AFFECTATION` DESC "
 
         Dim lstEmplacement As New ItemEmplacementList
@@ -342,7 +343,7 @@ Public Class ItemEmplacementData
 #Region "Procedures Private"
     ''' <summary>
     ''' Maps every row of the reader to an ItemEmplacement. Any failure while reading, such as a
-    ''' NULL in ID, ID_ITEM, ID_AGENCE, ID_EVT or TYPE, makes the whole result Nothing rather than a
+    ''' NULL in ID, ID_ITEM, ID_AGENCE, ID_EVT or TYPE, is passed on to the caller rather than giving a
     ''' partial or empty list. No rows give an empty list.
     ''' </summary>
     Private Shared Function CreateListObjItemRetour(ByVal _dr As MySqlDataReader) As ItemEmplacementList
@@ -377,7 +378,7 @@ Public Class ItemEmplacementData
             Return objList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
