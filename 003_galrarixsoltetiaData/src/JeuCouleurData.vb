@@ -60,7 +60,7 @@ Public Class JeuCouleurData
     ''' <param name="_idJeuCouleur">The key of JeuCouleur object</param>
     Public Shared Function GetJeuCouleurByIdJeuCouleur(ByVal _idJeuCouleur As Integer) As JeuCouleur
         Sql = "SELECT * FROM `jeu_couleur` WHERE `id` = @id "
-        ' Replaced by the mapped result below, which may be Nothing.
+        ' Replaced by the mapped result below.
         Dim JeuCouleur As New JeuCouleur
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -72,8 +72,8 @@ Public Class JeuCouleurData
             cmd.Parameters("@id").Direction = ParameterDirection.Input
 
             dr = ExecuteSelectRequete(cmd)
-            ' A missing id yields an unfilled JeuCouleur, while a mapping error yields Nothing, so
-            ' callers have to handle both results.
+            ' A missing id yields an unfilled JeuCouleur, while a mapping error is rethrown to
+            ' the caller.
             JeuCouleur = CreateSingleObjJeuCouleur(dr)
             CloseDataReader(dr)
             Return JeuCouleur
@@ -115,8 +115,8 @@ Public Class JeuCouleurData
                         JeuCouleur.LibelleCouleur1 = Nothing
                     End If
                     ' The stat columns are read without a DBNull check, so a NULL there throws.
-                    ' The Catch below then drops every row already read, and the call returns
-                    ' Nothing. The same holds for the other seven stat columns.
+                    ' The Catch below then rethrows that error to the caller. The same holds
+                    ' for the other seven stat columns.
                     JeuCouleur.PrendreCoul1DansStatistic = _dr.GetBoolean("stat_coul1")
                     If (_dr.Item("code_coul2") IsNot DBNull.Value) Then
                         JeuCouleur.Couleur2 = _dr.GetString("code_coul2")
@@ -202,7 +202,7 @@ Public Class JeuCouleurData
             Return listJeuCouleur
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
     End Function
@@ -313,7 +313,7 @@ Public Class JeuCouleurData
             Return JeuCouleur
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
     End Function
@@ -329,8 +329,10 @@ Public Class JeuCouleurData
         ' values). Adding, removing or reordering a column in the table breaks this insert or
         ' shifts values into the wrong columns.
         Sql = "INSERT INTO `jeu_couleur` VALUES (@id,@code_coul1,@lib_coul1,@stat_coul1,@code_coul2,@lib_coul2,@stat_coul2,@code_coul3,@lib_coul3,@stat_coul3,@code_coul4,@lib_coul4,@stat_coul4,@code_coul5,@lib_coul5,@stat_coul5,@code_coul6,@lib_coul6,@stat_coul6,@code_coul7,@lib_coul7,@stat_coul7,@code_coul8,@lib_coul8,@stat_coul8)"
+        Dim insertConn As MySqlConnection = conn
         Try
             conn = InitialiseConnectionInXmlFile(True)
+            insertConn = conn
 
             cmd = CreateCommande(conn, Sql)
             ' Every parameter is added with AddWithValue, so its type is taken from the property
@@ -397,7 +399,7 @@ Public Class JeuCouleurData
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
         Finally
-            FermeConnection(conn)
+            FermeConnection(insertConn)
         End Try
     End Function
 
@@ -517,9 +519,9 @@ Public Class JeuCouleurData
             cmd = CreateCommande(conn, msql)
             dr = ExecuteSelectRequete(cmd)
             ' The aggregate returns a single row, so the loop body runs at most once. maxId keeps
-            ' its default of 0 only if no row is read.
+            ' its default of 0 if no row is read or the maximum is NULL.
             While (dr.Read())
-                maxId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then maxId = dr.GetInt32("MAX_ID")
             End While
             Return maxId
 
