@@ -9,15 +9,15 @@ Imports galrarix.soltetia.CoreStd
 Public Class LienChantierItemData
     Private Const m_NomTable As String = "`lien_chantier_item`"
     Private Const m_NomTable1 As String = "`chantier`"
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <ThreadStatic> Private Shared Sql As String
+    <ThreadStatic> Private Shared conn As MySqlConnection
+    <ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 
