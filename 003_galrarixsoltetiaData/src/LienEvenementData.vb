@@ -10,9 +10,9 @@ Public Class LienEvenementData
     Private Const m_NomTable As String = "`lien_entre_evt`" 'nom de la table MYSQL
     Private Shared InfoConn As New InfoConnection 'info de connection a la base
 
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <ThreadStatic> Private Shared Sql As String
+    <ThreadStatic> Private Shared conn As MySqlConnection
+    <ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -20,7 +20,7 @@ Public Class LienEvenementData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     ''' <summary>
