@@ -4,10 +4,10 @@ Imports galrarix.soltetia.CoreStd
 Public Class LienItemAccessoireData
     Private Shared InfoConn As New InfoConnection()
     Private Const m_NomTable As String = "`lien_item_accessoire`"
-    Private Shared Sql As String
+    <ThreadStatic()> Private Shared Sql As String
 
-    Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
-    Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
+    <ThreadStatic()> Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
+    <ThreadStatic()> Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySql.Data.MySqlClient.MySqlConnection
@@ -15,7 +15,7 @@ Public Class LienItemAccessoireData
     Private Shared ad As MySql.Data.MySqlClient.MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySql.Data.MySqlClient.MySqlDataReader
+    <ThreadStatic()> Private Shared dr As MySql.Data.MySqlClient.MySqlDataReader
     Private Shared dr2 As MySql.Data.MySqlClient.MySqlDataReader
 
     ''' <summary>
