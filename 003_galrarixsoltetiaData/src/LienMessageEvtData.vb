@@ -136,8 +136,7 @@ Public Class LienMessageEvtData
 
     ''' <summary>
     ''' A Nothing reader gives an empty list. Any error while reading, such as a NULL in one of
-    ''' the three columns, discards the rows already read and returns Nothing. Callers must
-    ''' check for Nothing as well as for an empty list.
+    ''' the three columns, is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjLienMessageEvt(_dr As MySqlDataReader) As LienMessageEvtList
         Try
@@ -159,13 +158,13 @@ Public Class LienMessageEvtData
 
             Return m_treelist
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
     ''' <summary>
-    ''' Reads every row and keeps only the last one. Any error while reading returns Nothing
-    ''' instead of the object.
+    ''' Reads every row and keeps only the last one. Any error while reading is passed on to
+    ''' the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjLienMessageEvt(_dr As MySqlDataReader) As LienMessageEvt
         Try
@@ -184,7 +183,7 @@ Public Class LienMessageEvtData
 
             Return m_oneLien
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -322,9 +321,10 @@ Public Class LienMessageEvtData
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
             While dr.Read
-                ' When MAX_ID is NULL, GetInt32 throws. That error is not a MySqlException, so
-                ' it leaves this method without the wrapping below.
-                resultat = dr.GetInt32("MAX_ID")
+                ' When MAX_ID is NULL, resultat stays at zero.
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    resultat = dr.GetInt32("MAX_ID")
+                End If
             End While
             GetMaxId = resultat
 
