@@ -132,13 +132,12 @@ Public Class LigneComplementFactureData
                     _obj.TotalHT = _dr.GetDecimal("TOTAL_HT")
 
                     ' EST_REDUCTION must convert to Boolean and TYPE_LIGNE to Int16, or the read
-                    ' fails and Nothing is returned.
+                    ' fails and an exception is thrown.
                     _obj.EstReduction = _dr.GetBoolean("EST_REDUCTION")
 
                     _obj.TypeLigne = _dr.GetInt16("TYPE_LIGNE")
 
-                    ' LIBELLE may be NULL. GetString on NULL would throw, and the whole result
-                    ' would become Nothing.
+                    ' LIBELLE may be NULL. GetString on NULL would throw.
                     If _dr.Item("LIBELLE") IsNot DBNull.Value Then
 
                         _obj.Libelle = _dr.GetString("LIBELLE")
@@ -156,9 +155,8 @@ Public Class LigneComplementFactureData
             End If
             Return _list
         Catch ex As Exception
-            ' Any error while reading, including a MySqlException, yields Nothing instead of an
-            ' exception. Callers must test for Nothing as well as for an empty list.
-            Return Nothing
+            ' Any error while reading, including a MySqlException, is passed on to the caller.
+            Throw
         End Try
     End Function
 
@@ -203,8 +201,8 @@ Public Class LigneComplementFactureData
             End If
             Return _obj
         Catch ex As Exception
-            ' As in the list version, a read error returns Nothing.
-            Return Nothing
+            ' As in the list version, a read error is passed on to the caller.
+            Throw
         End Try
     End Function
 
@@ -244,7 +242,7 @@ Public Class LigneComplementFactureData
             'on execute la comande
             cmd.ExecuteNonQuery()
             'on assigne une valeur a id
-            value.NumLigne = GetMaxId()
+            value.NumLigne = CInt(cmd.LastInsertedId)
             'on retourne la valeur de la clé primaire
             Return value.NumLigne
         Catch ex As MySqlException
