@@ -10,20 +10,20 @@ Public Class LivraisonData
 	
 
 	''' <summary>
-	''' These fields are Shared, so every call of every method reads and writes the same connection,
+	''' These fields are Shared and ThreadStatic, so each thread reads and writes its own connection,
 	''' command and reader. Each method assigns conn and cmd before using them.
 	''' </summary>
 	Private Shared InfoConn As New InfoConnection
-	Private Shared Sql As String
-	Private Shared conn As MySqlConnection
-	Private Shared cmd As MySqlCommand
-	Private Shared sql2 As String
-	Private Shared conn2 As MySqlConnection
-	Private Shared cmd2 As MySqlCommand
-	Private Shared ad As MySqlDataAdapter
-	Private Shared ds As DataSet
-	Private Shared dr As MySqlDataReader
-	Private Shared dr2 As MySqlDataReader
+	<ThreadStatic()> Private Shared Sql As String
+	<ThreadStatic()> Private Shared conn As MySqlConnection
+	<ThreadStatic()> Private Shared cmd As MySqlCommand
+	<ThreadStatic()> Private Shared sql2 As String
+	<ThreadStatic()> Private Shared conn2 As MySqlConnection
+	<ThreadStatic()> Private Shared cmd2 As MySqlCommand
+	<ThreadStatic()> Private Shared ad As MySqlDataAdapter
+	<ThreadStatic()> Private Shared ds As DataSet
+	<ThreadStatic()> Private Shared dr As MySqlDataReader
+	<ThreadStatic()> Private Shared dr2 As MySqlDataReader
 	
 	
 	Public Sub New()
@@ -33,7 +33,7 @@ Public Class LivraisonData
 	#Region "Frame works"
 	''' <summary>
 	''' Lists every delivery with its event columns, newest start first. Only a MySqlException is
-	''' rewrapped, keeping just its message. A mapping failure comes back as Nothing instead of an
+	''' rewrapped, keeping just its message. A mapping failure is passed on as its own
 	''' exception.
 	''' </summary>
 	Shared Function GetLivraisonList() As LivraisonList
@@ -123,7 +123,7 @@ Public Class LivraisonData
 	''' <summary>
 	''' Maps each joined row to a Livraison. Columns read without a DBNull check (ids, type, dates,
 	''' CONTACT_CIVILITE, ID_PAYS_LIVR) must be non-NULL. One NULL there throws, and the catch then
-	''' returns Nothing for the whole list, dropping rows already mapped.
+	''' passes that exception on to the caller.
 	''' </summary>
 	Private Shared Function CreateListObjLivraison(_dr As MySqlDataReader) As LivraisonList
 		Try
@@ -249,14 +249,14 @@ Public Class LivraisonData
 			End If
 			Return MyList
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 	End Function
 	
 	''' <summary>
 	''' Every row read overwrites the same object, so with several rows the last one wins. With no
-	''' row it returns a new Livraison holding only default values, not Nothing. Nothing comes back
-	''' only when reading a column throws.
+	''' row it returns a new Livraison holding only default values, not Nothing. When reading a
+	''' column throws, that exception is passed on to the caller.
 	''' </summary>
 	Private Shared Function CreateSingleObjLivraison(_dr As MySqlDataReader) As Livraison
 		Try
@@ -376,7 +376,7 @@ Public Class LivraisonData
 			End If
 			Return MyItem
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		End Try
 	End Function
 	''' <summary>
