@@ -2,23 +2,23 @@ Imports galrarix.soltetia.CoreStd
 Imports MySql.Data.MySqlClient
 ''' <summary>
 ''' Static data access for `mailing_campagne`. Every call opens its own connection through
-''' InitialiseConnectionInXmlFile(True) and keeps it, the command and the reader in shared fields,
-''' so all methods of this class use the same conn, cmd and dr.
+''' InitialiseConnectionInXmlFile(True) and keeps it, the command and the reader in thread-static fields,
+''' so all methods of this class called on one thread use the same conn, cmd and dr.
 ''' </summary>
 Public Class MailingCampagneData
 
 #Region "Déclarations de variables du module"
     Private Const m_NomTable As String = "`mailing_campagne`"
-    Private Shared Sql As String
+    <System.ThreadStatic()> Private Shared Sql As String
     Private Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic()> Private Shared conn As MySqlConnection
+    <System.ThreadStatic()> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared conn2 As MySqlConnection ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared cmd2 As MySqlCommand ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic()> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader ' uniquement dans le cas d'une deuxieme requete SQL
 #End Region
 
@@ -36,6 +36,8 @@ Public Class MailingCampagneData
             Return c_MailingCampagneList
         Catch myerror As MySqlException
             Throw New Exception("Error getMailingCampagneList to Database: " & myerror.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
     ''' <summary>
@@ -58,11 +60,13 @@ Public Class MailingCampagneData
             Return c_MailingCampagne
         Catch myerror As MySqlException
             Throw New Exception("Error getMailingCampagneById to Database: " & myerror.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
     ''' <summary>
-    ''' A null reader gives an empty list. Any exception while mapping rows makes the method return
-    ''' Nothing instead of a partial list.
+    ''' A null reader gives an empty list. Any exception while mapping rows is passed on to the
+    ''' caller instead of a partial list.
     ''' </summary>
     Private Shared Function CreateListObjMailingCampagne(ByVal _dr As MySqlDataReader) As MailingCampagneList
         Try
@@ -71,7 +75,7 @@ Public Class MailingCampagneData
                 While _dr.Read()
                     Dim value As New MailingCampagne
                     ' ID_CAMPAGNE is read without a DBNull check. A NULL there makes GetInt32
-                    ' throw, so the whole result becomes Nothing.
+                    ' throw, and the exception reaches the caller.
                     value.IdCampagne = _dr.GetInt32("ID_CAMPAGNE")
                     ' GetString throws on a NULL column, so NULL is tested first and mapped to
                     ' Nothing.
@@ -81,7 +85,7 @@ Public Class MailingCampagneData
             End If
             Return c_MailingCampagneList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -100,7 +104,7 @@ Public Class MailingCampagneData
             End If
             Return c_MailingCampagne
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 #End Region
@@ -118,10 +122,9 @@ Public Class MailingCampagneData
             cmd.Parameters.AddWithValue("@LIBELLE", value.Libelle)
             cmd.Parameters("@LIBELLE").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The new id is the highest ID_CAMPAGNE read after the insert. It is the inserted
-            ' row's id only if that row holds the largest key. It is written back into value, so
-            ' the caller's object carries it too.
-            value.IdCampagne = GetMaxId()
+            ' The new id is the one generated for this insert on this connection. It is written
+            ' back into value, so the caller's object carries it too.
+            value.IdCampagne = CInt(cmd.LastInsertedId)
             Return value.IdCampagne
         Catch myerror As MySqlException
             Throw New Exception("Error request inserting to Database: " & myerror.Message)
@@ -186,9 +189,12 @@ Public Class MailingCampagneData
             While dr.Read
                 id = dr.GetInt32("MAX_ID")
             End While
+            CloseDataReader(dr)
             Return id
         Catch myerror As MySqlException
             Throw New Exception("Error request getmaxid to Database: " & myerror.ToString)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 #End Region
