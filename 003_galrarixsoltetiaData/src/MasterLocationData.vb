@@ -36,7 +36,7 @@ Public Class MasterLocationData
 
     ''' <summary>
     ''' Returns every row of master_location in the order the server gives them. A table with no
-    ''' rows gives an empty list, and a mapping failure gives Nothing.
+    ''' rows gives an empty list, and a mapping failure passes its exception to the caller.
     ''' </summary>
     Public Shared Function GetMasterEvenementList() As MasterLocationList
         '---------------------------------------------------------------
@@ -52,8 +52,8 @@ Public Class MasterLocationData
             dr = ExecuteSelectRequete(cmd)
 
             _MasterEvenementList = CreateListObjMasterEvenement(dr)
-            ' The reader is closed before the Finally closes the connection. The mapping function
-            ' catches its own errors, so this line is reached even when it returns Nothing.
+            ' The reader is closed before the Finally closes the connection. If the mapping function
+            ' throws, this line is skipped and the Finally still closes the connection.
             CloseDataReader(dr)
             Return _MasterEvenementList
         Catch mySqlExcept As MySqlException
@@ -116,7 +116,7 @@ Public Class MasterLocationData
 
                     ' ID_MASTER, ID_TARIFICATION_GLOBAL, ID_AGENCE_CONTRAT, both Int16 fields and
                     ' the four flags are read without a DBNull check. A NULL in any of them makes
-                    ' the whole call return Nothing.
+                    ' the whole call throw.
                     _MasterEvenement.IdMasterLoc = _dr.GetInt32("ID_MASTER")
                     _MasterEvenement.IdTarification2018Globale = _dr.GetInt32("ID_TARIFICATION_GLOBAL")
                     If _dr("TITRE_CONTRAT") IsNot DBNull.Value Then _MasterEvenement.ContratLoc_Titre = _dr.GetString("TITRE_CONTRAT") Else _MasterEvenement.ContratLoc_Titre = Nothing
@@ -128,7 +128,7 @@ Public Class MasterLocationData
                     If _dr("COORDONNEE_AG_CONTRAT") IsNot DBNull.Value Then _MasterEvenement.ContratLoc_CoordonneesAgence = _dr.GetString("COORDONNEE_AG_CONTRAT") Else _MasterEvenement.ContratLoc_CoordonneesAgence = Nothing
                     _MasterEvenement.ContratLoc_IdAgence = _dr.GetInt32("ID_AGENCE_CONTRAT")
                     ' MODE_NUM_CONTRAT and TYPE_LOYER_LLD_CONTRAT are read as Int16. Their stored
-                    ' values must fit that type or GetInt16 fails and the call returns Nothing.
+                    ' values must fit that type or GetInt16 fails and the call throws.
                     _MasterEvenement.ContratLoc_ModeNumerotation = _dr.GetInt16("MODE_NUM_CONTRAT")
                     _MasterEvenement.ContratLoc_TypeLoyerLLD = _dr.GetInt16("TYPE_LOYER_LLD_CONTRAT")
                     ' NUM_CONTRAT is read as a string, so it may hold characters other than
@@ -152,9 +152,8 @@ Public Class MasterLocationData
             Return _lstMasterEvenement
         Catch ex As Exception
             ' Any exception while mapping, such as a NULL in a column read without a DBNull check,
-            ' yields Nothing instead of a partial list. The error is not passed on, so callers
-            ' must test for Nothing.
-            Return Nothing
+            ' is passed on to the caller instead of returning a partial list.
+            Throw
         End Try
     End Function
 
@@ -200,9 +199,9 @@ Public Class MasterLocationData
             End If
             Return _MasterEvenement
         Catch ex As Exception
-            ' Any mapping exception yields Nothing. A reader with no rows yields a default
-            ' MasterLocation instead, so the two cases differ for the caller.
-            Return Nothing
+            ' Any mapping exception is passed on to the caller. A reader with no rows yields a
+            ' default MasterLocation instead, so the two cases differ for the caller.
+            Throw
         End Try
     End Function
 
