@@ -3,16 +3,16 @@ Imports galrarix.soltetia.CoreStd
 
 ''' <summary>
 ''' Reads and writes rentals stored as an event row plus a rental row joined on ID_EVT. All methods
-''' share the static connection, command and reader fields declared below.
+''' share the static connection, command and reader fields declared below, one set per thread.
 ''' </summary>
 Public Class LocationData
     Private Const m_NomTable1 = "`location`"
     Private Const m_NomTable2 = "`evenement`"
 
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
-    Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
-    Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySql.Data.MySqlClient.MySqlConnection
@@ -20,7 +20,7 @@ Public Class LocationData
     Private Shared ad As MySql.Data.MySqlClient.MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #Region "GET SELECT METHODES"
@@ -52,8 +52,8 @@ Public Class LocationData
             Return lables1
 
         Catch myerror As MySqlException
-            ' Only MySqlException is rewrapped here. Mapping errors never reach this point,
-            ' because CreateListObjLocation returns Nothing for them.
+            ' Only MySqlException is rewrapped here. Mapping errors from CreateListObjLocation
+            ' pass through unchanged.
             Throw New Exception("Error getLocationList to Database: " & myerror.Message)
 
         Finally
@@ -253,9 +253,8 @@ Public Class LocationData
             Return listLabels
 
         Catch ex As Exception
-            ' Any failure while mapping rows returns Nothing instead of a partial list, so callers
-            ' must test for Nothing.
-            Return Nothing
+            ' Any failure while mapping rows is passed on to the caller instead of a partial list.
+            Throw
         End Try
     End Function
 
@@ -322,8 +321,8 @@ Public Class LocationData
             Return rec
 
         Catch ex As Exception
-            ' A mapping failure returns Nothing, the same as in CreateListObjLocation.
-            Return Nothing
+            ' A mapping failure is passed on to the caller, the same as in CreateListObjLocation.
+            Throw
         End Try
     End Function
 #End Region
@@ -563,9 +562,10 @@ Public Class LocationData
             cmd = CreateCommande(conn, sql)
 
             dr = ExecuteSelectRequete(cmd)
-            ' The loop keeps the last value read. MAX returns a single row, so it runs once.
+            ' The loop keeps the last value read. MAX returns a single row, so it runs once. On an
+            ' empty table MAX is NULL and id stays 0.
             While dr.Read()
-                id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then id = dr.GetInt32("MAX_ID")
             End While
 
             Return id
