@@ -12,17 +12,17 @@ Public Class LienItemAccessoireEventData
 
     ''' <summary>
     ''' Every method reassigns these shared fields, so between calls they only reflect the most
-    ''' recent one.
+    ''' recent one on the same thread.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 
@@ -402,7 +402,7 @@ Public Class LienItemAccessoireEventData
 
         Catch ex As Exception
 
-            Return Nothing
+            Throw
 
         End Try
 
