@@ -9,14 +9,14 @@ Partial Public Class MaterielTPData
    ''' <summary>
    ''' Builds one MaterielTP per row of _dr, filling the item fields and its TarifBaseItem from the
    ''' same row, and returns them in reader order. A Nothing reader gives an empty list. An
-   ''' exception on any row gives Nothing instead of a partial list. The reader is only read here,
-   ''' never closed, so closing it stays with the caller.
+   ''' exception on any row is passed on to the caller instead of a partial list. The reader is
+   ''' only read here, never closed, so closing it stays with the caller.
    ''' </summary>
    Private Shared Function CreateListObjMaterielTP(ByVal _dr As MySqlDataReader) As MaterielTPList
 
       ' Every column is looked up by name, so the query behind _dr must return each name used
       ' below. A missing column, or a NULL in a column read without a DBNull check, raises an
-      ' exception. That exception lands in the Catch and discards every row already built.
+      ' exception. That exception lands in the Catch, which rethrows it to the caller.
       Try
          ' The list is created before the Nothing test, so a Nothing reader returns an empty list
          ' rather than Nothing. Callers can therefore tell "no rows" from "failed".
@@ -1603,9 +1603,8 @@ Partial Public Class MaterielTPData
          ' This is reached only when every row converted without error, and the list may be empty.
          Return fListMaterielTP
       Catch ex As Exception
-         ' The exception is dropped here without being logged or rethrown. Callers get Nothing
-         ' with no message and must test for it before using the result.
-         Return Nothing
+         ' The exception is passed on to the caller.
+         Throw
 
       End Try
 
