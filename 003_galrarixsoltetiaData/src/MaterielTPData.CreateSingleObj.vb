@@ -12,16 +12,15 @@ Partial Public Class MaterielTPData
     ''' <summary>
     ''' Builds one MaterielTP from the rows of _dr. Each row read overwrites the same properties, so
     ''' with several rows the result holds the values of the last one. The reader is advanced to its
-    ''' end but not closed here, so closing it stays with the caller. The result is Nothing only
-    ''' when an exception is raised while reading. A Nothing reader or an empty result set both give
+    ''' end but not closed here, so closing it stays with the caller. An exception raised while
+    ''' reading is passed on to the caller. A Nothing reader or an empty result set both give
     ''' back a new MaterielTP whose properties were never assigned here.
     ''' </summary>
     Private Shared Function CreateSingleObjMaterielTP(_dr As MySqlDataReader) As MaterielTP
-        ' Any failure in the loop lands in the Catch and makes the whole call return Nothing.
-        ' Failures include a column named here that the query does not return, a null in a column
-        ' read without a DBNull test, or a value that does not convert. The exception is dropped,
-        ' so the caller cannot tell which column failed. The reader is left on the row that
-        ' failed, with later rows unread.
+        ' Any failure in the loop lands in the Catch, which rethrows it to the caller. Failures
+        ' include a column named here that the query does not return, a null in a column read
+        ' without a DBNull test, or a value that does not convert. The reader is left on the row
+        ' that failed, with later rows unread.
         Try
             ' Récupération de l'objet du type Item
             Dim _objMateriel As New MaterielTP
@@ -38,7 +37,7 @@ Partial Public Class MaterielTPData
                     ' both are above zero, otherwise both become Nothing. For example, ID_ACTIVITE
                     ' = 3 with ID_GROUP = 0 gives Nothing for both. And evaluates both sides, and
                     ' neither column is tested for DBNull. A null in either makes the typed read
-                    ' throw, and the call returns Nothing.
+                    ' throw, and the call throws.
                     If (_dr.GetInt16("ID_ACTIVITE") > 0) And (_dr.GetInt16("ID_GROUP") > 0) Then
                         _objMateriel.IdActiviteType = _dr.GetInt16("ID_ACTIVITE")
                         _objMateriel.IdItemGroup = _dr.GetInt16("ID_GROUP")
@@ -56,7 +55,7 @@ Partial Public Class MaterielTPData
                     If _dr("ETAT_LOC") IsNot DBNull.Value Then _objMateriel.EtatLocation = _dr.GetBoolean("ETAT_LOC") Else _objMateriel.EtatLocation = Nothing
                     ' ORDRE_AFFICHAGE has no DBNull test, and neither do ID_ITEM,
                     ' STOCK_ALLOW_NEGATIF and ID_PERMIS. The query must return a non-null value
-                    ' for each of them, or the call returns Nothing.
+                    ' for each of them, or the call throws.
                     _objMateriel.OrdreAffichage = _dr.GetInt32("ORDRE_AFFICHAGE")
                     ' These three text properties get String.Empty when null. The other text
                     ' columns around them get Nothing.
@@ -305,7 +304,7 @@ Partial Public Class MaterielTPData
                     ' text and converted with CDate, which parses using the current culture. For
                     ' example, 01/02/2020 becomes 1 February under a day-first culture and 2
                     ' January under a month-first one. Text that CDate cannot parse throws, and
-                    ' the call returns Nothing.
+                    ' the call throws.
                     If _dr("DATE_DISPO_VENTE") IsNot DBNull.Value Then _objMateriel.DateDisponibiliteVente = CDate(_dr.GetString("DATE_DISPO_VENTE")) Else _objMateriel.DateDisponibiliteVente = Nothing
                     If _dr("ACC_VENTE_FOURNI") IsNot DBNull.Value Then _objMateriel.AccessoireFourniVente = _dr.GetString("ACC_VENTE_FOURNI") Else _objMateriel.AccessoireFourniVente = Nothing
 
@@ -356,10 +355,10 @@ Partial Public Class MaterielTPData
                     ' *************************************************
                     _objMateriel.TarifBaseItem.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
                     ' ID_TARIF_BASE just above and ID_ITEM here have no DBNull test, so a null in
-                    ' either makes the call return Nothing. The price record takes its IdItem from
+                    ' either makes the call throw. The price record takes its IdItem from
                     ' the same ID_ITEM column as the item itself, so the two always match after
                     ' loading. TarifBaseItem is used as already present. If it is Nothing, the
-                    ' first assignment to it throws and the call returns Nothing.
+                    ' first assignment to it throws and so does the call.
                     _objMateriel.TarifBaseItem.IdItem = _dr.GetInt32("ID_ITEM")
 
                     ' Tiers A, B and C each carry the same thirteen durations, from DEMI_H to
@@ -425,7 +424,7 @@ Partial Public Class MaterielTPData
                     ' The count is read as a decimal and narrowed with CShort. CShort rounds to
                     ' the nearest whole number and sends halves to the even neighbour: 12.4 gives
                     ' 12, 12.5 gives 12, 13.5 gives 14. A value outside -32768 to 32767 overflows
-                    ' and throws, and the whole call returns Nothing. A null count assigns Nothing
+                    ' and throws, and so does the whole call. A null count assigns Nothing
                     ' rather than going through CShort.
                     If _dr("LLD_NB_LOYER") IsNot DBNull.Value Then _objMateriel.TarifBaseItem.LLD_NbLoyer = CShort(_dr.GetDecimal("LLD_NB_LOYER")) Else _objMateriel.TarifBaseItem.LLD_NbLoyer = Nothing
                     ' The purchase option falls back to Nothing, unlike the two rents above, which
@@ -437,9 +436,9 @@ Partial Public Class MaterielTPData
             ' is returned untouched.
             Return _objMateriel
         Catch ex As Exception
-            ' The object and any fields already copied from the failing row are dropped along with
-            ' the exception.
-            Return Nothing
+            ' The object and any fields already copied from the failing row are dropped, and the
+            ' exception is passed on to the caller.
+            Throw
         End Try
     End Function
 
