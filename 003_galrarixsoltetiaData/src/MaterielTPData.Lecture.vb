@@ -15,7 +15,7 @@ Partial Public Class MaterielTPData
     'Declaration Connection to MYSQL
     '----------------------------------------------------------------------------------------------------
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
