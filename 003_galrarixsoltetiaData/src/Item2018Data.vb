@@ -75,8 +75,7 @@ Public Class Item2018Data
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
-            ' The list builder returns Nothing when any row fails to read, so callers can receive
-            ' Nothing here instead of an exception.
+            ' The list builder passes on any exception raised while reading a row.
             Item2018List = CreateListObjItem2018(dr)
 
             ' The reader is closed here. The connection is closed in Finally, which runs after the
@@ -162,8 +161,7 @@ Public Class Item2018Data
     ''' <returns></returns>
     Private Shared Function CreateListObjItem2018(ByVal _dr As MySqlDataReader) As Item2018List
 
-        ' Any exception while building the list is caught below and turns the whole result into
-        ' Nothing.
+        ' Any exception while building the list is passed on to the caller.
         Try
 
             Dim l_list2018 As New Item2018List
@@ -769,8 +767,8 @@ Public Class Item2018Data
 
         Catch ex As Exception
 
-            ' The exception is swallowed. Callers see only a Nothing result.
-            CreateListObjItem2018 = Nothing
+            ' Any read failure, including a NULL in an unchecked column, is passed on to the caller.
+            Throw
 
         End Try
 
