@@ -384,8 +384,7 @@ Public Class ItemEmplacementData
 
     ''' <summary>
     ''' Reads every row and keeps the last one. When nothing matches, this returns a new
-    ''' ItemEmplacement with default fields, not Nothing; Nothing comes back only when reading
-    ''' fails.
+    ''' ItemEmplacement with default fields, not Nothing; a read failure is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjItemRetour(ByVal _dr As MySqlDataReader) As ItemEmplacement
         Try
@@ -414,7 +413,7 @@ Public Class ItemEmplacementData
             Return Obj
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
