@@ -555,7 +555,7 @@ Public Class ItemData
 
     ''' <summary>
     ''' The light list reads no stock columns and, unlike CreateSingleObjItemLight, no descriptions.
-    ''' An exception while reading yields an empty list.
+    ''' An exception while reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjItemLight(ByVal _dr As MySqlDataReader) As CoreStd.ItemLightList
         Try
@@ -606,7 +606,7 @@ Public Class ItemData
             End If
             Return lst
         Catch ex As Exception
-            Return New CoreStd.ItemLightList
+            Throw
         End Try
     End Function
 
