@@ -127,6 +127,40 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Item2018WithoutActivityKeepsItsGroupWhenReadAndSavedBack()
+        ' What CtrlItem2018 loads and saves for an item that has no activity type.
+        Dim svc = ServiceFactory.CreateServiceItem2018()
+        Dim nouvel As New Item2018() With {.Libelle = "Échafaudage", .IdItemGroup = 5}
+        svc.InsertItem2018(nouvel)
+        Dim lu = svc.GetItem2018ByIdItem(nouvel.IdItem)
+        Try
+            Assert.Equal(5S, lu.IdItemGroup)
+            svc.UpdateItem2018(lu)
+            Assert.Contains(svc.GetItem2018List(0), Function(i) i.IdItem = nouvel.IdItem AndAlso i.IdItemGroup = 5)
+        Finally
+            svc.DeleteItem2018(lu)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LocationsOfAnAgencyAreTheManualOnesOnly()
+        ' As CtrlItemEmplacement saves a location, and as EvenementHelper records the return of a rental.
+        Dim svc = ServiceFactory.CreateServiceItem()
+        Dim manuel As New ItemEmplacement() With {.IdAgence = 1, .IdItem = 1, .TypeCreation = ItemEmplacementTypeEnum.Retour_manuel, .DateAffectation = Date.Today, .Remarque = "Posé à la main"}
+        Dim auto As New ItemEmplacement() With {.IdAgence = 1, .IdItem = 1, .TypeCreation = ItemEmplacementTypeEnum.Retour_auto, .DateAffectation = Date.Today, .Remarque = "Retour de location"}
+        manuel.Id = svc.InsertEmplacement(manuel)
+        auto.Id = svc.InsertEmplacement(auto)
+        Try
+            Dim remarques = svc.GetItemEmplacementListByIdAgence(1).Select(Function(l) l.Remarque).ToArray()
+            Assert.Contains("Posé à la main", remarques)
+            Assert.DoesNotContain("Retour de location", remarques)
+        Finally
+            svc.DeleteEmplacement(manuel)
+            svc.DeleteEmplacement(auto)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FreeVersionRefusesTheNinthItem()
         Dim svc = ServiceFactory.CreateServiceItem()
         Dim ajoutes As New List(Of GenericItem)
