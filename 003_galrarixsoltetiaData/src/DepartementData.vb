@@ -78,7 +78,7 @@ Public Class DepartementData
     Private Shared Function CreateListObjDepartement(_dr As MySqlDataReader) As DepartementList
         ' Columns are read by name here, so column order in the table does not matter. NULL text
         ' becomes Nothing, not String.Empty as in VilleData. ID_DEPARTEMENT and ID_REGION have no
-        ' NULL check, and any exception returns Nothing rather than a partial list.
+        ' NULL check, and any exception is passed on to the caller rather than a partial list.
         Try
             Dim list As New DepartementList
             If _dr IsNot Nothing Then
@@ -115,7 +115,7 @@ Public Class DepartementData
             Return list
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     Private Shared Function CreateSingleObjDepartement(_dr As MySqlDataReader) As Departement
