@@ -35,8 +35,7 @@ Public Class CautionData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' This is Nothing instead of a list when any column fails to read, so callers must
-            ' check for it.
+            ' Throws if any column fails to read.
             objListCaution = CreateListObjCaution(dr)
 
             CloseDataReader(dr)
@@ -77,7 +76,7 @@ Public Class CautionData
 
     ''' <summary>
     ''' A Nothing reader gives an empty list. Any read error throws away the rows already built
-    ''' and returns Nothing.
+    ''' and is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjCaution(_dr As MySqlDataReader) As CautionList
         Try
@@ -112,7 +111,7 @@ Public Class CautionData
             End If
             Return listCaution
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
