@@ -2,24 +2,24 @@ Imports MySql.Data.MySqlClient
 Imports galrarix.soltetia.CoreStd
 
 ''' <summary>
-''' Every method shares the Shared conn, cmd and dr fields below, so calls from this class are
-''' expected to run one at a time. A nested call such as InsertDetail or DeleteDetail reassigns
-''' conn, and the caller's Finally then closes that last connection.
+''' Every method shares the Shared conn, cmd and dr fields below, which are ThreadStatic, so each
+''' thread has its own. A nested call such as InsertDetail or DeleteDetail reassigns conn, and the
+''' caller's Finally then closes that last connection.
 ''' </summary>
 Public Class AlarmeData
     Private Const m_NomTable1 As String = "`alarme`"
     Private Const m_NomTable2 As String = "`evenement`"
 
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #Region "Get"
@@ -76,7 +76,7 @@ Public Class AlarmeData
 #Region "Create Obj"
     ''' <summary>
     ''' An empty list is returned for a Nothing reader or no rows. Any read error, such as a NULL in
-    ''' a column read without a DBNull check, makes the whole result Nothing.
+    ''' a column read without a DBNull check, is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjAlarme(_dr As MySqlDataReader) As AlarmeList
         Try
@@ -107,12 +107,12 @@ Public Class AlarmeData
             End If
             Return list
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' Each row overwrites the same object, so only the last row's values remain. With no row, a
-    ''' default Alarme is returned, and a read error returns Nothing.
+    ''' default Alarme is returned, and a read error is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjAlarme(_dr As MySqlDataReader) As Alarme
         Dim obj As New Alarme
@@ -139,7 +139,7 @@ Public Class AlarmeData
             End If
             Return obj
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 #End Region
@@ -313,9 +313,11 @@ Public Class AlarmeData
             dr = ExecuteSelectRequete(cmd)
             Dim id As Integer
             ' The aggregate yields exactly one row. On an empty `evenement` table, MAX is NULL and
-            ' GetInt32 fails on it.
+            ' id stays 0.
             While (dr.Read())
-                id = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot System.DBNull.Value Then
+                    id = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return id
         Catch ex As MySqlException
