@@ -3,8 +3,9 @@ Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' Data access for the `client` table and its joined `adresse` row. All members are Shared, so the
-''' connection, command and reader fields are reassigned on every call. Each public method opens its
-''' own connection through ModuleConnectManager and closes it in its Finally block.
+''' connection, command and reader fields (ThreadStatic, one set per thread) are reassigned on every
+''' call. Each public method opens its own connection through ModuleConnectManager and closes it in
+''' its Finally block.
 ''' </summary>
 Public Class ClientData
 
@@ -14,11 +15,11 @@ Public Class ClientData
 #Region "VARIABLES MEMBRES"
 
     Private Shared InfoConn As InfoConnection = New InfoConnection()
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -45,8 +46,7 @@ Public Class ClientData
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-            ' CreateListObjClient returns Nothing instead of throwing when mapping a row fails, so
-            ' callers can receive Nothing here as well as a list.
+            ' CreateListObjClient throws when mapping a row fails.
             lstC = CreateListObjClient(dr)
             ModuleConnectManager.CloseDataReader(dr)
             Return lstC
@@ -130,7 +130,7 @@ Public Class ClientData
     ''' <summary>
     ''' Builds one Client per reader row, filling both the client and the address columns. A Nothing
     ''' reader gives an empty list. Any exception while reading, including one from a NULL in a
-    ''' column read without a DBNull check, makes the whole result Nothing.
+    ''' column read without a DBNull check, is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjClient(_dr As MySqlDataReader) As ClientList
 
@@ -143,7 +143,7 @@ Public Class ClientData
                     Dim cliC As Client = New Client()
                     ' ID_CLIENT, TYPE_CLIENT, EST_USER_LOGICIEL, the two discount percentages, the
                     ' address ids, CIVILITE and the department, region and country ids are read
-                    ' with no DBNull check. A NULL in any of them drops the whole list.
+                    ' with no DBNull check. A NULL in any of them throws.
                     cliC.idClient = _dr.GetInt32("ID_CLIENT")
 
                     If _dr("LIBELLE") IsNot DBNull.Value Then
@@ -350,15 +350,15 @@ Public Class ClientData
             End If
             Return lstC
         Catch ex As Exception
-            ' Any failure, not only database errors, yields Nothing for the whole list, with no
-            ' partial result.
-            Return Nothing
+            ' Any failure, not only database errors, is passed on to the caller, with no partial
+            ' result.
+            Throw
         End Try
     End Function
 
     ''' <summary>
     ''' Maps the reader into a single Client, using the same column rules as CreateListObjClient. A
-    ''' Nothing reader or an empty result gives a default Client. Any exception gives Nothing.
+    ''' Nothing reader or an empty result gives a default Client. Any exception is passed on.
     ''' </summary>
     Private Shared Function CreateSingleObjClient(_dr As MySqlDataReader) As Client
 
@@ -568,7 +568,7 @@ Public Class ClientData
             End If
             Return cliC
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -589,7 +589,7 @@ Public Class ClientData
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
-            ' No id is supplied. The id actually stored is read back afterwards with GetMaxId.
+            ' No id is supplied. The id the database assigns is read back afterwards from cmd.
             cmd.Parameters.AddWithValue("@ID_CLIENT", Nothing)
             cmd.Parameters("@ID_CLIENT").Direction = ParameterDirection.Input
 
@@ -623,9 +623,8 @@ Public Class ClientData
 
             cmd.ExecuteNonQuery()
 
-            ' Takes the highest ID_CLIENT present once the insert has run. This needs the insert
-            ' to have succeeded first, which it has, since a failure throws before this line.
-            value.idClient = GetMaxId()
+            ' The new id is the one the database assigned to this command's insert.
+            value.idClient = CInt(cmd.LastInsertedId)
             ' The address carries the client id as its foreign key, so it must be set before
             ' InsertAdresseClient runs.
             value.Adresse.IdClient = value.idClient
@@ -797,15 +796,14 @@ Public Class ClientData
 #End Region
 
     ''' <summary>
-    ''' Returns the highest ID_CLIENT in the table. Insert relies on it to learn the id of the row
-    ''' it has just added.
+    ''' Returns the highest ID_CLIENT in the table, or 0 when the table is empty.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
 
         Dim parentId As Integer
 
         ' An aggregate with no GROUP BY always yields exactly one row, so the loop reads once. On
-        ' an empty table, MAX_ID is NULL.
+        ' an empty table, MAX_ID is NULL and 0 is returned.
         Dim requeteMaxId As String = "SELECT MAX(`ID_CLIENT`) AS MAX_ID FROM `client`"
 
         Try
@@ -814,7 +812,9 @@ Public Class ClientData
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
             While dr.Read
-                parentId = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    parentId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return parentId
