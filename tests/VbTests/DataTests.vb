@@ -75,6 +75,42 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub BranchKeepsTheIdOfItsOwnAddressAndUpdatesIt()
+        AdresseData.Insert(New Adresse() With {.Ville = "Grenoble"})
+        Dim agence As New Agence() With {.Libelle = "Agence de Lyon"}
+        agence.Adresse.Ville = "Lyon"
+        Dim id As Integer = AgenceData.Insert(agence)
+        Assert.Equal(AgenceData.GetAgenceByIdAgence(id).Adresse.IdAdresse, agence.Adresse.IdAdresse)
+
+        agence.Adresse.Ville = "Villeurbanne"
+        Assert.Equal(2, AgenceData.Update(agence))
+        Assert.Equal("Villeurbanne", AgenceData.GetAgenceByIdAgence(id).Adresse.Ville)
+    End Sub
+
+    <Fact>
+    Public Sub SitesAreFilteredByTheirClient()
+        Dim a As New Chantier() With {.Libelle = "Part-Dieu", .IdAgence = 1, .IdClient = 7}
+        ChantierData.Insert(a)
+        ChantierData.Insert(New Chantier() With {.Libelle = "Confluence", .IdAgence = 1, .IdClient = 8})
+        Assert.Equal({a.IdChantier}, ChantierData.GetChantierListByFiltre(New ChantierFiltre() With {.IdClient = 7}).Select(Function(c) c.IdChantier))
+    End Sub
+
+    <Fact>
+    Public Sub PropertyReadByItsIdKeepsItsStreetNumber()
+        Dim bien As New BienImmobilier() With {.Libelle = "Studio", .IdItemGroup = 3}
+        bien.AdresseBien.Numero = "12 bis"
+        bien.AdresseBien.AdresseLigne1 = "rue de la Paix"
+        Dim id As Integer = BienImmobilierData.Insert(bien)
+        Dim lu As BienImmobilier = BienImmobilierData.GetBienImmobilierByIdItem(id)
+        Assert.Equal({"12 bis", "rue de la Paix"}, {lu.AdresseBien.Numero, lu.AdresseBien.AdresseLigne1})
+    End Sub
+
+    <Fact>
+    Public Sub MaxIdOfAnEmptyTableIsZero()
+        Assert.Equal({0, 0}, {ArrhesData.GetMaxId(), DepotGarantieData.GetMaxId()})
+    End Sub
+
+    <Fact>
     Public Sub RefusedLoginRaisesTheConnectionErrorInApiMode()
         InstallerData.UpdateConnectionStringComplete(TestDatabase.Light.Replace("password=galtest", "password=faux"), TestDatabase.Base)
         Try
