@@ -131,7 +131,7 @@ Public Class CtrlChiffreAffaire
         lobjForm1.FormBorderStyle = FormBorderStyle.FixedDialog
         lobjForm1.Show()
 
-
+        Try
         lobjCtrlProgressBarSimple.ProgressBar1.Value = 4
 
         m_CA = m_HelperFact2018.GetChiffreAffaire(_PeriodeDebut, _PeriodeFin, _CompteComptable)
@@ -141,8 +141,10 @@ Public Class CtrlChiffreAffaire
 
         lobjCtrlProgressBarSimple.ProgressBar1.Value = 10
 
-        lobjForm1.Hide()
-        lobjForm1.Close()
+        Finally
+            lobjForm1.Hide()
+            lobjForm1.Close()
+        End Try
     End Sub
 
     Public ReadOnly Property CustomEvents As UiLibForm.ContainableEvents Implements UiLibForm.IContainable.CustomEvents
