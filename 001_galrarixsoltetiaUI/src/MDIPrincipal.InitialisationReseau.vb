@@ -548,7 +548,7 @@ Partial Public Class MDIPrincipal
 
 
                 Dim fct As Form = New FrmContainer(ctrlInstallerModeNetworkVPS)
-                fct.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+                fct.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
 
                 Dim result As DialogResult = fct.ShowDialog()
 
