@@ -141,7 +141,7 @@ Partial Public Class MDIPrincipal
   CtrlConnect.PerformLoad()
 
   Dim FrmContainer As Form = New FrmContainer(CtrlConnect)
-  FrmContainer.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+  FrmContainer.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
   Dim Result As DialogResult = FrmContainer.ShowDialog()
   If Result = System.Windows.Forms.DialogResult.OK Then
 
@@ -385,7 +385,7 @@ Partial Public Class MDIPrincipal
     AddHandler CtrlProgressBarBgw1.BgwWorkerCompleted, AddressOf BgwWorkerCompletedFirstBddInstall
 
     Dim frm As Form = New FrmContainer(CtrlProgressBarBgw1)
-    frm.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+    frm.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
 
     CtrlProgressBarBgw1.StartTraitement(100)
 
@@ -417,7 +417,7 @@ Partial Public Class MDIPrincipal
      AddHandler CtrlProgressBarBgw1.BgwWorkerCompleted, AddressOf BgwWorkerCompletedFirstBddInstall
 
      Dim frm As Form = New FrmContainer(CtrlProgressBarBgw1)
-     frm.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+     frm.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
 
      CtrlProgressBarBgw1.StartTraitement(100)
      Dim ret As DialogResult = frm.ShowDialog()
@@ -479,7 +479,7 @@ Partial Public Class MDIPrincipal
     AddHandler CtrlProgressBarBgw1.BgwWorkerCompleted, AddressOf BgwWorkerCompletedUpdateBddInstall
 
     Dim frm As Form = New FrmContainer(CtrlProgressBarBgw1)
-    frm.Location = New Point(My.Computer.Screen.WorkingArea.Top + 100, My.Computer.Screen.WorkingArea.Left + 100)
+    frm.Location = New Point(My.Computer.Screen.WorkingArea.Left + 100, My.Computer.Screen.WorkingArea.Top + 100)
 
     CtrlProgressBarBgw1.StartTraitement(CtrlProgressBarBgw1.Maxval)
 
