@@ -699,6 +699,7 @@ Partial Public Class MDIPrincipal
 
                 Dim ret As DialogResult
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
+                frmCtrlEvenementsGrid.Dispose()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
                     DeclencheRafraichissementPlanningDepuisMDI()
@@ -732,6 +733,7 @@ Partial Public Class MDIPrincipal
 
                 Dim ret As DialogResult
                 ret = CType(frmCtrlEvenementsGrid, Form).ShowDialog()
+                frmCtrlEvenementsGrid.Dispose()
 
                 If ret = Windows.Forms.DialogResult.Cancel Then
                     DeclencheRaffraichissementMessageFromMDI()
