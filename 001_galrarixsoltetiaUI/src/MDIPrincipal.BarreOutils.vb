@@ -443,6 +443,7 @@ Partial Public Class MDIPrincipal
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
+                frm1.Dispose()
                 If result = Windows.Forms.DialogResult.Cancel Then
                     DeclencheRafraichissementPlanningDepuisMDI()
                     DeclencheRaffraichissementMessageFromMDI()
@@ -478,6 +479,7 @@ Partial Public Class MDIPrincipal
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
+                frm1.Dispose()
                 ' For deliveries only the messages are refreshed. For locations, both the planning
                 ' and the messages are refreshed.
                 If result = Windows.Forms.DialogResult.Cancel Then
@@ -512,6 +514,7 @@ Partial Public Class MDIPrincipal
             Dim frm1 As New FrmContainer(userCtrl1)
 
             Dim result = frm1.ShowDialog()
+            frm1.Dispose()
             If result = Windows.Forms.DialogResult.Cancel Then
                 For Each frmchild As Form In Me.MdiChildren
                     If frmchild IsNot Nothing Then
