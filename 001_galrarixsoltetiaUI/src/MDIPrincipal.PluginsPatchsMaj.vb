@@ -385,8 +385,10 @@ Partial Public Class MDIPrincipal
       wpfCtrlForfait.Width = 1000
       wpfCtrlForfait.Height = 400
       Dim wd As New WpfContainer(wpfCtrlForfait)
+      Dim frame As New System.Windows.Threading.DispatcherFrame()
+      AddHandler wd.Closed, Sub(s As Object, a As EventArgs) frame.Continue = False
       wd.Show()
-      System.Windows.Threading.Dispatcher.Run()
+      System.Windows.Threading.Dispatcher.PushFrame(frame)
    End Sub
 
    Private Sub MenuItemPrincipal2_Click(sender As Object, e As EventArgs)
