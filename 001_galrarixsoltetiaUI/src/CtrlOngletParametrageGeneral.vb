@@ -397,7 +397,7 @@ Public Class CtrlOngletParametrageGeneral
         If Me.CtrlParamFacturation1.txtCompteurTaille.Text = "" Then
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurTaille, "Le champ ne peut pas être vide")
             bRes = False
-        ElseIf Not IsNumeric(Me.CtrlParamFacturation1.txtCompteurTaille.Text) Then
+        ElseIf Not Integer.TryParse(Me.CtrlParamFacturation1.txtCompteurTaille.Text, iCompteur) Then
             ErrorProvider1.SetError(Me.CtrlParamFacturation1.txtCompteurTaille, "Le format est incorrect")
             bRes = False
         End If
