@@ -455,6 +455,7 @@ Public Class CtrlItemsGrid
                     m_IdGroupeItem = 1
                     ReloadGrid(m_IdGroupeItem)
                 End If
+                Frm.Dispose()
             Else
                 MessageBox.Show("Pour utiliser l'élément générique il est necessaire de le configuré. " &
                                 Environment.NewLine & Environment.NewLine &
@@ -486,6 +487,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
         Dim ctrlbien As New CtrlBienImmoBase
@@ -525,6 +527,10 @@ Public Class CtrlItemsGrid
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             frmpg.Hide()
         End If
+        Finally
+            frmpg.Dispose()
+            If Frm IsNot Nothing Then Frm.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Add path for Item2018: insert first, then everything that needs the new id.
@@ -543,6 +549,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
@@ -667,6 +674,9 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     Public Sub Modifier()
@@ -725,6 +735,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrltp As New CtrlMaterielTPBase
@@ -837,6 +848,10 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        frmtp.Dispose()
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     Public Sub ModifierGenericItem(tmpGenericItem As GenericItem)
@@ -875,6 +890,7 @@ Public Class CtrlItemsGrid
             m_IdGroupeItem = CShort(ItemGroupTypeEnum.Generic) 'On force l'affichage du groupe
             ReloadGrid(m_IdGroupeItem)
         End If
+        frmg.Dispose()
     End Sub
 
     Public Sub ModifierBienImmo(tmpBienImmo As BienImmobilier)
@@ -891,6 +907,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrlBien As New CtrlBienImmoBase
@@ -927,6 +944,10 @@ Public Class CtrlItemsGrid
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             frmpg.Hide()
         End If
+        frmg.Dispose()
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -947,6 +968,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrlitem2018 As New galrarix.soltetia.UiLib.CtrlItem2018
         ctrlitem2018.AppContext = AppContext
@@ -1095,6 +1117,9 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1419,6 +1444,7 @@ Public Class CtrlItemsGrid
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrlItem2018 As New galrarix.soltetia.UiLib.CtrlItem2018
@@ -1533,6 +1559,9 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1554,6 +1583,7 @@ Public Class CtrlItemsGrid
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrltp As New CtrlMaterielTPBase
@@ -1658,6 +1688,10 @@ Public Class CtrlItemsGrid
             ReloadGrid(m_IdGroupeItem)
             frmpg.Hide()
         End If
+        frmtp.Dispose()
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     Public Sub DupliquerGenericItem(_tmpGenericItem As GenericItem)
@@ -1700,6 +1734,7 @@ Public Class CtrlItemsGrid
             m_IdGroupeItem = 1
             ReloadGrid(m_IdGroupeItem)
         End If
+        frmg.Dispose()
     End Sub
 
     ''' <summary>
@@ -1720,6 +1755,7 @@ Public Class CtrlItemsGrid
         frmpg.StartPosition = FormStartPosition.CenterScreen
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
         frmpg.Show()
+        Try
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
         Dim ctrlBienImmo As New CtrlBienImmoBase
@@ -1764,6 +1800,10 @@ Public Class CtrlItemsGrid
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             frmpg.Hide()
         End If
+        frmg.Dispose()
+        Finally
+            frmpg.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
