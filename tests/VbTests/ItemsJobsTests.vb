@@ -49,6 +49,18 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
+    Public Sub ItemKeptByAnsweringNoKeepsItsWorksiteLink()
+        Dim id = ServiceFactory.CreateServiceGenericItem().InsertGenericItem(New GenericItem() With {.Libelle = "Remorque", .IdItemGroup = 1})
+        ServiceFactory.CreateServiceChantier().InsertLienChantierItem(New LienChantierItem() With {.IdChantier = 1, .IdItem = id})
+        Using hote = Montrer(Grille(New ParametrageGeneralHelper().GetAppContext(0)))
+            Dim grille = DirectCast(hote.Controls(0), CtrlItemsGrid)
+            Choisir(grille, "Remorque")
+            Assert.Equal({"Confirmez-vous la suppression de l'élément (Remorque)?"}, Fenetres.Suivre(AddressOf grille.Supprimer))
+        End Using
+        Assert.Single(ServiceFactory.CreateServiceChantier().GetLienChantierItemListByIdItem(id))
+    End Sub
+
+    <Fact>
     Public Sub AccessoryIsAddedEditedAndDeletedFromItsList()
         Dim message As String = Nothing
         Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf Accessoires().Ajouter, Sub(f) message = Valider(f, "txtLibelle", "")))
