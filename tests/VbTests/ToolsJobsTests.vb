@@ -48,6 +48,19 @@ Public Class ToolsJobsTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationRefusesAnInvoiceCounterThatIsNoWholeNumber()
+        Dim ecran = OuvreParametrage()
+        Dim erreur = DirectCast(Membre(ecran, "ErrorProvider1"), ErrorProvider)
+        Dim avant = ecran.CtrlParamFacturation1.txtCompteurFactureProforma.Text
+        ecran.CtrlParamFacturation1.txtCompteurFactureProforma.Text = "99999999999"
+        ecran.CtrlParamFacturation1.txtCompteurTaille.Text = "99999999999"
+        Assert.False(ecran.PerformOK())
+        Assert.Equal("Le format est incorrect, l'ancienne valeur a été remise", erreur.GetError(ecran.CtrlParamFacturation1.txtCompteurFactureProforma))
+        Assert.Equal(avant, ecran.CtrlParamFacturation1.txtCompteurFactureProforma.Text)
+        Assert.Equal("Le format est incorrect", erreur.GetError(ecran.CtrlParamFacturation1.txtCompteurTaille))
+    End Sub
+
+    <Fact>
     Public Sub PublicHolidayAddedThroughItsScreenIsListed()
         Dim liste As New ctrlJourFeries
         liste.PerformLoad()
