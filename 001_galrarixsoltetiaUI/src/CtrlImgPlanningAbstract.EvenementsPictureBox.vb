@@ -636,17 +636,17 @@ Partial Public Class CtrlImgPlanningAbstract
                                 End If
 
                                 ' Couples are never cleared between slots, so a booking and item
-                                ' pair already recorded as a duplicate is skipped in later slots.
-                                ' The same item listed twice in one booking also counts as a
-                                ' duplicate.
-                                If oCoupleList.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) = False Then
-                                    If oItemIdList.Contains(oItem.IdItem) Then
-                                        'duplicata trouvé => stockage
-                                        oItemListWithDoublons.Add(oItem)
+                                ' pair is stored once; it still counts as a duplicate in later
+                                ' slots. The same item listed twice in one booking also counts as
+                                ' a duplicate.
+                                If oItemIdList.Contains(oItem.IdItem) Then
+                                    'duplicata trouvé => stockage
+                                    oItemListWithDoublons.Add(oItem)
+                                    If oCoupleList.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) = False Then
                                         oCoupleList.Add(New CoupleEvtItemEnDoubleInPlanning(oLoc.IdEvenement, oItem.IdItem))
-                                    Else
-                                        oItemIdList.Add(oItem.IdItem)
                                     End If
+                                Else
+                                    oItemIdList.Add(oItem.IdItem)
                                 End If
                             Next
                         End If
