@@ -116,7 +116,9 @@ Partial Public Class CtrlImgPlanningAbstract
             ' 200x150 box ending 10 px from the tooltip's right edge, 10 px from the top.
             e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(_tmpImmo.ImageItem, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 210, 10, 200, 150))
         Else
-            e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(My.Resources.maison_200, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 210, 10, 200, 150))
+            Using _imgMaison As Bitmap = My.Resources.maison_200
+                e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(_imgMaison, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 210, 10, 200, 150))
+            End Using
 
 
         End If
@@ -450,7 +452,9 @@ Partial Public Class CtrlImgPlanningAbstract
             ' smaller than the property photo box.
             e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(_tmpIt.ImageItem, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 190, 20, 180, 120))
         Else
-            e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(My.Resources.formule_200x150px, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 190, 20, 180, 120))
+            Using _imgFormule As Bitmap = My.Resources.formule_200x150px
+                e.CurrentDrawToolTipEventArgs.Graphics.DrawImage(_imgFormule, New Rectangle(e.CurrentDrawToolTipEventArgs.Bounds.Width - 190, 20, 180, 120))
+            End Using
 
         End If
     End Sub
