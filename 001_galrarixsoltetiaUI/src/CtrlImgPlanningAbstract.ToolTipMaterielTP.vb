@@ -267,7 +267,9 @@ Partial Public Class CtrlImgPlanningAbstract
 
             ' With no photo, the bundled default picture fills the same box, so the tooltip
             ' layout is the same either way.
-            e.currentDrawTooltipEventargs.graphics.drawimage(My.Resources.formule_200x150px, New Rectangle(e.currentDrawTooltipEventargs.bounds.width - 210, 10, 200, 150))
+            Using _imgFormule As Bitmap = My.Resources.formule_200x150px
+                e.currentDrawTooltipEventargs.graphics.drawimage(_imgFormule, New Rectangle(e.currentDrawTooltipEventargs.bounds.width - 210, 10, 200, 150))
+            End Using
 
         End If
 
