@@ -97,6 +97,7 @@ Partial Public Class CtrlImgPlanningAbstract
         CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
 
         frmContainer.Show()
+        Try
 
         CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
 
@@ -237,6 +238,9 @@ Partial Public Class CtrlImgPlanningAbstract
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             frmContainer.Hide()
         End If
+        Finally
+            frmContainer.Dispose()
+        End Try
 
 
     End Sub
@@ -259,6 +263,7 @@ Partial Public Class CtrlImgPlanningAbstract
         CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
 
         frmContainer.Show()
+        Try
 
         CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
 
@@ -279,6 +284,9 @@ Partial Public Class CtrlImgPlanningAbstract
         If rslt0.GetValueOrDefault() Then
 
         End If
+        Finally
+            frmContainer.Dispose()
+        End Try
 
 
     End Sub
@@ -299,6 +307,7 @@ Partial Public Class CtrlImgPlanningAbstract
             frmContainer.StartPosition = FormStartPosition.CenterScreen
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
             frmContainer.Show()
+            Try
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
             Dim frmMat As New CtrlMaterielTPBase()
             frmMat.AppContext = Me.AppContext
@@ -393,6 +402,9 @@ Partial Public Class CtrlImgPlanningAbstract
                 CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                 frmContainer.Hide()
             End If
+            Finally
+                frmContainer.Dispose()
+            End Try
 
         End If
     End Sub
@@ -411,6 +423,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
             frmContainer.Show()
+            Try
             CType(frmContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
             Dim frmMat As New CtrlMaterielTPBase()
             frmMat.AppContext = Me.AppContext
@@ -427,6 +440,9 @@ Partial Public Class CtrlImgPlanningAbstract
             ' result, so nothing is saved.
             Dim tmpForm As  New  FrmContainer(frmMat, UtilisateurDroitEnum.CanUpdateItem, Me.m_AppContext, True)
             tmpForm.ShowDialog()
+            Finally
+                frmContainer.Dispose()
+            End Try
  
 
         End If
