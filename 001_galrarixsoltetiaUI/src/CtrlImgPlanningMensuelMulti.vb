@@ -237,13 +237,13 @@ Public Class CtrlImgPlanningMensuelMulti
         m_BrushForRemplissageCodeChantier = New SolidBrush(Color.Silver)
 
 
-        m_FontForLettreJourNormal = New Font("Courrier New", 8, FontStyle.Regular, GraphicsUnit.Point)
-        m_FontForLettreJourWeekEnd = New Font("Courrier New", 8, FontStyle.Bold, GraphicsUnit.Point)
+        m_FontForLettreJourNormal = New Font("Courier New", 8, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForLettreJourWeekEnd = New Font("Courier New", 8, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomMois = New Font("Verdana", 10, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomItem = New Font("Verdana", 7, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForQtyItem = New Font("Verdana", 6, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomItemHorsLoc = New Font("Verdana", 7, FontStyle.Strikeout, GraphicsUnit.Point)
-        m_FontForJourCaseTravail = New Font("Courrier New", 6, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForJourCaseTravail = New Font("Courier New", 6, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForBarreEvent = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLocationSelected = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
 
@@ -773,6 +773,12 @@ Public Class CtrlImgPlanningMensuelMulti
 
             _xDebutCase += _objParamCal.LargeurCaseJour
         Next
+        PenWeekEnd.Dispose()
+        penNormal.Dispose()
+        SolidBrushWeekEnd.Dispose()
+        SolidBrushNormal.Dispose()
+        SolidBrushLettreWeekEnd.Dispose()
+        SolidBrushLettreNormal.Dispose()
 
     End Sub
 
@@ -817,7 +823,11 @@ Public Class CtrlImgPlanningMensuelMulti
 
             dessineCouleurAgence(_g, _objParamCal, _xDebutCase, _yDebutCase, _largeurCase, _hauteurCase, Cadre)
             _g.DrawString(m_ListChantier.GetById(_objParamCal.IdChantier).CodeAffaire, m_FontForNomMois, SolidBrushLettreNormal, Cadre, m_FormatTextMiddleAndCenter)
+            gp.Dispose()
         End If
+        penNormal.Dispose()
+        SolidBrushNormal.Dispose()
+        SolidBrushLettreNormal.Dispose()
 
 
     End Sub
@@ -857,6 +867,9 @@ Public Class CtrlImgPlanningMensuelMulti
 
                         _g.DrawPath(pen, gp)
                         _g.FillPath(SolidBrushColor, gp)
+                        pen.Dispose()
+                        SolidBrushColor.Dispose()
+                        gp.Dispose()
 
                     End If
 
@@ -897,6 +910,10 @@ Public Class CtrlImgPlanningMensuelMulti
 
 
         _g.DrawString(_objParamCal.NomMoisCourant & " " & _objParamCal.AnneeCourante, m_FontForNomMois, SolidBrushLettreNormal, Cadre, m_FormatTextMiddleAndCenter)
+        penNormal.Dispose()
+        SolidBrushNormal.Dispose()
+        SolidBrushLettreNormal.Dispose()
+        gp.Dispose()
 
     End Sub
 
@@ -950,6 +967,13 @@ Public Class CtrlImgPlanningMensuelMulti
                 End If
 
             End If
+            SolidBrushLettreNormal.Dispose()
+            penNormal.Dispose()
+            SolidBrushNormal.Dispose()
+            SolidBrushLettreNormal2.Dispose()
+            penNormal2.Dispose()
+            SolidBrushNormal2.Dispose()
+            PenDuCadreNormalSansDoublon.Dispose()
 
         End If
 
