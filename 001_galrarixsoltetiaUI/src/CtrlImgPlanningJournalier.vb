@@ -223,13 +223,13 @@ Public Class CtrlImgPlanningJournalier
         m_BrushForRemplissageCaseSelected = New SolidBrush(Color.FromArgb(40, 0, 0, 255))
         m_BrushCouleurFondPlanning = New SolidBrush(m_CouleurFondPlanning)
 
-        m_FontForLettreJourNormal = New Font("Courrier New", 8, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForLettreJourNormal = New Font("Courier New", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLettreHeure = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLettreQuartHeure = New Font("Verdana", 10, FontStyle.Regular, GraphicsUnit.Point)
-        m_FontForLettreJourWeekEnd = New Font("Courrier New", 8, FontStyle.Bold, GraphicsUnit.Point)
+        m_FontForLettreJourWeekEnd = New Font("Courier New", 8, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomMois = New Font("Verdana", 10, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomItem = New Font("Verdana", 7, FontStyle.Bold, GraphicsUnit.Point)
-        m_FontForJourCaseTravail = New Font("Courrier New", 6, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForJourCaseTravail = New Font("Courier New", 6, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForBarreEvent = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLocationSelected = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForNomItemHorsLoc = New Font("Verdana", 7, FontStyle.Strikeout, GraphicsUnit.Point)
@@ -458,7 +458,7 @@ Public Class CtrlImgPlanningJournalier
 
         DessineRectangleAvantHeureJour(_g, _objParamCal, CoteSecondY, CoteSecondX, CoteSecondWidth, CoteSecondHeight)
         'Rempli la liste CoordonneeCalendrier
-        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, IdXCase, CoteSecondY, CoteSecondX, CoteSecondWidth, CoteSecondHeight, New Date(1900, 1, 1), False, False, True)
+        RenseigneListeCoordoneeCalendrier(_objParamCal, 0, IdXCase, CoteSecondY, CoteSecondX, CoteSecondY + CoteSecondWidth, CoteSecondX + CoteSecondHeight, New Date(1900, 1, 1), False, False, True)
 
 
         DessineLigneHeureJour(_g, _objParamCal, CoteTroisiemeY, CoteTroisiemeX, CoteTroisiemeWidth, CoteTroisiemeHeight)
