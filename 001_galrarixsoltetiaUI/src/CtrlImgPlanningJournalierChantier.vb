@@ -77,13 +77,13 @@ Partial Public Class CtrlImgPlanningJournalierChantier
         ' before this method runs, and later changes to it do not reach the brush.
         m_BrushCouleurFondPlanning = New SolidBrush(m_CouleurFondPlanning)
 
-        m_FontForLettreJourNormal = New Font("Courrier New", 8, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForLettreJourNormal = New Font("Courier New", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLettreHeure = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLettreQuartHeure = New Font("Verdana", 10, FontStyle.Regular, GraphicsUnit.Point)
-        m_FontForLettreJourWeekEnd = New Font("Courrier New", 8, FontStyle.Bold, GraphicsUnit.Point)
+        m_FontForLettreJourWeekEnd = New Font("Courier New", 8, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomMois = New Font("Verdana", 10, FontStyle.Bold, GraphicsUnit.Point)
         m_FontForNomItem = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
-        m_FontForJourCaseTravail = New Font("Courrier New", 6, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForJourCaseTravail = New Font("Courier New", 6, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForBarreEvent = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLocationSelected = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForNomItemHorsLoc = New Font("Verdana", 7, FontStyle.Strikeout, GraphicsUnit.Point)
