@@ -72,13 +72,13 @@ Public Class CtrlImgPlanningMensuel
         
         m_FontForLettreJourNormal = New Font("Courier New", 8, FontStyle.Regular, GraphicsUnit.Point)
         ' FontStyle.Regular is 0, so this style is just Bold.
-        m_FontForLettreJourWeekEnd = New Font("Courrier New", 8, FontStyle.Bold Or FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForLettreJourWeekEnd = New Font("Courier New", 8, FontStyle.Bold Or FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Point)
 
 
         m_FontForNomMois = New Font("Verdana", 10, FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Point)
         m_FontForNomItem = New Font("Verdana", 7, FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Point)
         m_FontForNomItemHorsLoc = New Font("Verdana", 7, FontStyle.Strikeout Or FontStyle.Regular, GraphicsUnit.Point)
-        m_FontForJourCaseTravail = New Font("Courrier New", 6, FontStyle.Regular, GraphicsUnit.Point)
+        m_FontForJourCaseTravail = New Font("Courier New", 6, FontStyle.Regular, GraphicsUnit.Point)
         m_FontForBarreEvent = New Font("Verdana", 8, FontStyle.Regular Or FontStyle.Regular, GraphicsUnit.Point)
         m_FontForLocationSelected = New Font("Verdana", 8, FontStyle.Regular Or FontStyle.Regular, GraphicsUnit.Point)
 
@@ -690,6 +690,7 @@ Public Class CtrlImgPlanningMensuel
         g = Graphics.FromImage(m_ImageCalendrierVierge)
         g.DrawImage(m_ImageCalendrierViergeCal1, 0, 0)
         g.DrawImage(m_ImageCalendrierViergeCal2, 0, 0)
+        g.Dispose()
     End Sub
     ''' <summary>
     ''' Selection is drawn on its own bitmap, so a selection change does not redraw the calendar.
@@ -711,6 +712,7 @@ Public Class CtrlImgPlanningMensuel
                 End If
             Next
         End If
+        g.Dispose()
         ' Asks the calendar picture box to repaint so the new selection appears.
         PictureBoxCal1Vierge.Invalidate()
     End Sub
