@@ -596,7 +596,9 @@ Partial Public Class CtrlImgPlanningJournalierChantier
                             'Pour chaque location sur le chantier
                             For Each loc As galrarix.soltetia.CoreStd.Location In _objParamCal.LocationList
                                 'Si la date de la case correspond à la plage de location
-                                If lcoordonnee.DateCase >= loc.DateDebut Then
+                                ' The cell holding DateDebut ends after it, so it is kept as the
+                                ' first cell.
+                                If lcoordonnee.DateCase.AddMinutes(_objParamCal.AmplitudeMinuteCase) > loc.DateDebut Then
                                     If lcoordonnee.DateCase <= loc.DateFin Then
                                         'Si la liste des items louer par la location est renseignée
                                         If loc.LstItemLouer IsNot Nothing Then
