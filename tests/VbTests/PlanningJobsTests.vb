@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports galrarix.soltetia.ServiceStd
 Imports galrarix.soltetia.UiLibForm
@@ -120,6 +121,28 @@ Public Class PlanningJobsTests
                                        Sub(f) DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick())
             Assert.Equal(cas.Item3, DirectCast(UiLibFormRulesTests.Membre(ecran, "ErrorProvider1"), ErrorProvider).GetError(UiLibFormRulesTests.Membre(ecran, cas.Item2)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub WholeDayRentalsOfOneItemOnTheSameDayAddALineInEachCalendar()
+        ' Two rentals of the same item, each from midnight to midnight on the same day, with one-day
+        ' slots (NbPeriodeInJour = 1): the item needs a second line in both calendars.
+        Dim jour As New Date(2026, 3, 2)
+        Dim louee = Function(id As Integer) New Location() With {.IdEvenement = id, .DateDebut = jour, .DateFin = jour.AddDays(1),
+                                                                 .LstItemLouer = New ItemList() From {New Item() With {.IdItem = 5}}}
+        Dim chantier As New Chantier() With {
+            .ParamCal1 = New ParametrageCalendrier() With {.LocationList = New List(Of Location) From {louee(1), louee(2)}},
+            .ParamCal2 = New ParametrageCalendrier() With {.LocationList = New List(Of Location) From {louee(1), louee(2)}}}
+        Using planning As New CtrlImgPlanningMensuelMulti() With {.DateDebutMois1 = jour, .DateFinMois1 = jour.AddDays(3),
+                                                                .DateDebutMois2 = jour, .DateFinMois2 = jour.AddDays(3)}
+            Dim type = GetType(CtrlImgPlanningAbstract)
+            type.GetField("m_AppContext", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(planning, New ParametrageGeneral() With {.NbPeriodeInJour = 1})
+            For Each methode In {"ChercheDoublonLocItemInSameDayCal1", "ChercheDoublonLocItemInSameDayCal2"}
+                type.GetMethod(methode, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(planning, {chantier})
+            Next
+        End Using
+        Assert.Equal(1, chantier.ParamCal1.NbLigneSuppCauseDoublonLoc)
+        Assert.Equal(1, chantier.ParamCal2.NbLigneSuppCauseDoublonLoc)
     End Sub
 
     ''' <summary>
