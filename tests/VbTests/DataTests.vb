@@ -111,6 +111,22 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub EventsOfADeletedAgencyAreCountedAndFoundByALinkedItem()
+        ' Two departures and three returns at agency 9, each renting item 40000.
+        For Each depart In {True, True, False, False, False}
+            Dim e As New Evenement() With {.Libelle = "Sortie", .IdTypeEvenement = 1, .DateDebut = Date.Today, .DateFin = Date.Today.AddDays(1),
+                .IdAgenceDepart = If(depart, 9, 1), .IdAgenceRetour = If(depart, 1, 9)}
+            e.ListIdItemsLier.Add(40000)
+            EvenementData.Insert(e)
+        Next
+        Assert.Equal(5, EvenementData.UpdateAgenceDepartRetourSuiteDeleteAgence(9))
+
+        Dim filtre As New EvenementFiltre()
+        filtre.ListIdItemsLier.Add(40000)
+        Assert.Equal(5, EvenementData.GetEvenementByFiltre(filtre, Nothing).Count)
+    End Sub
+
+    <Fact>
     Public Sub RefusedLoginRaisesTheConnectionErrorInApiMode()
         InstallerData.UpdateConnectionStringComplete(TestDatabase.Light.Replace("password=galtest", "password=faux"), TestDatabase.Base)
         Try
