@@ -147,7 +147,7 @@ Public Class FactEnteteData
             End If
             CreateListObjFactEntete = factEnteteList
         Catch ex As System.Exception
-            CreateListObjFactEntete = Nothing
+            Throw
         End Try
 
     End Function
@@ -170,7 +170,7 @@ Public Class FactEnteteData
             End If
             CreateSingleObjFactEntete = factEntete
         Catch ex As System.Exception
-            CreateSingleObjFactEntete = Nothing
+            Throw
         End Try
 
     End Function
