@@ -43,6 +43,8 @@ Public Class FactLigneData
             Return lstFactLigne
         Catch ex As MySqlException
             Throw New Exception($"Error getFactLigneList to Database: {ex.Message}")
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -63,6 +65,8 @@ Public Class FactLigneData
             Return lstFactLigne
         Catch ex As MySqlException
             Throw New Exception($"Error getFactLigneListByNumFacture to Database: {ex.Message}")
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -87,6 +91,8 @@ Public Class FactLigneData
             Return oFactLigne
         Catch ex As MySqlException
             Throw New Exception($"Error getFactLigneListByNumLigne to Database: {ex.Message}")
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -110,6 +116,8 @@ Public Class FactLigneData
             Return lstFactLigne
         Catch ex As MySqlException
             Throw New Exception($"Error getFactLigneListByNumFacture to Database: {ex.Message}")
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
