@@ -386,8 +386,7 @@ Partial Public Class Facture2018Data
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' CreateListObjEcriture returns Nothing instead of throwing when a row fails to map,
-            ' so ls can be Nothing.
+            ' CreateListObjEcriture rethrows when a row fails to map.
             Dim ls = CreateListObjEcriture(dr)
             CloseDataReader(dr)
             Return ls
@@ -396,6 +395,8 @@ Partial Public Class Facture2018Data
 
             Throw New Exception("Error GetEcritureComptableList to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -460,13 +461,14 @@ Partial Public Class Facture2018Data
 
             Throw New Exception("Error GetEcritureComptableListByFiltre to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
     ''' <summary>
     ''' Builds one EcritureComptable per row, in query order. A null reader gives an empty list. A
-    ''' failure on any row, such as a NULL in DEBIT or CREDIT, drops the rows already read and
-    ''' returns Nothing.
+    ''' failure on any row, such as a NULL in DEBIT or CREDIT, is rethrown to the caller.
     ''' </summary>
     Private Shared Function CreateListObjEcriture(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As EcritureComptableList
 
@@ -536,7 +538,7 @@ Partial Public Class Facture2018Data
             Return _list
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
