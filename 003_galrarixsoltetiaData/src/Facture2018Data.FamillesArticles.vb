@@ -34,6 +34,8 @@ Partial Public Class Facture2018Data
             ' Only MySqlException is wrapped, as a plain Exception carrying just its message,
             ' without the original as InnerException. Other exceptions pass through unchanged.
             Throw New Exception("Error GetFamilleComptableById() to Database: " & ex.Message)
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
         End Try
 
     End Function
@@ -257,6 +259,8 @@ Partial Public Class Facture2018Data
             Return newListe
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementList() to Database: " & ex.Message)
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
         End Try
 
     End Function
@@ -282,6 +286,8 @@ Partial Public Class Facture2018Data
             Return newobj
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementById() to Database: " & ex.Message)
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
         End Try
 
     End Function
@@ -306,6 +312,8 @@ Partial Public Class Facture2018Data
             Return newobj
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementByCodearticle() to Database: " & ex.Message)
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
         End Try
 
     End Function
@@ -349,6 +357,8 @@ Partial Public Class Facture2018Data
             Return newList
         Catch ex As MySqlException
             Throw New Exception("Error GetArticleComptableListByFiltre to Database: " & ex.Message)
+        Finally
+            ModuleConnectManager.FermeConnection(conn)
         End Try
 
     End Function
