@@ -65,6 +65,8 @@ Partial Public Class Facture2018Data
             ' exceptions reach the caller unchanged.
             Throw New Exception("Error getLocationList to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -144,14 +146,16 @@ Partial Public Class Facture2018Data
         Catch ex As MySqlException
             Throw New Exception("Error getFActEnteteList to Database: " & ex.Message)
 
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
 
 
     ''' <summary>
-    ''' Returns an empty list for a Nothing reader or when there are no rows. Returns Nothing if any
-    ''' row fails to read, and the rows already built are discarded.
+    ''' Returns an empty list for a Nothing reader or when there are no rows. Any row that fails to
+    ''' read is an error passed on to the caller, and the rows already built are discarded.
     ''' </summary>
     Private Shared Function CreateListObjFactEntete(_dr As MySqlDataReader) As CoreStd.FactEntete2018List
         Dim listResult As New CoreStd.FactEntete2018List
@@ -163,8 +167,8 @@ Partial Public Class Facture2018Data
                     EnteteObj = New CoreStd.FactEntete2018()
 
                     ' Only NUM_FACT, DATE_EDITION and the two COORDONNEE columns are checked for
-                    ' NULL. A NULL in any other column makes its typed getter throw, and the whole
-                    ' result becomes Nothing.
+                    ' NULL. A NULL in any other column makes its typed getter throw, and the error
+                    ' reaches the caller.
                     EnteteObj.Id = _dr.GetInt32("ID")
                     If _dr("NUM_FACT") IsNot DBNull.Value Then
                         EnteteObj.NumFacture = _dr.GetString("NUM_FACT")
@@ -212,7 +216,7 @@ Partial Public Class Facture2018Data
             Return listResult
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -477,7 +481,7 @@ Partial Public Class Facture2018Data
 
     ''' <summary>
     ''' Deletes only when the number matches exactly one header with a positive ID. No match,
-    ''' several matches, an empty or Nothing number, or a lookup that returns Nothing all give -1. A
+    ''' several matches, or an empty or Nothing number all give -1. A
     ''' 0 means the statements ran but matched nothing.
     ''' </summary>
     Public Shared Function DeleteFactureByNumFacture(_numFacture As String) As Integer
