@@ -256,6 +256,8 @@ Partial Public Class Facture2018Data
             Return ListeObjets
         Catch ex As MySqlException
             Throw New Exception("Error GetJournalComptableList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -288,6 +290,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetReglementById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
@@ -339,13 +343,15 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error getReglementListbyFiltre to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
 
     End Function
 
     ''' <summary>
     ''' Any exception while reading, such as a missing column, a NULL in a non-checked column or a
-    ''' failed conversion, is caught here. The caller then gets Nothing instead of a list. No rows,
+    ''' failed conversion, is passed on to the caller instead of a list. No rows,
     ''' or a Nothing reader, gives an empty list.
     ''' </summary>
     Private Shared Function CreateListObjReglement(_dr As MySqlDataReader) As ReglementList
@@ -402,7 +408,7 @@ Partial Public Class Facture2018Data
                     If _dr.Item("ID_COMPTE_COMPTABLE") IsNot DBNull.Value Then
                         ' The account id is read as text and converted with CShort. For example,
                         ' "12" gives 12, but a non-numeric value or anything above 32767 throws
-                        ' and makes the whole list Nothing.
+                        ' and the error reaches the caller.
                         Obj.ModeReglement.IdCompteComptable = CShort(_dr.GetString("ID_COMPTE_COMPTABLE"))
                     Else
                         Obj.ModeReglement.IdCompteComptable = Nothing
@@ -431,13 +437,13 @@ Partial Public Class Facture2018Data
             Return ListeObjets
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
 
     ''' <summary>
-    ''' Errors return Nothing, as in CreateListObjReglement. With no row, the Reglement keeps its
+    ''' Errors are passed on, as in CreateListObjReglement. With no row, the Reglement keeps its
     ''' constructor defaults rather than being Nothing. With several rows, the last one read wins.
     ''' </summary>
     Private Shared Function CreateSingleObjReglement(_dr As MySqlDataReader) As Reglement
@@ -488,7 +494,7 @@ Partial Public Class Facture2018Data
 
                     If _dr.Item("ID_COMPTE_COMPTABLE") IsNot DBNull.Value Then
                         ' Same CShort conversion of text as in the list reader. Values outside the
-                        ' Int16 range or non-numeric text make this return Nothing.
+                        ' Int16 range or non-numeric text make the read fail.
                         Obj.ModeReglement.IdCompteComptable = CShort(_dr.GetString("ID_COMPTE_COMPTABLE"))
                     Else
                         Obj.ModeReglement.IdCompteComptable = Nothing
@@ -513,7 +519,7 @@ Partial Public Class Facture2018Data
             Return Obj
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -555,9 +561,8 @@ Partial Public Class Facture2018Data
 
             ' execution de la requete SQL:
             cmd.ExecuteNonQuery()
-            ' The new id is read back as the table's highest id after the insert. That matches
-            ' this row only if no other insert lands in between.
-            value.IdReglement = GetMaxIdReglement()
+            ' The new id is the one generated for this insert, taken from this command.
+            value.IdReglement = CInt(cmd.LastInsertedId)
             Return value.IdReglement
 
         Catch ex As MySqlException
