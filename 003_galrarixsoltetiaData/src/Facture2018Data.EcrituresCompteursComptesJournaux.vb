@@ -328,7 +328,7 @@ Partial Public Class Facture2018Data
 
             dr = ExecuteSelectRequete(cmd)
 
-            ' Gives Nothing if mapping raised any exception. Gives a CompteurFacture with default
+            ' A mapping exception is passed on. Gives a CompteurFacture with default
             ' values when no row has this ID.
             _List = CreateSingleObjCompteurFacture(dr)
             CloseDataReader(dr)
@@ -339,12 +339,14 @@ Partial Public Class Facture2018Data
             ' Only the exception Message is kept here, not the full ToString text used by the
             ' update methods.
             Throw New Exception("Error GetEcritureComptableList to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
     ''' <summary>
     ''' Maps the reader to one CompteurFacture. If several rows are returned, the last one read
-    ''' wins. Any exception during mapping is swallowed and yields Nothing.
+    ''' wins. Any exception during mapping is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjCompteurFacture(ByVal _dr As MySqlDataReader) As CompteurFacture
         Try
@@ -375,7 +377,7 @@ Partial Public Class Facture2018Data
                     End If
 
                     ' Counter columns are read without a DBNull check. A NULL counter raises an
-                    ' exception, and the whole result becomes Nothing.
+                    ' exception, which reaches the caller.
                     result.CompteurFactureProd = _dr.GetInt32("COMPTEUR_FACT_PROD")
                     result.CompteurFactureProforma = _dr.GetInt32("COMPTEUR_FACT_PROVISOIR")
                     result.CompteurDevis = _dr.GetInt32("COMPTEUR_DEVIS")
@@ -387,7 +389,7 @@ Partial Public Class Facture2018Data
             End If
             Return result
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -480,7 +482,7 @@ Partial Public Class Facture2018Data
 
             dr = ExecuteSelectRequete(cmd)
 
-            ' Gives Nothing if mapping raised any exception. Gives an empty list when the table
+            ' A mapping exception is passed on. Gives an empty list when the table
             ' has no rows.
             _List = CreateListObjCompte(dr)
             CloseDataReader(dr)
@@ -489,6 +491,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -516,6 +520,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -548,9 +554,9 @@ Partial Public Class Facture2018Data
             End If
             Return _List
         Catch ex As Exception
-            ' Any exception discards the items already built and returns Nothing instead of a
+            ' Any exception discards the items already built and is passed on instead of a
             ' partial list.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -578,7 +584,7 @@ Partial Public Class Facture2018Data
             End If
             Return item
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -612,9 +618,9 @@ Partial Public Class Facture2018Data
 
             cmd.ExecuteNonQuery()
 
-            ' The id written back to value and returned is the highest ID in the table, read
-            ' through a separate call.
-            value.Id = GetMaxIdCompteComptable()
+            ' The id written back to value and returned is the one generated for this insert,
+            ' taken from this command.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
 
         Catch ex As MySqlException
@@ -736,6 +742,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetJournalComptableList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -764,6 +772,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetJournalComptableById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
