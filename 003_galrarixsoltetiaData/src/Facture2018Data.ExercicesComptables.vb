@@ -22,7 +22,7 @@ Partial Public Class Facture2018Data
             dr = ExecuteSelectRequete(cmd)
 
             ' When no row matches, this is an ExerciceComptable with default fields (Id 0), not
-            ' Nothing; it is Nothing only if reading a row failed.
+            ' Nothing; a failed row read is passed on.
             value = CreateSingleObjExerciceComptable(dr)
             CloseDataReader(dr)
 
@@ -30,6 +30,8 @@ Partial Public Class Facture2018Data
             ' Only MySqlException is wrapped, and only its message is kept; other exceptions pass
             ' through unchanged.
             Throw New Exception("Error GetExerciceComptableById() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
 
         Return value
@@ -69,6 +71,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As MySqlException
             Throw New Exception("Error GetExerciceComptableListByFiltre to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
 
         Return lstOfExerciceComptable
@@ -116,8 +120,8 @@ Partial Public Class Facture2018Data
 
         Catch ex As Exception
             ' Any read or conversion error, such as a NULL in EST_COURANT reaching GetBoolean,
-            ' turns the whole result into Nothing instead of raising an exception.
-            Return Nothing
+            ' is passed on to the caller instead of a partial result.
+            Throw
         End Try
     End Function
 
@@ -160,8 +164,8 @@ Partial Public Class Facture2018Data
             Return obj
 
         Catch ex As Exception
-            ' Same rule as the list version: any read error returns Nothing.
-            Return Nothing
+            ' Same rule as the list version: any read error is passed on.
+            Throw
         End Try
     End Function
 
