@@ -150,7 +150,7 @@ Partial Public Class Facture2018Data
 #Region "LigneContrat"
 
     ''' <summary>
-    ''' Returns every contract line, unfiltered. It can return Nothing if a row fails to map.
+    ''' Returns every contract line, unfiltered. A row that fails to map raises an error.
     ''' </summary>
     Public Shared Function GetLigneContratList() As LigneContratList
         Sql = "SELECT * FROM `fact2018_ligne_contrat`"
@@ -168,6 +168,8 @@ Partial Public Class Facture2018Data
             Return ListLigneContrat
         Catch ex As MySqlException
             Throw New Exception("Error GetLigneContratList() To Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -221,13 +223,14 @@ Partial Public Class Facture2018Data
             Return ListLigneContrat
         Catch ex As MySqlException
             Throw New Exception("Error GetLigneContratListByFiltre to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
     ''' <summary>
     ''' Maps every remaining row of the reader to a LigneContrat. A reader that is Nothing gives an
-    ''' empty list, but any failure while reading gives Nothing, so callers must handle both an
-    ''' empty list and Nothing.
+    ''' empty list, and any failure while reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjLigneContrat(_dr As MySqlDataReader) As LigneContratList
         Try
@@ -244,7 +247,7 @@ Partial Public Class Facture2018Data
                     obj.IdItem = _dr.GetInt32("ID_ITEM")
 
                     ' LIBELLE_LIGNE is the only column checked for DBNull. A NULL in any other
-                    ' column makes its typed getter throw, and the Catch then returns Nothing
+                    ' column makes its typed getter throw, and the Catch passes the error on
                     ' instead of a partial list.
                     If _dr.Item("LIBELLE_LIGNE") IsNot DBNull.Value Then
                         obj.LibelleLigne = _dr.GetString("LIBELLE_LIGNE")
@@ -260,8 +263,7 @@ Partial Public Class Facture2018Data
                     obj.TotalLigne = _dr.GetDecimal("TOTAL_LIGNE")
                     ' TYPE_LIGNE is read as a decimal and converted with Convert.ToInt16, which
                     ' rounds to the nearest even value (2.5 gives 2, 3.5 gives 4). A value outside
-                    ' -32768..32767 throws OverflowException, and the Catch below then turns the
-                    ' whole list into Nothing.
+                    ' -32768..32767 throws OverflowException, which the Catch below passes on.
                     obj.TypeLigne = Convert.ToInt16(_dr.GetDecimal("TYPE_LIGNE"))
                     obj.IdLigneManuelle = _dr.GetInt32("ID_LIGNE_MANUEL")
                     obj.IdArticleComptable = _dr.GetInt32("ID_ARTICLE_COMPTABLE")
@@ -272,7 +274,7 @@ Partial Public Class Facture2018Data
             End If
             Return list_lignecontrat
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -635,6 +637,8 @@ Partial Public Class Facture2018Data
             Return listExerciceComptable
         Catch ex As MySqlException
             Throw New Exception("Error GetExerciceComptableList() to Database: " & ex.Message)
+        Finally
+            FermeConnection(conn)
         End Try
     End Function
 
