@@ -16,13 +16,13 @@ Partial Public Class InstallerData
             Dim __Hasbeenfind As Boolean = False
             While (__recursiveTest)
                 __recursiveTest = False
-                ' Each failed open adds one to the counter and loops again. Once the counter
-                ' reaches the maximum, the user is asked instead.
+                ' Each failed open or failed check adds one to the counter and loops again. Once
+                ' the counter reaches the maximum, the user is asked instead.
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         If (ModuleConnectManager.VerifyEtatConnexion(conn)) Then
+                            m_nbTentativeConnection = 0
                             Dim __scirpt As New MySqlScript(conn, _sql)
                             ' MySqlScript splits the text at each delimiter. With "//" instead of
                             ' ";", a procedure body can keep its own semicolons, but the scripts
@@ -35,6 +35,8 @@ Partial Public Class InstallerData
                             End If
                             ModuleConnectManager.FermeConnection(conn)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
                     Else
@@ -77,9 +79,9 @@ Partial Public Class InstallerData
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, _sql)
                         If (ModuleConnectManager.VerifyEtatConnexion(conn)) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             __recursiveTest = False
                             __Hasbeenfind = True
@@ -88,6 +90,8 @@ Partial Public Class InstallerData
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
                     Else
@@ -126,15 +130,17 @@ Partial Public Class InstallerData
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then
                     conn = ModuleConnectManager.InitialiseConnection(New List(Of String) From {_connectionString}, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, _sql)
                         If (ModuleConnectManager.VerifyEtatConnexion(conn)) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             __recursiveTest = False
                             __Hasbeenfind = True
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
                     Else
@@ -173,7 +179,6 @@ Partial Public Class InstallerData
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Sql = "SELECT * FROM `parametrage_installer`" & _
                                 "WHERE `ID_PARAM` = @ID_PARAM "
 
@@ -182,6 +187,7 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@ID_PARAM", _idInstallerParam)
                         cmd.Parameters("@ID_PARAM").Direction = ParameterDirection.Input
                         If (ModuleConnectManager.VerifyEtatConnexion(conn)) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             __objListiteminstallerParam = CreateSingleObjVersionSQLCourante(dr)
 
@@ -190,6 +196,8 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return __objListiteminstallerParam
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
                     Else
@@ -226,7 +234,6 @@ Partial Public Class InstallerData
                 If (m_nbTentativeConnection < m_nbTentativeConnectionMax) Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Sql = "SELECT * FROM `parametrage_installer`" & _
                                 "WHERE `ID_PARAM` = @ID_PARAM "
 
@@ -236,6 +243,7 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@ID_PARAM", _idInstallerParam)
                         cmd.Parameters("@ID_PARAM").Direction = ParameterDirection.Input
                         If (ModuleConnectManager.VerifyEtatConnexion(conn)) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             __objListiteminstallerParam = CreateSingleObjInstallerParam(dr)
 
@@ -244,6 +252,8 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return __objListiteminstallerParam
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
                     Else
@@ -356,7 +366,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         'ID_PARAM,VERSION_SQL,LI_KEY,LAST_PROLONGATION_LOC
                         Sql = "INSERT INTO `parametrage_installer` VALUES " &
                              "(@ID_PARAM," &
@@ -381,11 +390,14 @@ Partial Public Class InstallerData
                         cmd.Parameters("@LAST_PROLONGATION_LOC").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             ' ExecuteNonQuery returns the affected row count. The initial -1
                             ' remains only when the loop ends without running the statement.
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
                     Else
@@ -425,7 +437,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Sql = "UPDATE `parametrage_installer` SET " &
                                 "`ID_PARAM` = @ID_PARAM," &
                                 "`VERSION_SQL` = @VERSION_SQL," &
@@ -448,9 +459,12 @@ Partial Public Class InstallerData
                         cmd.Parameters("@LAST_PROLONGATION_LOC").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
                     Else
@@ -491,7 +505,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Sql = "DELETE FROM `parametrage_installer` WHERE `ID_PARAM` = @ID_PARAM "
 
                         cmd = ModuleConnectManager.CreateCommande(conn, Sql)
@@ -500,9 +513,12 @@ Partial Public Class InstallerData
                         cmd.Parameters("@ID_PARAM").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
                     Else
@@ -540,10 +556,10 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnectionInXmlFile(False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Dim __sql As String = "SELECT MAX(`ID_PARAM`) AS MAX_ID FROM `parametrage_installer`"
                         cmd = ModuleConnectManager.CreateCommande(conn, __sql)
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
                                 If dr("MAX_ID") IsNot DBNull.Value Then
@@ -555,6 +571,8 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             testConnect = True
                         End If
                     Else
@@ -593,10 +611,10 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Dim __sql As String = "SELECT MAX(`id`) AS MAX_ID FROM " & ProtegeNomTable(_TableName)
                         cmd = ModuleConnectManager.CreateCommande(conn, __sql)
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
                                 If dr("MAX_ID") IsNot DBNull.Value Then
@@ -608,6 +626,8 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             testConnect = True
                         End If
                     Else
@@ -645,10 +665,10 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(_conString, False, True)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         Dim __sql As String = "SELECT MAX(`id`) AS MAX_ID FROM " & ProtegeNomTable(_TableName)
                         cmd = ModuleConnectManager.CreateCommande(conn, __sql)
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             While dr.Read()
                                 If dr("MAX_ID") IsNot DBNull.Value Then
@@ -660,6 +680,8 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             testConnect = True
                         End If
                     Else
