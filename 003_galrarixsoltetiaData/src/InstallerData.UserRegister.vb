@@ -273,8 +273,6 @@ Partial Public Class InstallerData
                     If IsNothing(conn) = False AndAlso conn.State = ConnectionState.Open Then
                         ' connection ok
 
-                        m_nbTentativeConnection = 0  ' reinitialisation de tentative
-
                         cmd = ModuleConnectManager.CreateCommande(conn, Sql)
                         ' @id selects the row to change, so IdUserRegister must already hold the
                         ' database id, as set by InsertUserRegister.
@@ -362,11 +360,14 @@ Partial Public Class InstallerData
                         cmd.Parameters("@password_api").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0  ' reinitialisation de tentative
                             ' Connexion OK
                             i_nbRowUpdate = cmd.ExecuteNonQuery()
 
                             i_retry = False
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             ' probléme de connection
                             ' onretente la connection 
                             i_retry = True
