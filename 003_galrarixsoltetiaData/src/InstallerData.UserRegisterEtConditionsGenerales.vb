@@ -24,16 +24,18 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, sql)
                         cmd.Parameters.AddWithValue("@email_principal", _email)
                         cmd.Parameters("@email_principal").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objUserRegister = CreateSingleObjUserRegister(dr)
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
                     Else
@@ -74,16 +76,18 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, sql)
                         cmd.Parameters.AddWithValue("@login", _login)
                         cmd.Parameters("@login").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objUserRegister = CreateSingleObjUserRegister(dr)
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
                     Else
@@ -135,7 +139,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, sql)
                         cmd.Parameters.AddWithValue("@id", _IdUserRegister)
                         cmd.Parameters("@id").Direction = ParameterDirection.Input
@@ -146,12 +149,15 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@password", _Password)
                         cmd.Parameters("@password").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objUserRegister = CreateSingleObjUserRegister(dr)
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
                     Else
@@ -192,7 +198,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, sql)
                         cmd.Parameters.AddWithValue("@compte_supprimer", False)
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
@@ -201,11 +206,14 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@identifiant", _IdUserOrMail)
                         cmd.Parameters("@identifiant").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objUserRegister = CreateSingleObjUserRegister(dr)
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
                     Else
@@ -245,7 +253,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0
                         cmd = ModuleConnectManager.CreateCommande(conn, sql)
                         cmd.Parameters.AddWithValue("@compte_supprimer", False)
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
@@ -254,11 +261,14 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@password_api", _apiPassword)
                         cmd.Parameters("@password_api").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objUserRegister = CreateSingleObjUserRegister(dr)
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
                     Else
