@@ -94,10 +94,10 @@ Partial Public Class InstallerData
             Dim lstConnexionString As New List(Of String)
             lstConnexionString.Add(m_ConnectionStringWWW_Principal)
 
-            ' Retry loop. Each failed open adds 1 to the shared counter. Once the counter reaches
+            ' Retry loop. Each failed open or failed check adds 1 to the shared counter. Once the counter reaches
             ' m_nbTentativeConnectionMax, DemandeRetryTestConnexionBdd decides between two
             ' outcomes: reset the counter to 0 and start again, or leave the loop and return
-            ' Nothing. With a maximum of 3, three failed opens lead to that question on the fourth
+            ' Nothing. With a maximum of 3, three failed attempts lead to that question on the fourth
             ' pass.
             While (loopTestConnexion = True)
 
@@ -107,8 +107,6 @@ Partial Public Class InstallerData
 
                     conn = ModuleConnectManager.InitialiseConnection(lstConnexionString, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
-
-                        m_nbTentativeConnection = 0
 
                         Dim requete As String = "SELECT * FROM `www_tools_cloud`WHERE `id` = @id ;"
 
@@ -120,6 +118,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@id").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
 
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             Dim objFound As ToolsCloud = Nothing
@@ -132,8 +131,8 @@ Partial Public Class InstallerData
 
                             Return objFound
                         Else
-                            ' This path leaves the counter unchanged and goes straight back to
-                            ' opening a new connection.
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
                     Else
@@ -203,8 +202,6 @@ Partial Public Class InstallerData
                     conn = ModuleConnectManager.InitialiseConnection(lstConnexionString, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Dim requete As String = "update  `www_tools_cloud` set `compteur_bdd` = @compteur_bdd,`compteur_imgstored` = @compteur_imgstored,`compteur_annonce` = @compteur_annonce where `id` = @id"
 
                         cmd = ModuleConnectManager.CreateCommande(conn, requete)
@@ -222,6 +219,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compteur_annonce").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
 
                             ' Returns the row count the UPDATE reports, so 0 means no record has
                             ' this id. -1 is returned only when the retry loop gives up.
@@ -229,6 +227,8 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return retour
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
                     Else
@@ -393,8 +393,6 @@ Partial Public Class InstallerData
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Sql = "SELECT * " & _
                               "FROM `user_licence`"
 
@@ -426,6 +424,7 @@ Partial Public Class InstallerData
 
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             Dim objFound As UserLicenceList = New UserLicenceList()
                             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
                             objFound = CreateListObjUserLicence(dr)
@@ -434,6 +433,8 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return objFound
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
                     Else
@@ -619,8 +620,6 @@ Partial Public Class InstallerData
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         ' The VALUES list names no columns, so it must follow the table's column
                         ' order exactly: ID_LICENCE, ID_USER_REGISTER, NB_USER_MAX, TYPE_LICENCE,
                         ' NUM_LICENCE, the three dates, then REMARQUE_LICENCE. Adding a column to
@@ -659,6 +658,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@REMARQUE_LICENCE").Direction = ParameterDirection.Input
 
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             cmd.ExecuteNonQuery()
                             ' The caller's object is changed in place: its Id is overwritten with
                             ' the value from GetMaxIdServeurVPS, and that same value is returned.
@@ -666,6 +666,8 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return value.Id
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
                     Else
@@ -703,8 +705,6 @@ Partial Public Class InstallerData
                     conn = ModuleConnectManager.InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If Not conn Is Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Sql = "UPDATE `user_licence` SET `ID_USER_REGISTER` = @ID_USER_REGISTER,`NB_USER_MAX` = @NB_USER_MAX, `NUM_LICENCE` = @NUM_LICENCE,`TYPE_LICENCE` = @TYPE_LICENCE, `DATE_SOUSCRIPTION` = @DATE_SOUSCRIPTION,`DATE_EXPIRATION` = @DATE_EXPIRATION,`DATE_RENOUVELLEMENT` = @DATE_RENOUVELLEMENT,`REMARQUE_LICENCE` = @REMARQUE_LICENCE  WHERE `ID_LICENCE` = @ID_LICENCE"
                         cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
@@ -737,6 +737,7 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@REMARQUE_LICENCE", value.Remarque)
                         cmd.Parameters("@REMARQUE_LICENCE").Direction = ParameterDirection.Input
                         If ModuleConnectManager.VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0
                             ' Returns the row count the UPDATE reports, so 0 means no licence has
                             ' this ID_LICENCE, and -1 means the retry loop gave up. Every column
                             ' except ID_LICENCE is overwritten from value.
@@ -744,6 +745,8 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return retour
                         Else
+                            ModuleConnectManager.FermeConnection(conn)
+                            m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
                     Else
