@@ -361,10 +361,9 @@ Partial Public Class InstallerData
 
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
-                    ' The count is reset as soon as a connection opens, so it measures only
+                    ' The count is reset once the connection check passes, so it measures only
                     ' consecutive failures.
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -386,6 +385,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             dr = ExecuteSelectRequete(cmd)
@@ -400,6 +400,8 @@ Partial Public Class InstallerData
                             Return _userVps
 
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
 
@@ -451,16 +453,15 @@ Partial Public Class InstallerData
 
                 estRetryConnection = False
 
-                ' m_nbTentativeConnection counts consecutive failed opens. Once it reaches
+                ' m_nbTentativeConnection counts consecutive failed attempts. Once it reaches
                 ' m_nbTentativeConnectionMax, API mode stops and returns Nothing; otherwise
                 ' DemandeRetryTestConnexionBdd decides whether to reset the count and start over.
-                ' With a maximum of 3, three failed opens in a row lead to that decision.
+                ' With a maximum of 3, three failed attempts in a row lead to that decision.
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
 
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -498,6 +499,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             dr = ExecuteSelectRequete(cmd)
@@ -512,6 +514,8 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             ' In API mode a failed VerifyEtatConnexion ends the loop, and the
                             ' method returns Nothing instead of trying again.
                             If _estmodeApi Then
@@ -583,7 +587,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -603,6 +606,7 @@ Partial Public Class InstallerData
                         _cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             Dim _dr As MySqlDataReader = ExecuteSelectRequete(_cmd)
@@ -618,6 +622,7 @@ Partial Public Class InstallerData
 
                         Else
                             FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             If _estmodeApi Then
                                 estRetryConnection = False
                             Else
@@ -683,7 +688,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -717,6 +721,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             dr = ExecuteSelectRequete(cmd)
@@ -731,6 +736,8 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             If _estmodeApi Then
                                 estRetryConnection = False
                             Else
@@ -797,7 +804,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -828,6 +834,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             dr = ExecuteSelectRequete(cmd)
@@ -842,6 +849,8 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
 
@@ -896,7 +905,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
 
                     If conn IsNot Nothing AndAlso (conn.State = ConnectionState.Open) Then
-                        m_nbTentativeConnection = 0
                         'ALL OK
 
                         'RECUPERATION DES INFORMATIONS D'UN USER
@@ -931,6 +939,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@compte_supprimer").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
 
                             dr = ExecuteSelectRequete(cmd)
@@ -945,6 +954,8 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
 
