@@ -23,12 +23,11 @@ Partial Public Class InstallerData
             Do While flagRecommence = True
                 flagRecommence = False
                 ' If m_nbTentativeConnectionMax is 0, every call goes straight to
-                ' DemandeRetryTestConnexionBdd. With a max of 3, three failed opens lead to the
+                ' DemandeRetryTestConnexionBdd. With a max of 3, three failed attempts lead to the
                 ' prompt, and a True answer resets the counter and allows three more.
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         'on sauvegarde l'appel en base 
                         Dim strSqlRequeteRecup As String = "DELETE FROM `user_licence` WHERE `ID_LICENCE` = @ID_LICENCE "
 
@@ -36,17 +35,19 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@ID_LICENCE", _value.Id)
                         cmd.Parameters("@ID_LICENCE").Direction = ParameterDirection.Input
 
-                        ' A connection that opened but fails this check is retried without
-                        ' counting an attempt, because the counter was already reset to 0 above.
+                        ' A connection that opened but fails this check is closed and counts as
+                        ' an attempt.
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             Dim lRowAffeted As Integer = cmd.ExecuteNonQuery
                             flagRecommence = False
                             Return lRowAffeted
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
-                        ' Only a failure to open counts toward the limit.
                         m_nbTentativeConnection = m_nbTentativeConnection + 1
                         flagRecommence = True
                     End If
@@ -85,11 +86,11 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         Dim strSqlRequeteRecup As String = "SELECT MAX(`ID_LICENCE`) AS MAX_ID FROM `user_licence`"
 
                         cmd = CreateCommande(conn, strSqlRequeteRecup)
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             dr = ExecuteSelectRequete(cmd)
                             While dr.Read
                                 ' Read as Int16, so the result is limited to the Short range.
@@ -103,6 +104,8 @@ Partial Public Class InstallerData
 
                             Return _ret
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
@@ -136,7 +139,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         ' With no restriction the condition string is empty and every token row is
                         ' returned.
                         Sql = "SELECT * FROM `user_licence_token`"
@@ -161,6 +163,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@DATE_EXPIRATION_TOKEN").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             Dim liste As New UserLicenceTokenList
                             dr = ExecuteSelectRequete(cmd)
                             ' CreateListObjUserLicenceToken returns Nothing on a read error
@@ -172,6 +175,8 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return liste
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
@@ -341,7 +346,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         ' The VALUES list is positional, so the seven parameters must follow the
                         ' column order of `user_licence_token` exactly. Adding, removing or
                         ' reordering a column in the table breaks this insert.
@@ -365,6 +369,7 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@DATE_EXPIRATION_TOKEN", value.DateExpirationToken)
                         cmd.Parameters("@DATE_EXPIRATION_TOKEN").Direction = ParameterDirection.Input
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             cmd.ExecuteNonQuery()
                             ' The new id does not come from this command. It is read back as
                             ' MAX(`ID`) by a separate call, which reassigns the shared conn and
@@ -374,6 +379,8 @@ Partial Public Class InstallerData
                             flagRecommence = False
                             Return value.Id
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
@@ -407,7 +414,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
 
                         Sql = "UPDATE `user_licence_token` SET `ID_USER_REGISTER` = @ID_USER_REGISTER,`GUID_TOKEN` = @GUID_TOKEN, `USER_SESSION_NAME` = @USER_SESSION_NAME, `DATE_CREATION_TOKEN` = @DATE_CREATION_TOKEN,`DATE_DERNIERE_CONNEXION` = @DATE_DERNIERE_CONNEXION,`DATE_EXPIRATION_TOKEN` = @DATE_EXPIRATION_TOKEN  WHERE `ID` = @ID"
                         cmd = CreateCommande(conn, Sql)
@@ -428,11 +434,14 @@ Partial Public Class InstallerData
                         cmd.Parameters("@DATE_EXPIRATION_TOKEN").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             ' The affected-row count is returned. It is 0 when no row has this ID.
                             _ret = cmd.ExecuteNonQuery
                             flagRecommence = False
                             Return _ret
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
 
@@ -471,7 +480,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         'on sauvegarde l'appel en base 
                         Dim strSqlRequeteRecup As String = "DELETE FROM `user_licence_token` WHERE `ID` = @ID "
 
@@ -480,10 +488,13 @@ Partial Public Class InstallerData
                         cmd.Parameters("@ID").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             Dim lRowAffeted As Integer = cmd.ExecuteNonQuery
                             flagRecommence = False
                             Return lRowAffeted
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
@@ -520,11 +531,11 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-                        m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                         Dim strSqlRequeteRecup As String = "SELECT MAX(`ID`) AS MAX_ID FROM `user_licence_token`"
 
                         cmd = CreateCommande(conn, strSqlRequeteRecup)
                         If VerifyEtatConnexion(conn) = True Then
+                            m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             dr = ExecuteSelectRequete(cmd)
                             While dr.Read
                                 _ret = dr.GetInt16("MAX_ID")
@@ -537,6 +548,8 @@ Partial Public Class InstallerData
 
                             Return _ret
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
                     Else
