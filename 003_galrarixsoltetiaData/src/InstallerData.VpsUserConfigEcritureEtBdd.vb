@@ -25,8 +25,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Const requete As String = "insert into `user_vps` values " &
                                                       "(@id,@id_user_register,@en_attente_paie,@est_non_renouvelable, @licence," &
                                                       "@email,@id_serveur_vps,@login_bdd,@password_bdd,@port_bdd,@name_bdd,@id_serveur_vps_secours,@login_bdd_secours," &
@@ -82,6 +80,7 @@ Partial Public Class InstallerData
                         cmd.Parameters("@date_suppression").Direction = ParameterDirection.Input
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             dr = ExecuteSelectRequete(cmd)
                             _value.IdVpsConfig = GetMaxId(m_NomTableUserConfigVPS, m_MasterConnectionStringPrincipalVPS)
                             boucle = False
@@ -89,6 +88,8 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return _value.IdVpsConfig
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
                     Else
@@ -133,8 +134,6 @@ Partial Public Class InstallerData
                 If m_nbTentativeConnection < m_nbTentativeConnectionMax Then
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
-
-                        m_nbTentativeConnection = 0
 
                         Const requete As String = "update  `user_vps` set " &
                                                  "`id_user_register` = @id_user_register,`en_attente_paie`= @en_attente_paie," &
@@ -192,12 +191,15 @@ Partial Public Class InstallerData
                         cmd.Parameters.AddWithValue("@date_suppression", _value.DateSuppressionCompte)
                         cmd.Parameters("@date_suppression").Direction = ParameterDirection.Input
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
                             retour = cmd.ExecuteNonQuery()
                             boucle = False
 
                             Return retour
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
                     Else
@@ -244,18 +246,19 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Const requete As String = "DELETE FROM `user_vps` WHERE `ID` = @ID "
                         cmd = CreateCommande(conn, requete)
                         cmd.Parameters.AddWithValue("@ID", _value.IdVpsConfig)
                         cmd.Parameters("@ID").Direction = ParameterDirection.Input
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             Dim resultat = cmd.ExecuteNonQuery()
                             boucle = False
 
                             Return resultat
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
                     Else
@@ -324,7 +327,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(_connectionString, False, True)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
                         Dim requete As New System.Text.StringBuilder
                         requete.Append("DROP DATABASE IF EXISTS `" + Replace(_vpsConf.Name_bdd, "`", "``") + "`;")
                         requete.AppendLine()
@@ -343,12 +345,15 @@ Partial Public Class InstallerData
                         cmd = CreateCommande(conn, requete.ToString)
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
                             'Si la connexion est ouverte  
                             cmd.ExecuteNonQuery()
                             boucle = False
                             TraitemensEffectuer = True
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
                         End If
@@ -396,7 +401,6 @@ Partial Public Class InstallerData
 
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
                         Dim strVersion As String = Get_MySQL_Version(conn)
 
                         Dim requete As String = ""
@@ -414,12 +418,15 @@ Partial Public Class InstallerData
                         cmd = CreateCommande(conn, requete)
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
                             'Si la connexion est ouverte  
                             cmd.ExecuteNonQuery()
                             boucle = False
                             TraitemensEffectuer = True
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
                         End If
@@ -488,7 +495,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(_connectionString, False, True)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
                         Dim requete As New System.Text.StringBuilder
                         requete.Append("DROP DATABASE IF EXISTS `" + Replace(_vpsConf.NameSecours_bdd, "`", "``") + "`;")
                         requete.AppendLine()
@@ -507,12 +513,15 @@ Partial Public Class InstallerData
                         cmd = CreateCommande(conn, requete.ToString)
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
                             'Si la connexion est ouverte  
                             cmd.ExecuteNonQuery()
                             boucle = False
                             TraitemensEffectuer = True
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
                         End If
@@ -560,7 +569,6 @@ Partial Public Class InstallerData
 
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
                         Dim strVersion As String = Get_MySQL_Version(conn)
 
                         Dim requete As String = ""
@@ -578,12 +586,15 @@ Partial Public Class InstallerData
                         cmd = CreateCommande(conn, requete)
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
 
                             'Si la connexion est ouverte  
                             cmd.ExecuteNonQuery()
                             boucle = False
                             TraitemensEffectuer = True
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
                         End If
@@ -632,8 +643,6 @@ Partial Public Class InstallerData
                     conn = InitialiseConnection(m_lstConnectionStringMasterWritable, False)
                     If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
 
-                        m_nbTentativeConnection = 0
-
                         Sql = "SELECT * FROM `serveur_vps`"
 
                         If _uniquementServeurSelectionnable Then
@@ -644,6 +653,7 @@ Partial Public Class InstallerData
                         cmd = CreateCommande(conn, Sql)
 
                         If VerifyEtatConnexion(conn) Then
+                            m_nbTentativeConnection = 0
                             Dim _liste As New CoreStd.VPSHostList
                             dr = ExecuteSelectRequete(cmd)
                             _liste = CreateListObjServeurVps(dr)
@@ -652,6 +662,8 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return _liste
                         Else
+                            FermeConnection(conn)
+                            m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
                         End If
