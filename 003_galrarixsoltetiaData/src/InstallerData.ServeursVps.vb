@@ -101,6 +101,11 @@ Partial Public Class InstallerData
                     leServeur.EstComplet = _dr.GetBoolean("EST_COMPLET")
                     ' GetString throws on NULL, so every nullable text column is tested against
                     ' DBNull first and mapped to Nothing.
+                    If Not _dr("SERVEUR_BDD") Is DBNull.Value Then
+                        leServeur.ServeurBddName = _dr.GetString("SERVEUR_BDD")
+                    Else
+                        leServeur.ServeurBddName = Nothing
+                    End If
                     If Not _dr("SERVEUR_ADRESS") Is DBNull.Value Then
                         leServeur.ServeurAdress = _dr.GetString("SERVEUR_ADRESS")
                     Else
