@@ -566,9 +566,8 @@ Partial Public Class InstallerData
     End Function
 
     ''' <summary>
-    ''' Returns the highest ID_SERVEUR as a Short, or -1 when the user declines further attempts. On
-    ''' an empty table MAX gives NULL, GetInt16 throws, and the error comes back wrapped in the
-    ''' exception below.
+    ''' Returns the highest ID_SERVEUR as a Short, 0 on an empty table (MAX gives NULL), or -1 when
+    ''' the user declines further attempts.
     ''' </summary>
     Public Shared Function GetMaxIdServeurVPS() As Short
         Dim retour As Short = -1
@@ -588,7 +587,11 @@ Partial Public Class InstallerData
                             dr = ExecuteSelectRequete(cmd)
                             ' MAX always yields exactly one row, so this loop body runs once.
                             While dr.Read()
-                                retour = dr.GetInt16("MAX_ID")
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    retour = dr.GetInt16("MAX_ID")
+                                Else
+                                    retour = 0
+                                End If
                             End While
                             boucle = False
                             CloseDataReader(dr)
