@@ -77,7 +77,7 @@ Partial Public Class InstallerData
     End Function
     Public Shared Function GetMaxIdUserLicence() As Short
         ' -1 survives only when retries are abandoned, since MAX without GROUP BY returns exactly
-        ' one row.
+        ' one row (NULL, read as 0, on an empty table).
         Dim _ret As Short = -1
         Try
             Dim flagRecommence As Boolean = True
@@ -93,8 +93,13 @@ Partial Public Class InstallerData
                             m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             dr = ExecuteSelectRequete(cmd)
                             While dr.Read
-                                ' Read as Int16, so the result is limited to the Short range.
-                                _ret = dr.GetInt16("MAX_ID")
+                                ' Read as Int16, so the result is limited to the Short range. An
+                                ' empty table gives a NULL maximum, returned as 0.
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    _ret = dr.GetInt16("MAX_ID")
+                                Else
+                                    _ret = 0
+                                End If
                             End While
 
                             flagRecommence = False
@@ -538,7 +543,11 @@ Partial Public Class InstallerData
                             m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             dr = ExecuteSelectRequete(cmd)
                             While dr.Read
-                                _ret = dr.GetInt16("MAX_ID")
+                                If dr("MAX_ID") IsNot DBNull.Value Then
+                                    _ret = dr.GetInt16("MAX_ID")
+                                Else
+                                    _ret = 0
+                                End If
                             End While
 
                             flagRecommence = False
