@@ -376,11 +376,8 @@ Partial Public Class InstallerData
                         If VerifyEtatConnexion(conn) = True Then
                             m_nbTentativeConnection = 0 'on réinitialise à 0 pour être plus permissif
                             cmd.ExecuteNonQuery()
-                            ' The new id does not come from this command. It is read back as
-                            ' MAX(`ID`) by a separate call, which reassigns the shared conn and
-                            ' cmd and resets the attempt counter in its own Finally. Its Short
-                            ' result is widened to Integer.
-                            value.Id = GetMaxIdUserLicenceToken()
+                            ' The new id is the one the database assigned to this command's insert.
+                            value.Id = CInt(cmd.LastInsertedId)
                             flagRecommence = False
                             Return value.Id
                         Else
@@ -524,9 +521,6 @@ Partial Public Class InstallerData
             FermeConnection(conn)
         End Try
     End Function
-    ''' <summary>
-    ''' Also used by InsertUserLicenceToken to obtain the id of the row it just wrote.
-    ''' </summary>
     Public Shared Function GetMaxIdUserLicenceToken() As Short
         Dim _ret As Short = -1
         Try
