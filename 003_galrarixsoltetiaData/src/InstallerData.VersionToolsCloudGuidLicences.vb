@@ -661,8 +661,9 @@ Partial Public Class InstallerData
                             m_nbTentativeConnection = 0
                             cmd.ExecuteNonQuery()
                             ' The caller's object is changed in place: its Id is overwritten with
-                            ' the value from GetMaxIdServeurVPS, and that same value is returned.
-                            value.Id = CInt(GetMaxIdServeurVPS())
+                            ' the id the database assigned to this command's insert, and that same
+                            ' value is returned.
+                            value.Id = CInt(cmd.LastInsertedId)
                             loopTestConnexion = False
                             Return value.Id
                         Else
