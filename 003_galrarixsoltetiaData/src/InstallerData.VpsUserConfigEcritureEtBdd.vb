@@ -82,7 +82,8 @@ Partial Public Class InstallerData
                         If VerifyEtatConnexion(conn) Then
                             m_nbTentativeConnection = 0
                             dr = ExecuteSelectRequete(cmd)
-                            _value.IdVpsConfig = GetMaxId(m_NomTableUserConfigVPS, m_MasterConnectionStringPrincipalVPS)
+                            ' The new id is the one the database assigned to this command's insert.
+                            _value.IdVpsConfig = CInt(cmd.LastInsertedId)
                             boucle = False
                             CloseDataReader(dr)
                             FermeConnection(conn)
