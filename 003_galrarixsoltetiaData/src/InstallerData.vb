@@ -66,11 +66,11 @@ Partial Public Class InstallerData
 
 #Region "UserPrincipal.Config Xml file Network or not"
     Public Shared Function IsFonctionnementNetwork() As Boolean
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
 
             If Not (System.IO.File.Exists(filePath)) Then
@@ -89,6 +89,7 @@ Partial Public Class InstallerData
 
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -111,16 +112,19 @@ Partial Public Class InstallerData
             Return False
 
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return False
         End Try
     End Function
 
     Public Shared Function IsFonctionnementNetworkVPS() As Boolean
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
 
             If Not (System.IO.File.Exists(filePath)) Then
@@ -139,6 +143,7 @@ Partial Public Class InstallerData
 
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -158,16 +163,19 @@ Partial Public Class InstallerData
             Return False
 
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return False
         End Try
     End Function
 
     Public Shared Function GetFonctionnementNetwork() As Short
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
 
             If Not (System.IO.File.Exists(filePath)) Then
@@ -185,6 +193,7 @@ Partial Public Class InstallerData
             Loop
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -200,6 +209,9 @@ Partial Public Class InstallerData
 
             Return CShort(fileContent)
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return 2
         End Try
     End Function
@@ -249,11 +261,11 @@ Partial Public Class InstallerData
 
 #Region "UserPrincipal.Config Chaines de connexions"
     Public Shared Function GetConnectionStringLightLocal() As String
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
             Dim crypto As New CryptoTools
 
@@ -272,6 +284,7 @@ Partial Public Class InstallerData
             Loop
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -287,15 +300,18 @@ Partial Public Class InstallerData
 
             Return fileContent
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return String.Empty
         End Try
     End Function
     Public Shared Function GetConnectionStringCompleteLocal() As String
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
             Dim crypto As New CryptoTools
 
@@ -314,6 +330,7 @@ Partial Public Class InstallerData
             Loop
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -328,16 +345,19 @@ Partial Public Class InstallerData
 
             Return fileContent
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return String.Empty
         End Try
     End Function
 
     Public Shared Function GetConnectionStringLight() As String
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
             Dim crypto As New CryptoTools
 
@@ -356,6 +376,7 @@ Partial Public Class InstallerData
             Loop
             If System.IO.File.Exists(filePath) Then
                 If fileContent = String.Empty Then
+                    r.Close()
                     r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                     Do While (r.Read())
                         If r.NodeType = XmlNodeType.Element Then
@@ -371,16 +392,19 @@ Partial Public Class InstallerData
 
             Return fileContent
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return String.Empty
         End Try
     End Function
 
     Public Shared Function GetConnectionStringComplete() As String
+        Dim r As XmlTextReader = Nothing
         Try
             Dim docPath As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), m_NomDossierRacine)
             Dim filePath As String = docPath & "\LocaPlanning.User.Config.xml"
 
-            Dim r As XmlTextReader
             Dim fileContent As String = String.Empty
             Dim crypto As New CryptoTools
 
@@ -400,6 +424,7 @@ Partial Public Class InstallerData
                 Loop
                 If System.IO.File.Exists(filePath) Then
                     If fileContent = String.Empty Then
+                        r.Close()
                         r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                         Do While (r.Read())
                             If r.NodeType = XmlNodeType.Element Then
@@ -420,6 +445,7 @@ Partial Public Class InstallerData
                 Loop
                 If System.IO.File.Exists(filePath) Then
                     If fileContent = String.Empty Then
+                        r.Close()
                         r = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\LocaPlanning.User.Config.xml")
                         Do While (r.Read())
                             If r.NodeType = XmlNodeType.Element Then
@@ -436,6 +462,9 @@ Partial Public Class InstallerData
 
             Return fileContent
         Catch ex As Exception
+            If Not r Is Nothing Then
+                r.Close()
+            End If
             Return String.Empty
         End Try
     End Function
