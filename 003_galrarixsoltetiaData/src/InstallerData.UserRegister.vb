@@ -429,6 +429,7 @@ Partial Public Class InstallerData
     ''' occurs.
     ''' </summary>
     Public Shared Function GetXMLInfosRegisterUserId() As Integer
+        Dim xmlReader As XmlTextReader = Nothing
         Try
             Dim currentCryptoTools As New galrarix.soltetia.CoreStd.CryptoTools
 
@@ -439,7 +440,6 @@ Partial Public Class InstallerData
             Dim FieldValue As String = String.Empty
             Dim valueCryptly As Integer = 0
 
-            Dim xmlReader As XmlTextReader
             If Not System.IO.File.Exists(LocalUserConfigXmlPath) Then
                 xmlReader = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\" & "LocaPlanning.User.Config.xml")
             Else
@@ -477,6 +477,9 @@ Partial Public Class InstallerData
 
 
         Catch ex As Exception
+            If Not xmlReader Is Nothing Then
+                xmlReader.Close()
+            End If
             Return -1
 
         End Try
@@ -539,6 +542,7 @@ Partial Public Class InstallerData
     ''' occurred.
     ''' </summary>
     Public Shared Function GetXMLInfosRegisterNbTrial() As Integer
+        Dim xmlReader As XmlTextReader = Nothing
         Try
             Dim currentCryptoTools As New galrarix.soltetia.CoreStd.CryptoTools
 
@@ -549,7 +553,6 @@ Partial Public Class InstallerData
             Dim FieldValue As String = String.Empty
             Dim valueCryptly As Integer = 0
 
-            Dim xmlReader As XmlTextReader
             If Not System.IO.File.Exists(LocalUserConfigXmlPath) Then
                 xmlReader = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\" & "LocaPlanning.User.Config.xml")
             Else
@@ -577,6 +580,9 @@ Partial Public Class InstallerData
             Return newNbTrial
 
         Catch ex As Exception
+            If Not xmlReader Is Nothing Then
+                xmlReader.Close()
+            End If
             Return -1
 
         End Try
@@ -631,6 +637,7 @@ Partial Public Class InstallerData
     ''' UserRegister.
     ''' </summary>
     Public Shared Function GetXMLInfosRegisterUserForOffline() As UserRegister
+        Dim xmlReader As XmlTextReader = Nothing
         Try
             Dim currentCryptoTools As New galrarix.soltetia.CoreStd.CryptoTools
 
@@ -643,7 +650,6 @@ Partial Public Class InstallerData
 
             Dim newRu As New UserRegister
 
-            Dim xmlReader As XmlTextReader
             If Not System.IO.File.Exists(LocalUserConfigXmlPath) Then
                 xmlReader = New XmlTextReader(My.Application.Info.DirectoryPath & "\Installer\" & "LocaPlanning.User.Config.xml")
             Else
@@ -749,6 +755,9 @@ Partial Public Class InstallerData
             Return newRu
 
         Catch ex As Exception
+            If Not xmlReader Is Nothing Then
+                xmlReader.Close()
+            End If
             Return Nothing
 
         End Try
