@@ -580,12 +580,12 @@ Partial Public Class InstallerData
 
 #End Region
     Public Shared Function GetXMLDateLastProlongation() As Date
+        Dim xmlReader As XmlTextReader = Nothing
         Try
             Dim crypto = New CryptoTools
             ' The per-user file lives under LocalApplicationData. UpdateXMLDateLastProlongation
             ' writes to this same path.
             Dim chemin = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LocaPlanning_v5\LocaPlanning.User.Config.xml")
-            Dim xmlReader As XmlTextReader
             Dim currentNodeString As String = ""
             Dim strval As String = String.Empty
             ' The per-user file is preferred. Without it, the copy in the Installer folder next to
@@ -627,6 +627,9 @@ Partial Public Class InstallerData
                 Return Date.Now
             End If
         Catch exp As Exception
+            If Not xmlReader Is Nothing Then
+                xmlReader.Close()
+            End If
             ' Any failure returns Date.Now rather than raising, including when neither file
             ' exists.
             Return Date.Now
