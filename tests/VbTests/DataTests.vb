@@ -127,6 +127,27 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub VpsServerKeepsItsDatabaseNameAndSavesItsTestFlag()
+        ' The master's serveur_vps table, as the stand-in declares it, in the test database.
+        Dim maitre = File.ReadAllText(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "MasterDb", "master.sql"))
+        Assert.True(InstallerData.ExectuteSimpleSQL(Text.RegularExpressions.Regex.Match(maitre, "CREATE TABLE IF NOT EXISTS `serveur_vps`[^;]*;").Value))
+        Dim liste = CType(GetType(InstallerData).GetField("m_lstConnectionStringMasterWritable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), List(Of String))
+        liste.Insert(0, TestDatabase.Light & "database=" & TestDatabase.Base & ";")
+        Try
+            Dim id = InstallerData.InsertServeurVPS(New VPSHost() With {.ServeurAdress = "127.0.0.1", .ServeurBddName = "lp_base"})
+            Dim lu = InstallerData.GetServeurVpsByIdServeur(id)
+            Assert.Equal("lp_base", lu.ServeurBddName)
+            lu.EstServeurDeTest = True
+            Assert.Equal(1, InstallerData.UpdateServeurVPS(lu))
+            lu = InstallerData.GetServeurVpsByIdServeur(id)
+            Assert.Equal("lp_base", lu.ServeurBddName)
+            Assert.True(lu.EstServeurDeTest)
+        Finally
+            liste.RemoveAt(0)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RefusedLoginRaisesTheConnectionErrorInApiMode()
         InstallerData.UpdateConnectionStringComplete(TestDatabase.Light.Replace("password=galtest", "password=faux"), TestDatabase.Base)
         Try
