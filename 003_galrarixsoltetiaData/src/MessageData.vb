@@ -165,8 +165,8 @@ Public Class MessageData
     End Function
 
     ''' <summary>
-    ''' The result comes from CreateSingleObjMessage, so it is either an empty New Message when
-    ''' no row matches, or Nothing on a read error.
+    ''' The result comes from CreateSingleObjMessage, so it is an empty New Message when no row
+    ''' matches. A read error reaches the caller.
     ''' </summary>
     Public Shared Function GetMessageById(_id As Integer) As Message
         Sql = "SELECT * FROM " & m_NomTable
@@ -192,8 +192,8 @@ Public Class MessageData
     End Function
 
     ''' <summary>
-    ''' Maps every row to a Message. If any row fails to read or convert, the whole result is
-    ''' Nothing rather than a partial list.
+    ''' Maps every row to a Message. If any row fails to read or convert, the error is passed on
+    ''' to the caller rather than a partial list.
     ''' </summary>
     Private Shared Function CreateListObjMessage(ByVal _dr As MySqlDataReader) As MessageList
         Try
@@ -215,8 +215,7 @@ Public Class MessageData
                             unMessage.Descriptif = Nothing
                         End If
                         ' These columns are read without a NULL check. A NULL in any of them
-                        ' throws, and the catch below then turns the whole result into
-                        ' Nothing.
+                        ' throws, and the catch below passes the exception on.
                         unMessage.TypeMessage = _dr.GetInt16("ID_TYPE_MESSAGE")
                         unMessage.DateEvt = _dr.GetDateTime("DATE_EVT")
                         unMessage.StatutAffichage = _dr.GetBoolean("STATUT_AFFICHAGE")
@@ -228,8 +227,7 @@ Public Class MessageData
             End If
             Return list
         Catch ex As Exception
-            ' Swallows every exception type, so callers get Nothing instead of an error.
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -265,7 +263,7 @@ Public Class MessageData
             ' With no rows this is the default New Message, not Nothing.
             Return unMessage
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
