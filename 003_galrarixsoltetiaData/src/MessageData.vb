@@ -276,8 +276,7 @@ Public Class MessageData
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
-            ' No id value is supplied here. The stored id is read back afterwards with
-            ' GetMaxId.
+            ' No id value is supplied here. The database assigns it.
             cmd.Parameters.AddWithValue("@ID_MESSAGE", Nothing)
             cmd.Parameters("@ID_MESSAGE").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@LIBELLE", value.Titre)
@@ -296,9 +295,9 @@ Public Class MessageData
             cmd.Parameters("@FIN_AFFICHAGE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' Runs a separate query and returns the largest ID_MESSAGE in the table. That
+            ' The new id is the one the database assigned to this command's insert. That
             ' value is both written into value and returned.
-            value.IdMessage = GetMaxId()
+            value.IdMessage = CInt(cmd.LastInsertedId)
             Return value.IdMessage
         Catch ex As MySqlException
             Throw New System.Exception("Error request inserting Message to Database: " & ex.Message)
