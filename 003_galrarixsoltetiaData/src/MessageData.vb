@@ -370,9 +370,10 @@ Public Class MessageData
             cmd = ModuleConnectManager.CreateCommande(conn, Requete)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             While (dr.Read())
-                ' On an empty table GetInt32 throws on the NULL. That exception is not a
-                ' MySqlException, so it passes through the catch below unwrapped.
-                max_id = dr.GetInt32("MAX_ID")
+                ' On an empty table the maximum is NULL and max_id stays 0.
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    max_id = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return max_id
         Catch ex As MySqlException
