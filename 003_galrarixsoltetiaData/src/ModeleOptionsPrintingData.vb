@@ -19,20 +19,20 @@ Public Class ModeleOptionsPrintingData
     ''' </summary>
     Private Const m_NomTable2 As String = "`" & "options_printing" & "`"
     ''' <summary>
-    ''' This field is shared by all methods. Insert and Update build Sql and pass it to
+    ''' This field is shared by all methods called on one thread. Insert and Update build Sql and pass it to
     ''' CreateCommande before calling InsertModele or UpdateModele, which reassign it. Any new step
     ''' must also finish with Sql before calling another method of this class.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     Private Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     '*************************** GET ALL ******************************
