@@ -803,7 +803,7 @@ Public Class ModeleOptionsPrintingData
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
             ' The key is sent as NULL and left to the server. Its value is read back after the
-            ' insert by GetMaxIdOptionsPrinting.
+            ' insert from this command.
             cmd.Parameters.AddWithValue("@ID_OPTIONS", Nothing)
             cmd.Parameters("@ID_OPTIONS").Direction = ParameterDirection.Input
 
@@ -1027,11 +1027,10 @@ Public Class ModeleOptionsPrintingData
             ' The returned row count is not checked. A failure shows up only as a MySqlException.
             cmd.ExecuteNonQuery()
 
-            ' The new options row's key is taken as the largest ID_OPTIONS in the table, read on a
-            ' separate connection after the insert. This relies on the row just written carrying
-            ' the highest key. It must be set before InsertModele, because InsertModele stores
-            ' this value as the template's link to the options row.
-            value.OptionsPrintingConfig.IdOption = GetMaxIdOptionsPrinting()
+            ' The new options row's key is the one the database assigned to this command's
+            ' insert. It must be set before InsertModele, because InsertModele stores this value
+            ' as the template's link to the options row.
+            value.OptionsPrintingConfig.IdOption = CInt(cmd.LastInsertedId)
             ' The two inserts run on separate connections, and no transaction covers both. If the
             ' template insert fails, the options row written above stays in the table with no
             ' template pointing at it. InsertModele throws a plain Exception, which the
@@ -1064,7 +1063,7 @@ Public Class ModeleOptionsPrintingData
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
-            ' This key is also sent as NULL and read back afterwards, this time by GetMaxIdModele.
+            ' This key is also sent as NULL and read back afterwards from this command.
             cmd.Parameters.AddWithValue("@ID_MODELE", Nothing)
             cmd.Parameters("@ID_MODELE").Direction = ParameterDirection.Input
 
@@ -1077,9 +1076,9 @@ Public Class ModeleOptionsPrintingData
             cmd.Parameters("@ID_OPTION").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The ID_MODELE key is read back with the same table-maximum rule. It is written into
-            ' the caller's object, so once Insert returns, value holds both new keys.
-            value.IdModele = GetMaxIdModele()
+            ' The ID_MODELE key is the one the database assigned to this command's insert. It is
+            ' written into the caller's object, so once Insert returns, value holds both new keys.
+            value.IdModele = CShort(cmd.LastInsertedId)
             Return value.IdModele
         Catch myerror As MySqlException
             Throw New Exception("Error request inserting Detail Item to Database: " & myerror.Message)
