@@ -1487,9 +1487,8 @@ Public Class ModeleOptionsPrintingData
     End Function
 
     ''' <summary>
-    ''' Returns the largest ID_OPTIONS. On an empty table, MAX yields a single NULL row. Within this
-    ''' class the method is only called right after an insert, so the table is never empty at that
-    ''' point.
+    ''' Returns the largest ID_OPTIONS. On an empty table, MAX yields a single NULL row and the
+    ''' method returns 0.
     ''' </summary>
     Public Shared Function GetMaxIdOptionsPrinting() As Int32
         Dim MaxId As Int32
@@ -1500,10 +1499,12 @@ Public Class ModeleOptionsPrintingData
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
-            ' MAX always returns exactly one row, so the loop body runs once. MaxId stays 0 only
-            ' if no row comes back.
+            ' MAX always returns exactly one row, so the loop body runs once. MaxId stays 0 if
+            ' no row comes back or the maximum is NULL.
             While dr.Read
-                MaxId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    MaxId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return MaxId
@@ -1527,7 +1528,9 @@ Public Class ModeleOptionsPrintingData
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
             While dr.Read
-                MaxId = dr.GetInt16("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    MaxId = dr.GetInt16("MAX_ID")
+                End If
             End While
 
             Return MaxId
