@@ -12,21 +12,21 @@ Public Class ModeleTarificationData
 
 #Region "SELECT"
     ''' <summary>
-    ''' These fields are Shared, so every call on every thread uses the same Sql, conn, cmd and dr.
-    ''' A method called from another one reassigns them before the caller's Finally runs. For
-    ''' example, Insert calls GetMaxIdTarification and InsertDetail.
+    ''' These fields are Shared and ThreadStatic, so every call on one thread uses the same Sql,
+    ''' conn, cmd and dr. A method called from another one reassigns them before the caller's
+    ''' Finally runs. For example, Insert calls GetMaxIdTarification and InsertDetail.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 #End Region
 
