@@ -146,7 +146,7 @@ Public Class ModeleTarificationData
 
     ''' <summary>
     ''' Builds one ModeleTarification per row. A null reader or an empty result gives an empty list.
-    ''' Any exception while reading gives Nothing, so callers must handle both cases.
+    ''' Any exception while reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjModeleTarification(_dr As MySqlDataReader) As ModeleTarificationList
         Try
@@ -160,7 +160,7 @@ Public Class ModeleTarificationData
                     _Value.IdModele = _dr.GetInt32("ID_MODELE")
                     _Value.IdTarification = _dr.GetInt32("ID_TARIFICATION")
                     ' Only LIBELLE, FORMULE and REMARQUE are checked for DBNull. A NULL in any
-                    ' other column makes its Get call throw, and the whole list becomes Nothing.
+                    ' other column makes its Get call throw, and the exception reaches the caller.
                     If _dr("LIBELLE") IsNot DBNull.Value Then
                         _Value.Libelle = _dr.GetString("LIBELLE")
                     Else
@@ -214,7 +214,7 @@ Public Class ModeleTarificationData
 
             Return _List
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -222,7 +222,7 @@ Public Class ModeleTarificationData
     ''' <summary>
     ''' Maps every row onto the same object, so with several rows the last one wins. With no row, it
     ''' returns a new ModeleTarification with default values rather than Nothing. A read error
-    ''' returns Nothing.
+    ''' is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjModeleTarification(_dr As MySqlDataReader) As ModeleTarification
         Try
@@ -280,7 +280,7 @@ Public Class ModeleTarificationData
 
             Return _Value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
