@@ -14,7 +14,7 @@ Public Class ModeleTarificationData
     ''' <summary>
     ''' These fields are Shared and ThreadStatic, so every call on one thread uses the same Sql,
     ''' conn, cmd and dr. A method called from another one reassigns them before the caller's
-    ''' Finally runs. For example, Insert calls GetMaxIdTarification and InsertDetail.
+    ''' Finally runs. For example, Insert calls InsertDetail.
     ''' </summary>
     <System.ThreadStatic> Private Shared Sql As String
 
@@ -302,8 +302,8 @@ Public Class ModeleTarificationData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
 
-            ' No id is supplied. The id the database stores is read back afterwards with
-            ' GetMaxIdTarification.
+            ' No id is supplied. The id the database stores is read back afterwards from this
+            ' command.
             cmd.Parameters.AddWithValue("@ID_TARIFICATION", Nothing)
             cmd.Parameters("@ID_TARIFICATION").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@TYPE_TARIF_BASE", value.SourceTarifBase)
@@ -354,10 +354,9 @@ Public Class ModeleTarificationData
             ' throws, the `tarification` and specific-pricing rows remain.
             cmd.ExecuteNonQuery()
 
-            ' This takes the highest ID_TARIFICATION as the id of the row just inserted. That
-            ' holds only if no other insert into `tarification` happens between the two
-            ' statements. The id is also written back into the caller's object.
-            value.IdTarification = GetMaxIdTarification()
+            ' The id is the one the database assigned to this command's insert. It is also
+            ' written back into the caller's object.
+            value.IdTarification = CInt(cmd.LastInsertedId)
 
             ' The specific-pricing row gets only IdTarification. It must be created after the line
             ' above, because it needs the new id.
@@ -380,8 +379,8 @@ Public Class ModeleTarificationData
 
     ''' <summary>
     ''' The VALUES list is positional and must follow the column order of `modele_tarification`. The
-    ''' ID_MODELE is passed as Nothing and read back with GetMaxIdModele. The highest-id rule used
-    ''' in Insert applies here too.
+    ''' ID_MODELE is passed as Nothing and the id the database assigned is read back from this
+    ''' command, as in Insert.
     ''' </summary>
     Private Shared Function InsertDetail(value As ModeleTarification) As Integer
         Sql = "INSERT INTO `modele_tarification` VALUES (@ID_MODELE,@LIBELLE, @ID_TARIFICATION,@SOURCE_MODELE,@EST_DEFAUT)"
@@ -405,7 +404,7 @@ Public Class ModeleTarificationData
             cmd.ExecuteNonQuery()
 
             ' This writes the new id into value.IdModele as well as returning it.
-            value.IdModele = GetMaxIdModele()
+            value.IdModele = CInt(cmd.LastInsertedId)
             Return value.IdModele
 
 
@@ -587,9 +586,8 @@ Public Class ModeleTarificationData
 
 
     ''' <summary>
-    ''' Returns the highest ID_TARIFICATION in the table, which Insert takes as the id it just
-    ''' created. MAX gives one row, so the loop runs once. On an empty table MAX is NULL, and
-    ''' GetInt32 cannot read that value.
+    ''' Returns the highest ID_TARIFICATION in the table. MAX gives one row, so the loop runs
+    ''' once. On an empty table MAX is NULL, and GetInt32 cannot read that value.
     ''' </summary>
     Public Shared Function GetMaxIdTarification() As Integer
 
@@ -622,8 +620,7 @@ Public Class ModeleTarificationData
     End Function
 
     ''' <summary>
-    ''' Same rule as GetMaxIdTarification, for ID_MODELE in `modele_tarification`. InsertDetail
-    ''' relies on it for the new template id.
+    ''' Same rule as GetMaxIdTarification, for ID_MODELE in `modele_tarification`.
     ''' </summary>
     Public Shared Function GetMaxIdModele() As Integer
 
