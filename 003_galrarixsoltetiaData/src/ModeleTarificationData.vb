@@ -587,7 +587,7 @@ Public Class ModeleTarificationData
 
     ''' <summary>
     ''' Returns the highest ID_TARIFICATION in the table. MAX gives one row, so the loop runs
-    ''' once. On an empty table MAX is NULL, and GetInt32 cannot read that value.
+    ''' once. On an empty table MAX is NULL and the method returns 0.
     ''' </summary>
     Public Shared Function GetMaxIdTarification() As Integer
 
@@ -605,7 +605,9 @@ Public Class ModeleTarificationData
             While dr.Read()
                 Dim p_obj As Integer
 
-                p_obj = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    p_obj = dr.GetInt32("MAX_ID")
+                End If
 
                 _id = p_obj
 
@@ -638,7 +640,9 @@ Public Class ModeleTarificationData
             While dr.Read()
                 Dim p_obj As Integer
 
-                p_obj = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    p_obj = dr.GetInt32("MAX_ID")
+                End If
 
                 _id = p_obj
 
