@@ -16,13 +16,13 @@ Public Class ObjetAttributData
 
 
     'Requetes
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     ''' <summary>
-    ''' The connection, commands and readers are shared by every method of the class. Each call
-    ''' overwrites them, so two calls must not run at the same time.
+    ''' The connection, command and reader are shared by every method of the class called on one
+    ''' thread. Each call overwrites them.
     ''' </summary>
-    Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
-    Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySql.Data.MySqlClient.MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySql.Data.MySqlClient.MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySql.Data.MySqlClient.MySqlConnection
@@ -30,7 +30,7 @@ Public Class ObjetAttributData
 
     Private Shared ad As MySql.Data.MySqlClient.MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySql.Data.MySqlClient.MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySql.Data.MySqlClient.MySqlDataReader
     Private Shared dr2 As MySql.Data.MySqlClient.MySqlDataReader
 
 #Region "Attribut Item Domaine"
