@@ -48,12 +48,13 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             'Recuperation Du resultat de la requete -> Creation de la Liste
             oListeObjetAttribut = CreateListObjetAttributItem(dr)
-            ' Fermeture de la connection
-            CloseDataReader(dr)
             Return oListeObjetAttribut
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributList to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -74,13 +75,14 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             'Recuperation Du resultat de la requete -> Creation de l'objet
             oObjetAttribut = CreateSingleObjetAttributItem(dr)
-            ' Fermeture de la connection
-            CloseDataReader(dr)
 
             Return oObjetAttribut
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -562,6 +564,9 @@ Public Class ObjetAttributData
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 #End Region
@@ -581,12 +586,13 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             'Recuperation Du resultat de la requete -> Creation de la Liste
             oListeObjetAttribut = CreateListObjetAttributBase(dr)
-            ' Fermeture de la connection
-            CloseDataReader(dr)
             Return oListeObjetAttribut
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributList to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -603,13 +609,14 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             'Recuperation Du resultat de la requete -> Creation de l'objet
             oObjetAttribut = CreateSingleObjetAttributBase(dr)
-            ' Fermeture de la connection
-            CloseDataReader(dr)
 
             Return oObjetAttribut
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -995,6 +1002,9 @@ Public Class ObjetAttributData
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -1011,11 +1021,13 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             oListObjGroup = CreateListObjetAttributGroupe(dr)
 
-            CloseDataReader(dr)
             Return oListObjGroup
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error CreateListGoupeObjetAttribut to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
     ''' <summary>
@@ -1034,11 +1046,13 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
             oObjGroup = CreateSingleObjetAttributGroupe(dr)
 
-            CloseDataReader(dr)
             Return oObjGroup
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
     ''' <summary>
@@ -1281,6 +1295,9 @@ Public Class ObjetAttributData
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 #End Region
