@@ -37,8 +37,7 @@ Public Class ObjetAttributData
     ' Renvoi une liste d'attributs item
 
     Public Shared Function GetObjetAttributItemList() As ObjetAttributList
-        ' Returns Nothing instead of a list when any row cannot be mapped. No rows gives an empty
-        ' list.
+        ' Passes on the error when any row cannot be mapped. No rows gives an empty list.
         Dim oListeObjetAttribut As New ObjetAttributList
         Sql = "SELECT * FROM " & m_NomTableAttributItem
 
@@ -59,8 +58,8 @@ Public Class ObjetAttributData
     End Function
 
     ''' <summary>
-    ''' Callers cannot rely on Nothing to mean "not found": a missing id gives a blank object, and
-    ''' Nothing means the row could not be mapped.
+    ''' A missing id gives a blank object, not Nothing. A row that cannot be mapped raises an
+    ''' error.
     ''' </summary>
     Public Shared Function GetObjetAttributItemByIdAttribut(_idObjetAttribut As Integer) As ObjetAttribut
         Dim oObjetAttribut As New ObjetAttribut
@@ -126,8 +125,8 @@ Public Class ObjetAttributData
 
     ''' <summary>
     ''' Maps each row to an ObjetAttribut. NULL text columns become Nothing. The ids and both flags
-    ''' are read directly, so a NULL in any of them throws. Any exception makes the method return
-    ''' Nothing instead of a list, and no rows gives an empty list.
+    ''' are read directly, so a NULL in any of them throws. Any exception is passed on to the
+    ''' caller, and no rows gives an empty list.
     ''' </summary>
     Private Shared Function CreateListObjetAttributItem(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As ObjetAttributList
         Try
@@ -168,12 +167,12 @@ Public Class ObjetAttributData
             Return oListObjetAttribut
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' Reads to the end of the reader. With no row the result is a new, blank ObjetAttribut rather
-    ''' than Nothing, and with several rows the last one wins. Any mapping error returns Nothing.
+    ''' than Nothing, and with several rows the last one wins. Any mapping error is passed on.
     ''' </summary>
     Private Shared Function CreateSingleObjetAttributItem(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As ObjetAttribut
         Try
@@ -209,7 +208,7 @@ Public Class ObjetAttributData
             Return oObjetAttribut
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -656,8 +655,7 @@ Public Class ObjetAttributData
     End Function
 
     ''' <summary>
-    ''' Same mapping and the same Nothing-on-error rule as CreateListObjetAttributItem, here for
-    ''' base rows.
+    ''' Same mapping and the same error rule as CreateListObjetAttributItem, here for base rows.
     ''' </summary>
     Private Shared Function CreateListObjetAttributBase(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As ObjetAttributList
         Try
@@ -698,11 +696,11 @@ Public Class ObjetAttributData
             Return oListObjetAttribut
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
-    ''' Same as CreateSingleObjetAttributItem: a blank object when no row matches, Nothing on a
+    ''' Same as CreateSingleObjetAttributItem: a blank object when no row matches, an error on a
     ''' mapping error.
     ''' </summary>
     Private Shared Function CreateSingleObjetAttributBase(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As ObjetAttribut
@@ -739,7 +737,7 @@ Public Class ObjetAttributData
             Return oObjetAttribut
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -1056,8 +1054,8 @@ Public Class ObjetAttributData
         End Try
     End Function
     ''' <summary>
-    ''' Maps groups. A NULL LIBELLE or DESCRIPTION becomes Nothing, and any exception returns
-    ''' Nothing instead of a list.
+    ''' Maps groups. A NULL LIBELLE or DESCRIPTION becomes Nothing, and any exception is passed on
+    ''' to the caller.
     ''' </summary>
     Private Shared Function CreateListObjetAttributGroupe(ByVal _dr As MySql.Data.MySqlClient.MySqlDataReader) As ObjetAttributGroupeList
         Try
@@ -1087,7 +1085,7 @@ Public Class ObjetAttributData
             Return oListObjGroupe
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -1117,7 +1115,7 @@ Public Class ObjetAttributData
             Return oObjGroupe
         Catch ex As Exception
             'Gestion des erreurs de Type de Champs.
-            Return Nothing
+            Throw
         End Try
     End Function
 
