@@ -557,7 +557,9 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read
-                m_Max = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_Max = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return m_Max
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException
@@ -992,7 +994,9 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read
-                m_Max = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_Max = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return m_Max
@@ -1285,7 +1289,9 @@ Public Class ObjetAttributData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read
-                m_Max = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_Max = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return m_Max
