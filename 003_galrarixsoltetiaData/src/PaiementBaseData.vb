@@ -39,18 +39,18 @@ Public Class PaiementBaseData
     Private Shared m_lstConnectionStringWWW_Paiemen_ReadOnly As New List(Of String)
 
     ''' <summary>
-    ''' Sql, conn, cmd and dr are reassigned by every CRUD method. Delete and GetMaxId keep their
-    ''' SQL text in locals instead, but still write conn, cmd and dr.
+    ''' Sql, conn, cmd and dr are reassigned by every CRUD method, and each thread has its own.
+    ''' Delete and GetMaxId keep their SQL text in locals instead, but still write conn, cmd and dr.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Private Shared InfoConn As New InfoConnection
