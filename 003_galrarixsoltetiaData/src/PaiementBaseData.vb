@@ -553,9 +553,9 @@ Public Class PaiementBaseData
 
             ''execute la commande
             cmd.ExecuteNonQuery()
-            ' value.Id is overwritten in place with the MAX(ID) read after the insert, and that
-            ' same number is returned.
-            value.Id = GetMaxId(_WorkWithMasterHostConnectionString, True) ''' Recupération du max id
+            ' value.Id is overwritten in place with the id the database assigned to this
+            ' command's insert, and that same number is returned.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
