@@ -695,8 +695,8 @@ Public Class PaiementBaseData
     End Function
 
     ''' <summary>
-    ''' Returns the largest ID in the table. On an empty table MAX yields NULL and GetInt32 throws.
-    ''' That exception is not a MySqlException, so it leaves this method unwrapped.
+    ''' Returns the largest ID in the table. On an empty table MAX yields NULL and the method
+    ''' returns 0.
     ''' </summary>
     Public Shared Function GetMaxId(_WorkWithMasterHostConnectionString As Boolean, _ForBddSiteWeb As Boolean) As Integer
 
@@ -725,7 +725,9 @@ Public Class PaiementBaseData
             ' An aggregate query with no GROUP BY returns exactly one row, so this loop runs once.
             While dr.Read()
 
-                maxId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxId = dr.GetInt32("MAX_ID")
+                End If
 
             End While
 
