@@ -9,13 +9,13 @@ Imports galrarix.soltetia.CoreStd
 Public Class ParametrageGeneralData
 
     ''' <summary>
-    ''' All state is Shared. Each method assigns conn, cmd and dr for its own call and closes
-    ''' conn in its Finally block.
+    ''' All state is Shared; Sql, conn, cmd and dr are per thread. Each method assigns conn, cmd
+    ''' and dr for its own call and closes conn in its Finally block.
     ''' </summary>
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -24,7 +24,7 @@ Public Class ParametrageGeneralData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Private Const m_NomTableParam As String = "`parametrage_general`"
