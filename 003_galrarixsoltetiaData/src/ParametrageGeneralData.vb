@@ -34,8 +34,8 @@ Public Class ParametrageGeneralData
 
     ''' <summary>
     ''' Loads one settings record with its invoice counter. _id is an Int16, so IDs above 32767
-    ''' cannot be requested. Returns Nothing when mapping fails, and a default-valued object
-    ''' when no row matches.
+    ''' cannot be requested. Raises an error when mapping fails, and returns a default-valued
+    ''' object when no row matches.
     ''' </summary>
     Public Shared Function GetParametrageGeneralById(_id As Int16) As ParametrageGeneral
 
@@ -103,7 +103,7 @@ Public Class ParametrageGeneralData
                     _obj.HeureDebutLoc = _dr.GetDateTime("HEURE_DEBUT_LOC")
                     _obj.HeureFinLoc = _dr.GetDateTime("HEURE_FIN_LOC")
                     ' GetInt16 needs the stored value to fit in 16 bits; a larger value
-                    ' throws, and the whole read then returns Nothing.
+                    ' throws, and the whole read then fails.
                     _obj.PeriodeFacturationEvt = _dr.GetInt16("PERIODE_EVT_FACT")
                     _obj.ArrondirQtyUnitaire = _dr.GetBoolean("ARRONDI_QTY_UNIT")
 
@@ -154,8 +154,8 @@ Public Class ParametrageGeneralData
                     _obj.GererLivraisonLoc = _dr.GetBoolean("GERE_LIVR_LOC")
 
                     ' ID comes from fact2018_compteur and equals ID_PARAM because of the join
-                    ' condition. If CompteurFacture is Nothing here, the exception is caught
-                    ' below and the method returns Nothing.
+                    ' condition. If CompteurFacture is Nothing here, the exception is passed
+                    ' on to the caller.
                     _obj.CompteurFacture.Id = _dr.GetInt32("ID")
 
                     If _dr("PREFIXE_FACT_PROD") IsNot DBNull.Value Then
@@ -228,11 +228,9 @@ Public Class ParametrageGeneralData
 
         Catch ex As Exception
 
-            ' Any exception while mapping is swallowed and the method returns Nothing. That
-            ' includes a NULL in a column read without a DBNull check, and a value that does
-            ' not fit its getter. GetParametrageGeneralById returns that Nothing to its
-            ' caller, so callers must handle it.
-            Return Nothing
+            ' Any exception while mapping is passed on to the caller. That includes a NULL in a
+            ' column read without a DBNull check, and a value that does not fit its getter.
+            Throw
 
         End Try
 
