@@ -717,9 +717,8 @@ Public Class ParametrageGeneralData
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
 
-        ' MAX returns one row even on an empty table, but its value is then NULL. GetInt32 on
-        ' that NULL throws rather than yielding 0, and that exception is not a MySqlException,
-        ' so it passes the Catch unchanged.
+        ' MAX returns one row even on an empty table, but its value is then NULL, and the
+        ' method returns 0.
         Dim Sql As String = "SELECT MAX(`ID_PARAM`) AS MAX_ID FROM `parametrage_general`"
         Dim IdMax As Integer
 
@@ -730,7 +729,9 @@ Public Class ParametrageGeneralData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read
-                IdMax = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    IdMax = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return IdMax
