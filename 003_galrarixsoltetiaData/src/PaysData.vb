@@ -2,21 +2,22 @@ Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' Data access for the country table. Every member is Shared, so the connection, command and reader
-''' fields are one set used by all callers of the class.
+''' fields are one set used by all callers of the class on one thread.
 ''' </summary>
 Public Class PaysData
 
 #Region "Attributes"
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared InfoConn As New CoreStd.InfoConnection
     Private Shared ds As DataSet
-    Private Shared dr, dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
+    Private Shared dr2 As MySqlDataReader
     ''' <summary>
     ''' The table name carries its own backticks because it is concatenated straight into each SQL
     ''' string.
