@@ -147,8 +147,7 @@ Public Class PaysData
 #Region "Fonctions de Creation d'objets métiers"
     ''' <summary>
     ''' Builds one Pays per row; a NULL CODE, FR or EN becomes Nothing. An empty result gives an
-    ''' empty list. Any exception raised while reading makes the method return Nothing, so callers
-    ''' must expect Nothing as well as a list.
+    ''' empty list. Any exception raised while reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjPays(ByVal _dr As MySqlDataReader) As CoreStd.PaysList
         Try
@@ -180,10 +179,8 @@ Public Class PaysData
             End If
             Return lstPaysList
         Catch ex As Exception
-
+            Throw
         End Try
-
-        Return Nothing
     End Function
     ''' <summary>
     ''' Every row overwrites the same object, so with several rows the last one read is returned.
@@ -214,9 +211,8 @@ Public Class PaysData
             End If
             Return m_Pays
         Catch ex As Exception
-
+            Throw
         End Try
-        Return Nothing
     End Function
 
 #End Region
