@@ -235,9 +235,8 @@ Public Class PaysData
             cmd.Parameters("@EN").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The ID reported back is the table's highest ID after the insert. For example, with
-            ' existing IDs 1 to 41, the new row reports 42.
-            value.IdPays = GetMaxId()
+            ' The ID reported back is the one the database assigned to this command's insert.
+            value.IdPays = CShort(cmd.LastInsertedId)
             Return value.IdPays
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
