@@ -292,7 +292,7 @@ Public Class PaysData
 #Region "Fonctions techniques"
     ''' <summary>
     ''' Returns the highest ID as Int16. For example, IDs 3, 7 and 12 give 12. m_MaxId starts at 0,
-    ''' and the single aggregate row overwrites it.
+    ''' and the single aggregate row overwrites it unless the table is empty.
     ''' </summary>
     Public Shared Function GetMaxId() As Int16
         Dim m_MaxId As Int16
@@ -302,7 +302,9 @@ Public Class PaysData
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             While dr.Read
-                m_MaxId = dr.GetInt16("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_MaxId = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return m_MaxId
         Catch ex As MySqlException
