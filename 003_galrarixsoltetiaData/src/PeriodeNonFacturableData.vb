@@ -14,15 +14,16 @@ Public Class PeriodeNonFacturableData
     ''' The name already carries its backticks, so it is concatenated straight into each SQL string.
     ''' </summary>
     Private Const m_NomTable As String = "`periode_non_facturable`"          'Constante qui comtiendra le nom de la table
-    Private Shared Sql As String                                         'variable qui contiendra les instructions Sql
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String                                         'variable qui contiendra les instructions Sql
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr, dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
+    Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 #End Region
 
