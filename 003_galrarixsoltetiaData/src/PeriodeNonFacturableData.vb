@@ -78,8 +78,7 @@ Public Class PeriodeNonFacturableData
 
             dr = ExecuteSelectRequete(cmd)
 
-            ' CreateListObjPeriodeNonFacturable returns Nothing if reading fails, so callers can
-            ' get Nothing here instead of an exception.
+            ' CreateListObjPeriodeNonFacturable passes on any error while reading.
             oListAtFilter = CreateListObjPeriodeNonFacturable(dr)
 
             'ferme le dataread.
@@ -151,8 +150,8 @@ Public Class PeriodeNonFacturableData
     Private Shared Function CreateListObjPeriodeNonFacturable(_dr As MySqlDataReader) As PeriodeNonFacturableList
 
         ' Columns are read by name, so their order in the table does not matter. The three id
-        ' columns go through GetInt32, which cannot read a NULL. Any such error is caught below,
-        ' and the whole list becomes Nothing. The two dates and REMARQUE accept NULL.
+        ' columns go through GetInt32, which cannot read a NULL. Any such error is passed on to
+        ' the caller. The two dates and REMARQUE accept NULL.
         Try
             Dim newPeriodeNonFacturableList As New PeriodeNonFacturableList
             If _dr IsNot Nothing Then
@@ -190,8 +189,8 @@ Public Class PeriodeNonFacturableData
             Return newPeriodeNonFacturableList
 
         Catch ex As Exception
-            ' A failure while reading discards every row already read, not just the faulty one.
-            Return Nothing
+            ' A failure while reading discards every row already read and reaches the caller.
+            Throw
         End Try
 
     End Function
@@ -237,9 +236,8 @@ Public Class PeriodeNonFacturableData
             Return newPeriodeNonFacturable
 
         Catch ex As Exception
-            ' A read error gives Nothing, while an empty result gives an empty object. Callers
-            ' must tell the two apart.
-            Return Nothing
+            ' A read error reaches the caller, while an empty result gives an empty object.
+            Throw
         End Try
 
     End Function
