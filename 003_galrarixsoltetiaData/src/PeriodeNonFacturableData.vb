@@ -292,9 +292,9 @@ Public Class PeriodeNonFacturableData
 
             cmd.ExecuteNonQuery()
 
-            ' The new id is taken as MAX(ID_PERIODE) right after the insert and is also written
-            ' back into value.
-            value.IdPeriode = GetMaxId()
+            ' The new id is the one the database assigned to this command's insert and is also
+            ' written back into value.
+            value.IdPeriode = CInt(cmd.LastInsertedId)
 
             'on retourne le nouvel Id de la période
             Return value.IdPeriode
