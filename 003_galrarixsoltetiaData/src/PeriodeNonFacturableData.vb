@@ -421,8 +421,7 @@ Public Class PeriodeNonFacturableData
     ''' <returns>Return  Integer</returns>
     Public Shared Function GetMaxId() As Integer
 
-        ' MAX over an empty table yields NULL, which GetInt32 cannot read. Insert only calls this
-        ' after a row has been added.
+        ' MAX over an empty table yields NULL, and the method then returns 0.
         Dim Sql As String = "SELECT MAX(`ID_PERIODE`) AS MAX_ID FROM " & m_NomTable
 
         Try
@@ -433,7 +432,9 @@ Public Class PeriodeNonFacturableData
             dr = ExecuteSelectRequete(cmd)
             ' MAX returns a single row. The loop just guards against none.
             While dr.Read()
-                _id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    _id = dr.GetInt32("MAX_ID")
+                End If
             End While
             'retourne l'id max
             Return _id
