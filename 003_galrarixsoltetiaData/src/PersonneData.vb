@@ -21,19 +21,19 @@ Public Class PersonneData
 
 
     ''' <summary>
-    ''' The connection, command and reader live in shared fields. Each call overwrites the ones
-    ''' left by the previous call, and each Finally closes whatever conn refers to at that
-    ''' moment.
+    ''' The connection, command and reader live in shared fields, one set per thread. Each call
+    ''' overwrites the ones left by the previous call on that thread, and each Finally closes
+    ''' whatever conn refers to at that moment.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     '------------------------------------ GETTERs ----------------------------------------------------
