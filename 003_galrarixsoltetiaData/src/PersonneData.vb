@@ -144,7 +144,7 @@ Public Class PersonneData
                     If Not _dr.Item("IMMATRICULATION") Is System.DBNull.Value Then i.Immatriculation = _dr.GetString("IMMATRICULATION") Else i.Immatriculation = Nothing
                     ' Activity and group are kept only as a pair: if either is 0 or less, both
                     ' become 0. For example, ID_ACTIVITE 3 with ID_GROUP 0 gives 0 and 0. A
-                    ' NULL in either column throws and the method returns Nothing.
+                    ' NULL in either column throws and the error reaches the caller.
                     If _dr.GetInt16("ID_ACTIVITE") > 0 And _dr.GetInt16("ID_GROUP") > 0 Then
                         i.IdActiviteType = _dr.GetInt16("ID_ACTIVITE")
                         i.IdItemGroup = _dr.GetInt16("ID_GROUP")
@@ -156,7 +156,7 @@ Public Class PersonneData
                     If Not _dr.Item("ETAT_LOC") Is System.DBNull.Value Then i.EtatLocation = _dr.GetBoolean("ETAT_LOC") Else i.EtatLocation = False
                     ' ORDRE_AFFICHAGE, STOCK_ALLOW_NEGATIF, ID_KEY, TYPE_PERSONNE and the id
                     ' columns below are read without a DBNull check. A NULL in any of them
-                    ' throws and the method returns Nothing.
+                    ' throws and the error reaches the caller.
                     i.OrdreAffichage = _dr.GetInt32("ORDRE_AFFICHAGE")
                     If Not _dr.Item("PATH_IMG") Is System.DBNull.Value Then i.PathImageItem = _dr.GetString("PATH_IMG") Else i.PathImageItem = String.Empty
                     If Not _dr.Item("DESCRIPTION_COURTE") Is System.DBNull.Value Then i.DescriptionCourte = _dr.GetString("DESCRIPTION_COURTE") Else i.DescriptionCourte = String.Empty
@@ -175,8 +175,8 @@ Public Class PersonneData
                     If Not _dr.Item("CHEMIN_PHOTO") Is System.DBNull.Value Then i.PathImageItem = _dr.GetString("CHEMIN_PHOTO") Else i.PathImageItem = ""
                     ' File.Exists is False for an empty path, so a missing photo leaves
                     ' ImageItem as Nothing. Image.FromFile keeps the file open until the Image
-                    ' is disposed. A file that is not a valid image throws, which makes the
-                    ' whole method return Nothing.
+                    ' is disposed. A file that is not a valid image throws, and the error
+                    ' reaches the caller.
                     If System.IO.File.Exists(i.PathImageItem) Then i.ImageItem = Image.FromFile(i.PathImageItem) Else i.ImageItem = Nothing
 
                     ' ID_ADRESSE replaces the ID_ADRESSE_BIEN value set a few lines above. The
@@ -260,8 +260,8 @@ Public Class PersonneData
                     If Not _dr.Item("LLD_LOYER_SUIVANT") Is System.DBNull.Value Then i.TarifBaseItem.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT") Else i.TarifBaseItem.LLD_LoyerSuivant = 0
                     ' LLD_NB_LOYER is read as a decimal and narrowed with Convert.ToInt16.
                     ' That call rounds halves to the even neighbour (12.5 gives 12, 13.5 gives
-                    ' 14) and throws OverflowException above 32767, which makes this method
-                    ' return Nothing.
+                    ' 14) and throws OverflowException above 32767, and the error reaches the
+                    ' caller.
                     If Not _dr.Item("LLD_NB_LOYER") Is System.DBNull.Value Then i.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER")) Else i.TarifBaseItem.LLD_NbLoyer = 0
                     If Not _dr.Item("LLD_OPTION_ACHAT") Is System.DBNull.Value Then i.TarifBaseItem.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT") Else i.TarifBaseItem.LLD_OptionAchat = 0
                     If Not _dr.Item("REMARQUE") Is System.DBNull.Value Then i.Remarque = _dr.GetString("REMARQUE") Else i.Remarque = Nothing
@@ -269,13 +269,12 @@ Public Class PersonneData
                     ls.Add(i)
                 End While
             End If
-            ' A Nothing reader, or one with no rows, gives an empty list rather than Nothing;
-            ' Nothing only comes from the Catch.
+            ' A Nothing reader, or one with no rows, gives an empty list rather than Nothing.
             Return ls
         Catch ex As Exception
             ' Any failure while mapping any row discards the rows already read. The caller
-            ' gets Nothing, not a partial list.
-            Return Nothing
+            ' gets the error, not a partial list.
+            Throw
         End Try
 
     End Function
@@ -283,7 +282,7 @@ Public Class PersonneData
     ''' <summary>
     ''' Maps the rows of a reader onto one Personne. Each row overwrites the same object, so
     ''' with several rows the last one wins. With no rows, the result is a Personne holding only
-    ''' its constructor defaults. Returns Nothing when any read fails.
+    ''' its constructor defaults. Passes on the error when any read fails.
     ''' </summary>
     Private Shared Function CreateSingleObjPersonne(_dr As MySqlDataReader) As CoreStd.Personne
         Try
@@ -400,7 +399,7 @@ Public Class PersonneData
             End If
             Return i
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
