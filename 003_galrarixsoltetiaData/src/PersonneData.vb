@@ -430,11 +430,9 @@ Public Class PersonneData
                         ' after the insert. It is the new row's id only if no other rate row
                         ' was added in between.
                         value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                        ' InsertAdresse leaves the new address id on AdressePersonne, and
+                        ' InsertDetail stores it in ID_ADRESSE_BIEN.
                         InsertAdresse(value)
-                        ' This replaces whatever id InsertAdresse left on AdressePersonne. The
-                        ' value stored in ID_ADRESSE_BIEN therefore comes from the highest
-                        ' ID_ADRESSE in `adresse`.
-                        value.AdressePersonne.IdAdresse = GetMaxIdAdresse()
                         InsertDetail(value)
                     End If
                     lastIdInserted = value.IdItem
@@ -472,8 +470,8 @@ Public Class PersonneData
             If value.IdItem > 0 Then
                 ' Any id already on the address is cleared before it is inserted as a new row.
                 value.AdressePersonne.IdAdresse = 0
-                AdresseData.Insert(value.AdressePersonne)
-                value.AdressePersonne.IdAdresse = GetMaxId()
+                ' AdresseData.Insert returns the id the database assigned to its insert.
+                value.AdressePersonne.IdAdresse = AdresseData.Insert(value.AdressePersonne)
             End If
 
             Return value.AdressePersonne.IdAdresse
