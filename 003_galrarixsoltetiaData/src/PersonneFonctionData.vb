@@ -59,8 +59,7 @@ Public Class PersonneFonctionData
             ' The reader is closed here, before the connection is closed in the Finally block.
             CloseDataReader(dr)
 
-            ' This is Nothing when reading the rows failed, and an empty list when the table has
-            ' no rows.
+            ' This is an empty list when the table has no rows. A read error reaches the caller.
             Return TmpList
 
         Catch ex As MySqlException
@@ -121,8 +120,7 @@ Public Class PersonneFonctionData
     ''' <param name="_dr">Reader MySqlDataReader</param>  
     ''' <returns>PersonneFonction List</returns>
     Private Shared Function CreateListObjPersonneFonction(_dr As MySqlDataReader) As PersonneFonctionList
-        ' Any exception while reading ends in a Nothing result instead of being thrown to the
-        ' caller.
+        ' Any exception while reading is passed on to the caller.
         Try
             Dim MyList As New PersonneFonctionList
             Dim MyPersonneFonction As PersonneFonction
@@ -147,7 +145,7 @@ Public Class PersonneFonctionData
             Return MyList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -176,7 +174,7 @@ Public Class PersonneFonctionData
             Return MyPersonneFonction
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
