@@ -56,7 +56,7 @@ Public Class PersonneTypeData
             ' The reader is closed before the connection, which is closed in the Finally block.
             CloseDataReader(dr)
 
-            ' This is Nothing if reading the rows failed, and an empty list for an empty table.
+            ' This is an empty list for an empty table. A read error reaches the caller.
             Return TmpList
 
         Catch ex As MySqlException
@@ -116,7 +116,7 @@ Public Class PersonneTypeData
     ''' <param name="_dr">Reader MySqlDataReader</param>  
     ''' <returns>PersonneType List</returns>
     Private Shared Function CreateListObjPersonneType(_dr As MySqlDataReader) As PersonneTypeList
-        ' Every exception raised while reading becomes a Nothing result.
+        ' Every exception raised while reading is passed on to the caller.
         Try
             Dim MyList As New PersonneTypeList
             Dim MyPersonneType As PersonneType
@@ -140,7 +140,7 @@ Public Class PersonneTypeData
             Return MyList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -168,7 +168,7 @@ Public Class PersonneTypeData
             Return MyPersonneType
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
