@@ -311,7 +311,7 @@ Public Class PersonneFonctionData
     '''  </summary>
     ''' <returns>The id number</returns>
     Public Shared Function GetMaxId() As Int16
-        ' MonId starts at 0 and only changes when a row is read.
+        ' MonId starts at 0 and only changes when a row with a non-NULL maximum is read.
         Dim MonId As Int16
         Dim Sql As String
         Sql = "SELECT MAX(`ID_FONCTION`) AS MAX_ID FROM `personne_fonction`"
@@ -327,7 +327,9 @@ Public Class PersonneFonctionData
             ' get
             While dr.Read
                 ' MAX gives a single row, read as Int16 like the ids themselves.
-                MonId = dr.GetInt16("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    MonId = dr.GetInt16("MAX_ID")
+                End If
             End While
             'return value
             Return MonId
