@@ -305,7 +305,7 @@ Public Class PersonneTypeData
     '''  </summary>
     ''' <returns>The id number</returns>
     Public Shared Function GetMaxId() As Int16
-        ' MonId stays 0 unless a row is read.
+        ' MonId stays 0 unless a row with a non-NULL maximum is read.
         Dim MonId As Int16
         Dim Sql As String
         Sql = "SELECT MAX(`ID_TYPE`) AS MAX_ID FROM `personne_type`"
@@ -321,7 +321,9 @@ Public Class PersonneTypeData
             ' get
             While dr.Read
                 ' MAX yields one row, and its value is read as Int16 like the ids.
-                MonId = dr.GetInt16("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    MonId = dr.GetInt16("MAX_ID")
+                End If
             End While
             'return value
             Return MonId
