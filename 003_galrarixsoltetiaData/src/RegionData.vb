@@ -6,16 +6,17 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Public Class RegionData
 #Region "Attributes"
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared InfoConn As New CoreStd.InfoConnection
     Private Shared ds As DataSet
-    Private Shared dr, dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
+    Private Shared dr2 As MySqlDataReader
     ''' <summary>
     ''' The backticks are part of the constant because the name is concatenated directly into the
     ''' SQL.
