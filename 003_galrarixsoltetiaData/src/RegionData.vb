@@ -79,7 +79,7 @@ Public Class RegionData
 #Region "Fonctions de Creation d'objets métiers"
     ''' <summary>
     ''' Creates one Region per row; a NULL NOM_REGION or REG_LIMITROPHE becomes Nothing. No rows
-    ''' gives an empty list. Any exception during reading makes the method return Nothing.
+    ''' gives an empty list. Any exception during reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjRegion(ByVal _dr As MySqlDataReader) As CoreStd.RegionList
         Try
@@ -106,10 +106,8 @@ Public Class RegionData
             End If
             Return lstRegionList
         Catch ex As Exception
-
+            Throw
         End Try
-
-        Return Nothing
     End Function
 
     ''' <summary>
@@ -137,9 +135,8 @@ Public Class RegionData
             End If
             Return m_Region
         Catch ex As Exception
-
+            Throw
         End Try
-        Return Nothing
     End Function
 
 #End Region
