@@ -160,9 +160,8 @@ Public Class RegionData
             cmd.Parameters("@REG_LIMITROPHE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The new ID is taken as the highest ID_REGION after the insert. For example, existing
-            ' IDs up to 17 give 18.
-            value.IdRegion = GetMaxId()
+            ' The new ID is the one the database assigned to this command's insert.
+            value.IdRegion = CShort(cmd.LastInsertedId)
             Return value.IdRegion
         Catch ex As MySqlException
             Throw New System.Exception("Error request inserting to Database: " & ex.Message)
