@@ -216,7 +216,7 @@ Public Class RegionData
 #Region "Fonctions techniques"
     ''' <summary>
     ''' Returns MAX(ID_REGION) as Int16. For example, IDs 2, 5 and 9 give 9. m_MaxId starts at 0 and
-    ''' is set from the single result row.
+    ''' is set from the single result row unless the table is empty.
     ''' </summary>
     Public Shared Function GetMaxId() As Int16
         Dim m_MaxId As Int16
@@ -226,7 +226,9 @@ Public Class RegionData
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             While dr.Read
-                m_MaxId = dr.GetInt16("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_MaxId = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return m_MaxId
         Catch ex As MySqlException
