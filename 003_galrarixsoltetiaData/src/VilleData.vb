@@ -18,10 +18,10 @@ Public Class VilleData
     Private Shared m_lstConnectionStringWWWGeo_ReadOnly As List(Of String) = New List(Of String)
 
     'DECLARE DES VARIABLES
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -30,7 +30,7 @@ Public Class VilleData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Private Shared InfoConn As New InfoConnection
