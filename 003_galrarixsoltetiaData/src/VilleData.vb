@@ -162,8 +162,8 @@ Public Class VilleData
     'REMPLIR OBJET À PARTIR De DATAREADER
     Private Shared Function CreateListObjVille(_dr As MySqlDataReader) As VilleList
         ' Columns are read by position 0 to 27, so the mapping follows the column order of SELECT
-        ' *. Adding or reordering a column shifts every field after it. Any exception makes the
-        ' whole result Nothing, never a partial list.
+        ' *. Adding or reordering a column shifts every field after it. Any exception is passed on
+        ' to the caller, never a partial list.
         Try
             Dim list As New VilleList
             If _dr IsNot Nothing Then
@@ -172,7 +172,7 @@ Public Class VilleData
                     Dim oVille As New Ville
                     ' Numeric columns are read without a DBNull check; only text goes through
                     ' SafeGetStringNullValue. A NULL in any numeric column therefore ends the read
-                    ' with Nothing.
+                    ' with an error.
                     oVille.IdVille = dr.GetInt32(0)
                     ' IdDepartement, Arrondissement and Amdi are read with GetInt16, unlike the
                     ' other integer columns.
@@ -209,7 +209,7 @@ Public Class VilleData
             Return list
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -255,7 +255,7 @@ Public Class VilleData
             Return oVille
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
