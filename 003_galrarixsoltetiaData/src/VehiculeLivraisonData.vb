@@ -15,11 +15,11 @@ Public Class VehiculeLivraisonData
 
     ''' <summary>
     ''' Each method reassigns these fields at its start and does not rely on values left by an
-    ''' earlier call.
+    ''' earlier call. Each thread has its own.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -27,7 +27,7 @@ Public Class VehiculeLivraisonData
     Private Shared ad As MySqlDataAdapter
 
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #Region "get VehiculeLivraison"
