@@ -112,8 +112,8 @@ Public Class VehiculeLivraisonData
             Return monoList
 
         Catch ex As Exception
-            ' Any failure while reading returns Nothing, not a partial list or an exception.
-            Return Nothing
+            ' Any failure while reading is passed on to the caller, not a partial list.
+            Throw
         End Try
     End Function
     ' create single
@@ -149,9 +149,9 @@ Public Class VehiculeLivraisonData
             Return monObjet
 
         Catch ex As Exception
-            ' Any failure while reading, including a NULL in EN_FONCTION, returns Nothing instead
-            ' of throwing.
-            Return Nothing
+            ' Any failure while reading, including a NULL in EN_FONCTION, is passed on to the
+            ' caller.
+            Throw
         End Try
     End Function
 
