@@ -251,9 +251,12 @@ Public Class VehiculeLivraisonData
             cmd = CreateCommande(conn, sSql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' MAX yields a single row. maxId stays 0 only if the reader returns no row at all.
+            ' MAX yields a single row. maxId stays 0 if the reader returns no row at all or the
+            ' maximum is NULL.
             While dr.Read()
-                maxId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxId = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return maxId
         Catch myerror As MySqlException
