@@ -4,18 +4,18 @@ Imports galrarix.soltetia.CoreStd
 Public Class RichTextBoxContentData
     Private Const m_NomTable As String = "`richtextbox_content`"
     ''' <summary>
-    ''' These fields are shared by every method, and each call reassigns them.
+    ''' These fields are shared by every method on one thread, and each call reassigns them.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     Private Shared InfoConn As New CoreStd.InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Public Shared Function GetRichTextBoxContentList() As RichTextBoxContentList
