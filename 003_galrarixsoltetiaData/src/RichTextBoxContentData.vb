@@ -76,9 +76,8 @@ Public Class RichTextBoxContentData
             End If
             Return m_List
         Catch ex As Exception
-            ' Any failure while reading returns Nothing instead of throwing, so callers must check
-            ' for Nothing.
-            Return Nothing
+            ' Any failure while reading is passed on to the caller.
+            Throw
         End Try
     End Function
     Private Shared Function CreateSingleObjRichTextBoxContent(_dr As MySqlDataReader) As CoreStd.RichTextBoxContent
@@ -97,7 +96,7 @@ Public Class RichTextBoxContentData
             End If
             Return m_List
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     Public Shared Function Insert(value As CoreStd.RichTextBoxContent) As Integer
