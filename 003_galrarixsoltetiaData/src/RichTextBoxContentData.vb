@@ -108,7 +108,7 @@ Public Class RichTextBoxContentData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             ' id is sent with no value; the caller's value.Id is ignored here and replaced
-            ' afterwards.
+            ' afterwards with the id the database assigned.
             cmd.Parameters.AddWithValue("@id", Nothing)
             cmd.Parameters("@id").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@content", value.ContentRTF)
@@ -118,9 +118,8 @@ Public Class RichTextBoxContentData
             cmd.Parameters.AddWithValue("@id_item", value.IdItem)
             cmd.Parameters("@id_item").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            ' The number returned is the table's highest id, read with a separate query once the
-            ' insert has run.
-            value.Id = GetMaxId()
+            ' The number returned is the id the database assigned to this command's insert.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
