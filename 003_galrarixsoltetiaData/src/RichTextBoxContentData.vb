@@ -189,8 +189,11 @@ Public Class RichTextBoxContentData
             dr = ExecuteSelectRequete(cmd)
             'lecture enregistrements
             While dr.Read
-                ' MAX returns a single row, so the loop runs at most once.
-                maxId = dr.GetInt32("MAX_ID")
+                ' MAX returns a single row, so the loop runs at most once. On an empty table
+                ' the maximum is NULL and maxId stays 0.
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxId = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return maxId
 
