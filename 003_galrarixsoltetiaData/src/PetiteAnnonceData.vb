@@ -308,7 +308,7 @@ Public Class PetiteAnnonceData
             '---
             Return o_Liste_PetiteAnnonce
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -487,7 +487,7 @@ Public Class PetiteAnnonceData
             '---
             Return o_PetiteAnnonce
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
