@@ -867,7 +867,9 @@ Public Class PetiteAnnonceData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read = True
-                maxid = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxid = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return maxid
