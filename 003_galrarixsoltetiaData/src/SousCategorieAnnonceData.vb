@@ -48,21 +48,22 @@ Public Class SousCategorieAnnonceData
     Private Shared m_HostBddWWWAnnonce_Principal As String
     Private Shared m_HostBddWWWAnnonce_Secondaire As String
     ''' <summary>
-    ''' These fields are shared by every method of the class, and each call overwrites them.
+    ''' These fields are shared by every method of the class on one thread, and each call
+    ''' overwrites them.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     Private Shared m_lstConnectionStringWWWAnnonce_Writable As New List(Of String)
     Private Shared m_lstConnectionStringWWWAnnonce_ReadOnly As New List(Of String)
     Private Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     ''' <summary>
