@@ -83,8 +83,7 @@ Public Class SousCategorieAnnonceData
             conn = InitialiseConnection(New List(Of String) From {m_ConnectionStringWWWAnnonce_Principal}, False)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' Any error while reading rows gives Nothing here instead of an exception, so callers
-            ' must handle a Nothing list.
+            ' Any error while reading rows is passed on to the caller.
             Dim lstSousCategorieAnnonce As SousCategorieAnnonceList = CreateListObjSousCategorieAnnonce(dr)
             CloseDataReader(dr)
             Return lstSousCategorieAnnonce
@@ -110,7 +109,7 @@ Public Class SousCategorieAnnonceData
 
             dr = ExecuteSelectRequete(cmd)
             ' When no row matches, this is a new SousCategorieAnnonce with default field values,
-            ' not Nothing. It is Nothing only when reading a row fails.
+            ' not Nothing. An error while reading a row reaches the caller.
             Dim SelectedSousCategorieAnnonce As SousCategorieAnnonce = CreateSingleObjSousCategorieAnnonce(dr)
             CloseDataReader(dr)
             Return SelectedSousCategorieAnnonce
@@ -142,7 +141,7 @@ Public Class SousCategorieAnnonceData
             End If
             Return lstCat_Annonce
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -166,7 +165,7 @@ Public Class SousCategorieAnnonceData
             End If
             Return InfosCat_Annonce
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
