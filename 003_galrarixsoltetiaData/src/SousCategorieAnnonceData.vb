@@ -193,9 +193,8 @@ Public Class SousCategorieAnnonceData
 
             cmd.ExecuteNonQuery()
 
-            ' The returned id comes from a separate MAX(`id_souscat`) query run after the insert.
-            ' It is whatever id is highest in the table when GetMaxId runs.
-            value.IdSousCat = GetMaxId()
+            ' The returned id is the one the database assigned to this command's insert.
+            value.IdSousCat = CShort(cmd.LastInsertedId)
 
             Return value.IdSousCat
 
