@@ -254,7 +254,7 @@ Public Class SousCategorieAnnonceData
     End Function
 
     ''' <summary>
-    ''' On an empty table MAX gives NULL, which GetInt32 cannot read as an Integer.
+    ''' On an empty table MAX gives NULL, and the result stays 0.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim sql_req As String = "SELECT MAX(`id_souscat`) AS MAX_ID FROM `www_souscat_annonce`"
@@ -264,7 +264,9 @@ Public Class SousCategorieAnnonceData
             cmd = CreateCommande(conn, sql_req)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                maxID = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxID = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return maxID
         Catch ex As MySqlException
