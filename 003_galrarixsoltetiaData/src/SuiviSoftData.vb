@@ -5,14 +5,14 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Public Class SuiviSoftData
     ''' <summary>
-    ''' These fields are shared by every method. Each call replaces conn, cmd and dr, so their
-    ''' contents only mean something for the call in progress.
+    ''' These fields are shared by every method on one thread. Each call replaces conn, cmd and dr,
+    ''' so their contents only mean something for the call in progress.
     ''' </summary>
     Private Shared InfoConn As New InfoConnection
     Private Const m_NomTable As String = "`suivi_soft`"
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand 'requete
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand 'requete
     'Pour la requete 2
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -21,7 +21,7 @@ Public Class SuiviSoftData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
    
-    Private Shared dr As MySqlDataReader 'jeu d'enregistrement (dataTable) Pour contenir les résultats de la requete
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader 'jeu d'enregistrement (dataTable) Pour contenir les résultats de la requete
     Private Shared dr2 As MySqlDataReader 'jeu d'enregistrement (dataTable)
 
     Public Shared Function GetSuiviSoftList() As SuiviSoftList
