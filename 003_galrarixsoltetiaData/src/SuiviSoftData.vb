@@ -72,7 +72,7 @@ Public Class SuiviSoftData
     ''' Lit les résultats d'une requete Select qui doit retourner une liste de table suiviSoft ou vide  .
     ''' </summary>
     ''' <param name="_dr">Jeu d'enregistrement issu d'un requete select.</param>
-    ''' <returns>Retourne une liste de type SuiviSofts ou Nothing en cas d'erreur</returns>
+    ''' <returns>Retourne une liste de type SuiviSofts</returns>
     Private Shared Function CreateListObjSuiviSoft(ByVal _dr As MySqlDataReader) As SuiviSoftList
         Try
             Dim list As New SuiviSoftList
@@ -126,7 +126,7 @@ Public Class SuiviSoftData
 
 
                     ' REALISER_PAR is read without a DBNull test, so a NULL there fails the read
-                    ' and the whole call returns Nothing.
+                    ' and the error reaches the caller.
                     suiviSoft.RealisePar = _dr.GetInt32("REALISER_PAR")
 
                     If _dr.Item("REMARQUE") IsNot DBNull.Value Then
@@ -140,9 +140,8 @@ Public Class SuiviSoftData
             End If
             Return list
         Catch ex As Exception
-            ' Any failure, even on the last row, discards the rows already read and returns
-            ' Nothing instead of a partial list.
-            Return Nothing
+            ' Any failure, even on the last row, is passed on to the caller.
+            Throw
         End Try
     End Function
 
@@ -150,7 +149,7 @@ Public Class SuiviSoftData
     ''' Lit les résultats d'une requete Select qui doit retourner un objet Suivi_soft ou vide .
     ''' </summary>
     ''' <param name="_dr">Jeu d'enregistrement issu d'un requete select.</param>
-    ''' <returns>Retourne le Suivi_soft trouvé ou Nothing en cas d'erreur</returns>
+    ''' <returns>Retourne le Suivi_soft trouvé</returns>
     Private Shared Function CreateSingleObjSuiviSoft(ByVal _dr As MySqlDataReader) As SuiviSoft
         Try
             Dim suiviSoft As New SuiviSoft
@@ -204,10 +203,8 @@ Public Class SuiviSoftData
             End If
             Return suiviSoft
         Catch ex As Exception
-            ' Any failure while reading is swallowed here, so callers get Nothing instead of an
-            ' exception. They must handle Nothing and an unfilled object as two different
-            ' outcomes.
-            Return Nothing
+            ' Any failure while reading is passed on to the caller.
+            Throw
         End Try
     End Function
 
