@@ -248,10 +248,10 @@ Public Class SuiviSoftData
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The new id is taken as the highest ID_SUIVI once the insert has run. It is also
+            ' The new id is the one the database assigned to this command's insert. It is also
             ' written back into the caller's object, so the SuiviSoft passed in leaves with its Id
             ' set.
-            value.Id = GetMaxId()
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
         Catch myerror As MySqlException
             Throw New Exception("Error request inserting suivisoft to Database: " & myerror.Message)
