@@ -345,9 +345,11 @@ Public Class SuiviSoftData
             cmd = CreateCommande(conn, sqlmax)
             dr = ExecuteSelectRequete(cmd)
             ' The MAX aggregate yields a single row, so this loop reads at most one value. maxid
-            ' stays 0 if no row is read.
+            ' stays 0 if no row is read or the table is empty.
             While dr.Read
-                maxid = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxid = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return maxid
