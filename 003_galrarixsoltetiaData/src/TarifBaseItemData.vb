@@ -9,22 +9,21 @@ Imports MySql.Data.MySqlClient
 Public Class TarifBaseItemData
 
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     ''' <summary>
     ''' Every method stores its SQL text, connection, command and reader in these Shared fields, not
-    ''' in locals. Two calls running at once on different threads would overwrite each other's
-    ''' objects, and a Finally could then close a connection another call is still using. Calls into
-    ''' this class are expected to run one at a time.
+    ''' in locals. Each thread has its own set, so calls on different threads do not overwrite each
+    ''' other's objects.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
     Private Const m_NomTableTarif As String = "`tarif_base_item`"
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     ''' <summary>
