@@ -28,13 +28,13 @@ Public Class TarifBaseItemData
 
     ''' <summary>
     ''' This method returns every price sheet in the table. The result is an empty list when there
-    ''' are no rows, and Nothing when mapping any row fails.
+    ''' are no rows, and an error when mapping any row fails.
     ''' </summary>
     Public Shared Function GetTarifBaseItemList() As TarifsBaseItemList
 
         ' The mapping reads columns by name through SELECT *, so column order does not matter for
         ' reading. Extra columns are ignored, but a column that is missing or renamed in the table
-        ' makes every read through this class return Nothing.
+        ' makes every read through this class throw.
         Sql = "SELECT * FROM `tarif_base_item`"
         Dim list As New TarifsBaseItemList
         Try
@@ -43,8 +43,7 @@ Public Class TarifBaseItemData
             dr = ExecuteSelectRequete(cmd)
             list = CreateListObj(dr)
             ' The reader is closed inside Try, before Finally closes the connection. If mapping
-            ' had thrown, CreateListObj would already have returned Nothing, so this line is still
-            ' reached on that path.
+            ' throws, this line is skipped and closing the connection ends the reader.
             CloseDataReader(dr)
             Return list
         Catch ex As MySqlException
@@ -80,9 +79,8 @@ Public Class TarifBaseItemData
             cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
             ' There are three possible results. A row found gives a filled object. No row gives a
-            ' default object whose IdTarifsBaseItem was never assigned. A mapping failure gives
-            ' Nothing, because CreateSingleObj swallows the exception. Callers must handle all
-            ' three.
+            ' default object whose IdTarifsBaseItem was never assigned. A mapping failure reaches
+            ' the caller as an exception.
             obj = CreateSingleObj(dr)
             ' The reader is closed before the connection, which Finally closes after the returned
             ' value has been computed.
@@ -99,8 +97,8 @@ Public Class TarifBaseItemData
 
     ''' <summary>
     ''' This method maps a result set to one TarifsBaseItem. Each nullable rate column becomes 0
-    ''' when NULL. It never throws: a reader that is Nothing gives an empty object, and any
-    ''' exception gives Nothing.
+    ''' when NULL. A reader that is Nothing gives an empty object, and any exception is passed on
+    ''' to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObj(_dr As MySqlDataReader) As TarifsBaseItem
         Try
@@ -114,8 +112,8 @@ Public Class TarifBaseItemData
                 ' leaves the object as freshly constructed rather than Nothing.
                 While _dr.Read()
                     ' The two key columns are read without a DBNull check, so a NULL in
-                    ' ID_TARIF_BASE or ID_ITEM throws. The Catch below then returns Nothing for
-                    ' the whole read.
+                    ' ID_TARIF_BASE or ID_ITEM throws. The Catch below passes that on for the whole
+                    ' read.
                     x.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
                     x.IdItem = _dr.GetInt32("ID_ITEM")
                     ' A NULL column is read as 0, and the insert and update write that 0 back.
@@ -352,8 +350,8 @@ Public Class TarifBaseItemData
                         ' The lease count is read through GetDecimal and narrowed with
                         ' Convert.ToInt16, which rounds halves to the even neighbour (2.5 gives 2,
                         ' 3.5 gives 4) and throws OverflowException above 32767 or below -32768.
-                        ' That exception is caught by this method's Catch, so one out-of-range
-                        ' count makes the whole result Nothing.
+                        ' That exception is passed on by this method's Catch, so one out-of-range
+                        ' count fails the whole read.
                         x.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                     Else
                         x.LLD_NbLoyer = 0
@@ -503,9 +501,9 @@ Public Class TarifBaseItemData
             Return x
         Catch ex As Exception
             ' Any exception raised while mapping ends up here, not only database errors: a missing
-            ' column, a NULL key or an overflowing count. The caller then gets Nothing instead of
-            ' a partly filled object and has no way to tell which field failed.
-            Return Nothing
+            ' column, a NULL key or an overflowing count. It is passed on to the caller instead of
+            ' a partly filled object.
+            Throw
         End Try
 
 
@@ -893,8 +891,8 @@ Public Class TarifBaseItemData
             Return List
         Catch ex As Exception
             ' A failure on any single row discards the whole list, including rows already mapped,
-            ' and returns Nothing.
-            Return Nothing
+            ' and is passed on to the caller.
+            Throw
         End Try
 
 
