@@ -20,10 +20,10 @@ Public Class TarificationData
 #End Region
 
 #Region "Declarations des variables"
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     Private Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -31,7 +31,7 @@ Public Class TarificationData
 
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 
