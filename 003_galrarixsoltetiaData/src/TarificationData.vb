@@ -130,8 +130,8 @@ Public Class TarificationData
 #Region "Create DTO"
 
     ''' <summary>
-    ''' Any exception while mapping is swallowed, including a NULL in a column read with a typed
-    ''' getter. The whole list then becomes Nothing rather than a partial list.
+    ''' Any exception while mapping, including a NULL in a column read with a typed getter, is
+    ''' passed on to the caller rather than giving a partial list.
     ''' </summary>
     Private Shared Function CreateListObjTarification(_dr As MySqlDataReader) As TarificationList
         'déclaration de l'objet retourné par la fonction
@@ -169,7 +169,7 @@ Public Class TarificationData
 
                     ' Assumes the Tarification constructor already created
                     ' TarificationSpecifique with its TarificationImmo and TarificationMatTP.
-                    ' If it did not, these assignments throw and the result is Nothing.
+                    ' If it did not, these assignments throw and the error reaches the caller.
                     _ObjTarif.TarificationSpecifique.IdTarificationSpecifique = _dr.GetInt32("ID_TARIFICATION_SPECIF")
                     ' Filled from the same ID_TARIFICATION column as the parent, so both
                     ' objects carry one key.
@@ -209,7 +209,7 @@ Public Class TarificationData
             ' retour de l'objet
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -280,9 +280,9 @@ Public Class TarificationData
             ' retour de l'objet
             Return value
         Catch ex As Exception
-            ' Nothing here means a row failed to map. No row at all gives the unfilled object
-            ' created above.
-            Return Nothing
+            ' An error while mapping a row is passed on to the caller. No row at all gives the
+            ' unfilled object created above.
+            Throw
         End Try
     End Function
 
