@@ -300,8 +300,8 @@ Public Class TarificationData
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
-            ' NULL is sent for the id. The value used afterwards comes from GetMaxId, not from
-            ' this parameter.
+            ' NULL is sent for the id. The value used afterwards is the one the database assigns,
+            ' not this parameter.
             cmd.Parameters.AddWithValue("@ID_TARIFICATION", Nothing)  ' on attend le retour d'incrementation 
             cmd.Parameters("@ID_TARIFICATION").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@TYPE_TARIF_BASE", value.TypeTarifBase)
@@ -342,9 +342,8 @@ Public Class TarificationData
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
-            ' The new id is taken as the highest ID_TARIFICATION in the table. It is read on a
-            ' separate connection after the insert has run.
-            value.IdTarification = TarificationData.GetMaxId
+            ' The new id is the one the database assigned to this command's insert.
+            value.IdTarification = CInt(cmd.LastInsertedId)
             ' The foreign key must be set before the next call, because
             ' InsertTarificationSpecifique writes nothing while IdTarification is 0 or less.
             value.TarificationSpecifique.IdTarification = value.IdTarification
@@ -352,7 +351,7 @@ Public Class TarificationData
             ' Nothing here removes it.
             TarificationData.InsertTarificationSpecifique(value.TarificationSpecifique)
 
-            ' This is the id read by GetMaxId, also stored on value and on
+            ' This is the id the database assigned, also stored on value and on
             ' value.TarificationSpecifique.
             Return value.IdTarification
 
