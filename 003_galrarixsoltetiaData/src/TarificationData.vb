@@ -561,8 +561,8 @@ Public Class TarificationData
 
 #Region "Fonction GetMaxId"
     ''' <summary>
-    ''' MAX always yields exactly one row. On an empty table its value is NULL, which GetInt32
-    ''' cannot read.
+    ''' MAX always yields exactly one row. On an empty table its value is NULL, and the result
+    ''' stays 0.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim _id As Integer
@@ -575,7 +575,9 @@ Public Class TarificationData
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             ' Runs once, since the aggregate returns a single row.
             While dr.Read()
-                _id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    _id = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return _id
@@ -587,7 +589,7 @@ Public Class TarificationData
     End Function
 
     ''' <summary>
-    ''' Same as GetMaxId, for `tarification_specifique`. An empty table again gives a NULL MAX.
+    ''' Same as GetMaxId, for `tarification_specifique`. An empty table again gives 0.
     ''' </summary>
     Public Shared Function GetMaxIdTarificationSpecifique() As Integer
         Dim _id As Integer
@@ -599,7 +601,9 @@ Public Class TarificationData
             cmd = ModuleConnectManager.CreateCommande(conn, sql)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             While dr.Read()
-                _id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    _id = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return _id
