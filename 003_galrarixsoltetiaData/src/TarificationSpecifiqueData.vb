@@ -15,12 +15,12 @@ Public Class TarificationSpecifiqueData
 
     ''' <summary>
     ''' Every call overwrites these shared fields, so whatever they hold belongs to the most recent
-    ''' call made through this class.
+    ''' call made through this class on the same thread.
     ''' </summary>
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     ''' <summary>
     ''' The table name already carries its backquotes, so it is concatenated into SQL text as it
     ''' stands.
@@ -32,7 +32,7 @@ Public Class TarificationSpecifiqueData
 
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     ''' <summary>
