@@ -37,8 +37,7 @@ Public Class TarificationSpecifiqueData
 
     ''' <summary>
     ''' Returns one TarificationSpecifique per row, in the order the server returns them. An empty
-    ''' table gives an empty list. Because the mapper catches its own errors, the result can be
-    ''' Nothing instead of a list, and callers must check for that.
+    ''' table gives an empty list. An error while mapping a row is passed on to the caller.
     ''' </summary>
     Public Shared Function GetTarificationSpecifiqueList() As TarificationSpecifiqueList
 
@@ -69,7 +68,7 @@ Public Class TarificationSpecifiqueData
 
     ''' <summary>
     ''' If no row matches, the result is a new, unfilled TarificationSpecifique, not Nothing. A
-    ''' failure while reading the row gives Nothing.
+    ''' failure while reading the row reaches the caller.
     ''' </summary>
     Public Shared Function GetTarificationSpecifiqueByIdTarificationSpecifique(ByVal _idTarificationSpecifique As Integer) As TarificationSpecifique
 
@@ -137,7 +136,7 @@ Public Class TarificationSpecifiqueData
     ''' <summary>
     ''' Builds a fresh object for each row, so list entries never share state. A reader that is
     ''' Nothing gives an empty list. Any exception while reading or converting a column drops the
-    ''' whole result and returns Nothing, never a partial list.
+    ''' whole result and is passed on to the caller, never a partial list.
     ''' </summary>
     Private Shared Function CreateListObjTarificationSpecifique(ByVal _dr As MySqlDataReader) As TarificationSpecifiqueList
         Try
@@ -167,7 +166,7 @@ Public Class TarificationSpecifiqueData
                     aTarificationSpecifique.TarificationImmo.AppliquerChauffage = _dr.GetBoolean("IMMO_CHAUFFAGE")
 
                     ' The counts are read as Int16. Stored values must therefore fit in -32768 to
-                    ' 32767, or the read fails and the whole result becomes Nothing.
+                    ' 32767, or the read fails and the error reaches the caller.
                     aTarificationSpecifique.TarificationImmo.NombrePersTaxeSejour = _dr.GetInt16("IMMO_NB_TAXSEJOUR")
                     aTarificationSpecifique.TarificationImmo.NombreAdultSupp = _dr.GetInt16("IMMO_NBADULT_SUPP")
                     aTarificationSpecifique.TarificationImmo.NombreEnfantSupp = _dr.GetInt16("IMMO_NBENFANT_SUPP")
@@ -198,7 +197,7 @@ Public Class TarificationSpecifiqueData
             Return aList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
 
@@ -260,7 +259,7 @@ Public Class TarificationSpecifiqueData
             Return aTarificationSpecifique
 
         Catch ex As Exception
-            Return Nothing
+            Throw
 
         End Try
 
