@@ -287,7 +287,7 @@ Public Class TarificationSpecifiqueData
             With cmd
 
                 ' No identifier is passed, so the row's identifier is not chosen here. The stored
-                ' identifier is read back afterwards with GetMaxId.
+                ' identifier is read back afterwards from this command.
                 .Parameters.AddWithValue("@ID_TARIFICATION_SPECIF", Nothing)
                 .Parameters("@ID_TARIFICATION_SPECIF").Direction = ParameterDirection.Input
                 ' ID_TARIFICATION links this row to its base tarification. It is what
@@ -363,9 +363,8 @@ Public Class TarificationSpecifiqueData
 
             cmd.ExecuteNonQuery()
 
-            ' GetMaxId opens its own connection. The row above is already written by then, so the
-            ' MAX it reads is never NULL here.
-            value.IdTarificationSpecifique = GetMaxId()
+            ' The new identifier is the one the database assigned to this command's insert.
+            value.IdTarificationSpecifique = CInt(cmd.LastInsertedId)
             Return value.IdTarificationSpecifique
 
         Catch ex As MySqlException
