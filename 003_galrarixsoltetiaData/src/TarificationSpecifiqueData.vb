@@ -532,9 +532,10 @@ Public Class TarificationSpecifiqueData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read()
-                ' On an empty table MAX yields NULL. GetInt32 cannot read NULL, and the exception
-                ' it raises is not a MySqlException, so it is not caught below.
-                idMax = dr.GetInt32("MAX_ID")
+                ' On an empty table MAX yields NULL, and idMax stays 0.
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    idMax = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return idMax
