@@ -381,7 +381,7 @@ Public Class UtilisateurData
             End If
             Return newList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -488,7 +488,7 @@ Public Class UtilisateurData
             End If
             Return obj
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
