@@ -17,12 +17,13 @@ Public Class UtilisateurDroitData
     Const m_NomTable As String = "`user_droit`"
 
     ''' <summary>
-    ''' Every method reuses these Shared fields for its connection, command and reader, so calls
-    ''' must not overlap. Two calls running at once would overwrite each other's conn and cmd.
+    ''' Every method reuses these Shared fields for its connection, command and reader. Each
+    ''' thread has its own set, so calls on different threads do not overwrite each other's conn
+    ''' and cmd.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -30,7 +31,7 @@ Public Class UtilisateurDroitData
 
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #Region "CRUD"
