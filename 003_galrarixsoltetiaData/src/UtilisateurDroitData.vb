@@ -53,9 +53,6 @@ Public Class UtilisateurDroitData
             ' Create object
             m_listCateg = CreateListObjUtilisateurDroit(dr)
 
-            ' Close connection
-            CloseDataReader(dr)
-
             ' This can be Nothing when CreateListObjUtilisateurDroit failed while mapping a row.
             Return m_listCateg
 
@@ -63,6 +60,9 @@ Public Class UtilisateurDroitData
             ' Only MySqlException is converted. Only its message text is kept, and it is not
             ' attached as an inner exception. Other exceptions pass through unchanged.
             Throw New Exception("Error getUtilisateurDroitList to Database: " & myerror.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -88,13 +88,13 @@ Public Class UtilisateurDroitData
             ' Create object
             m_objSing = CreateSingleObjUtilisateurDroit(dr)
 
-            ' Close connection
-            CloseDataReader(dr)
-
             Return m_objSing
 
         Catch myerror As MySqlException
             Throw New Exception("Error getUtilisateurDroitById to Database: " & myerror.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -121,9 +121,6 @@ Public Class UtilisateurDroitData
             ' Create object
             m_objSing = CreateSingleObjUtilisateurDroit(dr)
 
-            ' Close connection
-            CloseDataReader(dr)
-
             ' The caller gets a default object when the user has no row, and Nothing when mapping
             ' failed.
             Return m_objSing
@@ -132,6 +129,9 @@ Public Class UtilisateurDroitData
             ' This uses the same message text as GetDroitByIdKey, so the text alone does not tell
             ' the two lookups apart.
             Throw New Exception("Error getUtilisateurDroitById to Database: " & myerror.Message)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
@@ -631,6 +631,9 @@ Public Class UtilisateurDroitData
 
         Catch myerror As MySqlException
             Throw New Exception("Error request getmaxid to Database: " & myerror.ToString)
+        Finally
+            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            FermeConnection(conn)
         End Try
     End Function
 
