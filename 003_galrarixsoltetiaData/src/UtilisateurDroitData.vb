@@ -53,7 +53,6 @@ Public Class UtilisateurDroitData
             ' Create object
             m_listCateg = CreateListObjUtilisateurDroit(dr)
 
-            ' This can be Nothing when CreateListObjUtilisateurDroit failed while mapping a row.
             Return m_listCateg
 
         Catch myerror As MySqlException
@@ -68,7 +67,8 @@ Public Class UtilisateurDroitData
 
     ''' <summary>
     ''' Returns the rights record whose ID_KEY equals _idkey. When no row has that key, the result
-    ''' is a new UtilisateurDroit with default values. When mapping fails, the result is Nothing.
+    ''' is a new UtilisateurDroit with default values. When mapping fails, the error reaches the
+    ''' caller.
     ''' </summary>
     Public Shared Function GetDroitByIdKey(_idkey As Integer) As UtilisateurDroit
         Sql = "SELECT * FROM " & m_NomTable & " WHERE `ID_KEY` = @ID_KEY"
@@ -121,7 +121,7 @@ Public Class UtilisateurDroitData
             ' Create object
             m_objSing = CreateSingleObjUtilisateurDroit(dr)
 
-            ' The caller gets a default object when the user has no row, and Nothing when mapping
+            ' The caller gets a default object when the user has no row, and an error when mapping
             ' failed.
             Return m_objSing
 
@@ -194,9 +194,9 @@ Public Class UtilisateurDroitData
 
             Return ml_objSingle
         Catch ex As Exception
-            ' On any exception the rows already read are discarded and Nothing is returned, not a
+            ' On any exception the rows already read are discarded and the error is passed on, not a
             ' partial list.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -254,9 +254,8 @@ Public Class UtilisateurDroitData
             Return m_objSingle
         Catch ex As Exception
             ' Any failure while mapping, such as a missing column or a value GetBoolean or
-            ' GetInt16 cannot convert, yields Nothing instead of an exception. Callers of the Get
-            ' methods must therefore handle both Nothing and a default object.
-            Return Nothing
+            ' GetInt16 cannot convert, is passed on to the caller.
+            Throw
         End Try
     End Function
 #End Region
