@@ -280,7 +280,7 @@ Public Class UtilisateurDroitData
             ' Add parameters
             cmd.Parameters.AddWithValue("@ID_KEY", Nothing)
             ' ID_KEY was bound to Nothing just above, so the row is sent with a NULL key. The key
-            ' the row actually gets is read back after the insert.
+            ' the row actually gets is read back from this command after the insert.
             cmd.Parameters("@ID_KEY").Direction = ParameterDirection.Input
 
             cmd.Parameters.AddWithValue("@ID_USER", value.IdUtilisateur)
@@ -386,21 +386,18 @@ Public Class UtilisateurDroitData
             cmd.Parameters("@CAN_FACT_CAUTION").Direction = ParameterDirection.Input
 
 
-            ' A MySqlException here skips GetMaxId, so value.IdKey keeps whatever it held before
-            ' the call.
+            ' A MySqlException here skips the line below, so value.IdKey keeps whatever it held
+            ' before the call.
             cmd.ExecuteNonQuery()
 
-            ' GetMaxId returns the highest key present at the moment it runs. That equals the new
-            ' row's key only if no row with a higher key was written in between. Its Short result
-            ' is widened to Integer here.
-            value.IdKey = GetMaxId()
+            ' The new key is the one the database assigned to this command's insert.
+            value.IdKey = CInt(cmd.LastInsertedId)
 
             Return value.IdKey
         Catch myerror As MySqlException
             Throw New Exception("Error request inserting to Database: " & myerror.Message)
         Finally
-            ' This closes whatever conn refers to at this point. GetMaxId assigns the same Shared
-            ' field before returning.
+            ' This closes the connection opened above.
             FermeConnection(conn)
         End Try
     End Function
@@ -613,8 +610,7 @@ Public Class UtilisateurDroitData
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, sqlMax)
-            ' The reader is taken from cmd, which was just reassigned. When Insert calls this
-            ' method, Insert's command has already executed by then.
+            ' The reader is taken from cmd, which was just reassigned.
             dr = ExecuteSelectRequete(cmd)
 
             ' Create object
