@@ -604,7 +604,7 @@ Public Class UtilisateurDroitData
     ''' </summary>
     Public Shared Function GetMaxId() As Short
         Dim maxId As Integer
-        ' On an empty table MAX returns one row whose MAX_ID is NULL, not zero.
+        ' On an empty table MAX returns one row whose MAX_ID is NULL, and maxId stays 0.
         Dim sqlMax As String = "SELECT MAX(`ID_KEY`) AS MAX_ID FROM " & m_NomTable
 
         Try
@@ -615,7 +615,9 @@ Public Class UtilisateurDroitData
 
             ' Create object
             While dr.Read
-                maxId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             ' An aggregate without GROUP BY always returns exactly one row, so the loop above runs
