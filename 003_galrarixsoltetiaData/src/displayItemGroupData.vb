@@ -29,7 +29,7 @@ Public Class DisplayItemGroupData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            ' If mapping the rows fails, this gets Nothing rather than an exception.
+            ' If mapping the rows fails, the error reaches the caller.
             DisplayItemGroupList = CreateListObjDisplayItemGroup(dr)
             CloseDataReader(dr)
             GetDisplayItemGroupList = DisplayItemGroupList
@@ -70,8 +70,8 @@ Public Class DisplayItemGroupData
     End Function
 
     ''' <summary>
-    ''' A reader that is Nothing gives an empty list. Any error while reading rows gives Nothing
-    ''' instead of throwing.
+    ''' A reader that is Nothing gives an empty list. Any error while reading rows is passed on to
+    ''' the caller.
     ''' </summary>
     Private Shared Function CreateListObjDisplayItemGroup(_dr As MySqlDataReader) As DisplayItemGroupList
 
@@ -96,7 +96,7 @@ Public Class DisplayItemGroupData
             CreateListObjDisplayItemGroup = productList
 
         Catch exception As Exception
-            CreateListObjDisplayItemGroup = Nothing
+            Throw
         End Try
 
     End Function
@@ -124,7 +124,7 @@ Public Class DisplayItemGroupData
             CreateSingleObjDisplayItemGroup = value
 
         Catch exception As Exception
-            CreateSingleObjDisplayItemGroup = Nothing
+            Throw
         End Try
 
     End Function
