@@ -216,14 +216,16 @@ Public Class DisplayItemGroupData
         Dim m_value As Integer
         Dim m_Sql As String
 
-        ' On an empty table MAX gives NULL, which GetInt32 cannot read, so the read throws.
+        ' On an empty table MAX gives NULL, and the result stays 0.
         m_Sql = "SELECT MAX(`ID_GROUP`) AS MAX_ID FROM `display_item_group`"
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, m_Sql)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                m_value = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    m_value = dr.GetInt32("MAX_ID")
+                End If
             End While
             GetMaxId = m_value
         Catch exception As MySqlException
