@@ -148,9 +148,6 @@ Public Class DisplayItemGroupData
 
             cmd.ExecuteNonQuery()
 
-            ' This returns the largest ID_GROUP in the table after the insert, which is not always
-            ' the one just inserted. Inserting group 3 while group 7 exists returns 7.
-            value.IdGroup = GetMaxId()
             Insert = value.IdGroup
 
         Catch exception As MySqlException
