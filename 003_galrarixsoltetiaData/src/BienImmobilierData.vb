@@ -826,10 +826,8 @@ Public Class BienImmobilierData
                         ' The tariff row is written before the detail row because InsertDetail
                         ' stores TarifBaseItem.IdTarifsBaseItem in bien_immo.ID_TARIF_BASE.
                         InsertTarifBase(value)
-                        ' The new tariff id is taken as the largest ID_TARIF_BASE in the table at
-                        ' the moment of this query. It is read on a separate connection, after the
-                        ' insert has returned.
-                        value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                        ' The new tariff id is read back by the new item id, after the insert has returned.
+                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
 
                         ' The address must also be written before InsertDetail, which stores
                         ' AdresseBien.IdAdresse in bien_immo.ID_ADRESSE_BIEN.

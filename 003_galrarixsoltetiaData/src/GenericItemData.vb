@@ -1141,7 +1141,7 @@ Public Class GenericItemData
         Return 0
     End Function
 
-    Private Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
+    Friend Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
         Dim returnvalue As Integer = 0
 
         Dim _sql As String = "SELECT `ID_TARIF_BASE` FROM `tarif_base_item` WHERE `ID_ITEM` = @ID_ITEM"

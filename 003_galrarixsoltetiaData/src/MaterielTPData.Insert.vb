@@ -11,9 +11,9 @@ Partial Public Class MaterielTPData
                     value.IdItem = ItemData.Insert(baseItem)
                     If value.IdItem > 0 Then
                         InsertTarifBase(value)
-                        ' Reads the tariff id back as the highest stored id, so it must follow
-                        ' InsertTarifBase directly.
-                        value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                        ' Reads the tariff id back by the new item id, so it must follow
+                        ' InsertTarifBase.
+                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
                         InsertDetail(value)
                     End If
                     ' Returns the item id, not a row count; 0 when value is Nothing.

@@ -426,10 +426,8 @@ Public Class PersonneData
                         ' since InsertDetail stores their ids in ID_TARIF_BASE and
                         ' ID_ADRESSE_BIEN.
                         InsertTarifBase(value)
-                        ' The new rate id is read back as the highest ID_TARIF_BASE right
-                        ' after the insert. It is the new row's id only if no other rate row
-                        ' was added in between.
-                        value.TarifBaseItem.IdTarifsBaseItem = GetMaxIdTarifBase()
+                        ' The new rate id is read back by the new item id, after the insert.
+                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
                         ' InsertAdresse leaves the new address id on AdressePersonne, and
                         ' InsertDetail stores it in ID_ADRESSE_BIEN.
                         InsertAdresse(value)
