@@ -4,19 +4,19 @@ Imports galrarix.soltetia.CoreStd
 
 ''' <summary>
 ''' Data access for the `accessoire` table. Every method shares the Shared conn, cmd and dr fields,
-''' so two calls running at the same time overwrite each other's connection and reader.
+''' which are per thread, so calls on different threads do not touch each other's connection and reader.
 ''' </summary>
 Public Class AccessoireData
     Const m_NomTable As String = "`accessoire`"
-    Private Shared Sql As String
-    Shared conn As MySqlConnection
-    Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Shared conn As MySqlConnection
+    <System.ThreadStatic> Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Shared conn2 As MySqlConnection
     Shared cmd2 As MySqlCommand
     Shared ad As MySqlDataAdapter
     Shared ds As DataSet
-    Shared dr As MySqlDataReader
+    <System.ThreadStatic> Shared dr As MySqlDataReader
     Shared dr2 As MySqlDataReader
     Private Shared InfoConn As InfoConnection = New InfoConnection
 
