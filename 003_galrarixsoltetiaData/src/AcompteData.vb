@@ -12,19 +12,19 @@ Public Class AcompteData
     'Déclaration des variables
     Private Const m_NomTable As String = "`acompte`"
     'Déclaration des variables 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     ''' <summary>
-    ''' Shared across all calls and overwritten by each one. GetMaxId replaces conn, cmd and dr
+    ''' Shared across all calls on a thread and overwritten by each one. GetMaxId replaces conn, cmd and dr
     ''' when it is called.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 
