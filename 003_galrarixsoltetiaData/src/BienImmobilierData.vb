@@ -27,19 +27,19 @@ Public Class BienImmobilierData
     ''' declaring locals, so each call replaces whatever an earlier call left in them.
     ''' </summary>
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     ''' <summary>
     ''' A Finally block closes whatever connection conn holds when it runs. When a method calls
     ''' helpers that reassign conn, that is the connection the last helper opened.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #Region "METHODES SELECT *************************************************************************"
