@@ -11,19 +11,19 @@ Public Class CautionData
     'Déclaration des variables
     Private Const m_NomTable As String = "`caution`"
     'Déclaration des variables 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     ''' <summary>
     ''' These shared fields are reassigned by every call. A method's conn, cmd and dr are valid
-    ''' only until the next call into this class.
+    ''' only until the next call into this class on the same thread.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 
