@@ -19,17 +19,17 @@ Public Class ChantierData
     ''' <summary>
     ''' chaine de caractère sql
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
     ''' <summary>
     ''' Connection
     ''' </summary>
-    Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
 
     ''' <summary>
     ''' Commande
     ''' </summary>
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
 #End Region
 
@@ -63,7 +63,7 @@ Public Class ChantierData
     ''' <summary>
     ''' Lecteur de données
     ''' </summary>
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
 
     ''' <summary>
     ''' Lecteur de données 2
