@@ -7,11 +7,11 @@ Partial Public Class MaterielTPData
 
     ''' <summary>
     ''' Every method here reassigns these shared fields and then closes conn in its Finally block,
-    ''' so the fields only hold the objects of the most recent call.
+    ''' so the fields only hold the objects of the most recent call on the current thread.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
 
 
 
@@ -231,11 +231,11 @@ Public Class JourFerieData
 
     Private Const m_NomTable As String = "`jour_ferie`"
 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
     Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -243,7 +243,7 @@ Public Class JourFerieData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 
