@@ -17,19 +17,19 @@ Public Class DepotGarantieData
     ''' These fields are Shared. Every method of this class assigns the same Sql, conn, cmd and dr,
     ''' whichever caller runs it.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
 #Region "Connection"
 
     Private Shared InfoConn As New InfoConnection()
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #End Region
