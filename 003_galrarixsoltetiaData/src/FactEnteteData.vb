@@ -6,20 +6,20 @@ Imports System.Text
 
 ''' <summary>
 ''' Data access for invoice headers (`fact_entete`) and, when deleting, their lines (`fact_ligne`).
-''' It uses the same shared-field pattern as AccessoireData, so concurrent calls interfere.
+''' It uses the same per-thread shared-field pattern as AccessoireData.
 ''' </summary>
 Public Class FactEnteteData
     Const m_NomTable As String = "`fact_entete`"
     Const m_NomTable1 As String = "`fact_ligne`"
-    Private Shared Sql As String
-    Shared conn As MySqlConnection
-    Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Shared conn As MySqlConnection
+    <System.ThreadStatic> Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Shared conn2 As MySqlConnection
     Shared cmd2 As MySqlCommand
     Shared ad As MySqlDataAdapter
     Shared ds As DataSet
-    Shared dr As MySqlDataReader
+    <System.ThreadStatic> Shared dr As MySqlDataReader
     Shared dr2 As MySqlDataReader
     Private Shared InfoConn As InfoConnection = New InfoConnection
 
