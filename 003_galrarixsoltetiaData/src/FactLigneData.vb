@@ -9,10 +9,10 @@ Public Class FactLigneData
     ''' Every method reassigns these shared fields, so after any call they hold only the latest
     ''' call's SQL, connection, command and reader.
     ''' </summary>
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
 
@@ -20,7 +20,7 @@ Public Class FactLigneData
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 #End Region
 
