@@ -11,15 +11,15 @@ Public Class GenericItemLibelleData
     ''' These fields are shared by every call of every method. Each method reassigns Sql, conn and
     ''' cmd before using them.
     ''' </summary>
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection()
 
