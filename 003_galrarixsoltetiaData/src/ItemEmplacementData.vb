@@ -12,10 +12,10 @@ Public Class ItemEmplacementData
     Private Const m_NomTable1 As String = "`item_emplacement`"
     Private Const m_NomTable2 As String = "`item`"
 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
@@ -24,7 +24,7 @@ Public Class ItemEmplacementData
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     Public Shared Function GetItemEmplacementList(Optional ByVal _uniquementRetourCreerManuellement As Boolean = True) As ItemEmplacementList
