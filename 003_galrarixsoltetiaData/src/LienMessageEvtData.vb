@@ -12,11 +12,11 @@ Public Class LienMessageEvtData
 
     Private Const m_NomTable As String = "`lien_message_evt`"
 
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
 
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
 
     Private Shared sql2 As String
 
@@ -28,7 +28,7 @@ Public Class LienMessageEvtData
 
     Private Shared ds As DataSet
 
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
 
     Private Shared dr2 As MySqlDataReader
 
