@@ -5,19 +5,19 @@ Public Class LigneComplementFactureData
 
     Private Const m_NomTable As String = "`ligne_complement_facture`"
     ''' <summary>
-    ''' These fields are Shared, so every call reuses the same connection, command and reader
-    ''' fields. Calls from different threads must not overlap.
+    ''' Sql, conn, cmd and dr are Shared per thread, so every call on a thread reuses the same
+    ''' connection, command and reader fields, and calls from different threads do not share them.
     ''' </summary>
     Private Shared InfoConn As New InfoConnection
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     'methode get 
