@@ -13,16 +13,16 @@ Public Class MailingLienCampagneToListeData
     ''' must match the table exactly in every query.
     ''' </summary>
     Private Const m_NomTable As String = "`mailing_lien_Campagne_List`"
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
     Private Shared InfoConn As New InfoConnection
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared conn2 As MySqlConnection ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared cmd2 As MySqlCommand ' uniquement dans le cas d'une deuxieme requete SQL
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader ' uniquement dans le cas d'une deuxieme requete SQL
 #End Region
 
