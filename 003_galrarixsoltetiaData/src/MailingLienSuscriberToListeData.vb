@@ -12,16 +12,16 @@ Public Class MailingLienSuscriberToListeData
     ''' each statement as well as this constant.
     ''' </summary>
     Private Const m_NomTable As String = "`mailing_lien_suscriber_List`"
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New CoreStd.InfoConnection
 
