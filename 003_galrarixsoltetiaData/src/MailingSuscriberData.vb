@@ -11,15 +11,16 @@ Public Class MailingSuscriberData
 
 #Region "attribut"
     Private Const m_NomTable As String = "`mailing_suscriber`"          'Constante qui comtiendra le nom de la table
-    Private Shared Sql As String                                         'variable qui contiendra les instructions Sql
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared Sql As String                                         'variable qui contiendra les instructions Sql
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr, dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
+    Private Shared dr2 As MySqlDataReader
     Private Shared InfoConn As New InfoConnection
 #End Region
 
