@@ -13,20 +13,20 @@ Public Class MasterLocationData
 
     Private Shared InfoConn As New InfoConnection
     Private Const m_NomTable As String = "`master_location`"
-    Private Shared Sql As String
+    <System.ThreadStatic> Private Shared Sql As String
 
     ''' <summary>
     ''' conn, cmd and dr are reassigned by every method call. A method that calls another method
     ''' here, as Insert calls GetMaxId, finds them replaced after that call returns.
     ''' </summary>
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
+    <System.ThreadStatic> Private Shared conn As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
 #End Region
