@@ -21,8 +21,8 @@ Public Class AdresseData
     Private Shared InfoConn As New InfoConnection
 
     ''' <summary>
-    ''' Returns every row of the table. If any row cannot be mapped, the result is Nothing rather
-    ''' than an exception.
+    ''' Returns every row of the table. If any row cannot be mapped, the mapping error is passed on
+    ''' to the caller.
     ''' </summary>
     Public Shared Function GetAdresseList() As AdresseList
 
@@ -244,8 +244,7 @@ Public Class AdresseData
                     madresse.IdPays = _dr.GetInt16("ID_PAYS")
 
                     ' Coordinates are read as text. GPS_Coordonnees must already exist on a new
-                    ' Adresse; otherwise this assignment throws and the Catch turns it into
-                    ' Nothing.
+                    ' Adresse; otherwise this assignment throws and the Catch passes it on.
                     If _dr("GPS_LATITUDE") IsNot System.DBNull.Value Then
                         madresse.GPS_Coordonnees.Latitude = dr.GetString("GPS_LATITUDE")
                     Else
@@ -302,9 +301,9 @@ Public Class AdresseData
             Return listeAdresse
 
         Catch ex As Exception
-            ' An error on any row discards the rows already read and gives Nothing, not an empty
-            ' or partial list.
-            Return Nothing
+            ' An error on any row discards the rows already read and is passed on to the caller,
+            ' not an empty or partial list.
+            Throw
         End Try
 
     End Function
@@ -484,8 +483,8 @@ Public Class AdresseData
 
         Catch ex As Exception
             ' Any error while mapping, such as a NULL in a column read with GetInt32 or GetInt16,
-            ' gives Nothing instead of an exception, so callers must test the result for Nothing.
-            Return Nothing
+            ' is passed on to the caller.
+            Throw
         End Try
 
     End Function
