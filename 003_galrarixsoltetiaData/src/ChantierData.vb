@@ -115,9 +115,7 @@ Public Class ChantierData
             cmd.Parameters("@EST_ARCHIVE").Direction = ParameterDirection.Input
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-            ' CreateListObjChantier returns Nothing instead of throwing on a read or
-            ' conversion failure, so callers must handle a Nothing list as well as an empty
-            ' one.
+            ' CreateListObjChantier passes a read or conversion failure on to the caller.
             obj = CreateListObjChantier(dr)
             ModuleConnectManager.CloseDataReader(dr)
 
@@ -185,8 +183,7 @@ Public Class ChantierData
             If (_dr IsNot Nothing) Then
                 While _dr.Read()
                     ' Only CODE_AFFAIRE, LIBELLE and REMARQUE are checked for DBNull. A NULL
-                    ' in any other column throws, and the Catch below turns the whole result
-                    ' into Nothing.
+                    ' in any other column throws, and the Catch below passes it on.
                     l_objChantier = New Chantier
                     ' idChantier
                     l_objChantier.IdChantier = _dr.GetInt32("ID_CHANTIER")
@@ -238,7 +235,7 @@ Public Class ChantierData
 
         Catch ex As Exception
             ' Rows already added are dropped too; a caller never receives a partial list.
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -305,9 +302,9 @@ Public Class ChantierData
             Return res
 
         Catch ex As Exception
-            ' Any read or conversion failure, including a NULL in an unchecked column, gives
-            ' Nothing here.
-            Return Nothing
+            ' Any read or conversion failure, including a NULL in an unchecked column, is passed
+            ' on to the caller.
+            Throw
         End Try
     End Function
 
