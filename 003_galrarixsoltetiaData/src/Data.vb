@@ -281,8 +281,8 @@ Public Class JourFerieData
     End Function
 
     ''' <summary>
-    ''' Returns an empty JourFerie with default fields when no row matches, not Nothing. Returns
-    ''' Nothing when reading a row throws.
+    ''' Returns an empty JourFerie with default fields when no row matches, not Nothing. An error
+    ''' while reading a row is passed on to the caller.
     ''' </summary>
     Public Shared Function GetJourFerieById(_idJourFerie As Integer) As JourFerie
 
@@ -388,7 +388,7 @@ Public Class JourFerieData
 
     ''' <summary>
     ''' Returns an empty list when the reader is Nothing or has no rows. If any row fails to map,
-    ''' such as a NULL ID or DATE_JOUR, the whole call returns Nothing rather than a partial list.
+    ''' such as a NULL ID or DATE_JOUR, the error is passed on rather than a partial list.
     ''' </summary>
     Private Shared Function CreateListObjJourFerie(_dr As MySqlDataReader) As JourFerieList
         Try
@@ -426,7 +426,7 @@ Public Class JourFerieData
 
             Return oJourFerieList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -461,7 +461,7 @@ Public Class JourFerieData
 
             Return oJourFerie
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
