@@ -42,7 +42,7 @@ Public Class GenericItemData
 #Region "Requete Select"
     ''' <summary>
     ''' Returns all group 1 generic items with their base tarifs, sorted by display order. If
-    ''' mapping a row fails, it returns Nothing rather than an empty list. A MySqlException is
+    ''' mapping a row fails, the error is passed on rather than an empty list. A MySqlException is
     ''' rethrown as a plain Exception that carries its message.
     ''' </summary>
     Public Shared Function GetGenericItemList() As GenericItemList
@@ -148,8 +148,7 @@ Public Class GenericItemData
     ''' <summary>
     ''' Maps every row of the reader to a GenericItem in reader order, so the caller's ORDER BY is
     ''' kept. A Nothing reader or a result with no rows gives an empty list. Any exception during
-    ''' mapping throws away the items already read and returns Nothing, so callers must tell Nothing
-    ''' apart from an empty list.
+    ''' mapping throws away the items already read and is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjGenericItem(ByVal _dr As MySqlDataReader) As GenericItemList
         Try
@@ -304,7 +303,7 @@ Public Class GenericItemData
                     End If
 
                     ' ORDRE_AFFICHAGE and STOCK_ALLOW_NEGATIF are read with no NULL check. A NULL
-                    ' in either one throws, and the Catch returns Nothing for the whole list.
+                    ' in either one throws, and the Catch passes it on for the whole list.
                     itemObj.OrdreAffichage = _dr.GetInt32("ORDRE_AFFICHAGE")
 
                     ' The label, value and remark fields above become Nothing when NULL. The image
@@ -597,7 +596,7 @@ Public Class GenericItemData
                         ' Convert.ToInt16 rounds to the nearest whole number and sends halves to
                         ' the even neighbour, so 12.5 becomes 12 and 13.5 becomes 14. A value
                         ' outside -32768..32767 raises OverflowException, and the outer Catch then
-                        ' returns Nothing for the whole list.
+                        ' passes it on for the whole list.
                         itemObj.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                     Else
                         itemObj.TarifBaseItem.LLD_NbLoyer = 0
@@ -618,7 +617,7 @@ Public Class GenericItemData
 
         Catch ex As Exception
 
-            Return Nothing
+            Throw
 
         End Try
 
@@ -628,7 +627,7 @@ Public Class GenericItemData
     ''' Fills a single GenericItem from the reader. Each row read overwrites the same object, so
     ''' when several rows match, the last one wins. With no rows, or a Nothing reader, an
     ''' unpopulated GenericItem comes back rather than Nothing. Any exception while mapping, such as
-    ''' a NULL in a column read without a check, returns Nothing instead.
+    ''' a NULL in a column read without a check, is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateSingleObjGenericItem(ByVal _dr As MySqlDataReader) As GenericItem
         Try
@@ -775,7 +774,7 @@ Public Class GenericItemData
                     End If
 
                     ' ORDRE_AFFICHAGE and STOCK_ALLOW_NEGATIF have no NULL check. A NULL in either
-                    ' one makes this method return Nothing.
+                    ' one makes this method throw.
                     value.OrdreAffichage = _dr.GetInt32("ORDRE_AFFICHAGE")
 
                     If _dr("PATH_IMG") IsNot DBNull.Value Then
@@ -1056,7 +1055,7 @@ Public Class GenericItemData
 
                     If _dr("LLD_NB_LOYER") IsNot DBNull.Value Then
                         ' Same conversion as in the list mapping: 12.5 becomes 12 and 13.5 becomes
-                        ' 14. A value outside the Int16 range makes this method return Nothing.
+                        ' 14. A value outside the Int16 range makes this method throw.
                         value.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                     Else
                         value.TarifBaseItem.LLD_NbLoyer = 0
@@ -1075,7 +1074,7 @@ Public Class GenericItemData
 
         Catch ex As Exception
 
-            Return Nothing
+            Throw
 
         End Try
 
