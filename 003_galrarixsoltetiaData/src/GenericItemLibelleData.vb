@@ -24,8 +24,8 @@ Public Class GenericItemLibelleData
     Private Shared InfoConn As New InfoConnection()
 
     ''' <summary>
-    ''' Returns the labels of one configuration. The result is an empty object when no row matches,
-    ''' and Nothing when reading fails.
+    ''' Returns the labels of one configuration. The result is an empty object when no row matches;
+    ''' an error while reading is passed on to the caller.
     ''' </summary>
     Public Shared Function GetGenericItemLibelleByIdConfig(ByVal _idConfig As Integer) As GenericItemLibelle
         Sql = "SELECT * FROM " & m_NomTable & "WHERE `ID_CONFIG` = @ID_CONFIG"
@@ -52,11 +52,11 @@ Public Class GenericItemLibelleData
     ''' </summary>
     ''' <param name="_dr">The datareader returned</param>
     ''' <returns>
-    ''' A GenericItemLibelle (or nothing)
+    ''' A GenericItemLibelle
     ''' </returns>
     Private Shared Function CreateSingleObjGenericItemLibelle(ByVal _dr As MySqlDataReader) As GenericItemLibelle
         ' Any failure while reading, such as a missing column or a value that does not fit the Get
-        ' call, returns Nothing instead of raising an exception.
+        ' call, is passed on to the caller.
         Try
             Dim value As New GenericItemLibelle()
 
@@ -118,7 +118,7 @@ Public Class GenericItemLibelleData
             End If
             Return value
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
