@@ -220,7 +220,7 @@ Public Class ItemData
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
-            ' The result is an empty Item when no row matches and Nothing when mapping fails.
+            ' The result is an empty Item when no row matches; a mapping error is passed on.
             item = CreateSingleObjItem(dr)
 
             ModuleConnectManager.CloseDataReader(dr)
@@ -255,7 +255,7 @@ Public Class ItemData
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 
-            ' The result is an empty ItemLight when no row matches and Nothing when mapping fails.
+            ' The result is an empty ItemLight when no row matches; a mapping error is passed on.
             item = CreateSingleObjItemLight(dr)
 
             ModuleConnectManager.CloseDataReader(dr)
@@ -325,15 +325,14 @@ Public Class ItemData
     ''' <remarks></remarks>
     Private Shared Function CreateSingleObjItem(ByVal _dr As MySqlDataReader) As CoreStd.Item
         ' When no row matches, the fresh Item is returned as its constructor built it, not
-        ' Nothing. Nothing comes back only when mapping throws.
+        ' Nothing. A mapping error is passed on to the caller.
         Try
             Dim item As New CoreStd.Item
             If _dr IsNot Nothing Then
                 ' If several rows came back, each overwrites the same Item, so the last one wins.
                 Do While _dr.Read
                     ' ID_ITEM, ID_GROUP, ID_ACTIVITE, ORDRE_AFFICHAGE and STOCK_ALLOW_NEGATIF are
-                    ' read without a NULL check. A NULL there throws, and the Catch turns that
-                    ' into Nothing.
+                    ' read without a NULL check. A NULL there throws, and the Catch passes it on.
                     item.IdItem = _dr.GetInt32("ID_ITEM")
                     If _dr("LIBELLE") IsNot DBNull.Value Then
                         item.Libelle = _dr.GetString("LIBELLE")
@@ -400,7 +399,7 @@ Public Class ItemData
             End If
             Return item
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -470,7 +469,7 @@ Public Class ItemData
             End If
             Return item
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
