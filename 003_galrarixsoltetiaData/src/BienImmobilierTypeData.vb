@@ -114,9 +114,8 @@ Public Class BienImmobilierTypeData
             End If
             Return value
         Catch e As Exception
-            ' Any error while mapping rows is swallowed and Nothing is returned, so
-            ' GetBienImmobilierTypeList can hand Nothing to its caller instead of throwing.
-            Return Nothing
+            ' Any error while mapping rows is passed on to the caller.
+            Throw
         End Try
 
     End Function
@@ -145,8 +144,8 @@ Public Class BienImmobilierTypeData
             End If
             Return value
         Catch e As Exception
-            ' Same rule as the list mapper: a mapping error gives Nothing, not an exception.
-            Return Nothing
+            ' Same rule as the list mapper: a mapping error is passed on.
+            Throw
         End Try
 
     End Function
