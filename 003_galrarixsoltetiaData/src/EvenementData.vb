@@ -26,8 +26,8 @@ Public Class EvenementData
 
     Private Shared InfoConn As InfoConnection = New InfoConnection
     ''' <summary>
-    ''' Lists every event, latest start first. The result can be Nothing, because
-    ''' CreateListObjEvenement returns Nothing when any row fails to map.
+    ''' Lists every event, latest start first. An error while mapping a row is passed on to the
+    ''' caller.
     ''' </summary>
     Public Shared Function GetEvenementList() As EvenementList
         Sql = "SELECT * FROM `evenement`"
@@ -43,7 +43,6 @@ Public Class EvenementData
 
             dr = ExecuteSelectRequete(cmd)
 
-            ' Nothing here, rather than an empty list, means a row could not be mapped.
             lst = CreateListObjEvenement(dr)
 
             CloseDataReader(dr)
@@ -215,7 +214,7 @@ Public Class EvenementData
     End Function
     ''' <summary>
     ''' Maps every row of the reader into a new list. Any exception while reading, such as a NULL in
-    ''' an Int32 column, discards the rows already read and returns Nothing. A Nothing reader yields
+    ''' an Int32 column, discards the rows already read and is passed on. A Nothing reader yields
     ''' an empty list.
     ''' </summary>
     Private Shared Function CreateListObjEvenement(_dr As MySqlDataReader) As EvenementList
@@ -296,12 +295,12 @@ Public Class EvenementData
             End If
             Return list
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' When no row has this id, the result is a new Evenement with default field values, not
-    ''' Nothing. A mapping failure gives Nothing.
+    ''' Nothing. A mapping failure is passed on to the caller.
     ''' </summary>
     Public Shared Function GetEvenementById(_idEvt As Integer) As Evenement
         Sql = "SELECT * FROM `evenement`"
@@ -401,7 +400,7 @@ Public Class EvenementData
             End If
             Return _Evenement
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
