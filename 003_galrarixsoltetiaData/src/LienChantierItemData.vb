@@ -169,9 +169,8 @@ Public Class LienChantierItemData
             End If
             Return lstLien
         Catch ex As Exception
-            ' Any read or conversion error returns Nothing instead of a partial list. Callers of
-            ' the Get methods must handle Nothing as well as an empty list.
-            Return Nothing
+            ' Any read or conversion error is passed on to the caller instead of a partial list.
+            Throw
         End Try
     End Function
 
