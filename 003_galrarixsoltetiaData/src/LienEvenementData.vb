@@ -55,7 +55,6 @@ Public Class LienEvenementData
             FermeConnection(conn)
         End Try
 
-        ' Nothing when the rows could not be converted into LienEvenement objects.
         Return objList
     End Function
 
@@ -97,7 +96,7 @@ Public Class LienEvenementData
             FermeConnection(conn)
         End Try
 
-        ' Nothing when the rows could not be converted; empty when no link has this parent.
+        ' Empty when no link has this parent.
         Return objList
     End Function
 
@@ -137,7 +136,7 @@ Public Class LienEvenementData
             FermeConnection(conn)
         End Try
 
-        ' Nothing when the rows could not be converted; empty when no link has this child.
+        ' Empty when no link has this child.
         Return objList
     End Function
 
@@ -166,9 +165,9 @@ Public Class LienEvenementData
 
             Return objList
         Catch ex As Exception
-            ' Any read or conversion failure, such as a missing column or a NULL value, gives
-            ' Nothing instead of a partial list, so the Get methods can return Nothing.
-            Return Nothing
+            ' Any read or conversion failure, such as a missing column or a NULL value, is passed
+            ' on to the caller instead of a partial list.
+            Throw
         End Try
     End Function
 
