@@ -116,7 +116,7 @@ Public Class LienItemAccessoireData
 
     ''' <summary>
     ''' Builds one LienItemAccessoire per row. A Nothing reader gives an empty list. Any error while
-    ''' reading returns Nothing instead of throwing, so the list functions can also return Nothing.
+    ''' reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjLienItemAccessoire(_dr As MySql.Data.MySqlClient.MySqlDataReader) As LienItemAccessoireList
         Try
@@ -154,7 +154,7 @@ Public Class LienItemAccessoireData
 
 
         Catch ex As Exception
-            CreateListObjLienItemAccessoire = Nothing
+            Throw
         End Try
     End Function
 
