@@ -69,7 +69,7 @@ Public Class MailingLienCampagneToListeData
     End Function
     ''' <summary>
     ''' A list can have several campaigns linked, so this returns every matching row. The list is
-    ''' empty when there are none, and Nothing if mapping a row fails.
+    ''' empty when there are none; an error mapping a row is passed on.
     ''' </summary>
     Public Shared Function GetMailingLienCampagneToListeByIdListe(ByVal _idList As Int32) As MailingLienCampagneToListeList
         Sql = "SELECT * FROM `mailing_lien_Campagne_List` " & _
@@ -115,7 +115,7 @@ Public Class MailingLienCampagneToListeData
     End Function
     ''' <summary>
     ''' All three columns are read with GetInt32 and no DBNull check. A NULL in any of them makes
-    ''' the whole result Nothing instead of a partial list.
+    ''' the mapping throw, and the error is passed on instead of a partial list.
     ''' </summary>
     Private Shared Function CreateListObjMailingLienCampagneToListe(ByVal _dr As MySqlDataReader) As MailingLienCampagneToListeList
         Try
@@ -131,7 +131,7 @@ Public Class MailingLienCampagneToListeData
             End If
             Return c_MailingLienCampagneToListeList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -152,7 +152,7 @@ Public Class MailingLienCampagneToListeData
             End If
             Return c_MailingLienCampagneToListe
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 #End Region
