@@ -151,7 +151,7 @@ Public Class MailingLienSuscriberToListeData
 
     ''' <summary>
     ''' Maps each row to a link object, and a null reader gives an empty list. Any exception while
-    ''' reading is swallowed, and the caller gets Nothing.
+    ''' reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjMailingLienSuscriberToListe(ByVal _dr As MySqlDataReader) As MailingLienSuscriberToListeList
 
@@ -173,7 +173,7 @@ Public Class MailingLienSuscriberToListeData
             End If
             Return LEntities
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -195,7 +195,7 @@ Public Class MailingLienSuscriberToListeData
             End If
             Return entites
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
