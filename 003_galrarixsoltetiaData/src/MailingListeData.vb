@@ -67,7 +67,7 @@ Public Class MailingListeData
 
     ''' <summary>
     ''' Maps every row to a MailingListe, and a null reader gives an empty list. Any exception while
-    ''' reading is swallowed, so the caller gets Nothing instead of an exception.
+    ''' reading is passed on to the caller.
     ''' </summary>
     Private Shared Function CreateListObjMailingListe(ByVal _dr As MySqlDataReader) As MailingListeList
 
@@ -83,7 +83,7 @@ Public Class MailingListeData
             End If
             Return LEntities
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -101,7 +101,7 @@ Public Class MailingListeData
             End If
             Return entites
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
