@@ -56,7 +56,7 @@ Public Class MailingSuscriberData
 
             dr = ExecuteSelectRequete(cmd)
 
-            ' Nothing comes back if reading fails, not an exception.
+            ' An error while reading is passed on to the caller.
             oListAtFilter = CreateListObjMailingSuscriber(dr)
 
             'ferme le dataread.
@@ -120,7 +120,7 @@ Public Class MailingSuscriberData
     Private Shared Function CreateListObjMailingSuscriber(_dr As MySqlDataReader) As MailingSuscriberList
 
         ' MAIL accepts NULL. ID_SUSCRIBER and ID_CLIENT are read with GetInt32, which cannot read
-        ' a NULL. Such an error is caught below, and the whole list becomes Nothing.
+        ' a NULL. Such an error is caught below and passed on to the caller.
         Try
             Dim newMailingSuscriberList As New MailingSuscriberList
             If _dr IsNot Nothing Then
@@ -150,7 +150,7 @@ Public Class MailingSuscriberData
             Return newMailingSuscriberList
 
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -185,8 +185,8 @@ Public Class MailingSuscriberData
             Return newMailingSuscriber
 
         Catch ex As Exception
-            ' A read error gives Nothing, while a missing row gives an empty object.
-            Return Nothing
+            ' A read error is passed on, while a missing row gives an empty object.
+            Throw
         End Try
 
     End Function
