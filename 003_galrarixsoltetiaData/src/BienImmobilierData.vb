@@ -827,7 +827,7 @@ Public Class BienImmobilierData
                         ' stores TarifBaseItem.IdTarifsBaseItem in bien_immo.ID_TARIF_BASE.
                         InsertTarifBase(value)
                         ' The new tariff id is read back by the new item id, after the insert has returned.
-                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
+                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
 
                         ' The address must also be written before InsertDetail, which stores
                         ' AdresseBien.IdAdresse in bien_immo.ID_ADRESSE_BIEN.

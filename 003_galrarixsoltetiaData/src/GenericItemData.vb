@@ -1107,7 +1107,7 @@ Public Class GenericItemData
                         ' The insert does not hand back the new tarif id. It is read back by the
                         ' new item id, so this line must stay after InsertTarifBase, whose row is
                         ' the one it expects to find.
-                        value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(value.IdItem)
+                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
                         ' The generic_item row is stored under the same ID_ITEM as the item row
                         ' written above.
                         InsertDetail(value)
@@ -1138,33 +1138,6 @@ Public Class GenericItemData
         End If
 
         Return 0
-    End Function
-
-    Friend Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
-        Dim returnvalue As Integer = 0
-
-        Dim _sql As String = "SELECT `ID_TARIF_BASE` FROM `tarif_base_item` WHERE `ID_ITEM` = @ID_ITEM"
-
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-
-            cmd = CreateCommande(conn, _sql)
-
-            cmd.Parameters.AddWithValue("@ID_ITEM", _idItem)
-            cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
-
-            dr = ExecuteSelectRequete(cmd)
-
-            While dr.Read()
-                returnvalue = dr.GetInt32("ID_TARIF_BASE")
-            End While
-
-            CloseDataReader(dr)
-
-            Return returnvalue
-        Finally
-            FermeConnection(conn)
-        End Try
     End Function
 
     Private Shared Function InsertDetail(ByVal value As GenericItem) As Integer

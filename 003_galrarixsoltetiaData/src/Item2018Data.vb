@@ -1865,7 +1865,7 @@ Public Class Item2018Data
 
     End Function
 
-    Private Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
+    Friend Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
 
         Dim ID As Integer = 0
 

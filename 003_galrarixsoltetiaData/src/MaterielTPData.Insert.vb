@@ -13,7 +13,7 @@ Partial Public Class MaterielTPData
                         InsertTarifBase(value)
                         ' Reads the tariff id back by the new item id, so it must follow
                         ' InsertTarifBase.
-                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
+                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
                         InsertDetail(value)
                     End If
                     ' Returns the item id, not a row count; 0 when value is Nothing.

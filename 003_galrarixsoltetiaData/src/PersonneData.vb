@@ -427,7 +427,7 @@ Public Class PersonneData
                         ' ID_ADRESSE_BIEN.
                         InsertTarifBase(value)
                         ' The new rate id is read back by the new item id, after the insert.
-                        value.TarifBaseItem.IdTarifsBaseItem = GenericItemData.GetIdTarifBaseByIdItem(value.IdItem)
+                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
                         ' InsertAdresse leaves the new address id on AdressePersonne, and
                         ' InsertDetail stores it in ID_ADRESSE_BIEN.
                         InsertAdresse(value)
