@@ -182,51 +182,51 @@ Partial Public Class MaterielTPData
                     If _dr("TREUIL") IsNot DBNull.Value Then _objMateriel.Treuil = _dr.GetBoolean("TREUIL") Else _objMateriel.Treuil = Nothing
                     If _dr("ISOLATION") IsNot DBNull.Value Then _objMateriel.Isolation = _dr.GetBoolean("ISOLATION") Else _objMateriel.Isolation = Nothing
                     If _dr("ETANCHE") IsNot DBNull.Value Then _objMateriel.Etanche = _dr.GetBoolean("ETANCHE") Else _objMateriel.Etanche = Nothing
-                    ' From here down to CLASSEMENT_FEU, and again from TURBO to RENDEMENT, text
+                    ' From VOLUME down to CLASSEMENT_FEU, and again from TURBO to RENDEMENT, text
                     ' columns assign False when null instead of Nothing. A test for Nothing
                     ' therefore never detects a missing value in these properties. The flag
                     ' columns between them keep the Nothing fallback.
-                    If _dr("ROUE_MOTRICE") IsNot DBNull.Value Then _objMateriel.RoueMotrice = _dr.GetString("ROUE_MOTRICE") Else _objMateriel.RoueMotrice = False
-                    If _dr("ROUE_DIRECTRICE") IsNot DBNull.Value Then _objMateriel.RoueDirectrice = _dr.GetString("ROUE_DIRECTRICE") Else _objMateriel.RoueDirectrice = False
-                    If _dr("ESSIEU") IsNot DBNull.Value Then _objMateriel.Essieu = _dr.GetString("ESSIEU") Else _objMateriel.Essieu = False
-                    If _dr("EMPATTEMENT") IsNot DBNull.Value Then _objMateriel.Empattement = _dr.GetString("EMPATTEMENT") Else _objMateriel.Empattement = False
-                    If _dr("CHASSIS") IsNot DBNull.Value Then _objMateriel.Chassis = _dr.GetString("CHASSIS") Else _objMateriel.Chassis = False
-                    If _dr("FREIN") IsNot DBNull.Value Then _objMateriel.Freins = _dr.GetString("FREIN") Else _objMateriel.Freins = False
-                    If _dr("LARGEUR_TRAVAIL") IsNot DBNull.Value Then _objMateriel.LargeurTravail = _dr.GetString("LARGEUR_TRAVAIL") Else _objMateriel.LargeurTravail = False
-                    If _dr("HAUTEUR_TRAVAIL") IsNot DBNull.Value Then _objMateriel.HauteurTravail = _dr.GetString("HAUTEUR_TRAVAIL") Else _objMateriel.HauteurTravail = False
-                    If _dr("DIAMETRE_TRAVAIL") IsNot DBNull.Value Then _objMateriel.DiametreTravail = _dr.GetString("DIAMETRE_TRAVAIL") Else _objMateriel.DiametreTravail = False
-                    If _dr("DIMENSION_REPLIER") IsNot DBNull.Value Then _objMateriel.DimensionReplier = _dr.GetString("DIMENSION_REPLIER") Else _objMateriel.DimensionReplier = False
-                    If _dr("TRANSMISSION") IsNot DBNull.Value Then _objMateriel.Transmission = _dr.GetString("TRANSMISSION") Else _objMateriel.Transmission = False
-                    If _dr("GARDE_SOL") IsNot DBNull.Value Then _objMateriel.GardeAuSol = _dr.GetString("GARDE_SOL") Else _objMateriel.GardeAuSol = False
-                    If _dr("SUSPENSION") IsNot DBNull.Value Then _objMateriel.Suspension = _dr.GetString("SUSPENSION") Else _objMateriel.Suspension = False
-                    If _dr("DENT_COUTEAU") IsNot DBNull.Value Then _objMateriel.DentCouteaux = _dr.GetString("DENT_COUTEAU") Else _objMateriel.DentCouteaux = False
-                    If _dr("PORTE") IsNot DBNull.Value Then _objMateriel.Porte = _dr.GetString("PORTE") Else _objMateriel.Porte = False
-                    If _dr("ATTELAGE") IsNot DBNull.Value Then _objMateriel.Attelage = _dr.GetString("ATTELAGE") Else _objMateriel.Attelage = False
-                    If _dr("CONTENANCE") IsNot DBNull.Value Then _objMateriel.Contenance = _dr.GetString("CONTENANCE") Else _objMateriel.Contenance = False
-                    If _dr("CYLINDREE") IsNot DBNull.Value Then _objMateriel.Cylindree = _dr.GetString("CYLINDREE") Else _objMateriel.Cylindree = False
-                    If _dr("MOTEUR") IsNot DBNull.Value Then _objMateriel.Moteur = _dr.GetString("MOTEUR") Else _objMateriel.Moteur = False
-                    If _dr("CARBURANT") IsNot DBNull.Value Then _objMateriel.Carburant = _dr.GetString("CARBURANT") Else _objMateriel.Carburant = False
-                    If _dr("DEPORT") IsNot DBNull.Value Then _objMateriel.Deport = _dr.GetString("DEPORT") Else _objMateriel.Deport = False
-                    If _dr("INCLINAISON") IsNot DBNull.Value Then _objMateriel.Inclinaison = _dr.GetString("INCLINAISON") Else _objMateriel.Inclinaison = False
-                    If _dr("PRECISION") IsNot DBNull.Value Then _objMateriel.Precision = _dr.GetString("PRECISION") Else _objMateriel.Precision = False
-                    If _dr("BENNAGE") IsNot DBNull.Value Then _objMateriel.Bennage = _dr.GetString("BENNAGE") Else _objMateriel.Bennage = False
-                    If _dr("PRESSION") IsNot DBNull.Value Then _objMateriel.Pression = _dr.GetString("PRESSION") Else _objMateriel.Pression = False
-                    If _dr("EFFORT_RELEVAGE") IsNot DBNull.Value Then _objMateriel.EffortRelevage = _dr.GetString("EFFORT_RELEVAGE") Else _objMateriel.EffortRelevage = False
-                    If _dr("SURFACE") IsNot DBNull.Value Then _objMateriel.Surface = _dr.GetString("SURFACE") Else _objMateriel.Surface = False
-                    If _dr("NACELLE") IsNot DBNull.Value Then _objMateriel.Nacelle = _dr.GetString("NACELLE") Else _objMateriel.Nacelle = False
-                    If _dr("VITESSE_ROTATION") IsNot DBNull.Value Then _objMateriel.VitesseRotation = _dr.GetString("VITESSE_ROTATION") Else _objMateriel.VitesseRotation = False
-                    If _dr("POSITION") IsNot DBNull.Value Then _objMateriel.Position = _dr.GetString("POSITION") Else _objMateriel.Position = False
-                    If _dr("STRUCTURE") IsNot DBNull.Value Then _objMateriel.StructureItem = _dr.GetString("STRUCTURE") Else _objMateriel.StructureItem = False
-                    If _dr("VOLTAGE") IsNot DBNull.Value Then _objMateriel.Voltage = _dr.GetString("VOLTAGE") Else _objMateriel.Voltage = False
-                    If _dr("AMPERAGE") IsNot DBNull.Value Then _objMateriel.Amperage = _dr.GetString("AMPERAGE") Else _objMateriel.Amperage = False
-                    If _dr("COUPLE") IsNot DBNull.Value Then _objMateriel.Couple = _dr.GetString("COUPLE") Else _objMateriel.Couple = False
-                    If _dr("TEMPERATURE") IsNot DBNull.Value Then _objMateriel.Temperature = _dr.GetString("TEMPERATURE") Else _objMateriel.Temperature = False
-                    If _dr("PUISSANCE_REQUIS") IsNot DBNull.Value Then _objMateriel.PuissanceRequise = _dr.GetString("PUISSANCE_REQUIS") Else _objMateriel.PuissanceRequise = False
-                    If _dr("PUISSANCE_FOURNI") IsNot DBNull.Value Then _objMateriel.PuissanceFournie = _dr.GetString("PUISSANCE_FOURNI") Else _objMateriel.PuissanceFournie = False
-                    If _dr("PALIER") IsNot DBNull.Value Then _objMateriel.Palier = _dr.GetString("PALIER") Else _objMateriel.Palier = False
-                    If _dr("MATIERE") IsNot DBNull.Value Then _objMateriel.Matiere = _dr.GetString("MATIERE") Else _objMateriel.Matiere = False
-                    ' The flag columns here return to the Nothing fallback used for the options
-                    ' above. The text columns before them used False.
+                    If _dr("ROUE_MOTRICE") IsNot DBNull.Value Then _objMateriel.RoueMotrice = _dr.GetString("ROUE_MOTRICE") Else _objMateriel.RoueMotrice = Nothing
+                    If _dr("ROUE_DIRECTRICE") IsNot DBNull.Value Then _objMateriel.RoueDirectrice = _dr.GetString("ROUE_DIRECTRICE") Else _objMateriel.RoueDirectrice = Nothing
+                    If _dr("ESSIEU") IsNot DBNull.Value Then _objMateriel.Essieu = _dr.GetString("ESSIEU") Else _objMateriel.Essieu = Nothing
+                    If _dr("EMPATTEMENT") IsNot DBNull.Value Then _objMateriel.Empattement = _dr.GetString("EMPATTEMENT") Else _objMateriel.Empattement = Nothing
+                    If _dr("CHASSIS") IsNot DBNull.Value Then _objMateriel.Chassis = _dr.GetString("CHASSIS") Else _objMateriel.Chassis = Nothing
+                    If _dr("FREIN") IsNot DBNull.Value Then _objMateriel.Freins = _dr.GetString("FREIN") Else _objMateriel.Freins = Nothing
+                    If _dr("LARGEUR_TRAVAIL") IsNot DBNull.Value Then _objMateriel.LargeurTravail = _dr.GetString("LARGEUR_TRAVAIL") Else _objMateriel.LargeurTravail = Nothing
+                    If _dr("HAUTEUR_TRAVAIL") IsNot DBNull.Value Then _objMateriel.HauteurTravail = _dr.GetString("HAUTEUR_TRAVAIL") Else _objMateriel.HauteurTravail = Nothing
+                    If _dr("DIAMETRE_TRAVAIL") IsNot DBNull.Value Then _objMateriel.DiametreTravail = _dr.GetString("DIAMETRE_TRAVAIL") Else _objMateriel.DiametreTravail = Nothing
+                    If _dr("DIMENSION_REPLIER") IsNot DBNull.Value Then _objMateriel.DimensionReplier = _dr.GetString("DIMENSION_REPLIER") Else _objMateriel.DimensionReplier = Nothing
+                    If _dr("TRANSMISSION") IsNot DBNull.Value Then _objMateriel.Transmission = _dr.GetString("TRANSMISSION") Else _objMateriel.Transmission = Nothing
+                    If _dr("GARDE_SOL") IsNot DBNull.Value Then _objMateriel.GardeAuSol = _dr.GetString("GARDE_SOL") Else _objMateriel.GardeAuSol = Nothing
+                    If _dr("SUSPENSION") IsNot DBNull.Value Then _objMateriel.Suspension = _dr.GetString("SUSPENSION") Else _objMateriel.Suspension = Nothing
+                    If _dr("DENT_COUTEAU") IsNot DBNull.Value Then _objMateriel.DentCouteaux = _dr.GetString("DENT_COUTEAU") Else _objMateriel.DentCouteaux = Nothing
+                    If _dr("PORTE") IsNot DBNull.Value Then _objMateriel.Porte = _dr.GetString("PORTE") Else _objMateriel.Porte = Nothing
+                    If _dr("ATTELAGE") IsNot DBNull.Value Then _objMateriel.Attelage = _dr.GetString("ATTELAGE") Else _objMateriel.Attelage = Nothing
+                    If _dr("CONTENANCE") IsNot DBNull.Value Then _objMateriel.Contenance = _dr.GetString("CONTENANCE") Else _objMateriel.Contenance = Nothing
+                    If _dr("CYLINDREE") IsNot DBNull.Value Then _objMateriel.Cylindree = _dr.GetString("CYLINDREE") Else _objMateriel.Cylindree = Nothing
+                    If _dr("MOTEUR") IsNot DBNull.Value Then _objMateriel.Moteur = _dr.GetString("MOTEUR") Else _objMateriel.Moteur = Nothing
+                    If _dr("CARBURANT") IsNot DBNull.Value Then _objMateriel.Carburant = _dr.GetString("CARBURANT") Else _objMateriel.Carburant = Nothing
+                    If _dr("DEPORT") IsNot DBNull.Value Then _objMateriel.Deport = _dr.GetString("DEPORT") Else _objMateriel.Deport = Nothing
+                    If _dr("INCLINAISON") IsNot DBNull.Value Then _objMateriel.Inclinaison = _dr.GetString("INCLINAISON") Else _objMateriel.Inclinaison = Nothing
+                    If _dr("PRECISION") IsNot DBNull.Value Then _objMateriel.Precision = _dr.GetString("PRECISION") Else _objMateriel.Precision = Nothing
+                    If _dr("BENNAGE") IsNot DBNull.Value Then _objMateriel.Bennage = _dr.GetString("BENNAGE") Else _objMateriel.Bennage = Nothing
+                    If _dr("PRESSION") IsNot DBNull.Value Then _objMateriel.Pression = _dr.GetString("PRESSION") Else _objMateriel.Pression = Nothing
+                    If _dr("EFFORT_RELEVAGE") IsNot DBNull.Value Then _objMateriel.EffortRelevage = _dr.GetString("EFFORT_RELEVAGE") Else _objMateriel.EffortRelevage = Nothing
+                    If _dr("SURFACE") IsNot DBNull.Value Then _objMateriel.Surface = _dr.GetString("SURFACE") Else _objMateriel.Surface = Nothing
+                    If _dr("NACELLE") IsNot DBNull.Value Then _objMateriel.Nacelle = _dr.GetString("NACELLE") Else _objMateriel.Nacelle = Nothing
+                    If _dr("VITESSE_ROTATION") IsNot DBNull.Value Then _objMateriel.VitesseRotation = _dr.GetString("VITESSE_ROTATION") Else _objMateriel.VitesseRotation = Nothing
+                    If _dr("POSITION") IsNot DBNull.Value Then _objMateriel.Position = _dr.GetString("POSITION") Else _objMateriel.Position = Nothing
+                    If _dr("STRUCTURE") IsNot DBNull.Value Then _objMateriel.StructureItem = _dr.GetString("STRUCTURE") Else _objMateriel.StructureItem = Nothing
+                    If _dr("VOLTAGE") IsNot DBNull.Value Then _objMateriel.Voltage = _dr.GetString("VOLTAGE") Else _objMateriel.Voltage = Nothing
+                    If _dr("AMPERAGE") IsNot DBNull.Value Then _objMateriel.Amperage = _dr.GetString("AMPERAGE") Else _objMateriel.Amperage = Nothing
+                    If _dr("COUPLE") IsNot DBNull.Value Then _objMateriel.Couple = _dr.GetString("COUPLE") Else _objMateriel.Couple = Nothing
+                    If _dr("TEMPERATURE") IsNot DBNull.Value Then _objMateriel.Temperature = _dr.GetString("TEMPERATURE") Else _objMateriel.Temperature = Nothing
+                    If _dr("PUISSANCE_REQUIS") IsNot DBNull.Value Then _objMateriel.PuissanceRequise = _dr.GetString("PUISSANCE_REQUIS") Else _objMateriel.PuissanceRequise = Nothing
+                    If _dr("PUISSANCE_FOURNI") IsNot DBNull.Value Then _objMateriel.PuissanceFournie = _dr.GetString("PUISSANCE_FOURNI") Else _objMateriel.PuissanceFournie = Nothing
+                    If _dr("PALIER") IsNot DBNull.Value Then _objMateriel.Palier = _dr.GetString("PALIER") Else _objMateriel.Palier = Nothing
+                    If _dr("MATIERE") IsNot DBNull.Value Then _objMateriel.Matiere = _dr.GetString("MATIERE") Else _objMateriel.Matiere = Nothing
+                    ' The flag columns here use the Nothing fallback used for the options
+                    ' above. The text columns before them also use Nothing.
                     If _dr("DECAPOTABLE") IsNot DBNull.Value Then _objMateriel.Decapotable = _dr.GetBoolean("DECAPOTABLE") Else _objMateriel.Decapotable = Nothing
                     If _dr("POSSIBILITE_CHAUFFEUR") IsNot DBNull.Value Then _objMateriel.PossibiliteChauffeur = _dr.GetBoolean("POSSIBILITE_CHAUFFEUR") Else _objMateriel.PossibiliteChauffeur = Nothing
                     If _dr("SANITAIRE") IsNot DBNull.Value Then _objMateriel.Sanitaire = _dr.GetBoolean("SANITAIRE") Else _objMateriel.Sanitaire = Nothing
