@@ -1670,7 +1670,9 @@ Public Class ContratLocImmoPrinting
                     _titrePartieComplementEnPlace = True
                 End If
 
-                _contrat.TotalTvaComplement = _contrat.ToTalHTBloComplement * _contrat.TarificationLoc.TauxTVA / 100
+                If Not _contrat.TarificationLoc Is Nothing Then
+                    _contrat.TotalTvaComplement = _contrat.ToTalHTBloComplement * _contrat.TarificationLoc.TauxTVA / 100
+                End If
             End If
 
 #End Region
