@@ -105,6 +105,8 @@ Public Class ContratLocMaterielPrinting
                     ' page1 and g1 to g3 are assigned here, and every block below uses them,
                     ' so this must run before any drawing.
                     createPagesDocument(_doc, _options)
+                    Dim totalHTLocInitial = _doc.TotalHTBlocLoc
+                    Dim totalHTLivrInitial = _doc.TotalHTBlocLivr
                     m_numPageCourante = 1
                     If m_numPageCourante <= m_nombrePageDocument Then
                         GetCustomParamDeLaPage(_doc)
@@ -134,6 +136,8 @@ Public Class ContratLocMaterielPrinting
                     End If
 
                     m_numPageCourante = 3
+                    _doc.TotalHTBlocLoc = totalHTLocInitial
+                    _doc.TotalHTBlocLivr = totalHTLivrInitial
                     If m_numPageCourante <= m_nombrePageDocument Then
                         GetCustomParamDeLaPage(_doc)
                         If m_ParamPageCourante IsNot Nothing Then
@@ -243,9 +247,9 @@ Public Class ContratLocMaterielPrinting
         InfosDernierRectangleDessiner = CreateBlocInfosLoc(_g, _contrat)
         ' The rented-items grid resets TotalHTBlocLoc, and the delivery grid resets
         ' TotalHTBlocLivr. The complement grid then subtracts the discount from
-        ' TotalHTBlocLoc. Because page 3 runs this same sequence again, the totals start
-        ' undiscounted only when these grids are redrawn first. A disabled grid leaves its
-        ' total at whatever value the contract already held.
+        ' TotalHTBlocLoc. Because page 3 runs this same sequence again, createDocumentAImprimer
+        ' restores the totals held before page 1, so a disabled grid leaves its total at the
+        ' value the contract held before printing.
         If _options.ImprimerBlocElementLouer Then InfosDernierRectangleDessiner = CreateBlocGrilleItemsLoues(_g, _contrat, _options)
         If _options.ImprimerBlocAccessoire Then InfosDernierRectangleDessiner = CreateBlocAccessoireLouer(_g, _contrat)
         If _options.ImprimerBlocLivraison Then InfosDernierRectangleDessiner = CreateBlocGrilleLivraison(_g, _contrat)
@@ -293,7 +297,9 @@ Public Class ContratLocMaterielPrinting
             If _options.ForcerMajLogoEtCG Then
                 If _options.CheminLogo IsNot Nothing AndAlso _options.CheminLogo <> "" Then
                     If File.Exists(_options.CheminLogo) Then
-                        bloc.Logo = New Bitmap(Bitmap.FromFile(_options.CheminLogo))
+                        Using img = Bitmap.FromFile(_options.CheminLogo)
+                            bloc.Logo = New Bitmap(img)
+                        End Using
                     Else
                         bloc.Logo = New Bitmap(10, 10)
                     End If
@@ -311,7 +317,9 @@ Public Class ContratLocMaterielPrinting
                 Else
                     If _contrat.AppContext.CheminLogo IsNot Nothing AndAlso _contrat.AppContext.CheminLogo <> "" Then
                         If File.Exists(_contrat.AppContext.CheminLogo) Then
-                            bloc.Logo = New Bitmap(Bitmap.FromFile(_contrat.AppContext.CheminLogo))
+                            Using img = Bitmap.FromFile(_contrat.AppContext.CheminLogo)
+                                bloc.Logo = New Bitmap(img)
+                            End Using
                         End If
                     End If
                 End If
@@ -652,10 +660,10 @@ Public Class ContratLocMaterielPrinting
         If Not _options.AfficherElementLouerCol6 Then
             b.TailleCol6 = 0
         End If
-        If Not _options.AfficherElementLouerCol9 Then
+        If Not _options.AfficherElementLouerCol8 Then
             b.TailleCol8 = 0
         End If
-        If Not _options.AfficherElementLouerCol2 Then
+        If Not _options.AfficherElementLouerCol9 Then
             b.TailleCol9 = 0
         End If
         If Not _options.AfficherElementLouerCol10 Then
@@ -2096,7 +2104,9 @@ Public Class ContratLocMaterielPrinting
         If _options.ForcerMajLogoEtCG Then
             If _options.CheminCG IsNot Nothing AndAlso _options.CheminCG <> "" Then
                 If File.Exists(_options.CheminCG) Then
-                    bloc.Condition = New Bitmap(Bitmap.FromFile(_options.CheminCG))
+                    Using img = Bitmap.FromFile(_options.CheminCG)
+                        bloc.Condition = New Bitmap(img)
+                    End Using
                 End If
             End If
         Else
@@ -2106,7 +2116,9 @@ Public Class ContratLocMaterielPrinting
             Else
                 If _contrat.AppContext.CheminConditionGeneral IsNot Nothing AndAlso _contrat.AppContext.CheminConditionGeneral <> "" Then
                     If File.Exists(_contrat.AppContext.CheminConditionGeneral) Then
-                        bloc.Condition = New Bitmap(Bitmap.FromFile(_contrat.AppContext.CheminConditionGeneral))
+                        Using img = Bitmap.FromFile(_contrat.AppContext.CheminConditionGeneral)
+                            bloc.Condition = New Bitmap(img)
+                        End Using
                     End If
                 End If
             End If
