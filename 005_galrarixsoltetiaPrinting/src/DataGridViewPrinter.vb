@@ -126,7 +126,7 @@ Public Class DataGridViewPrinter
 
 #Region "DrawHeader"
     Private Sub DrawHeader(ByVal e As PrintPageEventArgs)
-        Dim fontHeader As New Font(m_grid.Font, FontStyle.Bold)
+        Using fontHeader As New Font(m_grid.Font, FontStyle.Bold)
 
         Dim s As String = m_options.TitleToPrint
         Dim size As SizeF = e.Graphics.MeasureString(s, fontHeader, e.MarginBounds.Width)
@@ -143,6 +143,7 @@ Public Class DataGridViewPrinter
         x = e.MarginBounds.Left + (e.MarginBounds.Width - size.Width)
         y = y
         e.Graphics.DrawString(s, fontHeader, Brushes.Black, x, y)
+        End Using
 
     End Sub
 #End Region
@@ -167,7 +168,7 @@ Public Class DataGridViewPrinter
                 '
                 ' draw background
                 '
-                e.Graphics.FillRectangle(New SolidBrush(Color.LightGray), rect)
+                e.Graphics.FillRectangle(Brushes.LightGray, rect)
 
                 '
                 ' draw border
@@ -177,11 +178,13 @@ Public Class DataGridViewPrinter
                 '
                 ' draw text
                 '
-                e.Graphics.DrawString(column.HeaderText, _
-                                      column.InheritedStyle.Font, _
-                                      New SolidBrush(column.InheritedStyle.ForeColor), _
-                                      rect, _
-                                      formatText)
+                Using brush As New SolidBrush(column.InheritedStyle.ForeColor)
+                    e.Graphics.DrawString(column.HeaderText, _
+                                          column.InheritedStyle.Font, _
+                                          brush, _
+                                          rect, _
+                                          formatText)
+                End Using
 
             End If
         Next
@@ -254,11 +257,13 @@ Public Class DataGridViewPrinter
     Private Sub DrawCell_Text(ByVal e As PrintPageEventArgs, ByVal cell As DataGridViewCell, ByVal cellRect As RectangleF)
         ' A Nothing formatted value leaves the cell blank; its border is still drawn.
         If (cell.FormattedValue IsNot Nothing) Then
-            e.Graphics.DrawString(cell.FormattedValue.ToString(), _
-                                  cell.InheritedStyle.Font, _
-                                  New SolidBrush(cell.InheritedStyle.ForeColor), _
-                                  cellRect, _
-                                  GetStringFormat(cell.InheritedStyle.Alignment))
+            Using brush As New SolidBrush(cell.InheritedStyle.ForeColor), format As StringFormat = GetStringFormat(cell.InheritedStyle.Alignment)
+                e.Graphics.DrawString(cell.FormattedValue.ToString(), _
+                                      cell.InheritedStyle.Font, _
+                                      brush, _
+                                      cellRect, _
+                                      format)
+            End Using
         End If
     End Sub
 
@@ -266,16 +271,18 @@ Public Class DataGridViewPrinter
         ControlPaint.DrawButton(e.Graphics, Rectangle.Round(cellRect), ButtonState.Normal)
 
         ' Uses the raw Value, near-aligned, ignoring the cell's alignment.
-        e.Graphics.DrawString(Convert.ToString(cell.Value), _
-                              cell.InheritedStyle.Font, _
-                              New SolidBrush(cell.InheritedStyle.ForeColor), _
-                              cellRect, _
-                              formatText)
+        Using brush As New SolidBrush(cell.InheritedStyle.ForeColor)
+            e.Graphics.DrawString(Convert.ToString(cell.Value), _
+                                  cell.InheritedStyle.Font, _
+                                  brush, _
+                                  cellRect, _
+                                  formatText)
+        End Using
     End Sub
 
     Private Sub DrawCell_CheckBox(ByVal e As PrintPageEventArgs, ByVal cell As DataGridViewCheckBoxCell, ByVal cellRect As RectangleF)
-        ' Nothing counts as unchecked.
-        Dim val As Boolean = CBool(cell.Value)
+        ' Nothing and database null count as unchecked.
+        Dim val As Boolean = Not Convert.IsDBNull(cell.Value) AndAlso CBool(cell.Value)
 
         Dim ButtonLocation As Rectangle
 
