@@ -109,6 +109,9 @@ Public Class FrmContainer
                 Dim obj = DirectCast(m_InnerControl, IContainable)
                 Me.BackColor = obj.Properties.BackColor
                 Me.Text = obj.Properties.Title
+                ' Cancel then closes only through PerformClosing: the DialogResult that the form's
+                ' CancelButton gives the button would close a modal form despite the control's refusal.
+                Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.None
 
                 If obj.Properties.AffichageBoutonFermer Then
                     Me.OK_Button.Visible = False
