@@ -84,8 +84,8 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       (Me.m_numPageCourante = 2 AndAlso _options.TitrePage2 <> "") OrElse
       (Me.m_numPageCourante = 3 AndAlso _options.TitrePage3 <> "") Then
       Me.InfosDernierRectangleDessiner = CreateBlocTitre(_g, _Mastercontrat)
+      Me.m_HauteurPageRestante -= Me.InfosDernierRectangleDessiner.Height
     End If
-    Me.m_HauteurPageRestante -= Me.InfosDernierRectangleDessiner.Height
 
     If _Mastercontrat.ClientFacturer IsNot Nothing Then
       Me.InfosDernierRectangleDessiner = CreateBlocInfosClient(_g, _Mastercontrat)
@@ -1069,7 +1069,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       If _contrat.ListItemALivrer.Count > 0 Then
         For Each _it As Item In _contrat.ListItemALivrer
           If _contrat.DicoQtyItemALivrer.ContainsKey(_it.IdItem) Then
-            nbItemEnLivraisonTotal += _contrat.DicoQtyItemLouer.Item(_it.IdItem)
+            nbItemEnLivraisonTotal += _contrat.DicoQtyItemALivrer.Item(_it.IdItem)
           End If
         Next
       End If
@@ -1079,7 +1079,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           nbItemEnLivraison = 0
 
           If _contrat.DicoQtyItemALivrer.ContainsKey(_it.IdItem) Then
-            nbItemEnLivraison += _contrat.DicoQtyItemLouer.Item(_it.IdItem)
+            nbItemEnLivraison += _contrat.DicoQtyItemALivrer.Item(_it.IdItem)
           End If
           ' Builds "Libelle ( n x )" entries separated by commas, with no comma after the last
           ' one.
@@ -2116,7 +2116,8 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
         ligneTmp.ValeurCol1 = "Assurance location " & "(n° " & _contrat.Location.IdEvenement & ")"
         ligneTmp.ValeurCol9 = String.Format("{0:0.00}", String.Format("{0:0}", 1))
 
-        ligneTmp.ValeurCol10 = String.Format("{0:0.00}", MontantTotalHT)
+        ligneTmp.ValeurCol10 = String.Format("{0:0.00}", 1D)
+        ligneTmp.ValeurCol11 = String.Format("{0:0.00}", MontantTotalHT)
         ligneTmp.ValeurCol12 = String.Format("{0:0.00}", MontantTotalHT)
         ligneTmp.TotalLigne = String.Format("{0:0.00}", MontantTotalHT)
         ligneTmp.Libelle = ligneTmp.ValeurCol1
