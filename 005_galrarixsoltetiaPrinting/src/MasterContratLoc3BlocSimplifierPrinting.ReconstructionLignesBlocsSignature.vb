@@ -475,7 +475,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 ' exists but is not a readable image makes FromFile throw, and the exception
                 ' leaves this method.
                 If File.Exists(_options.CheminCG) Then
-                    r.Condition = New System.Drawing.Bitmap(System.Drawing.Bitmap.FromFile(_options.CheminCG))
+                    Using imgCG = System.Drawing.Bitmap.FromFile(_options.CheminCG)
+                        r.Condition = New System.Drawing.Bitmap(imgCG)
+                    End Using
                 End If
             End If
         Else
@@ -483,17 +485,22 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             ' path.
             If _MasterContrat.AppContext.ImageConditionGeneralByte IsNot Nothing AndAlso _MasterContrat.AppContext.ImageConditionGeneralByte.Length > 0 Then
 
-                Dim memstr As New MemoryStream(_MasterContrat.AppContext.ImageConditionGeneralByte)
-                ' Copying into a new Bitmap gives an image that no longer needs memstr to stay
-                ' open, which GDI+ requires for an image read straight from a stream.
-                r.Condition = New System.Drawing.Bitmap(System.Drawing.Bitmap.FromStream(memstr))
+                Using memstr As New MemoryStream(_MasterContrat.AppContext.ImageConditionGeneralByte)
+                    ' Copying into a new Bitmap gives an image that no longer needs memstr to stay
+                    ' open, which GDI+ requires for an image read straight from a stream.
+                    Using imgStream = System.Drawing.Bitmap.FromStream(memstr)
+                        r.Condition = New System.Drawing.Bitmap(imgStream)
+                    End Using
+                End Using
 
             Else
                 If _MasterContrat.AppContext.CheminConditionGeneral IsNot Nothing AndAlso _MasterContrat.AppContext.CheminConditionGeneral <> "" Then
                     ' Same rule as the forced path: a missing file leaves Condition as
                     ' Nothing.
                     If File.Exists(_MasterContrat.AppContext.CheminConditionGeneral) Then
-                        r.Condition = New System.Drawing.Bitmap(System.Drawing.Bitmap.FromFile(_MasterContrat.AppContext.CheminConditionGeneral))
+                        Using imgApp = System.Drawing.Bitmap.FromFile(_MasterContrat.AppContext.CheminConditionGeneral)
+                            r.Condition = New System.Drawing.Bitmap(imgApp)
+                        End Using
                     End If
                 End If
             End If
