@@ -291,9 +291,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             For Each drvOR As ContratLocation In _MasterContrat.lstContratLoc
                 ' Contract totals are reset before its lines are built, so rebuilding the
                 ' block does not add twice.
-                drvOR.TotalHTBlocLoc = 0
-                drvOR.TotalReducClientLoc = 0
                 If drvOR IsNot Nothing Then
+                    drvOR.TotalHTBlocLoc = 0
+                    drvOR.TotalReducClientLoc = 0
                     ' Only contracts with a location numbered above zero and at least one item
                     ' add lines. This also guarantees that CreateLignesBlocItemLouer never
                     ' gets an empty item list.
