@@ -225,15 +225,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 For Each accessoire In dicoAccessoire
                     currentAcc = listAcces.GetByIdAccessoire(accessoire.Key)
-                    ' The separator goes before every entry after the first, based on the loop
-                    ' position.
-                    If iCount > 1 Then
-                        sbAccessoire.Append(", ")
-                    End If
+                    ' The separator goes before every entry after the first, based on the entries
+                    ' already written.
                     If Not currentAcc Is Nothing Then
+                        If iCount > 1 Then
+                            sbAccessoire.Append(", ")
+                        End If
                         sbAccessoire.Append(accessoire.Value & " " & currentAcc.Libelle)
+                        iCount += 1
                     End If
-                    iCount += 1
                 Next
             End If
 
