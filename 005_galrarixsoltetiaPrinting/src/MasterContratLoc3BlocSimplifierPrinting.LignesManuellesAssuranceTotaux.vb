@@ -207,8 +207,8 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                                 ligne.IdMasterEvt = cont.Location.IdMasterLocation
                                 ' This keeps the link to the manual line number.
                                 ligne.IdLigneManuelle = Lig.NumLigne
+                                _lstLg.Add(ligne)
                         End Select
-                        _lstLg.Add(ligne)
 
                     Next
                 End If
