@@ -116,6 +116,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
     Public Sub createDocumentAImprimer(ByVal _doc As MasterContratLocation, ByVal _options As OptionsPrinting)
 
+        Dim _frmcontainer As FrmContainer = Nothing
         Try
             If Not (_doc Is Nothing) Then
                 Dim _ProgressBar As New CtrlProgressBarSimple
@@ -125,7 +126,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 _ProgressBar.Label1.Text = ""
                 _ProgressBar.Label1.Visible = False
                 _ProgressBar.AfficheUniquementBoutonFermer = True
-                Dim _frmcontainer As New FrmContainer(_ProgressBar)
+                _frmcontainer = New FrmContainer(_ProgressBar)
                 _frmcontainer.StartPosition = FormStartPosition.CenterScreen
                 _frmcontainer.FormBorderStyle = FormBorderStyle.FixedDialog
                 _frmcontainer.Show()
@@ -216,9 +217,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
 
-                    ' The progress form is hidden before EnregistreEtAfficheContrat so it does not
+                    ' The progress form is closed before EnregistreEtAfficheContrat so it does not
                     ' stay over the shown contract.
-                    _frmcontainer.Hide()
+                    _frmcontainer.Close()
                     EnregistreEtAfficheContrat()
 
                 Else
@@ -230,6 +231,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 MessageBox.Show("Erreur impression contrat location (Code: informations du contrat manquantes)")
             End If
         Catch ex As Exception
+            If _frmcontainer IsNot Nothing Then
+                _frmcontainer.Dispose()
+            End If
             MessageBox.Show(ex.Message.ToString)
         End Try
     End Sub
@@ -508,7 +512,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             If _options.ForcerMajLogoEtCG Then
                 If Not _options.CheminLogo Is Nothing AndAlso _options.CheminLogo <> "" Then
                     If File.Exists(_options.CheminLogo) Then
-                        _bloclogo.Logo = New Bitmap(Image.FromFile(_options.CheminLogo))
+                        Using _img As Image = Image.FromFile(_options.CheminLogo)
+                            _bloclogo.Logo = New Bitmap(_img)
+                        End Using
                     Else
                         _bloclogo.Logo = New Bitmap(10, 10)
                     End If
@@ -523,7 +529,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 Else
                     If Not _Mastercontrat.AppContext.CheminLogo Is Nothing AndAlso _Mastercontrat.AppContext.CheminLogo <> "" Then
                         If File.Exists(_Mastercontrat.AppContext.CheminLogo) Then
-                            _bloclogo.Logo = New Bitmap(Image.FromFile(_Mastercontrat.AppContext.CheminLogo))
+                            Using _img As Image = Image.FromFile(_Mastercontrat.AppContext.CheminLogo)
+                                _bloclogo.Logo = New Bitmap(_img)
+                            End Using
 
                         End If
                     End If
