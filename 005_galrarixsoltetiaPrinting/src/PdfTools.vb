@@ -152,6 +152,7 @@ Public Class PdfTools
                     Page.Orientation = PdfSharp.PageOrientation.Landscape
                 End If
                 _doc.AddPage(Page)
+                Me.Page = Page
             Next
 
             Return _doc
