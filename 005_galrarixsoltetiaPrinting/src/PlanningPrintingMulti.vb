@@ -1529,6 +1529,7 @@ Public Class PlanningPrintingMulti
             frmMyContainer.FormBorderStyle = FormBorderStyle.FixedDialog
             frmMyContainer.Location = New Point(My.Computer.Screen.WorkingArea.Width / 2, My.Computer.Screen.WorkingArea.Height / 2)
             frmMyContainer.Show()
+            Try
 
             ''... Charge le chantier
             CType(frmMyContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 1
@@ -1585,6 +1586,7 @@ Public Class PlanningPrintingMulti
 
                 ''... Charge toutes les locations (locations non liées à un chantier) du calendrier 1
                 ChargeAllLocationInPeriodeCal1()
+                ChargeAllLocationInPeriodeCal2()
 
                 CType(frmMyContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
 
@@ -1654,6 +1656,9 @@ Public Class PlanningPrintingMulti
                 frmMyContainer.Hide()
 
             End If
+            Finally
+                frmMyContainer.Dispose()
+            End Try
         End If
 
     End Sub
@@ -1761,20 +1766,20 @@ Public Class PlanningPrintingMulti
             Dim duree As Double = 24 / m_AppContext.NbPeriodeInJour
             Dim dateCase As Date = m_DateDebutMois1
             Dim dictionnaryDoublonItemInSameDay As New Dictionary(Of Integer, Integer)
-            ' Steps from midnight on day 1 while the period start is before m_DateFinMois1,
-            ' which is midnight on the month's last day.
-            Do While dateCase < m_DateFinMois1
+            ' Steps from midnight on day 1 through the last period of the month's last day;
+            ' m_DateFinMois1 is midnight on that day.
+            Do While dateCase < m_DateFinMois1.AddDays(1)
                 Dim dateDebutPeriode As Date = dateCase
                 Dim dateFinPeriode As Date = dateCase.AddHours(duree)
                 For Each loc In _Chantier.ParamCal1.LocationList
-                    ' A location counts for a period when its start or end lies strictly
-                    ' inside the period, or when it starts before the period and ends after
-                    ' it. All three tests use strict comparisons.
-                    If (loc.DateDebut > dateDebutPeriode AndAlso loc.DateDebut < dateFinPeriode) _
-                        Or (loc.DateFin > dateDebutPeriode AndAlso loc.DateFin < dateFinPeriode) _
+                    ' A location counts for a period when its start lies inside the period
+                    ' (period start included), its end lies inside it (period end included),
+                    ' or when it starts before the period and ends after it.
+                    If (loc.DateDebut >= dateDebutPeriode AndAlso loc.DateDebut < dateFinPeriode) _
+                        Or (loc.DateFin > dateDebutPeriode AndAlso loc.DateFin <= dateFinPeriode) _
                         Or (loc.DateDebut < dateDebutPeriode AndAlso loc.DateFin > dateFinPeriode) Then
                         '... récupère tous les items contenu dans la location
-                        For Each itemLoue In loc.LstItemLouer
+                        For Each itemLoue In If(loc.LstItemLouer, New ItemList)
                             '... Détermine le nombre d'item identiques par journée (plusieurs fois le meme idItem dans une même journée)
                             If dictionnaryDoublonItemInSameDay.ContainsKey(itemLoue.IdItem) Then
                                 ' Counts every location renting the item in this period,
@@ -2436,6 +2441,7 @@ Public Class PlanningPrintingMulti
         Dim nbLigneSuppCauseDoublonLoc As Integer = 0
         Dim yHauteurLigneItem As Integer = 0
         Dim NbLigneMasquant As Integer = 0
+        Dim totalLigneSuppDoublon As Integer = 0
         For Each chantierCourant As Chantier In m_ListChantierAvecItem
 
             If chantierCourant.LstItemRattacher IsNot Nothing Then
@@ -2450,6 +2456,7 @@ Public Class PlanningPrintingMulti
                     + m_HauteurLigneNomMois + m_HauteurLigneJourSemaine + nbLigneSuppCauseDoublonLoc - NbLigneMasquant
                 chantierCourant.ParamCal2.HauteurTotalChantier = (m_HauteurLigneItem * chantierCourant.LstItemRattacher.Count) _
                     + m_HauteurLigneNomMois + m_HauteurLigneJourSemaine + nbLigneSuppCauseDoublonLoc - NbLigneMasquant
+                totalLigneSuppDoublon += nbLigneSuppCauseDoublonLoc - NbLigneMasquant
             End If
 
         Next
@@ -2457,7 +2464,7 @@ Public Class PlanningPrintingMulti
         ' The total adds the margins, the two header lines per site, the item rows and one gap
         ' per site.
         m_HauteurImgCalendrier = hauteurMargeY + hauteurTotaleLigneNomMois + hauteurTotaleLigneNomJour _
-            + yHauteurLigneItem + (nbChantier * m_EspaceEntreChantier) + nbLigneSuppCauseDoublonLoc - NbLigneMasquant
+            + yHauteurLigneItem + (nbChantier * m_EspaceEntreChantier) + totalLigneSuppDoublon
         ' Keeps the bitmap height above zero, since Bitmap rejects a zero dimension.
         If m_HauteurImgCalendrier = 0 Then m_HauteurImgCalendrier = 500 'contrôle en cas de depassement de capacité
     End Sub
@@ -2646,9 +2653,8 @@ Public Class PlanningPrintingMulti
                 For jour As Short = 1 To _objParamCal.NbJourDansMois
 
                     jourEnCours = jour
-                    ' CDate parses this text with the current culture, so it needs a day-first
-                    ' date order.
-                    dateJourEnCours = CDate(CStr(jourEnCours) & "/" & CStr(_objParamCal.MoisCourant) & "/" & _objParamCal.AnneeCourante)
+                    ' Built from year, month and day numbers, so it does not depend on culture.
+                    dateJourEnCours = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, jourEnCours)
 
 
                     ' End corner of the day case: x just after this day's column, y at the
@@ -2736,6 +2742,12 @@ Public Class PlanningPrintingMulti
             ' The day number is repeated in every period of every row.
             _g.DrawString(NumJour.ToString, m_FontForJourCaseTravail, brushTexteJour, myRect, m_FormatTextMiddleAndCenter)
         Next
+        brushRemplissageJourNormal.Dispose()
+        brushRemplissageJourWeekend.Dispose()
+        brushTexteJour.Dispose()
+        penContourCase.Dispose()
+        penForNumLigneDoublon.Dispose()
+        penForNumLigneHid.Dispose()
     End Sub
     ''' <summary>
     ''' Dessine la ligne de 29, ..., 31 janv..., 1 à 28 fév...., 1 à 31 mars... etc...
@@ -2771,8 +2783,8 @@ Public Class PlanningPrintingMulti
             myRect = New Rectangle(_xDebutCase, _yDebutCase, _largeurCase, _hauteurCase)
 
             jourEnCours += 1
-            ' Same day-first parsing as for the day cases.
-            dateJourEnCours = CDate(CStr(jourEnCours) & "/" & CStr(_objParamCal.MoisCourant) & "/" & _objParamCal.AnneeCourante)
+            ' Built from numbers, as for the day cases.
+            dateJourEnCours = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, jourEnCours)
 
             If Not m_AppContext.SamediEstJourOuvrer And Not m_AppContext.DimancheEstJourOuvrer Then
                 If (IsSamediDimancheOuJourFerie(dateJourEnCours)) Then
@@ -3601,6 +3613,10 @@ Public Class PlanningPrintingMulti
         ' the rectangle and is cut at its edges.
         g.DrawString(_LibelleBarre, m_FontForBarreEvent, BrushForNomMoisInBarreHorraireEvent, myRect)
         BrushForLabelBackColorLabel.Dispose()
+        penBarreEvent.Dispose()
+        penCouleurAgenceDebut.Dispose()
+        penCouleurAgenceFin.Dispose()
+        g.Dispose()
 
     End Sub
 
@@ -3705,20 +3721,20 @@ Public Class PlanningPrintingMulti
         ''... Determine la capacité à stocker l'ensemble du calendrier en une page
         ''... la copie est fortement liée au format de page, dans notre cas, nous somme en impression format A4
         ''... depuis la variable page qui injecte une taille au contrôle global, puis par l'intermediaire des valeurs convertie dans la variable m_pdfTools
-        Dim heigPage As Decimal = m_page.Height.Inch * 110
+        Dim heigPage As Decimal = m_ImagePageVierge.Height - 100
         ''... Determine la hauteur de l'image réelle
         Dim heigImg As Integer = m_ImageCalendrierVierge.Height
-        ' Ratio of the image height to Height.Inch x 110, e.g. about 1.6 for a 1455-pixel
-        ' image on a page 8.27 inches high.
-        Dim nbPageNecessaired As Double = heigImg / heigPage
+        ' Ratio of the image height, less the 20 rows each strip repeats from the one before, to
+        ' the strip step, e.g. 1.6 for a 1183-pixel image with an 827-pixel page bitmap.
+        Dim nbPageNecessaired As Double = (heigImg - 20) / heigPage
         ''... Determine le pas de répétition pour boucle for
-        Dim pas As Integer = nbPageNecessaired
+        Dim pas As Integer = Math.Ceiling(nbPageNecessaired) - 1
         Dim rectSource As Rectangle
         Dim rectDest As Rectangle
         Dim yBegin As Integer = 0
 
-        ' pas is the ratio rounded to the nearest integer, and the loop runs pas + 1 times.
-        ' With 1.6, pas is 2 and three strips are drawn.
+        ' pas is the ratio rounded up, less one, and the loop runs pas + 1 times. With 1.6,
+        ' pas is 1 and two strips are drawn.
         For i = 0 To pas
             If i > 0 Then
                 ' Each next strip starts Height - 100 rows lower while Height - 80 rows are
@@ -3730,17 +3746,19 @@ Public Class PlanningPrintingMulti
             ' The strip lands 20 pixels in from the left and top of the page bitmap.
             rectDest = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
 
+            g.Dispose()
             g = Graphics.FromImage(m_ImagePageVierge)
             g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
             ' The page bitmap is placed on the PDF page 20 units from the left, through the
             ' current page's XGraphics.
             m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New XPoint(20, 0))
 
-            ' A page is added while i is below the exact ratio: with 1.6, after strips 0 and 1
-            ' but not after strip 2. AddPage swaps in the page, XGraphics and bitmap that the
-            ' next strip uses.
-            If i < nbPageNecessaired Then AddPage()
+            ' A page is added after every strip but the last: with 1.6, after strip 0 but not
+            ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip
+            ' uses.
+            If i < pas Then AddPage()
         Next
+        g.Dispose()
 
     End Sub
 
