@@ -26,7 +26,7 @@ Public Class CboClientType
     ''' Colors the inner combo box, while CustomCboBackColor colors the surrounding user control.
     ''' </summary>
     <System.ComponentModel.Browsable(True), _
-     System.ComponentModel.DefaultValue(ComboBoxStyle.DropDownList)> _
+     System.ComponentModel.DefaultValue(GetType(Color), "Window")> _
     Public Property CustomControlBackColor() As Color
         Get
             Return cbo.BackColor
