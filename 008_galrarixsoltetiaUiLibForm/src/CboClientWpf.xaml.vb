@@ -138,17 +138,18 @@ Public Class CboClientWpf
 
     Public Sub ShowClients()
 
-        ' An empty collection counts as not loaded and triggers LoadClients.
-        If m_Clients Is Nothing OrElse Not m_Clients.Count > 0 Then LoadClients()
+        ' m_Clients is rebuilt from the full list each time, so the "Aucun" entry added by the last
+        ' call is not added twice; the service is called only while that list is empty.
+        LoadClients()
         ShowClients(m_Clients)
     End Sub
 
     Private Sub ShowClients(ByVal lst As Collections.ObjectModel.ObservableCollection(Of galrarix.soltetia.CoreStd.Client))
         If lst Is Nothing Then lst = New Collections.ObjectModel.ObservableCollection(Of galrarix.soltetia.CoreStd.Client)
-        Dim lstTmp As New galrarix.soltetia.CoreStd.ClientList(m_Clients)
+        Dim lstTmp As New galrarix.soltetia.CoreStd.ClientList(lst)
 
         AddElementAucun(lstTmp)
-        m_Clients = New Collections.ObjectModel.ObservableCollection(Of galrarix.soltetia.CoreStd.Client)(lst)
+        m_Clients = New Collections.ObjectModel.ObservableCollection(Of galrarix.soltetia.CoreStd.Client)(lstTmp)
 
         ' While ItemsSource is set, WPF refuses direct changes to Cbo.Items, so the list is
         ' changed through m_Clients.
@@ -202,6 +203,8 @@ Public Class CboClientWpf
 
     End Sub
 
+    Private m_HookedTextBoxCbo As System.Windows.Controls.TextBox
+
     Private Sub cbo_loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Cbo.PreviewTextInput
 
 
@@ -211,7 +214,8 @@ Public Class CboClientWpf
             Dim myTextBoxCbo As System.Windows.Controls.TextBox = TryCast(Cbo.Template.FindName("PART_EditableTextBox", Cbo), System.Windows.Controls.TextBox)
             Dim myPopup As System.Windows.Controls.Primitives.Popup = TryCast(Cbo.Template.FindName("PART_Popup", Cbo), System.Windows.Controls.Primitives.Popup)
 
-            If myTextBoxCbo IsNot Nothing AndAlso myPopup IsNot Nothing Then
+            If myTextBoxCbo IsNot Nothing AndAlso myPopup IsNot Nothing AndAlso myTextBoxCbo IsNot m_HookedTextBoxCbo Then
+                m_HookedTextBoxCbo = myTextBoxCbo
                 AddHandler myTextBoxCbo.TextChanged, Sub(s, arg)
 
                                                          ' Opening the popup on each text change keeps the
