@@ -264,6 +264,8 @@ Public Class CboFacturesWpf
     Public Sub ClearListFactures()
         ' Emptying the stored list makes the next ShowFactures() query the service again.
         If Not m_Factentetes Is Nothing Then m_Factentetes.Clear()
+        Dim lstAffichee As FactEntete2018List = TryCast(Me.Cbo.ItemsSource, FactEntete2018List)
+        If Not lstAffichee Is Nothing Then lstAffichee.Clear()
         If Not Me.Cbo.Items Is Nothing Then Me.Cbo.Items.Refresh()
     End Sub
 
