@@ -304,6 +304,7 @@ Public Class CboFacturesMultiWpf
         If Me.m_Factentetes IsNot Nothing Then
             Me.m_Factentetes.Clear()
         End If
+        Me.ShowFactures(Me.m_Factentetes)
         If Me.Cbo.Items IsNot Nothing Then
             Me.Cbo.Items.Refresh()
         End If
