@@ -118,7 +118,7 @@ Public Class CboPermisConduireWpf
         Cbo.ItemsSource = lstATrier
     End Sub
     Public Sub ClearPermisConduire()
-        m_PermisConduires.Clear()
+        m_PermisConduires = New CoreStd.PermisConduireList
         Cbo.ItemsSource = Nothing
         Cbo.Items.Clear()
     End Sub
