@@ -66,9 +66,8 @@
     End Sub
 
     Public Sub ShowVillesByCP(cpVille As String)
-        ' cpVille is used only when no cities are held; otherwise the held list is shown again, so
-        ' ClearVilles must come first to show another postal code.
-        If m_Villes Is Nothing OrElse m_Villes.Count = 0 Then LoadVillesByCP(cpVille)
+        ' The cities for cpVille are always loaded and replace the held list.
+        LoadVillesByCP(cpVille)
 
         ShowVilles(m_Villes)
     End Sub
@@ -99,7 +98,7 @@
 
     Public Sub ClearVilles()
         Cbo.Items.Clear()
-        ' Emptying the held list makes the next ShowVillesByCP call the service again.
+        ' The held list is emptied in place, so ShowVilles() then shows only the placeholder.
         If m_Villes IsNot Nothing Then m_Villes.Clear()
     End Sub
 
