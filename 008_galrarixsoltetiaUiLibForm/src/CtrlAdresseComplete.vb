@@ -92,6 +92,8 @@ Public Class CtrlAdresseComplete
             Throw New NullReferenceException("Aucun Message assigné au control")
         End If
 
+        Me.txtIdAdresse.Text = CStr(m_CurrentAdresse.IdAdresse)
+
         ' An id of 0 or less leaves the combo's current selection as it is.
         If m_CurrentAdresse.IdDepartement > 0 Then
             CboDepartement1.SelectDepartementById(m_CurrentAdresse.IdDepartement)
