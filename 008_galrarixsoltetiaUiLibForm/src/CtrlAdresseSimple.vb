@@ -107,27 +107,33 @@ Public Class CtrlAdresseSimple
 
         End If
 
+        txtIdAdresse.Text = CStr(m_CurrentAdresse.IdAdresse)
         txtNumero.Text = m_CurrentAdresse.Numero
         txtRue.Text = m_CurrentAdresse.AdresseLigne1
 
         txtCP.Text = m_CurrentAdresse.CodePostal
         txtVille.Text = m_CurrentAdresse.Ville
-        ' Ids of 0 or less leave the combo on whatever PerformLoad selected.
+        ' A department id of 0 or less puts the department combo back on its first item.
+        ' A country id of 0 or less leaves the combo on whatever PerformLoad selected.
         If m_CurrentAdresse.IdDepartement > 0 Then
             CboDepartement1.SelectDepartementById(m_CurrentAdresse.IdDepartement)
-
+        Else
+            CboDepartement1.SelectFirst()
         End If
         If m_CurrentAdresse.IdPays > 0 Then
             CboPays1.SelectPaysById(m_CurrentAdresse.IdPays)
 
         End If
-        ' A missing coordinate leaves the text box holding its current text, which may belong to
-        ' an earlier address.
+        ' A missing coordinate empties its text box.
         If m_CurrentAdresse.GPS_Coordonnees.Latitude IsNot Nothing Then
             Me.CtrlInfosGPS1.TxtLatitude.Text = m_CurrentAdresse.GPS_Coordonnees.Latitude
+        Else
+            Me.CtrlInfosGPS1.TxtLatitude.Text = ""
         End If
         If m_CurrentAdresse.GPS_Coordonnees.Longitude IsNot Nothing Then
             Me.CtrlInfosGPS1.txtLongitude.Text = m_CurrentAdresse.GPS_Coordonnees.Longitude
+        Else
+            Me.CtrlInfosGPS1.txtLongitude.Text = ""
         End If
 
     End Sub
@@ -139,7 +145,7 @@ Public Class CtrlAdresseSimple
             CurrentAdresse.IdAdresse = 0
         End If
 
-        ' The id always comes from the hidden box, which ShowAdresse never fills. An empty box
+        ' The id always comes from the hidden box, which ShowAdresse fills. An empty box
         ' resets IdAdresse to 0, and non-numeric text makes CInt throw.
         If txtIdAdresse.Text <> "" Then
             CurrentAdresse.IdAdresse = CInt(txtIdAdresse.Text)
