@@ -279,12 +279,13 @@ Public Class CtrlAlarme
             sw.WriteLine(monIcal)
             sw.Close()
             CType(frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
-            frm.Hide()
+            frm.Close()
             ' Opening the .ics path lets Windows hand it to the program registered for that
             ' extension.
             System.Diagnostics.Process.Start(fichierEvt)
         Catch ex As Exception
             MessageBox.Show("Erreur : LocaPlanning ne parvient pas à créer l'évenement dans outlook")
+            frm.Close()
         End Try
 
     End Sub
