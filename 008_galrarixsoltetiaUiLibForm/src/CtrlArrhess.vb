@@ -70,7 +70,7 @@ Public Class CtrlArrhess
     Public Sub Ajouter()
         Dim tmpCtrlArrhes As New CtrlArrhes()
         tmpCtrlArrhes.PerformLoad()
-        Dim frmAjouter As New FrmContainer(tmpCtrlArrhes)
+        Using frmAjouter As New FrmContainer(tmpCtrlArrhes)
         If (frmAjouter.ShowDialog = DialogResult.OK) Then
             tmpCtrlArrhes.updateArrhes()
             Dim tmpArrhes = tmpCtrlArrhes.CurrentArrhes
@@ -82,6 +82,7 @@ Public Class CtrlArrhess
             ' handler reports the error.
             Me.m_Arrhess.Add(tmpArrhes)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpArrhes As Arrhes)
@@ -90,7 +91,7 @@ Public Class CtrlArrhess
         tmpCtrlArrhes.PerformLoad()
         tmpCtrlArrhes.CurrentArrhes = tmpArrhes
         tmpCtrlArrhes.ShowArrhes()
-        Dim frmModifier As New FrmContainer(tmpCtrlArrhes)
+        Using frmModifier As New FrmContainer(tmpCtrlArrhes)
         If (frmModifier.ShowDialog = DialogResult.OK) Then
             tmpCtrlArrhes.updateArrhes()
             tmpArrhes = tmpCtrlArrhes.CurrentArrhes
@@ -99,6 +100,7 @@ Public Class CtrlArrhess
             ' displayed values up to date.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpArrhes As Arrhes)
