@@ -85,9 +85,9 @@ Public Class CtrlArticleComptable
         ' when the label is empty.
         bRet = bRet And CheckLibelle() And CheckFamilleComptable() And CheckCodeArticle() And CheckFamilleComptable() And CheckItemLier()
 
-        bRet = bRet And CheckIfAuMoins1AticleComptableParDefautExistePourItemLier()
         bRet = bRet And CheckPrixDefaut()
         bRet = bRet And CheckQtyDefaut()
+        bRet = bRet AndAlso CheckIfAuMoins1AticleComptableParDefautExistePourItemLier()
 
         Return bRet
 
@@ -115,7 +115,7 @@ Public Class CtrlArticleComptable
             ' Vérifier si la génération automatique est cochée 
             If Me.chkGenererCodeArticle.Checked Then
                 ' Counter record 1 holds the last article number used. If it cannot be read, the
-                ' check passes with the code left empty.
+                ' check fails with the code left empty.
                 Dim cmpt As CompteurFacture = Me.m_svcFact2018.GetCompteurFactureById(1)
                 If cmpt IsNot Nothing Then
                     ' donner un nouveau n°
@@ -157,6 +157,9 @@ Public Class CtrlArticleComptable
                         Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, "Impossible d'attribuer un n° d'article automatiquement, merci de renseigner un code article manuellement ")
                         bRet = False
                     End If
+                Else
+                    Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, "Impossible d'attribuer un n° d'article automatiquement, merci de renseigner un code article manuellement ")
+                    bRet = False
                 End If
             Else
                 Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, "Le n° d'article est obligatoire ")
@@ -443,10 +446,10 @@ Public Class CtrlArticleComptable
         End If
 
         Me.CurrentArticleComptable.EstDefaut = Me.chkEstDefaut.Checked
-        ' The text is converted implicitly using the current culture. Run checkValues first so the
-        ' box holds digits with at most one comma.
-        Me.CurrentArticleComptable.PrixParDefaut = Me.txtPrixDefaut.Text
-        Me.CurrentArticleComptable.QtyParDefaut = Me.TxtQtyDefaut.Text
+        ' The comma in the text is read as the decimal separator whatever the current culture. Run
+        ' checkValues first so the box holds digits with at most one comma.
+        Me.CurrentArticleComptable.PrixParDefaut = Decimal.Parse(Me.txtPrixDefaut.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        Me.CurrentArticleComptable.QtyParDefaut = Decimal.Parse(Me.TxtQtyDefaut.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         Me.CurrentArticleComptable.EstMasquer = Me.ChkMasqueArticle.Checked
     End Sub
 
