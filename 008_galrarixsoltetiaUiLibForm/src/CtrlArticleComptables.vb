@@ -416,7 +416,7 @@ Public Class CtrlArticleComptables
     End Function
 
     Private Sub CtrlArticleComptables_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        m_bloqueChkEvtInLoad = True
+        m_bloqueChkEvtInLoad = False
 
     End Sub
 End Class
