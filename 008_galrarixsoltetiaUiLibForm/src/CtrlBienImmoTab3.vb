@@ -71,7 +71,7 @@ Public Class CtrlBienImmoTab3
 
 #Region " Gestion des loisirs à proximité "
     Private Sub ChargeAllCboKm()
-        ' The filter fields must be set before the first Parallel.Invoke call, because every
+        ' The filter fields must be set before the first InvokeSequentiel call, because every
         ' ChargeCbo method reads m_filtreCbo when it runs.
         m_filtreCbo.IntDebutPas1 = 1
         m_filtreCbo.IntFinPas1 = 9
@@ -81,10 +81,10 @@ Public Class CtrlBienImmoTab3
         m_filtreCbo.IntFinPas2 = 50
         m_filtreCbo.Pas2 = 20
 
-        ' Parallel.Invoke returns only when every delegate in its list has finished. So the five
+        ' InvokeSequentiel runs every delegate of its list in turn on the calling thread. So the five
         ' groups run one after another, and every km combo has been filled by the time
         ' ChargeAllCboKm returns.
-        Parallel.Invoke(
+        InvokeSequentiel(
             AddressOf ChargeCboCboKmMer,
             AddressOf ChargeCboCboKmMontagne,
             AddressOf ChargeCboCboKmLac,
@@ -93,7 +93,7 @@ Public Class CtrlBienImmoTab3
              AddressOf ChargeCboKmForetParc
             )
 
-        Parallel.Invoke(
+        InvokeSequentiel(
             AddressOf ChargeCboCboKmEquitation,
             AddressOf ChargeCboCboKmVelo,
             AddressOf ChargeCboCboKmRandonnee,
@@ -102,7 +102,7 @@ Public Class CtrlBienImmoTab3
             AddressOf ChargeCboCboKmPlongee
             )
 
-        Parallel.Invoke(
+        InvokeSequentiel(
             AddressOf ChargeCboCboKmSportAerien,
             AddressOf ChargeCboCboKmSportNautique,
             AddressOf ChargeCboCboKmSkiFond,
@@ -111,7 +111,7 @@ Public Class CtrlBienImmoTab3
             AddressOf ChargeCboCboKmPeche
             )
 
-        Parallel.Invoke(
+        InvokeSequentiel(
             AddressOf ChargeCboCboKmCommerce,
             AddressOf ChargeCboCboKmGare,
             AddressOf ChargeCboCboKmAeroport,
@@ -120,7 +120,7 @@ Public Class CtrlBienImmoTab3
             AddressOf ChargeCboCboKmDiscotheque
             )
 
-        Parallel.Invoke(
+        InvokeSequentiel(
             AddressOf ChargeCboCboKmPiscine,
             AddressOf ChargeCboCboKmRestaurant,
             AddressOf ChargeCboCboKmThalasso,
@@ -128,6 +128,12 @@ Public Class CtrlBienImmoTab3
             AddressOf ChargeCboCboKmCasino,
             AddressOf ChargeCboCboKmFerme
             )
+    End Sub
+
+    Private Sub InvokeSequentiel(ByVal ParamArray actions As Action())
+        For Each action As Action In actions
+            action()
+        Next
     End Sub
 
     ''' <summary>
