@@ -129,6 +129,8 @@ Public Class CtrlCaution
         ' returned, counts as unset, and the picker keeps the current time.
         If m_CurrentCaution.DateRenduCaution > #1/1/1901# Then
             m_DateRenduCaution = m_CurrentCaution.DateRenduCaution
+        Else
+            m_DateRenduCaution = Date.Now
         End If
 
         CboTypeCaution1.SelectCautionTypeById(m_CurrentCaution.TypeCaution)
