@@ -71,9 +71,9 @@ Public Class CtrlCautions
 
 
     Public Sub Ajouter()
-        Dim formCaution As New CtrlCaution()
+        Using formCaution As New CtrlCaution()
         formCaution.PerformLoad()
-        Dim containerForm As New FrmContainer(formCaution)
+        Using containerForm As New FrmContainer(formCaution)
         If containerForm.ShowDialog = DialogResult.OK Then
             ' updateCaution copies the dialog fields into CurrentCaution; it must run before
             ' CurrentCaution is read.
@@ -85,17 +85,19 @@ Public Class CtrlCautions
             newCaution.IdCaution = svc.GetMaxId()
             m_Cautions.Add(newCaution)
         End If
+        End Using
+        End Using
 
     End Sub
 
     Public Sub Modifier(tmpCaution As Caution)
-        Dim formCaution As New CtrlCaution()
+        Using formCaution As New CtrlCaution()
         formCaution.PerformLoad()
         ' CurrentCaution is set after PerformLoad and before ShowCaution, so the fields show this
         ' caution.
         formCaution.CurrentCaution = tmpCaution
         formCaution.ShowCaution()
-        Dim containerForm As New FrmContainer(formCaution)
+        Using containerForm As New FrmContainer(formCaution)
         If containerForm.ShowDialog() = DialogResult.OK Then
             formCaution.updateCaution()
             tmpCaution = formCaution.CurrentCaution
@@ -103,6 +105,8 @@ Public Class CtrlCautions
             ' The list is not touched, so the grid is redrawn to show the edited values.
             DataGridView1.Refresh()
         End If
+        End Using
+        End Using
     End Sub
 
     Public Sub Supprimer(tmpCaution As Caution)
