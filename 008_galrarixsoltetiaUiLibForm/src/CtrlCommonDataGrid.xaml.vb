@@ -30,6 +30,7 @@ Partial Public Class CtrlCommonDataGrid
         End Get
         Set(value As ParametrageGeneral)
             m_AppContext = value
+            m_helperFact2018.AppContext = value
         End Set
     End Property
 
@@ -74,8 +75,8 @@ Partial Public Class CtrlCommonDataGrid
                 If m_allEntetes Is Nothing OrElse m_allEntetes.Count = 0 Then
                     m_allEntetes = m_svcFact2018.GetFactEntete2018List
                 End If
-                ' The displayed collection is a fresh copy of m_allEntetes. Items added to or
-                ' removed from a previous displayed collection are not carried over.
+                ' The displayed collection is a fresh copy of m_allEntetes. Items removed from a
+                ' previous displayed collection are not carried over.
                 m_lstCollectionEntetes = New ObservableCollection(Of FactEntete2018)(m_allEntetes)
                 Me.CreateColumnsFactententete()
                 Me.DataGrid1.ItemsSource = m_lstCollectionEntetes
@@ -195,10 +196,11 @@ Partial Public Class CtrlCommonDataGrid
             If Not tmpCtrlFact.CurrentFacture2018 Is Nothing Then
                 Dim tmpId As Integer = Me.m_helperFact2018.SaveFacture(tmpCtrlFact.CurrentFacture2018)
                 ' Only a positive id from SaveFacture is taken as saved. The header then receives
-                ' that id and is added to the displayed collection, not to m_allEntetes.
+                ' that id and is added to m_allEntetes and to the displayed collection when loaded.
                 If (tmpId > 0) Then
                     tmpCtrlFact.CurrentFacture2018.FactEntete.Id = tmpId
-                    m_lstCollectionEntetes.Add(tmpCtrlFact.CurrentFacture2018.FactEntete)
+                    If Not m_allEntetes Is Nothing Then m_allEntetes.Add(tmpCtrlFact.CurrentFacture2018.FactEntete)
+                    If Not m_lstCollectionEntetes Is Nothing Then m_lstCollectionEntetes.Add(tmpCtrlFact.CurrentFacture2018.FactEntete)
                 End If
             End If
         End If
@@ -286,8 +288,8 @@ Partial Public Class CtrlCommonDataGrid
     Public Sub FiltreFactureData(ByVal _f As FactEntete2018Filtre)
         If Not m_allEntetes Is Nothing AndAlso m_allEntetes.Count > 0 Then
             Dim tmp As FactEntete2018List = m_allEntetes.GetByFiltre(_f)
-            ' The filtered result replaces the displayed collection, so rows added only to the
-            ' displayed collection are dropped.
+            ' The filtered result replaces the displayed collection, so rows removed only from the
+            ' displayed collection come back.
             m_lstCollectionEntetes = New ObservableCollection(Of FactEntete2018)(tmp)
             Me.DataGrid1.ItemsSource = m_lstCollectionEntetes
             Me.DataGrid1.Items.Refresh()
