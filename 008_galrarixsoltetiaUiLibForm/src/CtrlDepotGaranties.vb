@@ -97,7 +97,7 @@ Public Class CtrlDepotGaranties
     Public Sub Ajouter()
         Dim DepotGarantieCtrl As New CtrlDepotGarantie
         DepotGarantieCtrl.PerformLoad()
-        Dim dlg As New FrmContainer(DepotGarantieCtrl)
+        Using dlg As New FrmContainer(DepotGarantieCtrl)
         If dlg.ShowDialog = DialogResult.OK Then
             DepotGarantieCtrl.updateDepotGarantie()
             Dim tmp As DepotGarantie = DepotGarantieCtrl.CurrentDepotGarantie
@@ -108,6 +108,7 @@ Public Class CtrlDepotGaranties
             tmp.IdDepotGarantie = svc.GetMaxId()
             m_DepotGaranties.Add(tmp)
         End If
+        End Using
 
     End Sub
 
@@ -120,7 +121,7 @@ Public Class CtrlDepotGaranties
 
         depotGarantieCtrl.CurrentDepotGarantie = tmpDepotGarantie
         depotGarantieCtrl.ShowDepotGarantie()
-        Dim dlg As New FrmContainer(depotGarantieCtrl)
+        Using dlg As New FrmContainer(depotGarantieCtrl)
         If dlg.ShowDialog = DialogResult.OK Then
             depotGarantieCtrl.updateDepotGarantie()
             tmpDepotGarantie = depotGarantieCtrl.CurrentDepotGarantie
@@ -128,6 +129,7 @@ Public Class CtrlDepotGaranties
             svc.UpdateDepotGarantie(tmpDepotGarantie)
             DataGridView1.Refresh()
         End If
+        End Using
 
     End Sub
 
