@@ -108,6 +108,7 @@ Public Class CtrlEcritureComptable
     ''' </summary>
     Function CheckDebitCredit() As Boolean
         Dim blnRet As Boolean = True
+        Dim blnAucunMontant As Boolean = (Trim(txtDebit.Text) = "" And Trim(txtCredit.Text) = "")
         If (Me.txtDebit.Text <> "") Then
             ' Remplacement du point par virgule si on vient de Pizipad
             txtDebit.Text = txtDebit.Text.Replace(".", ",")
@@ -137,7 +138,7 @@ Public Class CtrlEcritureComptable
         Else
             txtCredit.Text = "0"
         End If
-        If (Trim(txtDebit.Text) = "" And Trim(txtCredit.Text) = "") Then
+        If blnAucunMontant Then
             ErrorProvider1.SetError(txtCredit, "Vous devez spécifier au moins le débit ou le crédit")
             ErrorProvider1.SetError(txtDebit, "Vous devez spécifier au moins le débit ou le crédit")
             blnRet = False
@@ -323,12 +324,12 @@ Public Class CtrlEcritureComptable
 
 
         m_CurrentEcritureComptable.ReferencePiece = txtRefPiece.Text
-        ' The comma replacement matches the form checkValues tested. The conversion itself uses
-        ' the current culture.
-        m_CurrentEcritureComptable.Debit = CType(txtDebit.Text.Replace(".", ","), Decimal)
+        ' The comma tested by checkValues is read as the decimal separator whatever the current
+        ' culture.
+        m_CurrentEcritureComptable.Debit = Decimal.Parse(txtDebit.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
 
 
-        m_CurrentEcritureComptable.Credit = CType(txtCredit.Text.Replace(".", ","), Decimal)
+        m_CurrentEcritureComptable.Credit = Decimal.Parse(txtCredit.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         m_CurrentEcritureComptable.DateEcriture = DTP_DateEcriture.GetDateTime
         m_CurrentEcritureComptable.CodeComptable = txtCodeComptable.Text
     End Sub

@@ -337,7 +337,37 @@ Public Class InvoicingJobsTests
                 Texte(c, "txtCodeComptable", "411000")
                 Texte(c, "txtCredit", "10")
             End Sub))
+        Assert.Equal("Vous devez spécifier au moins le débit ou le crédit", Refuse(Of CtrlEcritureComptable)(AddressOf ecritures.Ajouter, "txtDebit",
+            Sub(c)
+                Texte(c, "txtLibelle", "Avoir")
+                Texte(c, "txtNumEcriture", "2")
+                Texte(c, "txtRefPiece", "F-0901")
+                Texte(c, "txtCodeComptable", "411000")
+            End Sub))
         Assert.Equal(avant, ServiceFactory.CreateServiceFacture2018().GetEcritureComptableList().Count)
+    End Sub
+
+    ''' <summary>
+    ''' An accounting entry typed with a comma keeps its decimals under a culture whose decimal
+    ''' separator is a dot.
+    ''' </summary>
+    <Fact>
+    Public Sub AccountingEntryTypedWithACommaKeepsItsDecimalsUnderADotCulture()
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        Dim liste As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlEcritureComptable)(
+            Sub(c)
+                Texte(c, "txtLibelle", "Facture F-0910")
+                Texte(c, "txtNumEcriture", "3")
+                Texte(c, "txtRefPiece", "F-0910")
+                Texte(c, "txtCodeComptable", "411000")
+                Texte(c, "txtDebit", "12,5")
+            End Sub)))
+        Dim svc = ServiceFactory.CreateServiceFacture2018()
+        Dim lue = svc.GetEcritureComptableList().Single(Function(e) e.ReferencePiece = "F-0910")
+        svc.DeleteEcritureComptableById(lue.Id)
+        Assert.Equal(12.5D, lue.Debit)
     End Sub
 
     ''' <summary>
