@@ -168,7 +168,7 @@ Public Class CtrlEcritureComptables
         ctrl.AppContext = Me.AppContext
         ctrl.PerformLoad()
         '
-        Dim win As FrmContainer = New FrmContainer(ctrl)
+        Using win As FrmContainer = New FrmContainer(ctrl)
         If win.ShowDialog = DialogResult.OK Then
             ctrl.updateEcritureComptable()
             Dim tmpEcritureComptable As EcritureComptable = ctrl.CurrentEcritureComptable
@@ -183,6 +183,7 @@ Public Class CtrlEcritureComptables
                 m_EcritureComptables.Add(tmpEcritureComptable)
             End If
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpEcritureComptable As EcritureComptable)
@@ -194,7 +195,7 @@ Public Class CtrlEcritureComptables
         '
         ctrl.Properties.AffichageBoutonFermer = True
         '
-        Dim win As FrmContainer = New FrmContainer(ctrl)
+        Using win As FrmContainer = New FrmContainer(ctrl)
         If win.ShowDialog = DialogResult.OK Then
             ctrl.updateEcritureComptable()
             tmpEcritureComptable = ctrl.CurrentEcritureComptable
@@ -202,6 +203,7 @@ Public Class CtrlEcritureComptables
             m_svcFact2018.UpdateEcritureComptable(tmpEcritureComptable)
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpEcritureComptable As EcritureComptable)
