@@ -566,7 +566,7 @@ Public Class CtrlEditFormule
 
         Else
             ErrorProvider1.SetError(txtEditFormule, "Erreur syntaxe, Merci de vérifier votre formule")
-            Exit Function
+            Return -1
         End If
 
         'Si on ne fait que valider, la formule, on sort à ce niveau
@@ -663,6 +663,7 @@ Public Class CtrlEditFormule
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
+            Return -1
 
         End Try
 
