@@ -243,7 +243,8 @@ Public Class CtrlEvenementFiltre
 
     Public Function CheckIdEvenement() As Boolean
         ' Empty text is valid and means no id filter.
-        If txtIdEvt.Text <> "" AndAlso Not IsNumeric(txtIdEvt.Text) Then
+        Dim intValue As Integer
+        If txtIdEvt.Text <> "" AndAlso Not Int32.TryParse(txtIdEvt.Text, intValue) Then
             Me.ErrorProvider1.SetError(txtIdEvt, "Le format est incorrect")
             Return False
         Else
