@@ -216,6 +216,7 @@ Public Class CtrlFactLigne2018
             End If
         Else
             ErrorProvider1.SetError(Me.txtPrixUnitaire, "La valeur est obligatoire")
+            result = False
         End If
 
         If Me.txtQty.Text <> "" Then
@@ -229,6 +230,7 @@ Public Class CtrlFactLigne2018
             End If
         Else
             ErrorProvider1.SetError(Me.txtQty, "La valeur est obligatoire")
+            result = False
         End If
         If Me.txtPourcentReducClient.Text <> "" Then
             Me.txtPourcentReducClient.Text = Me.txtPourcentReducClient.Text.Replace(".", ",")
