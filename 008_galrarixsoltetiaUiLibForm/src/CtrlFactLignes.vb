@@ -97,15 +97,20 @@ Public Class CtrlFactLignes : Implements IContainable
     End Sub
 
     Private Sub btnAfficher_Click(sender As Object, e As EventArgs) Handles btnAfficher.Click
-        AfficheListeFactLigne()
+        Try
+            AfficheListeFactLigne()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Afficher", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub AfficheListeFactLigne()
 
         ' Empty or non-numeric text keeps the current grid and flags the box instead. The text
-        ' reaches ShowFactLignesByNumFac through implicit conversion to Integer.
-        If txtNumFacture.Text <> "" AndAlso IsNumeric(txtNumFacture.Text) Then
-            ShowFactLignesByNumFac(txtNumFacture.Text)
+        ' is parsed as an Integer before it reaches ShowFactLignesByNumFac.
+        Dim numFacture As Integer
+        If txtNumFacture.Text <> "" AndAlso Integer.TryParse(txtNumFacture.Text, numFacture) Then
+            ShowFactLignesByNumFac(numFacture)
         Else
             ErrorProvider1.SetError(txtNumFacture, "N° facture obligatoire")
         End If
@@ -114,7 +119,11 @@ Public Class CtrlFactLignes : Implements IContainable
 
     Private Sub txtNumFacture_KeyUp(sender As Object, e As KeyEventArgs) Handles txtNumFacture.KeyUp
         If e.KeyCode = Keys.Enter Then
-            AfficheListeFactLigne()
+            Try
+                AfficheListeFactLigne()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Afficher", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End If
 
     End Sub
@@ -143,7 +152,7 @@ Public Class CtrlFactLignes : Implements IContainable
         myFormControl.CurrentFactLigne = tmpFactLigne
         myFormControl.ShowFactLigne()
 
-        Dim myForm As New FrmContainer(myFormControl)
+        Using myForm As New FrmContainer(myFormControl)
 
         If myForm.ShowDialog() = DialogResult.OK Then
 
@@ -161,6 +170,7 @@ Public Class CtrlFactLignes : Implements IContainable
             m_FactLignes.Add(tmpFactLigne)
 
         End If
+        End Using
 
     End Sub
 
@@ -176,7 +186,7 @@ Public Class CtrlFactLignes : Implements IContainable
         myFormControl.CurrentFactLigne = tmpFactLigne
         myFormControl.ShowFactLigne()
 
-        Dim myForm As New FrmContainer(myFormControl)
+        Using myForm As New FrmContainer(myFormControl)
 
         If myForm.ShowDialog = DialogResult.OK Then
 
@@ -189,6 +199,7 @@ Public Class CtrlFactLignes : Implements IContainable
             DataGridView1.Refresh()
 
         End If
+        End Using
 
     End Sub
 
