@@ -773,17 +773,23 @@ Public Class CtrlFactureWpf
             OrElse CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePaye _
             OrElse CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePayeAcompteDeduite _
             OrElse CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.AvoirEditerNonIntegre _
+            OrElse CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureEditerNonIntegrer _
             OrElse CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FactureAcompteEditerNonIntegrer Then
                     AutorisaitonModification = False
                 End If
             End If
 
             If AutorisaitonModification = False Then
-                CboClient1.IsEnabled = False
+                ' An invoice edited but not posted keeps its client open when no deposit invoice is
+                ' deducted in it: UpdateModificationAutoriseInFactureIntegree still writes that client.
+                If CurrentFacture2018.FactEntete.Statut <> StatutFacture2018Enum.FactureEditerNonIntegrer _
+                    OrElse CurrentFacture2018.FactPied Is Nothing OrElse CurrentFacture2018.FactPied.LstIdFactAcompte.Count > 0 Then
+                    CboClient1.IsEnabled = False
+                    btnNewClient.IsEnabled = False
+                End If
                 CboFactureAcompteWpf.AutoriseModifCheckBoxState = False
                 txtNumFacture.IsEnabled = False
                 chkNumerotationFactureAuto.IsEnabled = False
-                btnNewClient.IsEnabled = False
                 BtnAddLigne.IsEnabled = False
                 txtFraisExpedition.IsEnabled = False
             End If
@@ -1667,6 +1673,7 @@ Public Class CtrlFactureWpf
             If Not CurrentFacture2018.FactLignes Is Nothing Then
                 m_lstLigneFactureCollection = New ObservableCollection(Of FactLigne2018)(CurrentFacture2018.FactLignes)
                 m_lstLigneFactureCollection = New ObservableCollection(Of FactLigne2018)(From obj As FactLigne2018 In m_lstLigneFactureCollection Order By obj.OrdreLigneSurFacture)
+                dataGridFactLigne.ItemsSource = m_lstLigneFactureCollection
             End If
 
             ShowFacture()
@@ -1785,6 +1792,7 @@ Public Class CtrlFactureWpf
                     If MessageBox.Show(msgIntegration, "Impression avoir ", System.Windows.MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.Yes) = Windows.MessageBoxResult.Yes Then
                         integrerEnCompta = True
                     Else
+                        _frm.Close()
                         Exit Sub
                     End If
                 End If
@@ -1895,6 +1903,7 @@ Public Class CtrlFactureWpf
                     If MessageBox.Show(msgIntegration, "Impression facture définitive", System.Windows.MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.Yes) = Windows.MessageBoxResult.Yes Then
                         integrerEnCompta = True
                     Else
+                        _frm.Close()
                         Exit Sub
                     End If
                 End If
@@ -2168,6 +2177,7 @@ Public Class CtrlFactureWpf
                     If MessageBox.Show(msgIntegration, "Impression facture d'acompte définitive", System.Windows.MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.Yes) = Windows.MessageBoxResult.Yes Then
                         integrerEnCompta = True
                     Else
+                        _frm.Close()
                         Exit Sub
                     End If
                 End If
@@ -2438,7 +2448,7 @@ Public Class CtrlFactureWpf
                         End If
                     Else
                         Dim msg As String = "Enregistrement des modifications non autorisé, votre configuration ne vous permet pas de modifier un document déjà intégré en comptabilité."
-                        MessageBox.Show(msg, "Modification non autorisée", System.Windows.MessageBoxButton.YesNo, MessageBoxImage.Information)
+                        MessageBox.Show(msg, "Modification non autorisée", System.Windows.MessageBoxButton.OK, MessageBoxImage.Information)
                     End If
                 End If
             End If
