@@ -277,11 +277,11 @@ Public Class CtrlFamilleComptable
             lblNonModifiable.Visible = True
         Else
             txtId.Enabled = True
-            txtLibelle.Enabled = False
-            CboTypeOperationComptable1.Enabled = False
-            CboCompteComptable1.Enabled = False
-            CboTauxTva1.Enabled = False
-            CboJournalComptable1.Enabled = False
+            txtLibelle.Enabled = True
+            CboTypeOperationComptable1.Enabled = True
+            CboCompteComptable1.Enabled = True
+            CboTauxTva1.Enabled = True
+            CboJournalComptable1.Enabled = True
             lblNonModifiable.Visible = False
         End If
 
@@ -345,6 +345,8 @@ Public Class CtrlFamilleComptable
         If CboCompteComptable1.SelectedCompteComptable IsNot Nothing Then
             m_CurrentFamilleComptable.IdCompteComptable = CboCompteComptable1.SelectedCompteComptable.Id
         End If
+        ' The direction combo is hidden, so no user picks a direction; a family is stored as a
+        ' credit (2), as the built-in ones are.
         If CboSensOperationComptable1.SelectedSensOperationComptable IsNot Nothing Then
             m_CurrentFamilleComptable.SensOperationComptable = 2
         End If
