@@ -113,18 +113,19 @@ Public Class CtrlFamilleComptables
     Public Sub Ajouter()
         Dim ctrl As New CtrlFamilleComptable
         ctrl.PerformLoad()
-        Dim frm As New FrmContainer(ctrl)
-        Dim rep As DialogResult = frm.ShowDialog()
-        ' Nothing is stored unless the dialog ends with OK.
-        If rep = DialogResult.OK Then
-            ctrl.updateFamilleComptable()
-            Dim tmpFamilleComptable As FamilleComptable = ctrl.CurrentFamilleComptable
-            svcFact2018.InsertFamilleComptable(tmpFamilleComptable)
-            ' The new family takes the highest Id stored after the insert. Supprimer later deletes
-            ' by this Id.
-            tmpFamilleComptable.Id = svcFact2018.GetMaxIdFamilleComptable()
-            m_FamilleComptables.Add(tmpFamilleComptable)
-        End If
+        Using frm As New FrmContainer(ctrl)
+            Dim rep As DialogResult = frm.ShowDialog()
+            ' Nothing is stored unless the dialog ends with OK.
+            If rep = DialogResult.OK Then
+                ctrl.updateFamilleComptable()
+                Dim tmpFamilleComptable As FamilleComptable = ctrl.CurrentFamilleComptable
+                svcFact2018.InsertFamilleComptable(tmpFamilleComptable)
+                ' The new family takes the highest Id stored after the insert. Supprimer later deletes
+                ' by this Id.
+                tmpFamilleComptable.Id = svcFact2018.GetMaxIdFamilleComptable()
+                m_FamilleComptables.Add(tmpFamilleComptable)
+            End If
+        End Using
     End Sub
 
     Public Sub Modifier(tmpFamilleComptable As FamilleComptable)
@@ -132,17 +133,18 @@ Public Class CtrlFamilleComptables
         ctrl.PerformLoad()
         ctrl.CurrentFamilleComptable = tmpFamilleComptable
         ctrl.ShowFamilleComptable()
-        Dim frm As New FrmContainer(ctrl)
+        Using frm As New FrmContainer(ctrl)
 
-        Dim rep As DialogResult = frm.ShowDialog()
-        If (rep = DialogResult.OK) Then
-            ctrl.updateFamilleComptable()
-            tmpFamilleComptable = ctrl.CurrentFamilleComptable
-            svcFact2018.UpdateFamilleComptable(tmpFamilleComptable)
-            ' Repaints so the looked-up rate, code, journal and type are read again after the
-            ' edit.
-            DataGridView1.Refresh()
-        End If
+            Dim rep As DialogResult = frm.ShowDialog()
+            If (rep = DialogResult.OK) Then
+                ctrl.updateFamilleComptable()
+                tmpFamilleComptable = ctrl.CurrentFamilleComptable
+                svcFact2018.UpdateFamilleComptable(tmpFamilleComptable)
+                ' Repaints so the looked-up rate, code, journal and type are read again after the
+                ' edit.
+                DataGridView1.Refresh()
+            End If
+        End Using
     End Sub
 
     Public Sub Supprimer(tmpFamilleComptable As FamilleComptable)
@@ -171,11 +173,10 @@ Public Class CtrlFamilleComptables
                 End If
                 MessageBox.Show(msgBoxText, "Suppression impossible", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                ' The row leaves the list before the stored delete. If DeleteFamille throws, the
-                ' error is shown but the row stays off the grid until ShowFamilleComptables
-                ' reloads it.
-                m_FamilleComptables.Remove(tmpFamilleComptable)
+                ' The row leaves the list only after the stored delete. If DeleteFamille throws,
+                ' the error is shown and the row stays on the grid.
                 m_helperFact2018.DeleteFamille(tmpFamilleComptable.Id)
+                m_FamilleComptables.Remove(tmpFamilleComptable)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Supprimer", MessageBoxButtons.OK, MessageBoxIcon.Error)
