@@ -13,8 +13,8 @@ Public Class CtrlGenericItem
     ''' </summary>
     Private m_CurrentGenericItem As GenericItem
     ''' <summary>
-    ''' Field labels for the eight custom values. It may be Nothing, but updateGenericItem reads it
-    ''' for every value box that is not empty.
+    ''' Field labels for the eight custom values. It may be Nothing, in which case updateGenericItem
+    ''' keeps the item's earlier label for every value box that is not empty.
     ''' </summary>
     Private m_CurrentGenericItemLibelle As GenericItemLibelle
 
@@ -315,35 +315,35 @@ Public Class CtrlGenericItem
         ' A value is copied, with its current label, only when its box is not empty. An emptied
         ' box leaves the earlier value and label on the item.
         If txtValueChamp1.Text <> "" Then
-            CurrentGenericItem.Champ1Libelle = m_CurrentGenericItemLibelle.Champ1Libelle
+            CurrentGenericItem.Champ1Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ1Libelle, CurrentGenericItem.Champ1Libelle)
             CurrentGenericItem.Champ1Value = txtValueChamp1.Text
         End If
         If txtValueChamp2.Text <> "" Then
-            CurrentGenericItem.Champ2Libelle = m_CurrentGenericItemLibelle.Champ2Libelle
+            CurrentGenericItem.Champ2Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ2Libelle, CurrentGenericItem.Champ2Libelle)
             CurrentGenericItem.Champ2Value = txtValueChamp2.Text
         End If
         If txtValueChamp3.Text <> "" Then
-            CurrentGenericItem.Champ3Libelle = m_CurrentGenericItemLibelle.Champ3Libelle
+            CurrentGenericItem.Champ3Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ3Libelle, CurrentGenericItem.Champ3Libelle)
             CurrentGenericItem.Champ3Value = txtValueChamp3.Text
         End If
         If txtValueChamp4.Text <> "" Then
-            CurrentGenericItem.Champ4Libelle = m_CurrentGenericItemLibelle.Champ4Libelle
+            CurrentGenericItem.Champ4Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ4Libelle, CurrentGenericItem.Champ4Libelle)
             CurrentGenericItem.Champ4Value = txtValueChamp4.Text
         End If
         If txtValueChamp5.Text <> "" Then
-            CurrentGenericItem.Champ5Libelle = m_CurrentGenericItemLibelle.Champ5Libelle
+            CurrentGenericItem.Champ5Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ5Libelle, CurrentGenericItem.Champ5Libelle)
             CurrentGenericItem.Champ5Value = txtValueChamp5.Text
         End If
         If txtValueChamp6.Text <> "" Then
-            CurrentGenericItem.Champ6Libelle = m_CurrentGenericItemLibelle.Champ6Libelle
+            CurrentGenericItem.Champ6Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ6Libelle, CurrentGenericItem.Champ6Libelle)
             CurrentGenericItem.Champ6Value = txtValueChamp6.Text
         End If
         If txtValueChamp7.Text <> "" Then
-            CurrentGenericItem.Champ7Libelle = m_CurrentGenericItemLibelle.Champ7Libelle
+            CurrentGenericItem.Champ7Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ7Libelle, CurrentGenericItem.Champ7Libelle)
             CurrentGenericItem.Champ7Value = txtValueChamp7.Text
         End If
         If txtValueChamp8.Text <> "" Then
-            CurrentGenericItem.Champ8Libelle = m_CurrentGenericItemLibelle.Champ8Libelle
+            CurrentGenericItem.Champ8Libelle = If(m_CurrentGenericItemLibelle IsNot Nothing, m_CurrentGenericItemLibelle.Champ8Libelle, CurrentGenericItem.Champ8Libelle)
             CurrentGenericItem.Champ8Value = txtValueChamp8.Text
         End If
 
@@ -563,14 +563,15 @@ Public Class CtrlGenericItem
     End Sub
 
     ''' <summary>
-    ''' Points are turned into commas and then parsed with CDec, which follows the current culture.
+    ''' Points are turned into the current culture's decimal separator and then parsed with CDec,
+    ''' which follows the current culture.
     ''' Under a French culture "12.50" becomes "12,50", which gives 12.5. The normalised text is
     ''' written back into the box as well. An empty box returns Nothing, which is 0 as a Decimal,
     ''' and text that does not parse makes CDec throw.
     ''' </summary>
     Public Function GetTarifLLD_1erLoyer() As Decimal
         If txt1erLoyer.Text <> "" Then
-            txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", ",")
+            txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
             Return CDec(txt1erLoyer.Text)
         Else
             Return Nothing
@@ -579,11 +580,11 @@ Public Class CtrlGenericItem
 
     ''' <summary>
     ''' Same rules as GetTarifLLD_1erLoyer. An empty box gives 0, and the box text is rewritten with
-    ''' commas.
+    ''' the culture's decimal separator.
     ''' </summary>
     Public Function GetTarifLLD_LoyerSuivant() As Decimal
         If txtLoyerSuivant.Text <> "" Then
-            txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", ",")
+            txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
             Return CDec(txtLoyerSuivant.Text)
         Else
             Return Nothing
@@ -592,11 +593,11 @@ Public Class CtrlGenericItem
 
     ''' <summary>
     ''' Same rules as GetTarifLLD_1erLoyer. An empty box gives 0, and the box text is rewritten with
-    ''' commas.
+    ''' the culture's decimal separator.
     ''' </summary>
     Public Function GetTarifLLD_OptionAchat() As Decimal
         If txtOptionAchat.Text <> "" Then
-            txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", ",")
+            txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
             Return CDec(txtOptionAchat.Text)
         Else
             Return Nothing
