@@ -159,7 +159,7 @@ Public Class CtrlGridMessages
                 theCtrl.PerformLoad()
                 theCtrl.CurrentMessage = theMessage
                 theCtrl.ShowMessage()
-                Dim theFrm As New FrmContainer(theCtrl)
+                Using theFrm As New FrmContainer(theCtrl)
                 ' Saving, refreshing and raising the event happen only when the dialog closes with
                 ' OK.
                 If theFrm.ShowDialog = DialogResult.OK Then
@@ -173,6 +173,7 @@ Public Class CtrlGridMessages
                     ' message box.
                     RaiseEvent MessagesAlerteChanged(Me, EventArgs.Empty)
                 End If
+                End Using
 
             End If
         Catch ex As Exception
