@@ -2,6 +2,7 @@ Imports System.Windows.Forms
 Imports galrarix.soltetia.CoreStd
 Imports System.Threading
 Imports System.Drawing
+Imports System.Data.Common
 
 ''' <summary>
 ''' Setup panel for the database connection. The container calls PerformOK to validate the fields
@@ -134,7 +135,12 @@ Public Class CtrlIdentifiantConnectBdd
         ' With the designer defaults and the box unticked this gives "server=localhost;user
         ' id=root;password=p;port=3306;SslMode=none;" for a password p. The database name is never
         ' added, so the test only opens the server connection.
-        Dim ConnectionString As String = "server=" & txtServer.Text & ";user id=" & txtUserName.Text & ";password=" & txtPassword.Text & ";port=" & txtPort.Text & ";"
+        Dim builder As New DbConnectionStringBuilder()
+        builder("server") = txtServer.Text
+        builder("user id") = txtUserName.Text
+        builder("password") = txtPassword.Text
+        builder("port") = txtPort.Text
+        Dim ConnectionString As String = builder.ConnectionString & ";"
         ' When SSL is ticked no SslMode key is written, so the provider's own default applies.
         If Not chkSSL.Checked Then
             ConnectionString = ConnectionString + "SslMode=none;"
@@ -309,12 +315,17 @@ Public Class CtrlIdentifiantConnectBdd
 
 
         check = check And CheckAdressServeur()
+        check = check And CheckBddName()
         check = check And CheckUser()
         check = check And CheckPort()
 
         Thread.Sleep(2000)
 
-        TestConnection()
+        If check Then
+            TestConnection()
+        Else
+            ResetAffichageEcran()
+        End If
 
         Cursor.Current = Cursors.Default
 
