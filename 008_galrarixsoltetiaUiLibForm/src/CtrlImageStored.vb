@@ -7,6 +7,7 @@ Public Class CtrlImageStored
 
     Public estUpdate As Boolean = False
     Private svcImageStored As IServiceImageStored
+    Private imageChargee As Bitmap
 
     Public Property CurrentImageStored As ImageStored
     Public Property AppContext As ParametrageGeneral
@@ -114,7 +115,14 @@ Public Class CtrlImageStored
         ' The preview loads only once the typed path names an existing file, so partly typed paths
         ' do not throw.
         If IO.File.Exists(txtCheminPhoto.Text) Then
-            PictureBox1.Image = New Bitmap(txtCheminPhoto.Text)
+            Try
+                Dim nouvelleImage As New Bitmap(txtCheminPhoto.Text)
+                PictureBox1.Image = nouvelleImage
+                If imageChargee IsNot Nothing Then imageChargee.Dispose()
+                imageChargee = nouvelleImage
+            Catch ex As ArgumentException
+                ' The file is not a readable image: the preview stays as it is.
+            End Try
         End If
     End Sub
     Private Sub txtDescriptifImage_TextChanged(sender As Object, e As EventArgs) Handles txtDescriptifImage.TextChanged
