@@ -151,18 +151,18 @@ Public Class CtrlInfosLocation
     End Sub
 
     ''' <summary>
-    ''' DateTime.MinValue means no date is set and gives an empty string. ToString uses the current
-    ''' culture's general format, which already includes the time.
+    ''' DateTime.MinValue means no date is set and gives an empty string. ToShortDateString gives the
+    ''' date alone in the current culture, and the time follows the separator.
     ''' </summary>
     Private Function getInfosDateDebutLoc() As String
         Dim sbDateDebut As New Text.StringBuilder
-        If m_CurrentLocation.DateDebut <> DateTime.MinValue Then sbDateDebut.Append(m_CurrentLocation.DateDebut.ToString & " à " & m_CurrentLocation.DateDebut.ToShortTimeString)
+        If m_CurrentLocation.DateDebut <> DateTime.MinValue Then sbDateDebut.Append(m_CurrentLocation.DateDebut.ToShortDateString & " à " & m_CurrentLocation.DateDebut.ToShortTimeString)
         Return sbDateDebut.ToString
     End Function
 
     Private Function getInfosDateFinLoc() As String
         Dim sbDateFin As New Text.StringBuilder
-        If m_CurrentLocation.DateFin <> DateTime.MinValue Then sbDateFin.Append(m_CurrentLocation.DateFin.ToString & " à " & m_CurrentLocation.DateFin.ToShortTimeString)
+        If m_CurrentLocation.DateFin <> DateTime.MinValue Then sbDateFin.Append(m_CurrentLocation.DateFin.ToShortDateString & " à " & m_CurrentLocation.DateFin.ToShortTimeString)
         Return sbDateFin.ToString
     End Function
 
