@@ -76,6 +76,11 @@ Public Class CtrlInfosRapideLocation
     ''' </summary>
     Public Sub resetInfos()
 
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New MethodInvoker(AddressOf resetInfos))
+            Return
+        End If
+
         lblNumLoc.Text = ""
         lblDateLocDebut.Text = ""
         lblDateLocFin.Text = ""
@@ -96,11 +101,14 @@ Public Class CtrlInfosRapideLocation
 
         If _IdEventSelectedInPlanning > 0 Then
             ' The load runs on a separate Task, and Wait blocks this thread until
-            ' LoadInfoseventSelected returns. The Affiche methods below then read the
+            ' LoadInfoseventSelectedAsync completes. The Affiche methods below then read the
             ' m_tmpEvtSelected that the load has just filled.
-            Dim loadingTask As New Task(Sub(state As Object) LoadInfoseventSelected(CInt(state)), _IdEventSelectedInPlanning)
+            Dim loadingTask As New Task(Sub(state As Object) LoadInfoseventSelectedAsync(CInt(state)).Wait(), _IdEventSelectedInPlanning)
             loadingTask.Start()
-            loadingTask.Wait()
+            Try
+                loadingTask.Wait()
+            Catch ex As AggregateException
+            End Try
             ' The panel is refreshed only when the task ended normally. Otherwise the previous
             ' contents stay on screen.
             If loadingTask.Status = TaskStatus.RanToCompletion Then
@@ -604,7 +612,7 @@ Public Class CtrlInfosRapideLocation
     End Sub
 
     ''' <summary>
-    ''' Fire-and-forget wrapper used as the Task body in ShowDescriptifEvtSelected. It returns at
+    ''' Fire-and-forget wrapper around LoadInfoseventSelectedAsync. It returns at
     ''' the first Await that does not complete at once, so only the work before that Await is done
     ''' when the caller's Wait returns.
     ''' </summary>
@@ -648,8 +656,8 @@ Public Class CtrlInfosRapideLocation
             Me.resetInfos()
         End If
         ' Every load step sits above this Await, so it runs synchronously and is finished when
-        ' ShowDescriptifEvtSelected stops waiting. Any step placed after this line would not be
-        ' awaited before the display methods read m_tmpEvtSelected.
+        ' ShowDescriptifEvtSelected stops waiting. Any step placed after this line would run on
+        ' a continuation before the display methods read m_tmpEvtSelected.
         Await Task.Delay(1)
         Return 0
 
