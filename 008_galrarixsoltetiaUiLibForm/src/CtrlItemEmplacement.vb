@@ -143,11 +143,11 @@ Public Class CtrlItemEmplacement
     ''' <summary>
     ''' Clears the error that CheckItem sets.
     ''' </summary>
-    Private Sub CboItems1_ItemSelected(sender As Object, e As EventArgs)
+    Private Sub CboItems1_ItemSelected(sender As Object, e As EventArgs) Handles CboItems1.ItemSelected
         Me.ErrorProvider1.SetError(Me.CboItems1, String.Empty)
     End Sub
 
-    Private Sub CboAgence1_AgenceSelected(sender As Object, e As EventArgs)
+    Private Sub CboAgence1_AgenceSelected(sender As Object, e As EventArgs) Handles CboAgence1.AgenceSelected
         Me.ErrorProvider1.SetError(Me.CboAgence1, String.Empty)
     End Sub
 End Class
