@@ -137,12 +137,13 @@ Public Class CtrlItemEmplacements
                 ' In every dialog built here, AppContext and any CurrentItemEmplacement are
                 ' assigned before PerformLoad is called.
                 tmpCtrlItemEmplacement.PerformLoad()
-                Dim pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
+                Using pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
                 Dim pResult As DialogResult = pFrmItemEmplacement.ShowDialog()
 
                 ' On Cancel nothing is saved and the progress form is never shown.
                 If pResult = DialogResult.OK Then
                     pFrmProgressBar.Show()
+                    Try
                     ' The bar Maximum is 10, so the steps 2, 4, 6 and 10 show 20 %, 40 %, 60 % and
                     ' 100 %.
                     CType(pFrmProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
@@ -160,9 +161,12 @@ Public Class CtrlItemEmplacements
                     CType(pFrmProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                     ' Adding to the BindingList makes the grid show the new row without rebinding.
                     m_ItemEmplacements.Add(tmpItemEmplacement)
+                    Finally
                     pFrmProgressBar.Hide()
                     pFrmProgressBar.Dispose()
+                    End Try
                 End If
+                End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
@@ -191,10 +195,11 @@ Public Class CtrlItemEmplacements
                 tmpCtrlItemEmplacement.AppContext = m_AppContext
                 tmpCtrlItemEmplacement.PerformLoad()
                 tmpCtrlItemEmplacement.ShowItemEmplacement()
-                Dim pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
+                Using pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
                 Dim pResult As DialogResult = pFrmItemEmplacement.ShowDialog()
                 If pResult = DialogResult.OK Then
                     pFrmProgressBar.Show()
+                    Try
                     CType(pFrmProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 2
                     tmpCtrlItemEmplacement.updateItemEmplacement()
                     ' The list entry is not replaced here. The grid shows whatever state the bound
@@ -207,12 +212,15 @@ Public Class CtrlItemEmplacements
                     tmpItemEmplacement.LibelleAgence = m_AppContext.LstAllAgence.GetById(tmpItemEmplacement.IdAgence).Libelle
                     tmpItemEmplacement.LibelleItem = m_AppContext.LstAllItem.getById(tmpItemEmplacement.IdItem).Libelle
                     CType(pFrmProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
+                    Finally
                     pFrmProgressBar.Hide()
                     pFrmProgressBar.Dispose()
+                    End Try
                     ' The row object is edited in place rather than re-added, so the grid is
                     ' repainted to show the new values and labels.
                     DataGridView1.Refresh()
                 End If
+                End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
@@ -270,10 +278,11 @@ Public Class CtrlItemEmplacements
             tmpCtrlItemEmplacement.AppContext = m_AppContext
             tmpCtrlItemEmplacement.PerformLoad()
             tmpCtrlItemEmplacement.ShowItemEmplacement()
-            Dim pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
+            Using pFrmItemEmplacement As FrmContainer = New FrmContainer(tmpCtrlItemEmplacement)
             Dim pResult As DialogResult = pFrmItemEmplacement.ShowDialog()
             If pResult = DialogResult.OK Then
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
