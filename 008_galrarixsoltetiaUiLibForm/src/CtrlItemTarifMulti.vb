@@ -598,6 +598,24 @@ Public Class CtrlItemTarifMulti
     End Function
 
     ''' <summary>
+    ''' Converts a rate text to Decimal, reading the comma as the decimal separator whatever the
+    ''' current culture.
+    ''' </summary>
+    Private Function ConvertTarif(ByVal _str As String) As Decimal
+
+        Dim nfi As New System.Globalization.NumberFormatInfo()
+        Dim dResult As Decimal
+
+        nfi.NumberDecimalSeparator = ","
+        If Not Decimal.TryParse(_str, System.Globalization.NumberStyles.Float, nfi, dResult) Then
+            Throw New InvalidCastException()
+        End If
+
+        Return dResult
+
+    End Function
+
+    ''' <summary>
     ''' Any edit clears that box's error icon at once, so an old message never stays up while the
     ''' user corrects the value. This fires too when CheckFormatTarif or a getter rewrites the text,
     ''' which is why those set the error only after the rewrite.
@@ -737,11 +755,10 @@ Public Class CtrlItemTarifMulti
             ' changes the text on screen and raises TextChanged, which clears any error icon on
             ' the box.
             txtTarifDemiH_A.Text = txtTarifDemiH_A.Text.Replace(".", ",")
-            ' This is an implicit String to Decimal conversion, and it follows the current
-            ' culture. For example, "12.50" becomes "12,50", which reads as 12.5 where the comma
-            ' is the decimal separator. The other getters below follow the same rules for their
-            ' own box.
-            dResult = txtTarifDemiH_A.Text
+            ' This conversion reads the comma as the decimal separator whatever the current
+            ' culture. For example, "12.50" becomes "12,50", which reads as 12.5. The other
+            ' getters below follow the same rules for their own box.
+            dResult = ConvertTarif(txtTarifDemiH_A.Text)
         Else
             dResult = 0
         End If
@@ -756,7 +773,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifH_A.Text <> "" Then
             txtTarifH_A.Text = txtTarifH_A.Text.Replace(".", ",")
-            dResult = txtTarifH_A.Text
+            dResult = ConvertTarif(txtTarifH_A.Text)
         Else
             dResult = 0
         End If
@@ -772,7 +789,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifDemiJ_A.Text <> "" Then
             txtTarifDemiJ_A.Text = txtTarifDemiJ_A.Text.Replace(".", ",")
-            dResult = txtTarifDemiJ_A.Text
+            dResult = ConvertTarif(txtTarifDemiJ_A.Text)
         Else
             dResult = 0
         End If
@@ -787,7 +804,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarifJ_A.Text <> "" Then
             TxtTarifJ_A.Text = TxtTarifJ_A.Text.Replace(".", ",")
-            dResult = TxtTarifJ_A.Text
+            dResult = ConvertTarif(TxtTarifJ_A.Text)
         Else
             dResult = 0
         End If
@@ -802,7 +819,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarif3J_A.Text <> "" Then
             txtTarif3J_A.Text = txtTarif3J_A.Text.Replace(".", ",")
-            dResult = txtTarif3J_A.Text
+            dResult = ConvertTarif(txtTarif3J_A.Text)
         Else
             dResult = 0
         End If
@@ -817,7 +834,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarif5J_A.Text <> "" Then
             TxtTarif5J_A.Text = TxtTarif5J_A.Text.Replace(".", ",")
-            dResult = TxtTarif5J_A.Text
+            dResult = ConvertTarif(TxtTarif5J_A.Text)
         Else
             dResult = 0
         End If
@@ -833,7 +850,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifSemaine_A.Text <> "" Then
             txtTarifSemaine_A.Text = txtTarifSemaine_A.Text.Replace(".", ",")
-            dResult = txtTarifSemaine_A.Text
+            dResult = ConvertTarif(txtTarifSemaine_A.Text)
         Else
             dResult = 0
         End If
@@ -848,7 +865,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifMois_A.Text <> "" Then
             txtTarifMois_A.Text = txtTarifMois_A.Text.Replace(".", ",")
-            dResult = txtTarifMois_A.Text
+            dResult = ConvertTarif(txtTarifMois_A.Text)
         Else
             dResult = 0
         End If
@@ -863,7 +880,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifTrimestre_A.Text <> "" Then
             txtTarifTrimestre_A.Text = txtTarifTrimestre_A.Text.Replace(".", ",")
-            dResult = txtTarifTrimestre_A.Text
+            dResult = ConvertTarif(txtTarifTrimestre_A.Text)
         Else
             dResult = 0
         End If
@@ -878,7 +895,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifAnnee_A.Text <> "" Then
             txtTarifAnnee_A.Text = txtTarifAnnee_A.Text.Replace(".", ",")
-            dResult = txtTarifAnnee_A.Text
+            dResult = ConvertTarif(txtTarifAnnee_A.Text)
         Else
             dResult = 0
         End If
@@ -897,7 +914,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifDemiH_B.Text <> "" Then
             txtTarifDemiH_B.Text = txtTarifDemiH_B.Text.Replace(".", ",")
-            dResult = txtTarifDemiH_B.Text
+            dResult = ConvertTarif(txtTarifDemiH_B.Text)
         Else
             dResult = 0
         End If
@@ -912,7 +929,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifH_B.Text <> "" Then
             txtTarifH_B.Text = txtTarifH_B.Text.Replace(".", ",")
-            dResult = txtTarifH_B.Text
+            dResult = ConvertTarif(txtTarifH_B.Text)
         Else
             dResult = 0
         End If
@@ -927,7 +944,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifDemiJ_B.Text <> "" Then
             txtTarifDemiJ_B.Text = txtTarifDemiJ_B.Text.Replace(".", ",")
-            dResult = txtTarifDemiJ_B.Text
+            dResult = ConvertTarif(txtTarifDemiJ_B.Text)
         Else
             dResult = 0
         End If
@@ -942,7 +959,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarifJ_B.Text <> "" Then
             TxtTarifJ_B.Text = TxtTarifJ_B.Text.Replace(".", ",")
-            dResult = TxtTarifJ_B.Text
+            dResult = ConvertTarif(TxtTarifJ_B.Text)
         Else
             dResult = 0
         End If
@@ -957,7 +974,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarif3J_B.Text <> "" Then
             txtTarif3J_B.Text = txtTarif3J_B.Text.Replace(".", ",")
-            dResult = txtTarif3J_B.Text
+            dResult = ConvertTarif(txtTarif3J_B.Text)
         Else
             dResult = 0
         End If
@@ -972,7 +989,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarif5J_B.Text <> "" Then
             TxtTarif5J_B.Text = TxtTarif5J_B.Text.Replace(".", ",")
-            dResult = TxtTarif5J_B.Text
+            dResult = ConvertTarif(TxtTarif5J_B.Text)
         Else
             dResult = 0
         End If
@@ -987,7 +1004,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifSemaine_B.Text <> "" Then
             txtTarifSemaine_B.Text = txtTarifSemaine_B.Text.Replace(".", ",")
-            dResult = txtTarifSemaine_B.Text
+            dResult = ConvertTarif(txtTarifSemaine_B.Text)
         Else
             dResult = 0
         End If
@@ -1002,7 +1019,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifMois_B.Text <> "" Then
             txtTarifMois_B.Text = txtTarifMois_B.Text.Replace(".", ",")
-            dResult = txtTarifMois_B.Text
+            dResult = ConvertTarif(txtTarifMois_B.Text)
         Else
             dResult = 0
         End If
@@ -1017,7 +1034,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifTrimestre_B.Text <> "" Then
             txtTarifTrimestre_B.Text = txtTarifTrimestre_B.Text.Replace(".", ",")
-            dResult = txtTarifTrimestre_B.Text
+            dResult = ConvertTarif(txtTarifTrimestre_B.Text)
         Else
             dResult = 0
         End If
@@ -1032,7 +1049,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifAnnee_B.Text <> "" Then
             txtTarifAnnee_B.Text = txtTarifAnnee_B.Text.Replace(".", ",")
-            dResult = txtTarifAnnee_B.Text
+            dResult = ConvertTarif(txtTarifAnnee_B.Text)
         Else
             dResult = 0
         End If
@@ -1050,7 +1067,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifDemiH_C.Text <> "" Then
             txtTarifDemiH_C.Text = txtTarifDemiH_C.Text.Replace(".", ",")
-            dResult = txtTarifDemiH_C.Text
+            dResult = ConvertTarif(txtTarifDemiH_C.Text)
         Else
             dResult = 0
         End If
@@ -1065,7 +1082,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifH_C.Text <> "" Then
             txtTarifH_C.Text = txtTarifH_C.Text.Replace(".", ",")
-            dResult = txtTarifH_C.Text
+            dResult = ConvertTarif(txtTarifH_C.Text)
         Else
             dResult = 0
         End If
@@ -1079,7 +1096,7 @@ Public Class CtrlItemTarifMulti
         Dim dResult As Decimal
         If txtTarifDemiJ_C.Text <> "" Then
             txtTarifDemiJ_C.Text = txtTarifDemiJ_C.Text.Replace(".", ",")
-            dResult = txtTarifDemiJ_C.Text
+            dResult = ConvertTarif(txtTarifDemiJ_C.Text)
         Else
             dResult = 0
         End If
@@ -1094,7 +1111,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarifJ_C.Text <> "" Then
             TxtTarifJ_C.Text = TxtTarifJ_C.Text.Replace(".", ",")
-            dResult = TxtTarifJ_C.Text
+            dResult = ConvertTarif(TxtTarifJ_C.Text)
         Else
             dResult = 0
         End If
@@ -1109,7 +1126,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarif3J_C.Text <> "" Then
             txtTarif3J_C.Text = txtTarif3J_C.Text.Replace(".", ",")
-            dResult = txtTarif3J_C.Text
+            dResult = ConvertTarif(txtTarif3J_C.Text)
         Else
             dResult = 0
         End If
@@ -1124,7 +1141,7 @@ Public Class CtrlItemTarifMulti
 
         If TxtTarif5J_C.Text <> "" Then
             TxtTarif5J_C.Text = TxtTarif5J_C.Text.Replace(".", ",")
-            dResult = TxtTarif5J_C.Text
+            dResult = ConvertTarif(TxtTarif5J_C.Text)
         Else
             dResult = 0
         End If
@@ -1140,7 +1157,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifSemaine_C.Text <> "" Then
             txtTarifSemaine_C.Text = txtTarifSemaine_C.Text.Replace(".", ",")
-            dResult = txtTarifSemaine_C.Text
+            dResult = ConvertTarif(txtTarifSemaine_C.Text)
         Else
             dResult = 0
         End If
@@ -1155,7 +1172,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifMois_C.Text <> "" Then
             txtTarifMois_C.Text = txtTarifMois_C.Text.Replace(".", ",")
-            dResult = txtTarifMois_C.Text
+            dResult = ConvertTarif(txtTarifMois_C.Text)
         Else
             dResult = 0
         End If
@@ -1170,7 +1187,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifTrimestre_C.Text <> "" Then
             txtTarifTrimestre_C.Text = txtTarifTrimestre_C.Text.Replace(".", ",")
-            dResult = txtTarifTrimestre_C.Text
+            dResult = ConvertTarif(txtTarifTrimestre_C.Text)
         Else
             dResult = 0
         End If
@@ -1185,7 +1202,7 @@ Public Class CtrlItemTarifMulti
 
         If txtTarifAnnee_C.Text <> "" Then
             txtTarifAnnee_C.Text = txtTarifAnnee_C.Text.Replace(".", ",")
-            dResult = txtTarifAnnee_C.Text
+            dResult = ConvertTarif(txtTarifAnnee_C.Text)
         Else
             dResult = 0
         End If

@@ -155,6 +155,21 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
+    Public Sub RateTypedWithADotKeepsItsValueUnderAnEnglishCulture()
+        ' The rate grid of the equipment screen (CtrlMaterielTPTab3), on a machine set to English.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Dim grille As New CtrlItemTarifMulti()
+            DirectCast(UiLibFormRulesTests.Membre(grille, "txtTarifDemiH_A"), TextBox).Text = "12.5"
+            Assert.True(grille.CheckFormatTarif())
+            Assert.Equal(12.5D, grille.GetTarifDemiH_A())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LocationsOfAnAgencyAreTheManualOnesOnly()
         ' As CtrlItemEmplacement saves a location, and as EvenementHelper records the return of a rental.
         Dim svc = ServiceFactory.CreateServiceItem()
