@@ -282,16 +282,13 @@ Public Class CtrlItemsTV
                 For Each _nd As PersoTreeNode In _ndRoot.Nodes
                     If _nd.CurrentItem.IdItem = _idItem Then
                         ' The handler is still attached here, so this first checks every accessory
-                        ' of the item. The loop below only re-checks the listed ones and never
-                        ' unchecks the others.
+                        ' of the item. The loop below then keeps only the listed ones checked.
                         _nd.Checked = True
                         'on Boucle sur les childs des Item pour chercher les accesoires
                         If Not _nd.Nodes Is Nothing Then
                             For Each _ndItemAccessoire As PersoTreeNode In _nd.Nodes
                                 If Not _lstIdAccessoire Is Nothing AndAlso _lstIdAccessoire.Count > 0 Then
-                                    If _lstIdAccessoire.Contains(_ndItemAccessoire.CurrentAccessoire.idAcccessoire) Then
-                                        _ndItemAccessoire.Checked = True
-                                    End If
+                                    _ndItemAccessoire.Checked = _lstIdAccessoire.Contains(_ndItemAccessoire.CurrentAccessoire.idAcccessoire)
                                 End If
                             Next
                         End If
@@ -514,8 +511,11 @@ Public Class CtrlItemsTV
         Public Property CurrentItemGroupeType As ItemGroupType
         Public Property CurrentAccessoire As Accessoire
 
+        Private Shared ReadOnly m_FontBold As New Font("Microsoft Sans Serif", 8.25!, FontStyle.Bold)
+        Private Shared ReadOnly m_FontRegular As New Font("Microsoft Sans Serif", 8.25!, FontStyle.Regular)
+
         Public Sub New(ByVal _groupType As ItemGroupType)
-            Me.NodeFont = New Font("Microsoft Sans Serif", 8.25!, FontStyle.Bold)
+            Me.NodeFont = m_FontBold
             Me.CurrentItemGroupeType = _groupType
             Me.CurrentItem = Nothing
             'Nom affiché
@@ -526,7 +526,7 @@ Public Class CtrlItemsTV
         End Sub
 
         Public Sub New(ByVal _item As Item)
-            Me.NodeFont = New Font("Microsoft Sans Serif", 8.25!, FontStyle.Regular)
+            Me.NodeFont = m_FontRegular
             Me.CurrentItem = _item
             Me.CurrentItemGroupeType = Nothing
             Me.CurrentAccessoire = Nothing
@@ -535,7 +535,7 @@ Public Class CtrlItemsTV
         End Sub
 
         Public Sub New(ByVal _acc As Accessoire)
-            Me.NodeFont = New Font("Microsoft Sans Serif", 8.25!, FontStyle.Regular)
+            Me.NodeFont = m_FontRegular
             Me.CurrentAccessoire = _acc
             Me.CurrentItem = Nothing
             Me.CurrentItemGroupeType = Nothing
