@@ -85,7 +85,7 @@ Public Class CtrlJourFerie
     Public Sub PerformLoad()
 
         DTP_JourFerier.CustomFormat = "dd/MM/yyyy"
-        DTP_JourFerier.Format = DateTimePickerFormat.Short
+        DTP_JourFerier.Format = DateTimePickerFormat.Custom
         DTP_JourFerier.ShowUpDown = False
         DTP_JourFerier.Width = 80
 
@@ -167,7 +167,7 @@ Public Class CtrlJourFerie
         txtLibelle.Text = m_CurrentJourFerie.Libelle
 
         Me.DTP_JourFerier.CustomFormat = "dd/MM/yyyy"
-        Me.DTP_JourFerier.Format = DateTimePickerFormat.Short
+        Me.DTP_JourFerier.Format = DateTimePickerFormat.Custom
         Me.DTP_JourFerier.Value = m_CurrentJourFerie.DateJourFerie
         Me.DTP_JourFerier.ShowUpDown = False
         Me.DTP_JourFerier.Width = 80
