@@ -112,7 +112,7 @@ Public Class CtrlJournalComptables
 		ctrlEditJournalComptable.PerformLoad()
 
 		' l'editer ds un formulaire modal
-		Dim frmJournalComptable As New FrmContainer(ctrlEditJournalComptable)
+		Using frmJournalComptable As New FrmContainer(ctrlEditJournalComptable)
 		' Any result other than OK counts as cancelled, and nothing is saved.
 		Dim res As DialogResult = frmJournalComptable.ShowDialog
 		' Traiter le resultat
@@ -133,6 +133,7 @@ Public Class CtrlJournalComptables
 			'Ajouter le nouveau journal à la liste => auto-refresh de la datagrid
 			m_JournalComptables.Add(tmpJournalComptable)
 		End If
+		End Using
 
 		'Else annulé
 	End Sub
@@ -152,7 +153,7 @@ Public Class CtrlJournalComptables
 		ctrlEditJournalComptable.ShowJournalComptable()
 
 		' l'editer ds un formulaire modal
-		Dim frmJournalComptable As New FrmContainer(ctrlEditJournalComptable)
+		Using frmJournalComptable As New FrmContainer(ctrlEditJournalComptable)
 		Dim res As DialogResult = frmJournalComptable.ShowDialog
 		' Traiter le resultat
 		If (res = Windows.Forms.DialogResult.OK) Then
@@ -169,6 +170,7 @@ Public Class CtrlJournalComptables
 			DataGridView1.Refresh()
 
 		End If
+		End Using
 
 
 	End Sub
@@ -184,7 +186,7 @@ Public Class CtrlJournalComptables
 					' La suppression est elle possible ?
 					Dim errMsg As New Text.StringBuilder()
 					' The helper writes its reasons into errMsg. Only when it allows deletion is
-					' the journal removed, first from the bound list and then in the database.
+					' the journal removed, first in the database and then from the bound list.
 					If Not m_helperFact2018.CheckIfSuppressionJournalComptablePossible(tmpJournalComptable, errMsg) Then
 						' Suppression interdite
 						Dim msgInterdit As String = "Suppression impossible ou interdite: " & Environment.NewLine
@@ -197,11 +199,11 @@ Public Class CtrlJournalComptables
 						MessageBox.Show(msgInterdit, "Suppression impossible", MessageBoxButtons.OK, MessageBoxIcon.Error)
 					Else
 						' Suppression possible
-						' le supprimer de la liste => auto-refresh de la datagrid
-						m_JournalComptables.Remove(tmpJournalComptable)
-
 						' enregistrer dans la BDD
 						m_helperFact2018.DeleteJournal(tmpJournalComptable.Id)
+
+						' le supprimer de la liste => auto-refresh de la datagrid
+						m_JournalComptables.Remove(tmpJournalComptable)
 					End If
 				Catch ex As Exception
 					MessageBox.Show(ex.Message, "Supprimer", MessageBoxButtons.OK, MessageBoxIcon.Error)
