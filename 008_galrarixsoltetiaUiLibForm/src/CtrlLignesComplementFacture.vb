@@ -93,7 +93,7 @@ Public Class CtrlLignesComplementFacture
 
 
             ' display the LigneComplementFacture info form
-            Dim f As New FrmContainer(ctrl)
+            Using f As New FrmContainer(ctrl)
             If f.ShowDialog() = DialogResult.OK Then
                 ' user clicked on the OK button so let's call the update
                 ctrl.updateLigneComplementFacture()
@@ -108,6 +108,7 @@ Public Class CtrlLignesComplementFacture
                 m_LigneComplementFactures.Add(tmpLigneComplementFacture)
 
             End If
+            End Using
         Else
             ' The messages follow the same order as the checks in VerifieNumEvt: empty, not
             ' numeric, no matching booking.
@@ -133,7 +134,7 @@ Public Class CtrlLignesComplementFacture
         ctrl.CurrentLigneComplementFacture = tmpLigneComplementFacture
         ctrl.ShowLigneComplementFacture()
         ' display the tmpLigneComplementFacture info form
-        Dim f As New FrmContainer(ctrl)
+        Using f As New FrmContainer(ctrl)
         If f.ShowDialog() = DialogResult.OK Then
             ' user clicked on the OK button so let's call the update
             ctrl.updateLigneComplementFacture()
@@ -178,6 +179,7 @@ Public Class CtrlLignesComplementFacture
             ' Refresh only repaints the grid. The bound list is not reloaded from the service.
             DataGridView1.Refresh()
         End If
+        End Using
 
 
     End Sub
@@ -295,7 +297,7 @@ Public Class CtrlLignesComplementFacture
 
     Private Sub DataGridView_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs) Handles DataGridView1.CellValueNeeded
         Try
-            If e.RowIndex > 0 Then
+            If e.RowIndex >= 0 Then
                 If e.ColumnIndex = colTypeLigne.Index Then
                     ' The type column shows the label from EnumTypeLigneComplFactureTools instead
                     ' of the raw enum value.
