@@ -163,7 +163,11 @@ Public Class CtrlListBoxOrdreItem
     End Sub
 
     Private Sub ListBox1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox1.DragOver
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(GetType(Item)) Then
+            e.Effect = DragDropEffects.Move
+        Else
+            e.Effect = DragDropEffects.None
+        End If
     End Sub
 
     Private Sub ListBox1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox1.DragDrop
