@@ -300,15 +300,12 @@ Public Class CtrlLivraison
     Private Function CheckAlarme() As Boolean
         CheckAlarme = True
         If Me.ChkPlanifAlarme.Checked Then
-            ' The alarm entries are validated here only while _IdLivraisonBeforUpdate is 0, that
-            ' is, when ShowLivraison has not loaded a delivery with an id.
-            If _IdLivraisonBeforUpdate = 0 Then
-                ' An alarm already loaded (id above 0) is exempt from the check on dates before
-                ' now, so it can be kept as is. Otherwise the alarm date must come after now.
-                If _IdAlarmeBeforUpdate > 0 Then Me.CtrlAlarme1.EffectueControleDateAlarmeAnterieur = False Else Me.CtrlAlarme1.EffectueControleDateAlarmeAnterieur = True 'Controle d'alarme antérieure a la date du jour effectué
-                CheckAlarme = Me.CtrlAlarme1.checkValues
+            ' The alarm entries are validated whether or not ShowLivraison has loaded a delivery.
+            ' An alarm already loaded (id above 0) is exempt from the check on dates before
+            ' now, so it can be kept as is. Otherwise the alarm date must come after now.
+            If _IdAlarmeBeforUpdate > 0 Then Me.CtrlAlarme1.EffectueControleDateAlarmeAnterieur = False Else Me.CtrlAlarme1.EffectueControleDateAlarmeAnterieur = True 'Controle d'alarme antérieure a la date du jour effectué
+            CheckAlarme = Me.CtrlAlarme1.checkValues
 
-            End If
         End If
     End Function
     Private Function CheckAutorisationAjoutByAppContext() As Boolean
@@ -713,9 +710,12 @@ Public Class CtrlLivraison
             If Me.m_CurrentLivraison IsNot Nothing Then
                 If Me.m_CurrentLivraison.LstLienItemAccessoireALivrer IsNot Nothing AndAlso Me.m_CurrentLivraison.LstLienItemAccessoireALivrer.Count > 0 Then
                     CtrlItemsTV1.SetItemAccessoireACheckedByLstLien(m_CurrentLivraison.LstLienItemAccessoireALivrer)
-                    ' This replaces the list built in ChercheInfosLivraison with the delivery's
-                    ' own list object.
-                    Me._lstLienItemAccessoireEvtALivrerBeforUpdate = m_CurrentLivraison.LstLienItemAccessoireALivrer
+                    ' This replaces the list built in ChercheInfosLivraison with a copy of the
+                    ' delivery's list.
+                    Me._lstLienItemAccessoireEvtALivrerBeforUpdate = New LienItemAccessoireChantierEventEtapeList
+                    For Each _llAccAvant As LienItemAccessoireChantierEtapeEvent In m_CurrentLivraison.LstLienItemAccessoireALivrer
+                        Me._lstLienItemAccessoireEvtALivrerBeforUpdate.Add(_llAccAvant)
+                    Next
                 End If
             Else
                 If ChkItemIdentiqueALocation.Checked = True And Me.m_ListLienItemAccessoireDeLALoc IsNot Nothing Then
@@ -894,7 +894,6 @@ Public Class CtrlLivraison
         If m_CurrentLivraison Is Nothing Then
             Throw New NullReferenceException("Aucune livraison assigné au control ")
         End If
-        ' CheckAlarme validates the alarm only while this is 0.
         _IdLivraisonBeforUpdate = m_CurrentLivraison.IdEvenement
         txtIdLivraison.Text = m_CurrentLivraison.IdEvenement
         ' An empty title falls back to the title supplied by the location.

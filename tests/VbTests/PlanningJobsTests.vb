@@ -106,6 +106,28 @@ Public Class PlanningJobsTests
     End Sub
 
     <Fact>
+    Public Sub DeliveryEditedWithItsAlarmTitleClearedKeepsItsAlarm()
+        Dim loc = EcritLocation("Location avec alarme")
+        Dim ui As New EvenementHelperUI() With {.AppContext = Contexte()}
+        Dim alarme = Sub(f As Form, titre As String)
+                         Dim ecran = UiLibFormRulesTests.Tous(f).OfType(Of CtrlLivraison)().First()
+                         DirectCast(UiLibFormRulesTests.Membre(ecran, "ChkPlanifAlarme"), CheckBox).Checked = True
+                         Dim ctrl = DirectCast(UiLibFormRulesTests.Membre(ecran, "CtrlAlarme1"), CtrlAlarme)
+                         ctrl.txtTitre.Text = titre
+                         ctrl.CtrlDateTimeAlarme.SetDateTime(Date.Today.AddDays(2).AddHours(8))
+                         DirectCast(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+                     End Sub
+        Fenetres.Suivre(Sub() ui.AddOrUpdateLivraisonFromLocation(0, loc), Sub(f) alarme(f, "Appeler le chauffeur"), oui:=True)
+        Dim liens = ServiceFactory.CreateServiceLienEvenement()
+        Dim idLivraison = Assert.Single(liens.GetListLienEvenementByIdParent(loc.IdEvenement)).EvtEnfant
+        Dim idAlarme = Assert.Single(liens.GetListLienEvenementByIdParent(idLivraison)).EvtEnfant
+
+        ' OK with the title cleared shows the error; the window is then closed, and the alarm stays.
+        Fenetres.Suivre(Sub() ui.AddOrUpdateLivraisonFromLocation(idLivraison, loc), Sub(f) alarme(f, ""), oui:=True)
+        Assert.Equal("Appeler le chauffeur", ServiceFactory.CreateServiceAlarme().GetAlarmeByIdEvt(idAlarme).Libelle)
+    End Sub
+
+    <Fact>
     Public Sub EmptyRequiredFieldsShowTheScreensMessagesAndSaveNothing()
         For Each cas In {(CType(New CtrlMessage(), Control), "txtTitre", "Le titre est obligatoire"),
                          (CType(New CtrlAlarme(), Control), "txtTitre", "Le titre est obligatoire"),
