@@ -146,7 +146,6 @@ Public Class CtrlMailingWpf
     Private Function CreateHtml4TopBody(ByVal _BaliseBodyCssArgument As String, ByVal _argUserRegisterForLienImg As String) As String
 
         _BaliseBodyCssArgument = "leftmargin=""0"" marginwidth=""0"" topmargin=""0"" marginheight=""0"" offset=""0"""
-        _argUserRegisterForLienImg = "email=test.user@mail-four.example&list=3&userregister=39"
 
         Dim _strBuilder As New StringBuilder
 
@@ -181,8 +180,6 @@ Public Class CtrlMailingWpf
 
     End Function
     Private Function CreateHtml4BottomBody(_argUserRegisterForLienImg As String) As String
-
-        _argUserRegisterForLienImg = "email=test.user@mail-four.example&list=3&userregister=39"
 
         Dim _strBuilder As New StringBuilder
 
