@@ -456,7 +456,7 @@ Public Class CtrlMaterielTP
     GroupBoxVente.Left = 320
     GroupBoxLoc.Top = 70
 
-    GroupBoxLoc.Top = 70
+    GroupBoxVente.Top = 70
   End Sub
 
 #End Region
