@@ -185,12 +185,14 @@ Public Class CtrlMaterielTPTab3
         Me.m_CurrentMaterielTP.TarifBaseItem.LLD_1erLoyer = GetTarifLLD_1erLoyer()
         Me.m_CurrentMaterielTP.TarifBaseItem.LLD_LoyerSuivant = GetTarifLLD_LoyerSuivant()
         Me.m_CurrentMaterielTP.TarifBaseItem.LLD_OptionAchat = GetTarifLLD_OptionAchat()
-        ' The count is written only when the box holds a number, so an empty or non-numeric box
-        ' leaves the previous LLD_NbLoyer in place. IsNumeric accepts values outside the Short
-        ' range (-32768 to 32767) and MaxLength allows 11 characters, so "40000" passes the test
-        ' and CShort then throws an OverflowException.
-        If Me.txtNbLoyer.Text <> String.Empty AndAlso IsNumeric(Me.txtNbLoyer.Text) Then
+        ' The count is written only when the box holds a number that fits in a Short (-32768 to
+        ' 32767), and an empty box stores 0. IsNumeric accepts larger values and MaxLength allows
+        ' 11 characters, so such a value, like a non-numeric one, leaves the previous LLD_NbLoyer
+        ' in place.
+        If Me.txtNbLoyer.Text <> String.Empty AndAlso IsNumeric(Me.txtNbLoyer.Text) AndAlso Math.Round(CDbl(Me.txtNbLoyer.Text)) <= Short.MaxValue AndAlso Math.Round(CDbl(Me.txtNbLoyer.Text)) >= Short.MinValue Then
             Me.m_CurrentMaterielTP.TarifBaseItem.LLD_NbLoyer = CShort(Me.txtNbLoyer.Text)
+        ElseIf Me.txtNbLoyer.Text = String.Empty Then
+            Me.m_CurrentMaterielTP.TarifBaseItem.LLD_NbLoyer = 0
         End If
     End Sub
     ''' <summary>
@@ -244,11 +246,26 @@ Public Class CtrlMaterielTPTab3
         Return _b
     End Function
     ''' <summary>
-    ''' The result comes only from the child grid's own format check.
+    ''' The result combines the child grid's own format check with the LLD / LOA amount boxes.
     ''' </summary>
     Private Function CheckTarifLocation() As Boolean
-        Dim _b As Boolean = True
-        Return Me.CtrlItemTarif1.CheckFormatTarif()
+        Dim _b As Boolean = Me.CtrlItemTarif1.CheckFormatTarif()
+        _b = _b And CheckTarifLLD(Me.txt1erLoyer)
+        _b = _b And CheckTarifLLD(Me.txtLoyerSuivant)
+        _b = _b And CheckTarifLLD(Me.txtOptionAchat)
+        Return _b
+    End Function
+    Private Function CheckTarifLLD(ByVal _txt As Control) As Boolean
+        If _txt.Text = String.Empty Then Return True
+        _txt.Text = _txt.Text.Replace(".", ",")
+        Dim _bb As Boolean = CheckRegexDecimal(_txt.Text)
+        If _bb Then
+            Me.ErrorProvider1.SetError(_txt, String.Empty)
+        Else
+            'Marque en erreur
+            Me.ErrorProvider1.SetError(_txt, "Le format saisi est incorrect")
+        End If
+        Return _bb
     End Function
     Private Function CheckRegexDecimal(ByVal _str As String) As Boolean
         ' The text must have already had "." replaced by ",": one or more digits, then optionally
