@@ -643,9 +643,9 @@ Partial Public Class CtrlMaterielTPTab4
     Public Function CheckPrixComplementaires() As Boolean
         Dim bAllCheckOK As Boolean = True
         Dim bValid As Boolean
-        ' Seasonal prices are optional. Only an entry that is numeric and rounds above 0 gets
-        ' format-checked. A blank entry gets no error here.
-        If Me.txtPrix_Heure_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Heure_BS.Text) AndAlso CInt(Me.txtPrix_Heure_BS.Text) > 0 Then
+        ' Seasonal prices are optional. Every non-blank entry gets format-checked. A blank entry
+        ' gets no error here.
+        If Me.txtPrix_Heure_BS.Text <> "" Then
             Me.txtPrix_Heure_BS.Text = Me.txtPrix_Heure_BS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Heure_BS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -657,7 +657,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Heure_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Heure_MS.Text) AndAlso CInt(Me.txtPrix_Heure_MS.Text) > 0 Then
+        If Me.txtPrix_Heure_MS.Text <> "" Then
             Me.txtPrix_Heure_MS.Text = Me.txtPrix_Heure_MS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Heure_MS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -669,7 +669,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Heure_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Heure_HS.Text) AndAlso CInt(Me.txtPrix_Heure_HS.Text) > 0 Then
+        If Me.txtPrix_Heure_HS.Text <> "" Then
             Me.txtPrix_Heure_HS.Text = Me.txtPrix_Heure_HS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Heure_HS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -682,7 +682,7 @@ Partial Public Class CtrlMaterielTPTab4
             End If
         End If
 
-        If Me.txtPrix_Jour_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_BS.Text) AndAlso CInt(Me.txtPrix_Jour_BS.Text) > 0 Then
+        If Me.txtPrix_Jour_BS.Text <> "" Then
             Me.txtPrix_Jour_BS.Text = Me.txtPrix_Jour_BS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Jour_BS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -694,7 +694,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Jour_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_MS.Text) AndAlso CInt(Me.txtPrix_Jour_MS.Text) > 0 Then
+        If Me.txtPrix_Jour_MS.Text <> "" Then
             Me.txtPrix_Jour_MS.Text = Me.txtPrix_Jour_MS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Jour_MS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -706,7 +706,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Jour_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_HS.Text) AndAlso CInt(Me.txtPrix_Jour_HS.Text) > 0 Then
+        If Me.txtPrix_Jour_HS.Text <> "" Then
             Me.txtPrix_Jour_HS.Text = Me.txtPrix_Jour_HS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Jour_HS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -719,7 +719,7 @@ Partial Public Class CtrlMaterielTPTab4
             End If
         End If
 
-        If Me.txtPrix_Weekend_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_BS.Text) AndAlso CInt(Me.txtPrix_Weekend_BS.Text) > 0 Then
+        If Me.txtPrix_Weekend_BS.Text <> "" Then
             Me.txtPrix_Weekend_BS.Text = Me.txtPrix_Weekend_BS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Weekend_BS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -731,7 +731,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Weekend_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_MS.Text) AndAlso CInt(Me.txtPrix_Weekend_MS.Text) > 0 Then
+        If Me.txtPrix_Weekend_MS.Text <> "" Then
             Me.txtPrix_Weekend_MS.Text = Me.txtPrix_Weekend_MS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Weekend_MS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -743,7 +743,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Weekend_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_HS.Text) AndAlso CInt(Me.txtPrix_Weekend_HS.Text) > 0 Then
+        If Me.txtPrix_Weekend_HS.Text <> "" Then
             Me.txtPrix_Weekend_HS.Text = Me.txtPrix_Weekend_HS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Weekend_HS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -757,7 +757,7 @@ Partial Public Class CtrlMaterielTPTab4
         End If
 
 
-        If Me.txtPrix_Semaine_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_BS.Text) AndAlso CInt(Me.txtPrix_Semaine_BS.Text) > 0 Then
+        If Me.txtPrix_Semaine_BS.Text <> "" Then
             Me.txtPrix_Semaine_BS.Text = Me.txtPrix_Semaine_BS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Semaine_BS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -769,7 +769,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Semaine_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_MS.Text) AndAlso CInt(Me.txtPrix_Semaine_MS.Text) > 0 Then
+        If Me.txtPrix_Semaine_MS.Text <> "" Then
             Me.txtPrix_Semaine_MS.Text = Me.txtPrix_Semaine_MS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Semaine_MS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -781,7 +781,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Semaine_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_HS.Text) AndAlso CInt(Me.txtPrix_Semaine_HS.Text) > 0 Then
+        If Me.txtPrix_Semaine_HS.Text <> "" Then
             Me.txtPrix_Semaine_HS.Text = Me.txtPrix_Semaine_HS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Semaine_HS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -794,7 +794,7 @@ Partial Public Class CtrlMaterielTPTab4
             End If
         End If
 
-        If Me.txtPrix_Mois_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_BS.Text) AndAlso CInt(Me.txtPrix_Mois_BS.Text) > 0 Then
+        If Me.txtPrix_Mois_BS.Text <> "" Then
             Me.txtPrix_Mois_BS.Text = Me.txtPrix_Mois_BS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Mois_BS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -806,7 +806,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Mois_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_MS.Text) AndAlso CInt(Me.txtPrix_Mois_MS.Text) > 0 Then
+        If Me.txtPrix_Mois_MS.Text <> "" Then
             Me.txtPrix_Mois_MS.Text = Me.txtPrix_Mois_MS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Mois_MS.Text)
             bAllCheckOK = bAllCheckOK And bValid
@@ -818,7 +818,7 @@ Partial Public Class CtrlMaterielTPTab4
                 bAllCheckOK = False
             End If
         End If
-        If Me.txtPrix_Mois_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_HS.Text) AndAlso CInt(Me.txtPrix_Mois_HS.Text) > 0 Then
+        If Me.txtPrix_Mois_HS.Text <> "" Then
             Me.txtPrix_Mois_HS.Text = Me.txtPrix_Mois_HS.Text.Replace(".", ",")
             bValid = CheckRegexDecimal(Me.txtPrix_Mois_HS.Text)
             bAllCheckOK = bAllCheckOK And bValid
