@@ -106,7 +106,7 @@ Public Class CtrlModeReglements
 
         Dim ctrlModeReglement As New CtrlModeReglement
         ctrlModeReglement.PerformLoad()
-        Dim dlg As New FrmContainer(ctrlModeReglement)
+        Using dlg As New FrmContainer(ctrlModeReglement)
         Dim result As DialogResult = dlg.ShowDialog()
         If (result = Windows.Forms.DialogResult.OK) Then
 
@@ -122,6 +122,7 @@ Public Class CtrlModeReglements
             m_ModeReglements.Add(tmpModeReglement)
 
         End If
+        End Using
 
     End Sub
 
@@ -132,7 +133,7 @@ Public Class CtrlModeReglements
         ctrlModeReglement.CurrentModeReglement = tmpModeReglement
         ctrlModeReglement.ShowModeReglement()
 
-        Dim dlg As New FrmContainer(ctrlModeReglement)
+        Using dlg As New FrmContainer(ctrlModeReglement)
         Dim result As DialogResult = dlg.ShowDialog()
         If (result = Windows.Forms.DialogResult.OK) Then
             ctrlModeReglement.updateModeReglement()
@@ -144,6 +145,7 @@ Public Class CtrlModeReglements
             DataGridView1.Refresh()
 
         End If
+        End Using
 
     End Sub
 
@@ -213,10 +215,10 @@ Public Class CtrlModeReglements
         colIdModeReglement = CreateColumn("colIdModeReglement", "n°", "Id")
         colLibelle = CreateColumn("colLibelle", "Libelle", "Libelle")
         colLibelleCourt = CreateColumn("colLibelleCourt", "Libelle court", "LibelleCourt")
-        ' The empty property name leaves this column unbound, so its values come from
+        ' The empty property name leaves these columns unbound, so their values come from
         ' CellValueNeeded.
         colCodeComptable = CreateColumn("colCodeComptable", "Code comptable", "")
-        colJournalComptable = CreateColumn("colJournalComptable", "Journal comptable", "IdJournalComptable")
+        colJournalComptable = CreateColumn("colJournalComptable", "Journal comptable", "")
 
         ' Libelle takes the width left over, while the other columns size to their content.
         colLibelle.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
