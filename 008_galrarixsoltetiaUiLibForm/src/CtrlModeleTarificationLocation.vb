@@ -196,7 +196,7 @@ Public Class CtrlModeleTarificationLocation
         m_CurrentModeleTarification.TauxAssurance = m_CurrentTarification.TauxAssurance
         m_CurrentModeleTarification.TypeTotal = m_CurrentTarification.TypeTotal
         m_CurrentModeleTarification.Formule = m_CurrentTarification.Formule
-        m_CurrentModeleTarification.TotalFixeHT = m_CurrentTarification.TotalFixeHT
+        m_CurrentModeleTarification.TotalCalculerParFormule = m_CurrentTarification.TotalCalculerParFormule
 
         m_CurrentModeleTarification.Remarque = m_CurrentTarification.Remarque
 
