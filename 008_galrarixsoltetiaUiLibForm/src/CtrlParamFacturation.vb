@@ -321,6 +321,7 @@ Public Class CtrlParamFacturation
 		If res = Windows.Forms.DialogResult.OK Then
 			fc.UpdateAndSaveArticleComptableForContrat()
 		End If
+		myCont.Dispose()
 	End Sub
 
 	Private Sub btnJournaux_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJournaux.Click
@@ -343,6 +344,7 @@ Public Class CtrlParamFacturation
 		Dim res As DialogResult = myCont.ShowDialog()
 		If res = Windows.Forms.DialogResult.OK Then
 		End If
+		myCont.Dispose()
 	End Sub
 
 	Private Sub btnExerciceComptable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExerciceComptable.Click
@@ -359,5 +361,6 @@ Public Class CtrlParamFacturation
 
 
 		End If
+		myCont.Dispose()
 	End Sub
 End Class
