@@ -189,7 +189,7 @@ Public Class CtrlPeriodeNonFacturable
     End Sub
 
     Private Sub CtrlDateTimePikerFin_DateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CtrlDateTimePikerFin.DTP_DateChanged, CtrlDateTimePikerFin.DTP_TimeChanged
-        Me.ErrorProvider1.SetError(Me.CtrlDateTimePikerDebut, String.Empty)
+        Me.ErrorProvider1.SetError(Me.CtrlDateTimePikerFin, String.Empty)
     End Sub
 
     Public Sub ShowPeriodeNonFacturable()
