@@ -38,10 +38,11 @@ Public Class CtrlPeriodeNonFacturables
 
         Dim ftredition As New CoreStd.PeriodeNonFacturableFiltre
 
-        ' A blank or non-numeric value leaves IdEvt unset, so rental number is not a restriction.
-        ' For example, "12" filters on rental 12.
-        If (Me.txtIdEvt.Text IsNot Nothing AndAlso Me.txtIdEvt.Text <> "" AndAlso IsNumeric(Me.txtIdEvt.Text)) Then
-            ftredition.IdEvt = CInt(Me.txtIdEvt.Text)
+        ' A blank value, or one that is not a whole number, leaves IdEvt unset, so rental number is
+        ' not a restriction. For example, "12" filters on rental 12.
+        Dim idEvtSaisi As Integer
+        If (Me.txtIdEvt.Text IsNot Nothing AndAlso Me.txtIdEvt.Text <> "" AndAlso Integer.TryParse(Me.txtIdEvt.Text, idEvtSaisi)) Then
+            ftredition.IdEvt = idEvtSaisi
         End If
         ' A null selection or an id of 0 or less adds no restriction on work site. The same rule
         ' applies to the item below.
@@ -119,6 +120,7 @@ Public Class CtrlPeriodeNonFacturables
             ' The list is still Nothing if no search has been run yet.
             If (Me.m_PeriodeNonFacturables Is Nothing) Then
                 Me.m_PeriodeNonFacturables = New BindingList(Of Corestd.PeriodeNonFacturable)
+                Me.DataGridView1.DataSource = Me.m_PeriodeNonFacturables
             End If
             Me.m_PeriodeNonFacturables.Add(newPeriodeNonFacturable)
         End If
