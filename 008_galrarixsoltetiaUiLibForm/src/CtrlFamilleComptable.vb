@@ -197,7 +197,7 @@ Public Class CtrlFamilleComptable
     Private Sub CboTauxTva1_TauxTvaSelected(sender As Object, e As EventArgs) Handles CboTauxTva1.TauxTvaSelected
         ErrorProvider1.SetError(CboTauxTva1, String.Empty)
     End Sub
-    Private Sub CboCompteComptable1_CompteComptableSelected(sender As Object, e As EventArgs)
+    Private Sub CboCompteComptable1_CompteComptableSelected(sender As Object, e As EventArgs) Handles CboCompteComptable1.CompteComptableSelected
         ErrorProvider1.SetError(CboCompteComptable1, String.Empty)
     End Sub
     Private Sub CboJournalComptable1_JournalComptableSelected(sender As Object, e As EventArgs) Handles CboJournalComptable1.JournalComptableSelected
