@@ -156,10 +156,10 @@ Public Class CtrlAcompte
             m_CurrentAcompte.IdAcompte = 0
         End If
         m_CurrentAcompte.TypeAcompte = CboTypeAcompte1.SelectedCautionType.IdCautionType
-        ' Callers must run checkValues first. Otherwise SelectedCautionType may be Nothing or CDec
-        ' may throw. CDec parses with the current culture, so the comma must be its decimal
-        ' separator.
-        m_CurrentAcompte.Montant = CDec(Me.txtMontant.Text.Replace(".", ","))
+        ' Callers must run checkValues first. Otherwise SelectedCautionType may be Nothing or the
+        ' parse may throw. The comma checkValues tested is read as the decimal separator whatever
+        ' the current culture.
+        m_CurrentAcompte.Montant = Decimal.Parse(Me.txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         If Me.ChkAcompte.Checked Then
             m_CurrentAcompte.AcompteRendu = True
             m_CurrentAcompte.DateRenduAcompte = m_DateRenduAcompte
