@@ -156,9 +156,9 @@ Public Class CtrlArrhes
         ' Recup Arrhes
         Me.m_CurrentArrhes.TypeArrhes = CboTypeArrhes1.SelectedCautionType.IdCautionType
         ' Requires a successful checkValues first: otherwise the selected type can be Nothing and
-        ' the amount text may not convert. The dot to comma replacement matches the format
-        ' CheckMontant accepts, so "12.5" is read as "12,5".
-        Me.m_CurrentArrhes.Montant = CDec(Me.txtMontant.Text.Replace(".", ","))
+        ' the amount text may not convert. The comma CheckMontant accepts is read as the decimal
+        ' separator whatever the current culture, so "12,5" and "12.5" both give 12.5.
+        Me.m_CurrentArrhes.Montant = Decimal.Parse(Me.txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         If ChkArrhes.Checked Then
             Me.m_CurrentArrhes.ArrhesRendu = True
             Me.m_CurrentArrhes.DateRenduArrhes = Me.m_DateRenduArrhes
