@@ -264,8 +264,9 @@ Public Class CtrlDepotGarantie
         ' NullReferenceException.
         m_CurrentDepotGarantie.TypeDepotGarantie = CboTypeDepotGarantie1.SelectedCautionType.IdCautionType
 
-        ' Assumes CheckMontant passed; CDec throws on empty or malformed text.
-        m_CurrentDepotGarantie.Montant = CDec(txtMontant.Text.Replace(".", ","))
+        ' Assumes CheckMontant passed; the parse throws on empty or malformed text. Its comma is
+        ' read as the decimal separator whatever the current culture.
+        m_CurrentDepotGarantie.Montant = Decimal.Parse(txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
 
         If ChkDepotGarantie.Checked Then
             m_CurrentDepotGarantie.DepotGarantieRendu = True
