@@ -673,7 +673,7 @@ Public Class PetiteAnnonceData
         "`id_item_loca` = @id_item_loca," & _
         "`id_userregister_loca` = @id_userregister_loca," & _
         "`url_annonce` = @url_annonce," & _
-        "`password` = @password," & _
+        "`password` = IF(`password` <=> @password_saisi, `password`, @password)," & _
         "`compteur_visite` = @compteur_visite," & _
         "`prix_heure_bs` = @prix_heure_bs," & _
         "`prix_heure_ms` = @prix_heure_ms," & _
@@ -830,6 +830,9 @@ Public Class PetiteAnnonceData
 
             cmd.Parameters.AddWithValue("@entete_prix", value.EntetePrix)
             cmd.Parameters("@entete_prix").Direction = ParameterDirection.Input
+
+            cmd.Parameters.AddWithValue("@password_saisi", value.Password)
+            cmd.Parameters("@password_saisi").Direction = ParameterDirection.Input
 
             Return cmd.ExecuteNonQuery
 
