@@ -66,7 +66,6 @@ Public Class RichTextBoxContentData
                     ' Columns are read by name, so the column order of SELECT * does not matter
                     ' here.
                     m_RichTextBoxContent.Id = _dr.GetInt32("id")
-                    m_RichTextBoxContent.ContentRTF = _dr.GetString("content")
                     ' A NULL content becomes String.Empty.
                     If _dr("content") IsNot DBNull.Value Then m_RichTextBoxContent.ContentRTF = _dr.GetString("content") Else m_RichTextBoxContent.ContentRTF = String.Empty
                     m_RichTextBoxContent.IdEvt = _dr.GetInt32("id_evt")
@@ -88,7 +87,6 @@ Public Class RichTextBoxContentData
                 ' defaults, such as Id 0, and is not Nothing.
                 While _dr.Read
                     m_List.Id = _dr.GetInt32("id")
-                    m_List.ContentRTF = _dr.GetString("content")
                     If _dr("content") IsNot DBNull.Value Then m_List.ContentRTF = _dr.GetString("content") Else m_List.ContentRTF = String.Empty
                     m_List.IdEvt = _dr.GetInt32("id_evt")
                     m_List.IdItem = _dr.GetInt32("id_item")
