@@ -488,6 +488,7 @@ Public Class TarificationData
 
             ' A TarificationSpecifique whose id is 0 or unknown deletes nothing here and adds
             ' 0 to the count.
+            ModuleConnectManager.FermeConnection(conn)
             Dim nbLigneAffectTarifSpecif As Integer = TarificationData.DeleteTarificationSpecifique(value.TarificationSpecifique)
 
             Return (nbLigneAffect + nbLigneAffectTarifSpecif)
@@ -511,6 +512,7 @@ Public Class TarificationData
             cmd.Parameters("@ID_TARIFICATION").Direction = ParameterDirection.Input
             Dim nbLigneAffect As Integer = cmd.ExecuteNonQuery
 
+            ModuleConnectManager.FermeConnection(conn)
             Dim nbLigneAffectTarifSpecif As Integer = TarificationData.DeleteTarificationSpecifiqueByIdTarification(_id)
 
             Return (nbLigneAffect + nbLigneAffectTarifSpecif)
