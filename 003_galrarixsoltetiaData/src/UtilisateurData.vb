@@ -555,7 +555,7 @@ Public Class UtilisateurData
                 UtilisateurDroitData.Insert(value.Autorisation)
             End If
 
-            Return value.IdUserLogiciel
+            Return If(_estModeApi, value.IdUserApi, value.IdUserLogiciel)
         Catch mysqlEx As MySqlException
             Throw New Exception("Error request inserting Utilisateur to Database: " & mysqlEx.Message)
         Finally
