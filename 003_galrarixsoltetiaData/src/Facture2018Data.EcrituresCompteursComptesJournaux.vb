@@ -291,7 +291,9 @@ Partial Public Class Facture2018Data
 
             ' MAX always yields a single row, so this loop runs once.
             While dr.Read
-                _firstStep = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _firstStep = dr.GetInt32("MAX_ID")
+                End If
             End While
             ' The Finally block still runs after this Return and closes the connection.
             Return _firstStep
