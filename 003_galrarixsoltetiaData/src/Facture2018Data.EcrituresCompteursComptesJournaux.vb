@@ -705,7 +705,9 @@ Partial Public Class Facture2018Data
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read
-                _firstStep = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _firstStep = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return CShort(_firstStep)
 
