@@ -123,6 +123,9 @@ Public Class LienItemAccessoireEventData
     Public Shared Function GetLienItemAccessoireListByListIdEvent(_ListidEvent As List(Of Integer)) As LienItemAccessoireChantierEventEtapeList
 
         Dim sqlStr As String = ConstruitRequeteOptionIn(_ListidEvent)
+        If sqlStr = "" Then
+            Return New LienItemAccessoireChantierEventEtapeList
+        End If
 
         Sql = "SELECT * FROM " & m_NomTable & " WHERE `ID_EVT` "
         Sql = Sql & sqlStr
@@ -155,6 +158,9 @@ Public Class LienItemAccessoireEventData
     Public Shared Function GetLienItemAccessoireListByListIdEtape(_ListIdEtape As List(Of Integer)) As LienItemAccessoireChantierEventEtapeList
 
         Dim sqlStr As String = ConstruitRequeteOptionIn(_ListIdEtape)
+        If sqlStr = "" Then
+            Return New LienItemAccessoireChantierEventEtapeList
+        End If
 
         Sql = "SELECT * FROM " & m_NomTable & " WHERE `ID_ETAPE` "
         Sql = Sql & sqlStr
