@@ -275,6 +275,7 @@ Public Class AlarmeData
             cmd.Parameters.AddWithValue("@ID_EVT", _idEvent)
             cmd.Parameters("@ID_EVT").Direction = ParameterDirection.Input
             Dim res As Integer = cmd.ExecuteNonQuery()
+            FermeConnection(conn)
             Dim resDetail As Integer = DeleteDetail(_idEvent)
             Return res + resDetail
         Catch ex As MySqlException
