@@ -495,17 +495,16 @@ Partial Public Class Facture2018Data
                 Dim sqlDelete As String = "DELETE FROM " & m_TableFactEntete
                 sqlDelete += " WHERE `ID` = @ID "
                 Try
+                    ' The lines and footer go first, before this method opens its own connection,
+                    ' in the same children-first order as DeleteFactureByIdEntete.
+                    Dim ResultatLigne As Integer = DeleteFactLigneByIdFactEntete(facture2018.Id)
+                    Dim ResultatPied As Integer = DeleteFactPiedByIdFactEntete(facture2018.Id)
+
                     conn = InitialiseConnectionInXmlFile(True)
                     cmd = CreateCommande(conn, sqlDelete)
 
                     cmd.Parameters.AddWithValue("@ID", facture2018.Id)
                     cmd.Parameters("@ID").Direction = ParameterDirection.Input
-
-                    ' The header command is prepared above but runs only after the lines and
-                    ' footer are gone. This keeps the same children-first order as
-                    ' DeleteFactureByIdEntete.
-                    Dim ResultatLigne As Integer = DeleteFactLigneByIdFactEntete(facture2018.Id)
-                    Dim ResultatPied As Integer = DeleteFactPiedByIdFactEntete(facture2018.Id)
 
                     Dim ResultatEntete As Integer = cmd.ExecuteNonQuery()
 
@@ -539,14 +538,14 @@ Partial Public Class Facture2018Data
                 Dim sqlDelete As String = "DELETE FROM " & m_TableFactEntete
                 sqlDelete += " WHERE `ID` = @ID "
                 Try
+                    Dim ResultatLigne As Integer = DeleteFactLigneByIdFactEntete(facture2018.Id)
+                    Dim ResultatPied As Integer = DeleteFactPiedByIdFactEntete(facture2018.Id)
+
                     conn = InitialiseConnectionInXmlFile(True)
                     cmd = CreateCommande(conn, sqlDelete)
 
                     cmd.Parameters.AddWithValue("@ID", facture2018.Id)
                     cmd.Parameters("@ID").Direction = ParameterDirection.Input
-
-                    Dim ResultatLigne As Integer = DeleteFactLigneByIdFactEntete(facture2018.Id)
-                    Dim ResultatPied As Integer = DeleteFactPiedByIdFactEntete(facture2018.Id)
 
                     Dim ResultatEntete As Integer = cmd.ExecuteNonQuery()
 
