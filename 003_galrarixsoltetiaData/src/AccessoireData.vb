@@ -291,7 +291,9 @@ Public Class AccessoireData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read()
-                newId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    newId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             GetMaxId = newId
