@@ -237,7 +237,7 @@ Public Class AcompteData
     End Function
 
     ''' <summary>
-    ''' Needs a non-empty table: MAX of no rows is NULL, and GetInt32 fails on it.
+    ''' MAX of no rows is NULL, and the result is then 0.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim retour As Integer
@@ -249,7 +249,9 @@ Public Class AcompteData
             dr = ExecuteSelectRequete(cmd)
             ' The aggregate always yields one row; the loop just reads it.
             While dr.Read
-                retour = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    retour = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return retour
         Catch ex As MySqlException
