@@ -785,10 +785,11 @@ Public Class AdresseData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' MAX over an empty table gives one row holding NULL. GetInt32 throws on it, and that
-            ' error is not a MySqlException, so it leaves this method unwrapped.
+            ' MAX over an empty table gives one row holding NULL, and maxid then stays 0.
             While dr.Read()
-                maxid = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxid = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             ' If the query returns no row, maxid keeps its default of 0.
