@@ -733,7 +733,9 @@ Public Class AgenceData
             ' MAX returns a single row, so this loop reads at most once and the result is that
             ' row's value.
             While dr2.Read()
-                listIdMax = dr2.GetInt32("MAX_ID")
+                If dr2("MAX_ID") IsNot DBNull.Value Then
+                    listIdMax = dr2.GetInt32("MAX_ID")
+                End If
             End While
 
             Return listIdMax
@@ -758,7 +760,9 @@ Public Class AgenceData
             dr = ExecuteSelectRequete(cmd)
 
             While dr.Read()
-                listIdMax = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    listIdMax = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return listIdMax
