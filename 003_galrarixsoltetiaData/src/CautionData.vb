@@ -237,8 +237,7 @@ Public Class CautionData
     End Function
 
     ''' <summary>
-    ''' Expects at least one row. MAX over an empty table gives NULL, which GetInt32 cannot
-    ''' read.
+    ''' MAX over an empty table gives NULL, and the result is then 0.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim retour As Integer
@@ -250,7 +249,9 @@ Public Class CautionData
             dr = ExecuteSelectRequete(cmd)
             ' MAX always returns exactly one row, so the loop keeps that single value.
             While dr.Read
-                retour = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    retour = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return retour
         Catch ex As MySqlException
