@@ -540,7 +540,9 @@ Public Class ChantierData
             ' Boucler sur le datareader 
             While dr2.Read()
                 ' max id
-                maxid = dr2.GetInt32("MAX_ID")
+                If dr2("MAX_ID") IsNot DBNull.Value Then
+                    maxid = dr2.GetInt32("MAX_ID")
+                End If
             End While
 
             Return maxid
