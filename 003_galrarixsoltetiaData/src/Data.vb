@@ -568,7 +568,7 @@ Public Class JourFerieData
 
     ''' <summary>
     ''' There is no inner Try here, unlike the item version. On an empty table the NULL maximum
-    ''' makes GetInt32 throw instead of returning 0.
+    ''' is skipped and 0 is returned.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
         Dim id As Integer
@@ -585,7 +585,9 @@ Public Class JourFerieData
 
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                id = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    id = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return id
