@@ -267,7 +267,9 @@ Public Class DepartementData
             ' MAX with no GROUP BY always yields exactly one row, so this loop runs once. When the
             ' table is empty, that row's MAX_ID is NULL.
             While dr.Read
-                retour = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    retour = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return retour
         Catch ex As MySqlException
