@@ -316,7 +316,9 @@ Public Class FactEnteteData
 
             'Retrieve the record
             While dr.Read()
-                newId = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    newId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             GetMaxId = newId
