@@ -345,7 +345,9 @@ Public Class FactLigneData
 
             ' MAX returns a single row, so the loop keeps that one value.
             While dr.Read()
-                id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    id = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return id
