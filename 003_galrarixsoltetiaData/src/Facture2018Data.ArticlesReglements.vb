@@ -207,8 +207,8 @@ Partial Public Class Facture2018Data
     End Function
 
     ''' <summary>
-    ''' MAX over an empty table returns one row holding NULL, not zero rows. So the result only
-    ''' stays 0 when no row is read at all.
+    ''' MAX over an empty table returns one row holding NULL, not zero rows, and the result then
+    ''' stays 0.
     ''' </summary>
     Public Shared Function GetMaxIdArticleComptable() As Integer
         Dim result As Integer
@@ -221,7 +221,9 @@ Partial Public Class Facture2018Data
             dr = ExecuteSelectRequete(cmd)
             While (dr.Read())
                 ' The aggregate yields a single row, so this loop runs at most once.
-                result = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    result = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return result
         Catch ex As MySqlException
