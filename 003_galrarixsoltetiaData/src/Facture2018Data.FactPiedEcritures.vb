@@ -357,7 +357,9 @@ Partial Public Class Facture2018Data
 
             ' The query returns exactly one row, and the loop keeps its value.
             While dr.Read()
-                MaxId = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    MaxId = dr.GetInt32("MAX_ID")
+                End If
             End While
 
             Return MaxId
