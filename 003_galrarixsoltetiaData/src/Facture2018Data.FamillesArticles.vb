@@ -219,7 +219,9 @@ Partial Public Class Facture2018Data
             cmd = ModuleConnectManager.CreateCommande(conn, sqlGetMaxId)
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             While dr.Read()
-                lastid = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    lastid = dr.GetInt16("MAX_ID")
+                End If
             End While
 
             GetMaxIdFamilleComptable = CShort(lastid)
