@@ -134,7 +134,9 @@ Partial Public Class Facture2018Data
             cmd = CreateCommande(conn, sql)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                _id = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _id = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return _id
         Catch ex As MySqlException
@@ -323,7 +325,9 @@ Partial Public Class Facture2018Data
             While dr.Read
                 ' Payment method IDs must stay at or below 32767 for this read and for the Int16
                 ' return value.
-                _id = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _id = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return _id
         Catch ex As MySqlException
@@ -512,7 +516,9 @@ Partial Public Class Facture2018Data
             While dr.Read
                 ' VAT rate IDs must stay at or below 32767 for this read and for the Int16 return
                 ' value.
-                _id = dr.GetInt16("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _id = dr.GetInt16("MAX_ID")
+                End If
             End While
             Return _id
         Catch ex As MySqlException
