@@ -130,11 +130,11 @@ Partial Public Class Facture2018Data
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
 
-            ' MAX on an empty table still returns one row, holding NULL. GetInt32 then throws
-            ' rather than returning 0. That exception is not a MySqlException, so it bypasses the
-            ' wrapping Catch and reaches the caller as is.
+            ' MAX on an empty table still returns one row, holding NULL, and MaxIndex then stays 0.
             While dr.Read()
-                MaxIndex = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    MaxIndex = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return MaxIndex
         Catch ex As MySqlException
@@ -603,8 +603,10 @@ Partial Public Class Facture2018Data
 
             While dr.Read()
                 ' Same rule as GetMaxIdReglement: one row always comes back, and a NULL maximum on
-                ' an empty table makes GetInt32 throw instead of yielding 0.
-                MaxIndex = dr.GetInt32("MAX_ID")
+                ' an empty table leaves 0.
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    MaxIndex = dr.GetInt32("MAX_ID")
+                End If
             End While
             Return MaxIndex
         Catch ex As MySqlException
