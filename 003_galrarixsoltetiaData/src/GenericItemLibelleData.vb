@@ -303,7 +303,9 @@ Public Class GenericItemLibelleData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                idMax = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    idMax = dr.GetInt32("MAX_ID")
+                End If
 
             End While
             Return idMax
