@@ -213,7 +213,7 @@ Partial Public Class ImageStoredData
   ''' </summary>
   ''' <returns>Int value of Max stored image </returns>
   Public Shared Function GetMaxId() As Integer
-    ' On an empty table MAX returns NULL, and GetInt32 does not accept that NULL.
+    ' On an empty table MAX returns NULL, and the result stays 0.
     Dim Sql As String = "SELECT MAX(`id_image`) AS MAX_ID FROM " & m_NomTable
     Dim lResult As Integer
     Try
@@ -226,7 +226,9 @@ Partial Public Class ImageStoredData
 
       ' The query yields one row at most; if none is read, 0 is returned.
       While dr.Read
-        lResult = dr.GetInt32("MAX_ID")
+        If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+          lResult = dr.GetInt32("MAX_ID")
+        End If
       End While
 
       Return lResult
