@@ -517,7 +517,9 @@ Public Class ItemPropertyAnnonceData
 			cmd = ModuleConnectManager.CreateCommande(conn, requete)
 			dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
 			While dr.Read
-				iMaxId = dr.GetInt32("MAX_ID")
+				If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+					iMaxId = dr.GetInt32("MAX_ID")
+				End If
 			End While
 
 			Return iMaxId
