@@ -359,7 +359,9 @@ Public Class LienEvenementData
             ' MAX gives a single row, so this loop runs at most once; ID stays 0 if no row is
             ' read.
             While dr.Read
-                ID = dr.GetInt32("MAX_ID") 'Lecture de lindice existant le plus élevé
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    ID = dr.GetInt32("MAX_ID") 'Lecture de lindice existant le plus élevé
+                End If
             End While
             Return ID
         Catch ex As MySqlException
