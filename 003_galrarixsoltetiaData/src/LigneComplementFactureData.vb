@@ -334,9 +334,10 @@ Public Class LigneComplementFactureData
             'on lit le dr
             While dr.Read
 
-                ' MAX returns NULL when the table has no rows, and GetInt32 then throws. After an
-                ' Insert at least one row exists.
-                maxId = dr.GetInt32("MAX_ID")
+                ' MAX returns NULL when the table has no rows, and maxId then stays 0.
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    maxId = dr.GetInt32("MAX_ID")
+                End If
 
             End While
             Return maxId
