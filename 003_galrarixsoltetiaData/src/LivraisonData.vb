@@ -598,8 +598,8 @@ Public Class LivraisonData
 	
 
 	''' <summary>
-	''' Returns the highest ID_EVT in `evenement`. On an empty table MAX yields NULL, which GetInt32
-	''' cannot read.
+	''' Returns the highest ID_EVT in `evenement`. On an empty table MAX yields NULL, and 0 is
+	''' returned.
 	''' </summary>
 	Shared Function GetMaxId() As Integer
 	 	Dim Sql As String = "SELECT MAX(`ID_EVT`) AS MAX_ID FROM `evenement`"
@@ -611,7 +611,9 @@ Public Class LivraisonData
 			dr = ExecuteSelectRequete(cmd)
 			' The aggregate query always returns exactly one row, so this loop runs once.
 			Do While dr.Read()
-				maxId = dr.GetInt32("MAX_ID")
+				If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+					maxId = dr.GetInt32("MAX_ID")
+				End If
 			Loop
 			Return maxId
 		Catch myerror As MySqlException
