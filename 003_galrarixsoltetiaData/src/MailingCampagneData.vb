@@ -187,7 +187,9 @@ Public Class MailingCampagneData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read
-                id = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    id = dr.GetInt32("MAX_ID")
+                End If
             End While
             CloseDataReader(dr)
             Return id
