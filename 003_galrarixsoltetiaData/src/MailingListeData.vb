@@ -184,7 +184,9 @@ Public Class MailingListeData
             cmd = CreateCommande(conn, sqlRequete)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read()
-                maxid = dr.GetInt32("MAX_ID")
+                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
+                    maxid = dr.GetInt32("MAX_ID")
+                End If
             End While
             CloseDataReader(dr)
             Return maxid
