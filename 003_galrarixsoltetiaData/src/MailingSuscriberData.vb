@@ -314,8 +314,8 @@ Public Class MailingSuscriberData
     ''' <returns>Return  Integer</returns>
     Public Shared Function GetMaxId() As Integer
 
-        ' MAX over an empty table yields NULL, which GetInt32 cannot read. Insert calls this only
-        ' after adding a row.
+        ' MAX over an empty table yields NULL, and 0 is returned. Insert calls this only after
+        ' adding a row.
         Dim Sql As String = "SELECT MAX(`ID_SUSCRIBER`) AS MAX_ID FROM " & m_NomTable
 
         Try
@@ -325,7 +325,9 @@ Public Class MailingSuscriberData
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
             While dr.Read()
-                _id = dr.GetInt32("MAX_ID")
+                If dr("MAX_ID") IsNot DBNull.Value Then
+                    _id = dr.GetInt32("MAX_ID")
+                End If
             End While
             CloseDataReader(dr)
             'retourne l'id max
