@@ -167,6 +167,14 @@ Public Class PlanningJobsTests
         Assert.Equal(1, chantier.ParamCal2.NbLigneSuppCauseDoublonLoc)
     End Sub
 
+    <Fact>
+    Public Sub APeriodWithoutRentalsFindsNoRentedItems()
+        ' The planning and the reports fetch the item links of a period's rentals in one call
+        ' (CtrlImgPlanningAbstract.ChargementLocations.vb, RapportHelper.vb); no rental, no link.
+        EcritLocation("Location hors période")
+        Assert.Empty(ServiceFactory.CreateServiceLienItemAccessoireEvent().GetLienItemAccessoireEventListByListIdEvent(New List(Of Integer)))
+    End Sub
+
     ''' <summary>
     ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
