@@ -155,11 +155,10 @@ Public Class AlarmeData
                 ' this alarm.
                 Dim obj As Evenement = DirectCast(value, Evenement)
                 If obj IsNot Nothing Then
-                    ' The event must be inserted before the detail. GetMaxId then takes the
-                    ' highest ID_EVT, which assumes the new event row holds it.
+                    ' The event must be inserted before the detail. EvenementData.Insert writes
+                    ' the new ID_EVT on obj, which is value itself.
                     EvenementData.Insert(obj)
                     ' Maintenant que l'on a un ID pour l'évènement on peut ajouté les champs qui concernent la livraison
-                    value.IdEvenement = GetMaxId()
                     InsertDetail(value)
                     Return value.IdEvenement
                 End If

@@ -407,7 +407,7 @@ Public Class EvenementData
     ''' <summary>
     ''' The VALUES list has no column names. It must list all 13 columns in the exact table order,
     ''' so adding or reordering a table column breaks this statement. The return value is the
-    ''' affected-row count, 1 on success, not the new id.
+    ''' affected-row count, 1 on success, not the new id, which is written to value.IdEvenement.
     ''' </summary>
     Public Shared Function Insert(value As Evenement) As Integer
         Sql = "INSERT INTO `evenement` VALUES (@ID_EVT,@LIBELLE,@ID_TYPE_EVT,@DATE_DEBUT,@DATE_FIN,@ID_CLIENT_FACTURER,@COULEUR_FOND,@ID_CHANTIER,@ID_AGENCE_DEPART,@ID_AGENCE_RETOUR, @ITEMS_LIER, @ACC_LIER,@POPUP_INFO)"
@@ -468,7 +468,10 @@ Public Class EvenementData
             cmd.Parameters.AddWithValue("@POPUP_INFO", value.PopupInfo)
             cmd.Parameters("@POPUP_INFO").Direction = ParameterDirection.Input
 
-            Return cmd.ExecuteNonQuery()
+            Dim nbLignes As Integer = cmd.ExecuteNonQuery()
+            ' The new id is the one the database assigned to this command's insert.
+            value.IdEvenement = CInt(cmd.LastInsertedId)
+            Return nbLignes
         Catch myerror As MySqlException
             Throw New System.Exception("Error request inserting to Database: " & myerror.Message)
         Finally

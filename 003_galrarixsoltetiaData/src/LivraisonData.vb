@@ -388,11 +388,9 @@ Public Class LivraisonData
 			If value IsNot Nothing Then
 				Dim evenementBase As Evenement = value
 				If evenementBase IsNot Nothing Then
+					' EvenementData.Insert writes the new event's id on evenementBase, which is value
+					' itself, so the detail row is written under that id.
 					EvenementData.Insert(evenementBase)
-					' The new event's id is taken as the highest ID_EVT in `evenement` right after
-					' EvenementData.Insert, so this call must stay between the two inserts. The
-					' detail row is written with whatever id it returns.
-					value.IdEvenement = GetMaxId()
 					InsertDetail(value)
 					Return value.IdEvenement
 				End If

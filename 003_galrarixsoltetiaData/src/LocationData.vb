@@ -337,10 +337,9 @@ Public Class LocationData
                 ' The event part of the rental is written first through EvenementData.
                 dataEvt = value
                 If dataEvt IsNot Nothing Then
+                    ' EvenementData.Insert writes the new id on dataEvt, which is value itself.
                     EvenementData.Insert(dataEvt)
 
-                    'MAJ de l'Id coté classe
-                    value.IdEvenement = GetMaxId()
                     'insertion des données spécifiques dans le Detail souhaiter
                     InsertDetail(value)
 
