@@ -832,9 +832,6 @@ Public Class BienImmobilierData
                         ' The address must also be written before InsertDetail, which stores
                         ' AdresseBien.IdAdresse in bien_immo.ID_ADRESSE_BIEN.
                         InsertAdresseBien(value)
-                        ' This replaces the id InsertAdresseBien left behind. The largest
-                        ' ID_ADRESSE read here is the value the detail row stores.
-                        value.AdresseBien.IdAdresse = GetMaxIdAdresse()
                         ' Runs last so both link ids set above are already on the object when the
                         ' detail row is built.
                         InsertDetail(value)
@@ -880,10 +877,8 @@ Public Class BienImmobilierData
                 value.AdresseBien.IdAdresse = 0
                 ' Links the address row to the new item, which is the key the select joins use.
                 value.AdresseBien.IdItem = value.IdItem
+                ' AdresseData.Insert writes the new address id on AdresseBien.
                 AdresseData.Insert(value.AdresseBien)
-                ' GetMaxId reads the largest ID_ITEM from the item table. Insert overwrites this
-                ' value with GetMaxIdAdresse right after this method returns.
-                value.AdresseBien.IdAdresse = GetMaxId()
             End If
             ' When IdItem is 0 or less, nothing is written and the address id is returned as it
             ' was.
@@ -1882,8 +1877,7 @@ Public Class BienImmobilierData
         End Try
     End Function
     ''' <summary>
-    ''' Returns the largest ID_ADRESSE at query time, or 0 when the table is empty. Insert stores
-    ''' this value as the new property's address id.
+    ''' Returns the largest ID_ADRESSE at query time, or 0 when the table is empty.
     ''' </summary>
     Public Shared Function GetMaxIdAdresse() As Integer
         Dim result As Integer = 0
