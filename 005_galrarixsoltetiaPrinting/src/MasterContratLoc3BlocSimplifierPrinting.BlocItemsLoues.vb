@@ -215,7 +215,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         If Not _options.AfficherElementLouerCol4 Then b.TailleCol4 = 0
         If Not _options.AfficherElementLouerCol5 Then b.TailleCol5 = 0
         If Not _options.AfficherElementLouerCol6 Then b.TailleCol6 = 0
-        If Not _options.AfficherElementLouerCol9 Then b.TailleCol8 = 0
+        If Not _options.AfficherElementLouerCol8 Then b.TailleCol8 = 0
         If Not _options.AfficherElementLouerCol9 Then b.TailleCol9 = 0
         If Not _options.AfficherElementLouerCol10 Then b.TailleCol10 = 0
         If Not _options.AfficherElementLouerCol11 Then b.TailleCol11 = 0
