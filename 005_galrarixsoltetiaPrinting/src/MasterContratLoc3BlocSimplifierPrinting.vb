@@ -524,8 +524,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
               
             Else
                 If Not _Mastercontrat.AppContext.ImageLogoByte Is Nothing AndAlso _Mastercontrat.AppContext.ImageLogoByte.Length > 0 Then
-                    Dim _memstr As New MemoryStream(_Mastercontrat.AppContext.ImageLogoByte)
-                    _bloclogo.Logo = New Bitmap(Image.FromStream(_memstr))
+                    Using _memstr As New MemoryStream(_Mastercontrat.AppContext.ImageLogoByte), _img As Image = Image.FromStream(_memstr)
+                        _bloclogo.Logo = New Bitmap(_img)
+                    End Using
                 Else
                     If Not _Mastercontrat.AppContext.CheminLogo Is Nothing AndAlso _Mastercontrat.AppContext.CheminLogo <> "" Then
                         If File.Exists(_Mastercontrat.AppContext.CheminLogo) Then
