@@ -310,10 +310,11 @@ Public Class ContratLocMaterielPrinting
 
 
                 If _contrat.AppContext.ImageLogoByte IsNot Nothing AndAlso _contrat.AppContext.ImageLogoByte.Length > 0 Then
-                    Dim ms = New MemoryStream(_contrat.AppContext.ImageLogoByte)
                     ' Copying through New Bitmap gives an image that no longer depends on the
                     ' MemoryStream.
-                    bloc.Logo = New Bitmap(Bitmap.FromStream(ms))
+                    Using ms = New MemoryStream(_contrat.AppContext.ImageLogoByte), img = Bitmap.FromStream(ms)
+                        bloc.Logo = New Bitmap(img)
+                    End Using
                 Else
                     If _contrat.AppContext.CheminLogo IsNot Nothing AndAlso _contrat.AppContext.CheminLogo <> "" Then
                         If File.Exists(_contrat.AppContext.CheminLogo) Then
@@ -2111,8 +2112,9 @@ Public Class ContratLocMaterielPrinting
             End If
         Else
             If _contrat.AppContext.ImageConditionGeneralByte IsNot Nothing AndAlso _contrat.AppContext.ImageConditionGeneralByte.Length > 0 Then
-                Dim ms = New MemoryStream(_contrat.AppContext.ImageConditionGeneralByte)
-                bloc.Condition = New Bitmap(Bitmap.FromStream(ms))
+                Using ms = New MemoryStream(_contrat.AppContext.ImageConditionGeneralByte), img = Bitmap.FromStream(ms)
+                    bloc.Condition = New Bitmap(img)
+                End Using
             Else
                 If _contrat.AppContext.CheminConditionGeneral IsNot Nothing AndAlso _contrat.AppContext.CheminConditionGeneral <> "" Then
                     If File.Exists(_contrat.AppContext.CheminConditionGeneral) Then
