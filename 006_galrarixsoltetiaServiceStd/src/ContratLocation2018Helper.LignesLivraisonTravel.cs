@@ -54,17 +54,17 @@ namespace galrarix.soltetia.ServiceStd
                     foreach (KeyValuePair<int, int> kvp in dicoAccFournis)
                     {
                         accTemp = lstAcc.GetByIdAccessoire(kvp.Key);
-                        // The separator depends on the position, not on whether the label was
-                        // found. An unknown accessory can therefore leave ", , " in the text.
-                        if (nbr > 1)
-                        {
-                            strbListAccFournis.Append(", ");
-                        }
+                        // The separator goes before every label after the first one written, so
+                        // an unknown accessory adds nothing.
                         if (accTemp != null)
                         {
+                            if (nbr > 1)
+                            {
+                                strbListAccFournis.Append(", ");
+                            }
                             strbListAccFournis.Append(kvp.Value.ToString() + "x " + accTemp.Libelle);
+                            nbr++;
                         }
-                        nbr++;
                     }
                 }
             }
