@@ -1250,6 +1250,7 @@ Public Class PlanningPrinting
             frm.FormBorderStyle = FormBorderStyle.FixedDialog
             frm.Location = New Point(My.Computer.Screen.WorkingArea.Width / 2, My.Computer.Screen.WorkingArea.Height / 2)
             frm.Show()
+            Try
             CType(frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 1
             ' Chargement des données
             ' Chantier
@@ -1337,6 +1338,9 @@ Public Class PlanningPrinting
 
                 frm.Hide()
             End If
+            Finally
+                frm.Dispose()
+            End Try
         End If
     End Sub
 
