@@ -2700,14 +2700,14 @@ Public Class PlanningPrinting
         Dim srcR As Rectangle
         Dim destR As Rectangle
         Dim g As Graphics = Graphics.FromImage(m_ImageCalendrierVierge)
-        ' laisse l'imprssion passer a la page suivante si les 10% de marge passe dessus 
-        Dim HeightA4 As Decimal = CType(m_page.Height.Inch * 110, Decimal)
+        Dim HeightA4 As Decimal = m_ImagePageVierge.Height - 100
         Dim HeightPrint As Integer = m_ImageCalendrierVierge.Height
-        Dim NbPage As Double = HeightPrint / HeightA4
+        Dim NbPage As Double = (HeightPrint - 20) / HeightA4
         Dim y1 As Integer = 0
-        ' NbPage divides by 110 px per inch of page height, about 909.7 px for landscape A4. An
-        ' image 2000 px high gives 2.2, which CInt rounds to 2, so strips 0, 1 and 2 are drawn.
-        For NumPage As Integer = 0 To CInt(NbPage)
+        ' NbPage divides the image height, less the 20 rows each strip repeats from the one
+        ' before, by the 727 px step. An image 2000 px high gives 2.7, rounded up to 3 strips:
+        ' 0, 1 and 2.
+        For NumPage As Integer = 0 To Math.Ceiling(NbPage) - 1
             If NumPage > 0 Then
                 ' Each later strip starts 727 px (827 - 100) below the previous one but is 747 px
                 ' high, so the last 20 rows of one page are repeated at the top of the next. For
@@ -2718,17 +2718,18 @@ Public Class PlanningPrinting
             destR = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
             ' AddPage replaced m_ImagePageVierge with a new transparent bitmap, so rows below the
             ' end of the calendar image stay empty instead of showing the previous strip.
+            g.Dispose()
             g = Graphics.FromImage(m_ImagePageVierge)
             g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
             ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
             ' here, before AddPage below moves m_gfx to the next page.
             m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New PdfSharp.Drawing.XPoint(20, 0))
-            ' The comparison is against the unrounded NbPage. After the strip where NumPage is the
-            ' last loop value, a page is still added whenever NbPage is above that value.
-            If NumPage < NbPage Then
+            ' A page is added after every strip but the last.
+            If NumPage < Math.Ceiling(NbPage) - 1 Then
                 AddPage()
             End If
         Next
+        g.Dispose()
     End Sub
 
 #End Region
