@@ -2155,6 +2155,10 @@ Public Class PlanningPrinting
         ' The day number is printed in every cell so a printed page can be read without the header
         ' row.
         _g.DrawString(NumJour.ToString, m_FontForJourCaseTravail, BrushCodeFont, r, m_FormatTextMiddleAndCenter)
+        BrushjourNormal.Dispose()
+        BrushjourWeekEnd.Dispose()
+        BrushCodeFont.Dispose()
+        Pen.Dispose()
 
     End Sub
 
@@ -2617,6 +2621,9 @@ Public Class PlanningPrinting
         ' With no StringFormat, the label wraps and is clipped to the bar rectangle.
         g.DrawString(_LibelleBarre, m_FontForBarreEvent, BrushTexte, r)
         BrushBarre.Dispose()
+        PenBarre.Dispose()
+        BrushTexte.Dispose()
+        g.Dispose()
 
     End Sub
 
