@@ -98,6 +98,22 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The job's progress window is closed, not just hidden, once the contract is shown.
+    ''' </summary>
+    <Fact>
+    Public Sub ContractJobClosesItsProgressWindow()
+        Dim helper As New FacturationHelper() With {.AppContext = New ParametrageGeneral()}
+        Dim master As MasterContratLocation = helper.CreateMasterContratLocation(EcritLocation())
+        master.AppContext = helper.AppContext
+        Dim avant = Application.OpenForms.OfType(Of FrmContainer)().ToList()
+
+        Dialogues.Repond(Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_progression.pdf"),
+                         Sub() Call New MasterContratLoc3BlocSimplifierPrinting().createDocumentAImprimer(master, Options(helper.AppContext)))
+
+        Assert.Empty(Application.OpenForms.OfType(Of FrmContainer)().Except(avant))
+    End Sub
+
+    ''' <summary>
     ''' A day rate bills the rental's span in days (2.5 from Monday 08:00 to Wednesday 20:00),
     ''' rounded up to whole days only when the settings ask for it.
     ''' </summary>
