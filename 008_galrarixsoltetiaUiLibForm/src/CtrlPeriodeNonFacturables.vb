@@ -107,7 +107,7 @@ Public Class CtrlPeriodeNonFacturables
         Dim uc As New CtrlPeriodeNonFacturable()
         uc.PerformLoad()
 
-        Dim frm As New FrmContainer(uc)
+        Using frm As New FrmContainer(uc)
         Dim dr As DialogResult = frm.ShowDialog()
 
         If (dr = Windows.Forms.DialogResult.OK) Then
@@ -124,6 +124,7 @@ Public Class CtrlPeriodeNonFacturables
             End If
             Me.m_PeriodeNonFacturables.Add(newPeriodeNonFacturable)
         End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -136,7 +137,7 @@ Public Class CtrlPeriodeNonFacturables
         uc.PerformLoad()
         uc.ShowPeriodeNonFacturable()
 
-        Dim frm As New FrmContainer(uc)
+        Using frm As New FrmContainer(uc)
         Dim dr As DialogResult = frm.ShowDialog()
 
         If (dr = Windows.Forms.DialogResult.OK) Then
@@ -146,6 +147,7 @@ Public Class CtrlPeriodeNonFacturables
             ' dialog fields into CurrentPeriodeNonFacturable.
             svcPeriodeNonFacturable.UpdatePeriodeNonFacturable(tmpPeriodeNonFacturable)
         End If
+        End Using
         DataGridView1.Refresh()
     End Sub
     Public Sub Supprimer(tmpPeriodeNonFacturable As CoreStd.PeriodeNonFacturable)
