@@ -181,8 +181,8 @@ Public Class CtrlReglements
                     End If
                     MessageBox.Show(tmpSortieDiag, "Suppression impossible", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Else
-                    m_Reglements.Remove(tmpReglement)
                     m_helperFact2018.DeleteReglement(tmpReglement.IdReglement)
+                    m_Reglements.Remove(tmpReglement)
                     Dim fact As Facture2018 = m_helperFact2018.GetFactureCompleteByIdEntete(tmpReglement.IdFactEntete)
                     If fact IsNot Nothing AndAlso fact.FactEntete.Id > 0 Then
                         ' Runs after DeleteReglement so the sum no longer counts the deleted
