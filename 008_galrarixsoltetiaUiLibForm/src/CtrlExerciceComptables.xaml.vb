@@ -278,10 +278,10 @@ Public Class CtrlExerciceComptables
                     Windows.Forms.MessageBox.Show(msgtext, "Suppression non autorisée", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                ' The row leaves the BindingList before the service delete. If the delete throws,
-                ' it is gone from that list but still shown in the grid.
-                m_ExerciceComptables.Remove(tmpExerciceComptable)
+                ' The row leaves the lists only after the service delete. If the delete throws,
+                ' it stays in both.
                 m_svcFact2018.DeleteExerciceComptableById(tmpExerciceComptable.Id)
+                m_ExerciceComptables.Remove(tmpExerciceComptable)
                 m_lstLigneGridCollection.Remove(tmpExerciceComptable)
 
             Catch ex As Exception
