@@ -130,8 +130,8 @@ Public Class CtrlTauxTVAs
                     MessageBox.Show(totalMessage, "Suppression impossible", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return
                 End If
-                m_TauxTVAs.Remove(tmpTauxTVA)
                 m_helperFact2018.DeleteTauxTva(CInt(tmpTauxTVA.Id))
+                m_TauxTVAs.Remove(tmpTauxTVA)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Supprimer", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
