@@ -164,11 +164,11 @@ Public Class CtrlCompteComptables
                         End If
                         MessageBox.Show(errMessage, "Suppression impossible", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
-                        ' The row leaves the grid before the stored record is deleted. If the
-                        ' delete throws, the Catch below shows the error and the row stays out of
-                        ' the list.
-                        m_CompteComptables.Remove(tmpCompteComptable)
+                        ' The row leaves the grid only after the stored record is deleted. If the
+                        ' delete throws, the Catch below shows the error and the row stays in the
+                        ' list.
                         m_helperFact2018.DeleteCompteComptable(tmpCompteComptable.Id)
+                        m_CompteComptables.Remove(tmpCompteComptable)
                     End If
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Supprimer", MessageBoxButtons.OK, MessageBoxIcon.Error)
