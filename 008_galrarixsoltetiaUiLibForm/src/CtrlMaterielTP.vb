@@ -650,23 +650,23 @@ Public Class CtrlMaterielTP
     m_CurrentMaterielTP.RemarqueVente = TxtRemarqueVente.Text
 
     ' Dots become commas before the text is converted to the numeric property. The conversion
-    ' follows the current culture. The text is expected to have passed CheckTarifVente first,
-    ' since this method does not validate it.
+    ' reads the comma as the decimal separator whatever the culture. The text is expected to have
+    ' passed CheckTarifVente first, since this method does not validate it.
     If txtTarifAchat.Text <> "" Then
       txtTarifAchat.Text = txtTarifAchat.Text.Replace(".", ",")
-      m_CurrentMaterielTP.TarifAchat = txtTarifAchat.Text
+      m_CurrentMaterielTP.TarifAchat = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAchat.Text)
     Else : m_CurrentMaterielTP.TarifAchat = 0
     End If
 
     If txtTarifVenteConseil.Text <> "" Then
       txtTarifVenteConseil.Text = txtTarifVenteConseil.Text.Replace(".", ",")
-      m_CurrentMaterielTP.TarifVenteConseille = txtTarifVenteConseil.Text
+      m_CurrentMaterielTP.TarifVenteConseille = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifVenteConseil.Text)
     Else : m_CurrentMaterielTP.TarifVenteConseille = 0
     End If
 
     If txtTarifVenteMini.Text <> "" Then
       txtTarifVenteMini.Text = txtTarifVenteMini.Text.Replace(".", ",")
-      m_CurrentMaterielTP.TarifVenteMini = txtTarifVenteMini.Text
+      m_CurrentMaterielTP.TarifVenteMini = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifVenteMini.Text)
     Else : m_CurrentMaterielTP.TarifVenteMini = 0
     End If
 
