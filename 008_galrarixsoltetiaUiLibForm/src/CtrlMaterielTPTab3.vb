@@ -116,24 +116,24 @@ Public Class CtrlMaterielTPTab3
     End Sub
     Public Sub UpdateTabControlData()
         If Me.txtTarifAchat.Text <> String.Empty Then
-            ' Converts "." to "," before CDec, which parses using the current culture, so a comma
-            ' decimal separator is expected. For example, "12.5" becomes "12,5" and then 12.5. The
+            ' Converts "." to "," before the conversion, which reads the comma as the decimal
+            ' separator whatever the culture. For example, "12.5" becomes "12,5" and then 12.5. The
             ' box is rewritten, so the user sees the converted text. Call CheckValue first, since
-            ' CDec throws on text that is not a number.
+            ' the conversion throws on text that is not a number.
             Me.txtTarifAchat.Text = Me.txtTarifAchat.Text.Replace(".", ",")
-            Me.m_CurrentMaterielTP.TarifAchat = CDec(Me.txtTarifAchat.Text)
+            Me.m_CurrentMaterielTP.TarifAchat = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTarifAchat.Text)
         Else
             Me.m_CurrentMaterielTP.TarifAchat = 0
         End If
         If Me.txtTarifVenteConseil.Text <> String.Empty Then
             Me.txtTarifVenteConseil.Text = Me.txtTarifVenteConseil.Text.Replace(".", ",")
-            Me.m_CurrentMaterielTP.TarifVenteConseille = CDec(Me.txtTarifVenteConseil.Text)
+            Me.m_CurrentMaterielTP.TarifVenteConseille = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTarifVenteConseil.Text)
         Else
             Me.m_CurrentMaterielTP.TarifVenteConseille = 0
         End If
         If Me.txtTarifVenteMini.Text <> String.Empty Then
             Me.txtTarifVenteMini.Text = Me.txtTarifVenteMini.Text.Replace(".", ",")
-            Me.m_CurrentMaterielTP.TarifVenteMini = CDec(Me.txtTarifVenteMini.Text)
+            Me.m_CurrentMaterielTP.TarifVenteMini = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTarifVenteMini.Text)
         Else
             Me.m_CurrentMaterielTP.TarifVenteMini = 0
         End If
@@ -287,13 +287,13 @@ Public Class CtrlMaterielTPTab3
         Me.ErrorProvider1.SetError(Me.txtTarifVenteMini, String.Empty)
     End Sub
     ''' <summary>
-    ''' An empty box returns 0. Otherwise "." is turned into "," and CDec is applied, which throws
-    ''' on text that is not a number.
+    ''' An empty box returns 0. Otherwise "." is turned into "," and the text is read with the comma
+    ''' as the decimal separator, which throws on text that is not a number.
     ''' </summary>
     Public Function GetTarifLLD_1erLoyer() As Decimal
         If Me.txt1erLoyer.Text <> String.Empty Then
             Me.txt1erLoyer.Text = Me.txt1erLoyer.Text.Replace(".", ",")
-            Return CDec(Me.txt1erLoyer.Text)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txt1erLoyer.Text)
         Else
             ' Nothing returned from a Decimal function yields 0, so an empty box stores 0, the
             ' same value ShowTabControlData treats as not entered.
@@ -303,7 +303,7 @@ Public Class CtrlMaterielTPTab3
     Public Function GetTarifLLD_LoyerSuivant() As Decimal
         If Me.txtLoyerSuivant.Text <> String.Empty Then
             Me.txtLoyerSuivant.Text = Me.txtLoyerSuivant.Text.Replace(".", ",")
-            Return CDec(Me.txtLoyerSuivant.Text)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtLoyerSuivant.Text)
         Else
             Return Nothing
         End If
@@ -311,7 +311,7 @@ Public Class CtrlMaterielTPTab3
     Public Function GetTarifLLD_OptionAchat() As Decimal
         If Me.txtOptionAchat.Text <> String.Empty Then
             Me.txtOptionAchat.Text = Me.txtOptionAchat.Text.Replace(".", ",")
-            Return CDec(Me.txtOptionAchat.Text)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtOptionAchat.Text)
         Else
             Return Nothing
         End If
