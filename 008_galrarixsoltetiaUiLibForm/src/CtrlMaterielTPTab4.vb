@@ -424,10 +424,10 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonce() As Decimal
         If Me.txtPrixAnnonce.Text <> "" Then
             ' The dot-to-comma rewrite is written back into the text box, so the user sees the
-            ' normalized value. The String is returned through an implicit conversion to Decimal,
-            ' which follows the current culture.
+            ' normalized value. The text is then read with the comma as the decimal separator,
+            ' whatever the current culture.
             Me.txtPrixAnnonce.Text = Me.txtPrixAnnonce.Text.Replace(".", ",")
-            Return Me.txtPrixAnnonce.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrixAnnonce.Text)
         End If
         ' A blank box saves 0. ShowTabControlData shows a 0 price as blank, so blank and 0
         ' round-trip.
@@ -437,7 +437,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceHeureBS() As Decimal
         If Me.txtPrix_Heure_BS.Text <> "" Then
             Me.txtPrix_Heure_BS.Text = Me.txtPrix_Heure_BS.Text.Replace(".", ",")
-            Return Me.txtPrix_Heure_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Heure_BS.Text)
         End If
         Return 0
     End Function
@@ -445,7 +445,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceHeureMS() As Decimal
         If Me.txtPrix_Heure_MS.Text <> "" Then
             Me.txtPrix_Heure_MS.Text = Me.txtPrix_Heure_MS.Text.Replace(".", ",")
-            Return Me.txtPrix_Heure_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Heure_MS.Text)
         End If
         Return 0
     End Function
@@ -453,7 +453,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceHeureHS() As Decimal
         If Me.txtPrix_Heure_HS.Text <> "" Then
             Me.txtPrix_Heure_HS.Text = Me.txtPrix_Heure_HS.Text.Replace(".", ",")
-            Return Me.txtPrix_Heure_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Heure_HS.Text)
         End If
         Return 0
     End Function
@@ -462,7 +462,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncejourBS() As Decimal
         If Me.txtPrix_Jour_BS.Text <> "" Then
             Me.txtPrix_Jour_BS.Text = Me.txtPrix_Jour_BS.Text.Replace(".", ",")
-            Return Me.txtPrix_Jour_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Jour_BS.Text)
         End If
         Return 0
     End Function
@@ -470,7 +470,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncejourMS() As Decimal
         If Me.txtPrix_Jour_MS.Text <> "" Then
             Me.txtPrix_Jour_MS.Text = Me.txtPrix_Jour_MS.Text.Replace(".", ",")
-            Return Me.txtPrix_Jour_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Jour_MS.Text)
         End If
         Return 0
     End Function
@@ -478,7 +478,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncejourHS() As Decimal
         If Me.txtPrix_Jour_HS.Text <> "" Then
             Me.txtPrix_Jour_HS.Text = Me.txtPrix_Jour_HS.Text.Replace(".", ",")
-            Return Me.txtPrix_Jour_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Jour_HS.Text)
         End If
         Return 0
     End Function
@@ -486,7 +486,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceweekendBS() As Decimal
         If Me.txtPrix_Weekend_BS.Text <> "" Then
             Me.txtPrix_Weekend_BS.Text = Me.txtPrix_Weekend_BS.Text.Replace(".", ",")
-            Return Me.txtPrix_Weekend_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Weekend_BS.Text)
         End If
         Return 0
     End Function
@@ -494,7 +494,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceweekendMS() As Decimal
         If Me.txtPrix_Weekend_MS.Text <> "" Then
             Me.txtPrix_Weekend_MS.Text = Me.txtPrix_Weekend_MS.Text.Replace(".", ",")
-            Return Me.txtPrix_Weekend_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Weekend_MS.Text)
         End If
         Return 0
     End Function
@@ -502,7 +502,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnonceweekendHS() As Decimal
         If Me.txtPrix_Weekend_HS.Text <> "" Then
             Me.txtPrix_Weekend_HS.Text = Me.txtPrix_Weekend_HS.Text.Replace(".", ",")
-            Return Me.txtPrix_Weekend_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Weekend_HS.Text)
         End If
         Return 0
     End Function
@@ -510,7 +510,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncesemaineBS() As Decimal
         If Me.txtPrix_Semaine_BS.Text <> "" Then
             Me.txtPrix_Semaine_BS.Text = Me.txtPrix_Semaine_BS.Text.Replace(".", ",")
-            Return Me.txtPrix_Semaine_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Semaine_BS.Text)
         End If
         Return 0
     End Function
@@ -518,7 +518,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncesemaineMS() As Decimal
         If Me.txtPrix_Semaine_MS.Text <> "" Then
             Me.txtPrix_Semaine_MS.Text = Me.txtPrix_Semaine_MS.Text.Replace(".", ",")
-            Return Me.txtPrix_Semaine_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Semaine_MS.Text)
         End If
         Return 0
     End Function
@@ -526,7 +526,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncesemaineHS() As Decimal
         If Me.txtPrix_Semaine_HS.Text <> "" Then
             Me.txtPrix_Semaine_HS.Text = Me.txtPrix_Semaine_HS.Text.Replace(".", ",")
-            Return Me.txtPrix_Semaine_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Semaine_HS.Text)
         End If
         Return 0
     End Function
@@ -534,7 +534,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncemoisBS() As Decimal
         If Me.txtPrix_Mois_BS.Text <> "" Then
             Me.txtPrix_Mois_BS.Text = Me.txtPrix_Mois_BS.Text.Replace(".", ",")
-            Return Me.txtPrix_Mois_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Mois_BS.Text)
         End If
         Return 0
     End Function
@@ -542,7 +542,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncemoisMS() As Decimal
         If Me.txtPrix_Mois_MS.Text <> "" Then
             Me.txtPrix_Mois_MS.Text = Me.txtPrix_Mois_MS.Text.Replace(".", ",")
-            Return Me.txtPrix_Mois_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Mois_MS.Text)
         End If
         Return 0
     End Function
@@ -550,7 +550,7 @@ Partial Public Class CtrlMaterielTPTab4
     Function GetPrixAnnoncemoisHS() As Decimal
         If Me.txtPrix_Mois_HS.Text <> "" Then
             Me.txtPrix_Mois_HS.Text = Me.txtPrix_Mois_HS.Text.Replace(".", ",")
-            Return Me.txtPrix_Mois_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrix_Mois_HS.Text)
         End If
         Return 0
     End Function
