@@ -138,7 +138,7 @@ Public Class CtrlParamFacturation
 			' value also fires NbHeureTravailParJourChanged whenever the text held a dot.
 			Me.txtNbHeureParJour.Text = Me.txtNbHeureParJour.Text.Replace(".", ",")
 			If CheckRegexDecimal(Me.txtNbHeureParJour.Text) Then
-				Return CDec(Me.txtNbHeureParJour.Text)
+				Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtNbHeureParJour.Text)
 			End If
 		End If
 	End Function
@@ -151,7 +151,7 @@ Public Class CtrlParamFacturation
 		If Not Me.txtNbJourSemaine.Text = "" Then
 			Me.txtNbJourSemaine.Text = Me.txtNbJourSemaine.Text.Replace(".", ",")
 			If CheckRegexDecimal(Me.txtNbJourSemaine.Text) Then
-				Return CDec(Me.txtNbJourSemaine.Text)
+				Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtNbJourSemaine.Text)
 			End If
 		End If
 	End Function
@@ -163,7 +163,7 @@ Public Class CtrlParamFacturation
 		If Not Me.txtNbJourMois.Text = "" Then
 			Me.txtNbJourMois.Text = Me.txtNbJourMois.Text.Replace(".", ",")
 			If CheckRegexDecimal(Me.txtNbJourMois.Text) Then
-				Return CDec(Me.txtNbJourMois.Text)
+				Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtNbJourMois.Text)
 			End If
 		End If
 	End Function
@@ -176,7 +176,7 @@ Public Class CtrlParamFacturation
 		If Not Me.txtPourcentAssurance.Text = "" Then
 			Me.txtPourcentAssurance.Text = Me.txtPourcentAssurance.Text.Replace(".", ",")
 			If CheckRegexDecimal(Me.txtPourcentAssurance.Text) Then
-				Return CDec(Me.txtPourcentAssurance.Text)
+				Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPourcentAssurance.Text)
 			End If
 		End If
 	End Function
