@@ -188,8 +188,8 @@ Public Class CtrlItemTarif
 
     ''' <summary>
     ''' Returns 0 for an empty field. Non-empty text is expected to have passed CheckFormatTarif
-    ''' first, since CDec raises an exception on text it cannot convert. The other getters follow
-    ''' the same rule.
+    ''' first, since the conversion raises an exception on text it cannot convert. The other
+    ''' getters follow the same rule.
     ''' </summary>
     Public Function GetTarifDemiH() As Decimal
         Dim dReturn As Decimal = 0
@@ -197,10 +197,10 @@ Public Class CtrlItemTarif
             ' This also rewrites the box, which raises TextChanged and removes any error icon on
             ' this field.
             txtTarifDemiH.Text = txtTarifDemiH.Text.Replace(".", ",")
-            ' CDec reads the text with the current culture, so "12,5" becomes 12.5 only where the
-            ' comma is the decimal separator. MaxLength 11 caps entries at values such as
-            ' "99999999999", well inside the Decimal range.
-            dReturn = CDec(txtTarifDemiH.Text)
+            ' The comma is read as the decimal separator whatever the culture, so "12,5" becomes
+            ' 12.5. MaxLength 11 caps entries at values such as "99999999999", well inside the
+            ' Decimal range.
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiH.Text)
         End If
         Return dReturn
     End Function
@@ -210,7 +210,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifH.Text <> "" Then
             txtTarifH.Text = txtTarifH.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifH.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifH.Text)
         End If
         Return dReturn
     End Function
@@ -219,7 +219,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifDemiJ.Text <> "" Then
             txtTarifDemiJ.Text = txtTarifDemiJ.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifDemiJ.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiJ.Text)
         End If
         Return dReturn
     End Function
@@ -228,7 +228,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If TxtTarifJ.Text <> "" Then
             TxtTarifJ.Text = TxtTarifJ.Text.Replace(".", ",")
-            dReturn = CDec(TxtTarifJ.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(TxtTarifJ.Text)
         End If
         Return dReturn
     End Function
@@ -237,7 +237,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarif3J.Text <> "" Then
             txtTarif3J.Text = txtTarif3J.Text.Replace(".", ",")
-            dReturn = CDec(txtTarif3J.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarif3J.Text)
         End If
         Return dReturn
     End Function
@@ -246,7 +246,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If TxtTarif5J.Text <> "" Then
             TxtTarif5J.Text = TxtTarif5J.Text.Replace(".", ",")
-            dReturn = CDec(TxtTarif5J.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(TxtTarif5J.Text)
         End If
         Return dReturn
     End Function
@@ -255,7 +255,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifSemaine.Text <> "" Then
             txtTarifSemaine.Text = txtTarifSemaine.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifSemaine.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSemaine.Text)
         End If
         Return dReturn
     End Function
@@ -264,7 +264,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifMois.Text <> "" Then
             txtTarifMois.Text = txtTarifMois.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifMois.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMois.Text)
         End If
         Return dReturn
     End Function
@@ -273,7 +273,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifTrimestre.Text <> "" Then
             txtTarifTrimestre.Text = txtTarifTrimestre.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifTrimestre.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTrimestre.Text)
         End If
         Return dReturn
     End Function
@@ -282,7 +282,7 @@ Public Class CtrlItemTarif
         Dim dReturn As Decimal = 0
         If txtTarifAnnee.Text <> "" Then
             txtTarifAnnee.Text = txtTarifAnnee.Text.Replace(".", ",")
-            dReturn = CDec(txtTarifAnnee.Text)
+            dReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnnee.Text)
         End If
         Return dReturn
     End Function
