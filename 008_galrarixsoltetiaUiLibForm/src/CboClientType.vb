@@ -38,7 +38,7 @@ Public Class CboClientType
 
 
     <System.ComponentModel.Browsable(True), _
-       System.ComponentModel.DefaultValue(ComboBoxStyle.DropDownList)> _
+       System.ComponentModel.DefaultValue(GetType(Color), "Control")> _
        Public Property CustomCboBackColor() As Color
         Get
             Return Me.BackColor
