@@ -114,7 +114,7 @@ Public Class CtrlAdresseSimple
         txtCP.Text = m_CurrentAdresse.CodePostal
         txtVille.Text = m_CurrentAdresse.Ville
         ' A department id of 0 or less puts the department combo back on its first item.
-        ' A country id of 0 or less leaves the combo on whatever PerformLoad selected.
+        ' A country id of 0 or less puts the country combo back on France, as PerformLoad does.
         If m_CurrentAdresse.IdDepartement > 0 Then
             CboDepartement1.SelectDepartementById(m_CurrentAdresse.IdDepartement)
         Else
@@ -122,7 +122,8 @@ Public Class CtrlAdresseSimple
         End If
         If m_CurrentAdresse.IdPays > 0 Then
             CboPays1.SelectPaysById(m_CurrentAdresse.IdPays)
-
+        Else
+            CboPays1.SelectFrance()
         End If
         ' A missing coordinate empties its text box.
         If m_CurrentAdresse.GPS_Coordonnees.Latitude IsNot Nothing Then
