@@ -94,18 +94,24 @@ Public Class CtrlAdresseComplete
 
         Me.txtIdAdresse.Text = CStr(m_CurrentAdresse.IdAdresse)
 
-        ' An id of 0 or less leaves the combo's current selection as it is.
+        ' An id of 0 or less puts the combo back on its first item, as PerformLoad does.
         If m_CurrentAdresse.IdDepartement > 0 Then
             CboDepartement1.SelectDepartementById(m_CurrentAdresse.IdDepartement)
+        Else
+            CboDepartement1.SelectFirst()
         End If
 
-        ' A Nothing coordinate leaves the text box with whatever it already held.
+        ' A Nothing coordinate empties its text box.
         If m_CurrentAdresse.GPS_Coordonnees.Latitude IsNot Nothing Then
             CtrlInfosGPS1.TxtLatitude.Text = m_CurrentAdresse.GPS_Coordonnees.Latitude
+        Else
+            CtrlInfosGPS1.TxtLatitude.Text = ""
         End If
 
         If m_CurrentAdresse.GPS_Coordonnees.Longitude IsNot Nothing Then
             CtrlInfosGPS1.txtLongitude.Text = m_CurrentAdresse.GPS_Coordonnees.Longitude
+        Else
+            CtrlInfosGPS1.txtLongitude.Text = ""
         End If
     End Sub
 
