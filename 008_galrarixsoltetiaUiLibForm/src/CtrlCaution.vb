@@ -157,9 +157,9 @@ Public Class CtrlCaution
 
         ' Throws if no type is selected, so CheckTypeCaution must have passed first.
         m_CurrentCaution.TypeCaution = CboTypeCaution1.SelectedCautionType.IdCautionType
-        ' Precondition: checkValues returned True. The comma form is what CheckMontant accepts,
-        ' and it is converted with the current culture.
-        m_CurrentCaution.Montant = CType((txtMontant.Text.Replace(".", ",")), Decimal)
+        ' Precondition: checkValues returned True. The comma CheckMontant accepts is read as the
+        ' decimal separator whatever the current culture, so "12,5" and "12.5" both give 12.5.
+        m_CurrentCaution.Montant = Decimal.Parse(txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         If Me.ChkCaution.Checked Then
             m_CurrentCaution.CautionRendu = True
             m_CurrentCaution.DateRenduCaution = m_DateRenduCaution
