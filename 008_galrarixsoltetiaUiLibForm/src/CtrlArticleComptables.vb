@@ -120,7 +120,7 @@ Public Class CtrlArticleComptables
         tmpCtrl.AppContext = m_AppContext
         tmpCtrl.PerformLoad()
 
-        Dim frm As FrmContainer = New FrmContainer(tmpCtrl)
+        Using frm As FrmContainer = New FrmContainer(tmpCtrl)
         If (frm.ShowDialog() = DialogResult.OK) Then
             ' The dialog's fields are copied into CurrentArticleComptable before it is read.
             tmpCtrl.updateArticleComptable()
@@ -139,6 +139,7 @@ Public Class CtrlArticleComptables
             CtrlArticleComptableContrat1.ShowArticleComptableForContrat()
 
         End If
+        End Using
 
 
     End Sub
@@ -150,7 +151,7 @@ Public Class CtrlArticleComptables
         tmpCtrl.CurrentArticleComptable = tmpArticleComptable
         tmpCtrl.ShowArticleComptable()
 
-        Dim frm As FrmContainer = New FrmContainer(tmpCtrl)
+        Using frm As FrmContainer = New FrmContainer(tmpCtrl)
         If (frm.ShowDialog() = DialogResult.OK) Then
             tmpCtrl.updateArticleComptable()
             tmpArticleComptable = tmpCtrl.CurrentArticleComptable
@@ -160,6 +161,7 @@ Public Class CtrlArticleComptables
             ' looked-up columns and applies the hide filter to the edited article.
             ReloadGrid()
         End If
+        End Using
 
 
     End Sub
