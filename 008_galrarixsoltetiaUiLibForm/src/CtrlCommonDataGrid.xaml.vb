@@ -189,7 +189,7 @@ Partial Public Class CtrlCommonDataGrid
         End If
         tmpCtrlFact.AppContext = Me.m_AppContext
         tmpCtrlFact.PerformLoad()
-        Dim frm As New FrmContainerWpf(tmpCtrlFact, True)
+        Using frm As New FrmContainerWpf(tmpCtrlFact, True)
         frm.MinimumSize = New System.Drawing.Size(1280, 850)
         If frm.ShowDialog = DialogResult.Cancel Then
             tmpCtrlFact.UpdateFacture()
@@ -204,6 +204,7 @@ Partial Public Class CtrlCommonDataGrid
                 End If
             End If
         End If
+        End Using
 
     End Sub
     Private Sub ContextMenu_EditFacture(sender As Object, e As RoutedEventArgs)
@@ -232,7 +233,7 @@ Partial Public Class CtrlCommonDataGrid
             tmpCtrlFact.CurrentFacture2018.FactEntete = _tmpFactEntete
             tmpCtrlFact.PerformLoad()
             tmpCtrlFact.ShowFacture()
-            Dim frm As New FrmContainerWpf(tmpCtrlFact, True)
+            Using frm As New FrmContainerWpf(tmpCtrlFact, True)
             frm.MinimumSize = New System.Drawing.Size(1280, 850)
             If frm.ShowDialog = DialogResult.Cancel Then
                 tmpCtrlFact.UpdateFacture()
@@ -246,6 +247,7 @@ Partial Public Class CtrlCommonDataGrid
                     End If
                 End If
             End If
+            End Using
             ' The grid is rebuilt from the cached list whatever the dialog result was.
             Me.ShowGridInfos(1)
         End If
