@@ -96,7 +96,7 @@ Public Class CtrlAccessoires : Implements IContainable
         Dim ctrl As CtrlAccessoire = New CtrlAccessoire
         ctrl.PerformLoad()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateAccessoire()
@@ -105,6 +105,7 @@ Public Class CtrlAccessoires : Implements IContainable
             svc.InsertAccessoire(tmpAccessoire)
             m_Accessoires.Add(tmpAccessoire)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpAccessoire As Accessoire)
@@ -113,13 +114,14 @@ Public Class CtrlAccessoires : Implements IContainable
         ctrl.PerformLoad()
         ctrl.ShowAccessoire()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateAccessoire()
             svc.UpdateAccessoire(ctrl.CurrentAccessoire)
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpAccessoire As Accessoire)
