@@ -85,7 +85,7 @@ Public Class CtrlAcomptes
     Public Sub Ajouter()
         Dim pCtrlAcompte As New CtrlAcompte
         pCtrlAcompte.PerformLoad()
-        Dim frm As New FrmContainer(pCtrlAcompte)
+        Using frm As New FrmContainer(pCtrlAcompte)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             pCtrlAcompte.updateAcompte()
             Dim tmpAcompte = pCtrlAcompte.CurrentAcompte
@@ -96,6 +96,7 @@ Public Class CtrlAcomptes
             ' by ShowAcomptes, so ShowAcomptes must run before Ajouter or Supprimer.
             m_Acomptes.Add(tmpAcompte)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(tmpAcompte As Acompte)
@@ -104,7 +105,7 @@ Public Class CtrlAcomptes
         pCtrlAcompte.CurrentAcompte = tmpAcompte
         pCtrlAcompte.PerformLoad()
         pCtrlAcompte.ShowAcompte()
-        Dim frm As New FrmContainer(pCtrlAcompte)
+        Using frm As New FrmContainer(pCtrlAcompte)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             pCtrlAcompte.updateAcompte()
             tmpAcompte = pCtrlAcompte.CurrentAcompte
@@ -112,6 +113,7 @@ Public Class CtrlAcomptes
             ' Repaints the grid so the edited values appear. The list itself is not changed here.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(tmpAcompte As Acompte)
