@@ -107,7 +107,7 @@ Public Class CtrlChantiers : Implements IContainable
         Dim ctrl As CtrlChantier = New CtrlChantier
         ctrl.PerformLoad()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateChantier()
@@ -116,6 +116,7 @@ Public Class CtrlChantiers : Implements IContainable
             svc.InsertChantier(tmpChantier)
             m_Chantiers.Add(tmpChantier)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpChantier As Chantier)
@@ -129,13 +130,14 @@ Public Class CtrlChantiers : Implements IContainable
         ctrl.PerformLoad()
         ctrl.ShowChantier()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateChantier()
             svc.UpdateChantier(ctrl.CurrentChantier)
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpChantier As Chantier)
