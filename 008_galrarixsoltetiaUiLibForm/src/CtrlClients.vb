@@ -135,7 +135,7 @@ Public Class CtrlClients
                 CtrlClientUI.AppContext = m_AppContext
                 CtrlClientUI.PerformLoad()
 
-                Dim form As FrmContainer = New FrmContainer(CtrlClientUI)
+                Using form As FrmContainer = New FrmContainer(CtrlClientUI)
 
                 If form.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' updateClient must run before CurrentClient is read, or the entered values
@@ -149,6 +149,7 @@ Public Class CtrlClients
                     tmpClient.idClient = svc.GetMaxId
                     m_Clients.Add(tmpClient)
                 End If
+                End Using
 
             Else
                 MessageBox.Show("Nombre maximum de client autorisé par la version gratuite atteint.")
@@ -184,7 +185,7 @@ Public Class CtrlClients
             CtrlClientUI.PerformLoad()
             CtrlClientUI.ShowClient()
 
-            Dim form As FrmContainer = New FrmContainer(CtrlClientUI)
+            Using form As FrmContainer = New FrmContainer(CtrlClientUI)
             If form.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 CtrlClientUI.updateClient()
                 ' The grid is redrawn and the list is left untouched, so the edited values only
@@ -193,6 +194,7 @@ Public Class CtrlClients
                 svc.UpdateClient(tmpClient)
                 DataGridView1.Refresh()
             End If
+            End Using
 
         Else
             MessageBox.Show(galrarix.soltetia.CoreStd.UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(galrarix.soltetia.CoreStd.UtilisateurDroitEnum.CanUpdateClient))
