@@ -106,7 +106,7 @@ Public Class CtrlCompteComptables
 
         ctrl.PerformLoad()
 
-        Dim containForm = New FrmContainer(ctrl)
+        Using containForm = New FrmContainer(ctrl)
         Dim result As DialogResult = containForm.ShowDialog()
 
         ' The store and the list are changed only on OK; cancelling the dialog leaves both as they
@@ -123,6 +123,7 @@ Public Class CtrlCompteComptables
             ' Adding to the bound list makes the new row appear in the grid without reloading.
             m_CompteComptables.Add(tmpCompteComptable)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(tmpCompteComptable As CompteComptable)
@@ -131,7 +132,7 @@ Public Class CtrlCompteComptables
         ctrl.CurrentCompteComptable = tmpCompteComptable
         ctrl.ShowCompteComptable()
 
-        Dim containForm = New FrmContainer(ctrl)
+        Using containForm = New FrmContainer(ctrl)
 
         Dim result As DialogResult = containForm.ShowDialog()
 
@@ -143,6 +144,7 @@ Public Class CtrlCompteComptables
             ' The grid is repainted rather than rebound; the list itself is not changed here.
             Me.DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(tmpCompteComptable As CompteComptable)
