@@ -226,7 +226,7 @@ Public Class CtrlExerciceComptables
         Dim ctrl As New CtrlExerciceComptable
         ctrl.PerformLoad()
         'Display the User Control
-        Dim frmCont As New FrmContainerWpf(ctrl, False)
+        Using frmCont As New FrmContainerWpf(ctrl, False)
         ' Only an OK result from the container saves; any other result discards the dialog's
         ' values.
         If frmCont.ShowDialog = Forms.DialogResult.OK Then
@@ -241,6 +241,7 @@ Public Class CtrlExerciceComptables
             m_lstLigneGridCollection = New ObservableCollection(Of ExerciceComptable)(m_ExerciceComptables) 'Collection utiliser dans la grid
             DataGridView1.ItemsSource = m_lstLigneGridCollection
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(tmpExerciceComptable As ExerciceComptable)
@@ -249,7 +250,7 @@ Public Class CtrlExerciceComptables
         ctrl.CurrentExercice = tmpExerciceComptable
         ctrl.ShowEcritureComptable()
         'Display the User Control
-        Dim frmCont As New FrmContainerWpf(ctrl, False)
+        Using frmCont As New FrmContainerWpf(ctrl, False)
         If frmCont.ShowDialog = Forms.DialogResult.OK Then
             ctrl.updateExerciceComptable()
             tmpExerciceComptable = ctrl.CurrentExercice
@@ -258,6 +259,7 @@ Public Class CtrlExerciceComptables
             ' rebuilt.
             DataGridView1.Items.Refresh()
         End If
+        End Using
     End Sub
     Private Sub Supprimer(tmpExerciceComptable As ExerciceComptable)
 
