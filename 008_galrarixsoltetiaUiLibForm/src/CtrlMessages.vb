@@ -84,7 +84,7 @@ Public Class CtrlMessages
 
         Dim myCtrlMessage As New CtrlMessage
         myCtrlMessage.PerformLoad()
-        Dim myFrmContainer As New FrmContainer(myCtrlMessage)
+        Using myFrmContainer As New FrmContainer(myCtrlMessage)
 
         If myFrmContainer.ShowDialog = DialogResult.OK Then
             ' Dialog values are copied into CurrentMessage only on OK. Cancel saves nothing.
@@ -97,6 +97,7 @@ Public Class CtrlMessages
 
             m_Messages.Add(tmpMessage)
         End If
+        End Using
 
 
     End Sub
@@ -108,7 +109,7 @@ Public Class CtrlMessages
         ' filled with its values.
         myCtrlMessage.CurrentMessage = tmpMessage
         myCtrlMessage.ShowMessage()
-        Dim myFrmContainer As New FrmContainer(myCtrlMessage)
+        Using myFrmContainer As New FrmContainer(myCtrlMessage)
 
         If myFrmContainer.ShowDialog = DialogResult.OK Then
             myCtrlMessage.updateMessage()
@@ -119,6 +120,7 @@ Public Class CtrlMessages
             ' objects.
             Me.DataGridView1.Refresh()
         End If
+        End Using
 
     End Sub
     Sub Supprimer(tmpMessage As galrarix.soltetia.CoreStd.Message)
