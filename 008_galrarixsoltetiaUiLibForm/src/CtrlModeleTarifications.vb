@@ -125,7 +125,7 @@ Public Class CtrlModeleTarifications : Implements IContainable
     Public Sub Ajouter()
         Dim ctrl As Object = CreateCtrlModele(Nothing)
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateModeleTarification()
@@ -134,18 +134,20 @@ Public Class CtrlModeleTarifications : Implements IContainable
             svc.InsertModeleTarification(tmpModele)
             m_ModeleTarifications.Add(tmpModele)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpModele As ModeleTarification)
         Dim ctrl As Object = CreateCtrlModele(tmpModele)
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateModeleTarification()
             svc.UpdateModeleTarification(ctrl.CurrentModeleTarification)
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpModele As ModeleTarification)
