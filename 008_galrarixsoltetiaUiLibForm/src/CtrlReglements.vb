@@ -100,7 +100,7 @@ Public Class CtrlReglements
     Public Sub Ajouter()
         Dim tmpCtrl As New CtrlReglement
         tmpCtrl.PerformLoad()
-        Dim tmpForm As New FrmContainer(tmpCtrl)
+        Using tmpForm As New FrmContainer(tmpCtrl)
         Dim tmpExitStatus As DialogResult = tmpForm.ShowDialog()
         If tmpExitStatus = Windows.Forms.DialogResult.OK Then
             tmpCtrl.updateReglement()
@@ -128,6 +128,7 @@ Public Class CtrlReglements
             End If
             m_Reglements.Add(tmpReglement)
         End If
+        End Using
 
     End Sub
     Public Sub Modifier(ByVal tmpReglement As Reglement)
@@ -137,7 +138,7 @@ Public Class CtrlReglements
         tmpCtrl.EstUpdate = True
         tmpCtrl.CurrentReglement = tmpReglement
         tmpCtrl.ShowReglement()
-        Dim tmpForm As New FrmContainer(tmpCtrl)
+        Using tmpForm As New FrmContainer(tmpCtrl)
         Dim tmpExitStatus As DialogResult = tmpForm.ShowDialog()
         If tmpExitStatus = Windows.Forms.DialogResult.OK Then
             tmpCtrl.updateReglement()
@@ -160,6 +161,7 @@ Public Class CtrlReglements
             ' to show the new values.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
     Public Sub Supprimer(ByVal tmpReglement As Reglement)
         If tmpReglement Is Nothing Then Exit Sub
