@@ -80,7 +80,7 @@ Public Class CtrlSuiviSofts
     Public Sub Ajouter()
         Dim ctrl As CtrlSuiviSoft = New CtrlSuiviSoft
         ctrl.PerformLoad()
-        Dim frm As FrmContainer = New FrmContainer(ctrl)
+        Using frm As FrmContainer = New FrmContainer(ctrl)
 
         ' Nothing is saved when the dialog is cancelled.
         If frm.ShowDialog = DialogResult.OK Then
@@ -91,6 +91,7 @@ Public Class CtrlSuiviSofts
             tmpSuiviSoft.Id = svc.InsertSuiviSoft(tmpSuiviSoft)
             m_SuiviSofts.Add(tmpSuiviSoft)
         End If
+        End Using
 
     End Sub
     Public Sub Modifier(tmpSuiviSoft As SuiviSoft)
@@ -99,7 +100,7 @@ Public Class CtrlSuiviSofts
         ' The item must be set before ShowSuiviSoft so the dialog displays its values.
         ctrl.CurrentSuiviSoft = tmpSuiviSoft
         ctrl.ShowSuiviSoft()
-        Dim frm As FrmContainer = New FrmContainer(ctrl)
+        Using frm As FrmContainer = New FrmContainer(ctrl)
 
         If frm.ShowDialog = DialogResult.OK Then
             ctrl.updateSuiviSoft()
@@ -109,6 +110,7 @@ Public Class CtrlSuiviSofts
             ' values.
             DataGridView1.Refresh()
         End If
+        End Using
 
     End Sub
     Public Sub Supprimer(tmpSuiviSoft As SuiviSoft)
