@@ -78,7 +78,7 @@ Public Class CtrlTauxTVAs
     Public Sub Ajouter()
         Dim ctrlSaisie = New CtrlTauxTVA()
         ctrlSaisie.PerformLoad()
-        Dim dlg As New FrmContainer(ctrlSaisie)
+        Using dlg As New FrmContainer(ctrlSaisie)
         Dim res = dlg.ShowDialog()
         If res = Windows.Forms.DialogResult.OK Then
             ' This is called only on OK, so a cancelled dialog saves nothing and leaves the list
@@ -91,6 +91,7 @@ Public Class CtrlTauxTVAs
             tmpTauxTVA.Id = m_svcFact2018.GetMaxIdTauxTva()
             Me.m_TauxTVAs.Add(tmpTauxTVA)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(tmpTauxTVA As TauxTVA)
@@ -98,7 +99,7 @@ Public Class CtrlTauxTVAs
         ctrlSaisie.PerformLoad()
         ctrlSaisie.CurrentTauxTVA = tmpTauxTVA
         ctrlSaisie.ShowTauxTVA()
-        Dim dlg As New FrmContainer(ctrlSaisie)
+        Using dlg As New FrmContainer(ctrlSaisie)
         Dim res = dlg.ShowDialog()
         If res = Windows.Forms.DialogResult.OK Then
             ctrlSaisie.updateTauxTVA()
@@ -107,6 +108,7 @@ Public Class CtrlTauxTVAs
             ' Only the grid is repainted; the list is not re-read from the service.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(tmpTauxTVA As TauxTVA)
