@@ -85,7 +85,7 @@ Public Class CtrlUtilisateurs
 
         Dim ctrl As New CtrlUtilisateur
         ctrl.PerformLoad()
-        Dim frm As New FrmContainer(ctrl)
+        Using frm As New FrmContainer(ctrl)
 
         If frm.ShowDialog = DialogResult.OK Then
             ctrl.updateUtilisateur()
@@ -100,6 +100,7 @@ Public Class CtrlUtilisateurs
             ' Adding to the bound list is what makes the new row appear in the grid.
             m_Utilisateurs.Add(tmpUtilisateur)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpUtilisateur As Utilisateur)
@@ -108,7 +109,7 @@ Public Class CtrlUtilisateurs
         ctrl.CurrentUtilisateur = tmpUtilisateur
         ctrl.ShowUtilisateur()
 
-        Dim frm As New FrmContainer(ctrl)
+        Using frm As New FrmContainer(ctrl)
 
         If frm.ShowDialog = DialogResult.OK Then
             ctrl.updateUtilisateur()
@@ -117,6 +118,7 @@ Public Class CtrlUtilisateurs
             ' No row is added or removed, so a repaint is enough to show the edited values.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpUtilisateur As Utilisateur)
