@@ -124,7 +124,7 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
         Dim ctrl As CtrlVehiculeLivraison = New CtrlVehiculeLivraison
         ctrl.PerformLoad()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         ' Nothing is saved unless the dialog returns OK; cancelling leaves the store and the grid
         ' as they were.
@@ -141,6 +141,7 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
             ' Adding to the bound list shows the new row without reloading from the service.
             m_VehiculeLivraisons.Add(tmpVehiculeLivraison)
         End If
+        End Using
     End Sub
 
     Public Sub Modifier(ByVal tmpVehiculeLivraison As VehiculeLivraison)
@@ -152,7 +153,7 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
 
         ctrl.ShowVehiculeLivraison()
 
-        Dim c As FrmContainer = New FrmContainer(ctrl)
+        Using c As FrmContainer = New FrmContainer(ctrl)
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateVehiculeLivraison()
@@ -162,6 +163,7 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
             ' Only repaints the grid; the list is not reloaded from the service.
             DataGridView1.Refresh()
         End If
+        End Using
     End Sub
 
     Public Sub Supprimer(ByVal tmpVehiculeLivraison As VehiculeLivraison)
