@@ -105,7 +105,7 @@ Public Class CtrlAgences
                 ' l'utilisatur loggué ( TEST : Utilisateur par défaut)
                 ' Si cet agence devient l'agence principale de travail, il faudra donc reloguer, comme
                 ' si on change d'utilisateur.
-                Dim frmAgenceContainer As New FrmContainer(ctlAgence)
+                Using frmAgenceContainer As New FrmContainer(ctlAgence)
                 ' Nothing is written unless the agency dialog closes with OK. Cancelling leaves
                 ' the service and the list untouched.
                 If frmAgenceContainer.ShowDialog = DialogResult.OK Then
@@ -140,6 +140,7 @@ Public Class CtrlAgences
                     frmProgressContainer.Dispose()
 
                 End If
+                End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
@@ -199,7 +200,7 @@ Public Class CtrlAgences
                 ctlAgence.PerformLoad()
                 ctlAgence.ShowAgence()
                 ' contient le control 
-                Dim frmAgenceContainer As New FrmContainer(ctlAgence)
+                Using frmAgenceContainer As New FrmContainer(ctlAgence)
                 If frmAgenceContainer.ShowDialog = DialogResult.OK Then
 
                     frmProgressContainer.Show()
@@ -221,6 +222,7 @@ Public Class CtrlAgences
                     Me.DataGridView1.Refresh()
 
                 End If
+                End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
