@@ -101,7 +101,7 @@ Public Class CtrlJourFeries
         ctrlDetail.AppContext = m_AppContext
         ctrlDetail.PerformLoad()
 
-        Dim frmCont As New FrmContainer(ctrlDetail)
+        Using frmCont As New FrmContainer(ctrlDetail)
         ' Nothing is saved unless the dialog returns OK.
         If frmCont.ShowDialog = DialogResult.OK Then
             ctrlDetail.updateJourFerie()
@@ -112,6 +112,7 @@ Public Class CtrlJourFeries
             tmpJourFerie.Id = svcJourFerie.InsertJourFerie(tmpJourFerie)
             m_JourFeries.Add(tmpJourFerie)
         End If
+        End Using
 
 
     End Sub
@@ -123,7 +124,7 @@ Public Class CtrlJourFeries
         ctrlDetail.PerformLoad()
         ctrlDetail.ShowJourFerie()
 
-        Dim frmCont As New FrmContainer(ctrlDetail)
+        Using frmCont As New FrmContainer(ctrlDetail)
         If frmCont.ShowDialog = DialogResult.OK Then
             ctrlDetail.updateJourFerie()
 
@@ -133,6 +134,7 @@ Public Class CtrlJourFeries
             ' edited object is the one already held in m_JourFeries.
             DataGridView1.Refresh()
         End If
+        End Using
 
     End Sub
     Public Sub Supprimer(ByVal tmpJourFerie As JourFerie)
