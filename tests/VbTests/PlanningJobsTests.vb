@@ -51,6 +51,20 @@ Public Class PlanningJobsTests
     End Sub
 
     <Fact>
+    Public Sub ClientAddressEditedFromTheListIsSaved()
+        Dim client As New Client() With {.Libelle = "Mairie de Saint-Priest", .TypeClient = 1}
+        client.Adresse.AdresseLigne1 = "Place Charles Ottina"
+        Dim id = ClientData.Insert(client)
+        Assert.Equal({"FrmContainer"}, Cliquer(Function() New CtrlClients() With {.AppContext = New ParametrageGeneral()},
+                                               Sub(l)
+                                                   DirectCast(l, CtrlClients).PerformLoad()
+                                                   DirectCast(l, CtrlClients).ShowClients()
+                                               End Sub, "btnModifier", "Mairie de Saint-Priest", Saisir(Of CtrlAdresseSimple)({"txtRue", "Rue Aristide Briand"})))
+        Assert.Equal("Rue Aristide Briand", ClientData.GetClientByIdClient(id).Adresse.AdresseLigne1)
+        ClientData.Delete(ClientData.GetClientByIdClient(id))
+    End Sub
+
+    <Fact>
     Public Sub AlarmsAreAddedEditedAndDeletedFromTheirList()
         Parcourir(Of CtrlAlarme)(Function() New CtrlEvenementsGrid() With {.AppContext = New ParametrageGeneral(), .IdEvenementType = 3},
                                   Sub(l)
