@@ -71,13 +71,12 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifHonorairesAgence.Text <> "" Then
             ' The dot is swapped for a comma and written back into the box, so reading a value
-            ' also changes the text the user sees. CDec then parses with the current culture, so
-            ' "12.5" becomes "12,5" and reads as 12.5 only where the comma is the decimal
-            ' separator.
+            ' also changes the text the user sees. The comma is then read as the decimal
+            ' separator whatever the culture, so "12.5" becomes "12,5" and reads as 12.5.
             txtTarifHonorairesAgence.Text = txtTarifHonorairesAgence.Text.Replace(".", ",")
-            ' Any text that is not a number, including spaces alone, makes CDec throw
-            ' InvalidCastException. An empty box is the only input that gives 0 without parsing.
-            vReturn = CDec(txtTarifHonorairesAgence.Text)
+            ' Any text that is not a number, including spaces alone, makes the conversion throw
+            ' FormatException. An empty box is the only input that gives 0 without parsing.
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifHonorairesAgence.Text)
         End If
         Return vReturn
     End Function
@@ -86,7 +85,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifAssurance.Text <> "" Then
             txtTarifAssurance.Text = txtTarifAssurance.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifAssurance.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAssurance.Text)
         End If
         Return vReturn
     End Function
@@ -95,7 +94,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifNettoyage.Text <> "" Then
             txtTarifNettoyage.Text = txtTarifNettoyage.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifNettoyage.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifNettoyage.Text)
         End If
         Return vReturn
     End Function
@@ -104,7 +103,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifRepasMatin.Text <> "" Then
             txtTarifRepasMatin.Text = txtTarifRepasMatin.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifRepasMatin.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifRepasMatin.Text)
         End If
         Return vReturn
     End Function
@@ -113,7 +112,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifRepasMidi.Text <> "" Then
             txtTarifRepasMidi.Text = txtTarifRepasMidi.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifRepasMidi.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifRepasMidi.Text)
         End If
         Return vReturn
     End Function
@@ -122,7 +121,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifRepasSoir.Text <> "" Then
             txtTarifRepasSoir.Text = txtTarifRepasSoir.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifRepasSoir.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifRepasSoir.Text)
         End If
         Return vReturn
     End Function
@@ -131,7 +130,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifTaxeSejour.Text <> "" Then
             txtTarifTaxeSejour.Text = txtTarifTaxeSejour.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifTaxeSejour.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTaxeSejour.Text)
         End If
         Return vReturn
     End Function
@@ -140,7 +139,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifSuppAdulte.Text <> "" Then
             txtTarifSuppAdulte.Text = txtTarifSuppAdulte.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifSuppAdulte.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSuppAdulte.Text)
         End If
         Return vReturn
     End Function
@@ -150,7 +149,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifSuppEnfant.Text <> "" Then
             txtTarifSuppEnfant.Text = txtTarifSuppEnfant.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifSuppEnfant.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSuppEnfant.Text)
         End If
         Return vReturn
     End Function
@@ -160,7 +159,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifDraps.Text <> "" Then
             txtTarifDraps.Text = txtTarifDraps.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifDraps.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDraps.Text)
         End If
         Return vReturn
     End Function
@@ -169,7 +168,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifLinge.Text <> "" Then
             txtTarifLinge.Text = txtTarifLinge.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifLinge.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifLinge.Text)
         End If
         Return vReturn
     End Function
@@ -178,7 +177,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifVaisselle.Text <> "" Then
             txtTarifVaisselle.Text = txtTarifVaisselle.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifVaisselle.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifVaisselle.Text)
         End If
         Return vReturn
     End Function
@@ -187,7 +186,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifAnimaux.Text <> "" Then
             txtTarifAnimaux.Text = txtTarifAnimaux.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifAnimaux.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnimaux.Text)
         End If
         Return vReturn
     End Function
@@ -196,7 +195,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifMenage.Text <> "" Then
             txtTarifMenage.Text = txtTarifMenage.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifMenage.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMenage.Text)
         End If
         Return vReturn
     End Function
@@ -205,7 +204,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifOrdi.Text <> "" Then
             txtTarifOrdi.Text = txtTarifOrdi.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifOrdi.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifOrdi.Text)
         End If
         Return vReturn
     End Function
@@ -214,7 +213,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifChauffage.Text <> "" Then
             txtTarifChauffage.Text = txtTarifChauffage.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifChauffage.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifChauffage.Text)
         End If
         Return vReturn
     End Function
@@ -223,7 +222,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifElec.Text <> "" Then
             txtTarifElec.Text = txtTarifElec.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifElec.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifElec.Text)
         End If
         Return vReturn
     End Function
@@ -232,7 +231,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifInternet.Text <> "" Then
             txtTarifInternet.Text = txtTarifInternet.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifInternet.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifInternet.Text)
         End If
         Return vReturn
     End Function
@@ -242,7 +241,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifGaz.Text <> "" Then
             txtTarifGaz.Text = txtTarifGaz.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifGaz.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifGaz.Text)
         End If
         Return vReturn
     End Function
@@ -252,7 +251,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifEau.Text <> "" Then
             txtTarifEau.Text = txtTarifEau.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifEau.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifEau.Text)
         End If
         Return vReturn
     End Function
@@ -261,7 +260,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtTarifWifi.Text <> "" Then
             txtTarifWifi.Text = txtTarifWifi.Text.Replace(".", ",")
-            vReturn = CDec(txtTarifWifi.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtTarifWifi.Text)
         End If
         Return vReturn
     End Function
@@ -454,7 +453,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txt1erLoyer.Text <> "" Then
             txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", ",")
-            vReturn = CDec(txt1erLoyer.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txt1erLoyer.Text)
         End If
         Return vReturn
     End Function
@@ -463,7 +462,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtLoyerSuivant.Text <> "" Then
             txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", ",")
-            vReturn = CDec(txtLoyerSuivant.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtLoyerSuivant.Text)
         End If
         Return vReturn
     End Function
@@ -472,7 +471,7 @@ Public Class CtrlBienImmoTab5
         Dim vReturn As Decimal = 0
         If txtOptionAchat.Text <> "" Then
             txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", ",")
-            vReturn = CDec(txtOptionAchat.Text)
+            vReturn = CustomFonctionHelper.GetDecimalValue_FromString(txtOptionAchat.Text)
         End If
         Return vReturn
     End Function
