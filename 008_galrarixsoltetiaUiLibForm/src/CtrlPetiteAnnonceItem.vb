@@ -458,13 +458,13 @@ Public Class CtrlPetiteAnnonceItem
 
     ''' <summary>
     ''' Returns 0 for an empty box. Otherwise it replaces "." with "," in the box itself and returns
-    ''' the text through the implicit String to Decimal conversion; for example, "12.5" becomes
-    ''' "12,5" in the box.
+    ''' the text read with the comma as the decimal separator whatever the culture; for example,
+    ''' "12.5" becomes "12,5" in the box and reads as 12.5.
     ''' </summary>
     Public Function GetPrixAnnonce() As Decimal
         If Me.txtPrixAnnonce.Text <> "" Then
             txtPrixAnnonce.Text = Me.txtPrixAnnonce.Text.Replace(".", ",")
-            Return Me.txtPrixAnnonce.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrixAnnonce.Text)
         Else
             Return 0D
         End If
@@ -478,7 +478,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceHeureBS() As Decimal
         If txtPrix_Heure_BS.Text <> "" Then
             txtPrix_Heure_BS.Text = txtPrix_Heure_BS.Text.Replace(".", ",")
-            Return txtPrix_Heure_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_BS.Text)
         Else
             Return 0D
         End If
@@ -487,7 +487,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceHeureMS() As Decimal
         If Me.txtPrix_Heure_MS.Text <> "" Then
             txtPrix_Heure_MS.Text = txtPrix_Heure_MS.Text.Replace(".", ",")
-            Return txtPrix_Heure_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_MS.Text)
         Else
             Return 0D
         End If
@@ -496,7 +496,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceHeureHS() As Decimal
         If Me.txtPrix_Heure_HS.Text <> "" Then
             txtPrix_Heure_HS.Text = txtPrix_Heure_HS.Text.Replace(".", ",")
-            Return txtPrix_Heure_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_HS.Text)
         Else
             Return 0D
         End If
@@ -508,7 +508,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncejourBS() As Decimal
         If Me.txtPrix_Jour_BS.Text <> "" Then
             txtPrix_Jour_BS.Text = txtPrix_Jour_BS.Text.Replace(".", ",")
-            Return txtPrix_Jour_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_BS.Text)
         Else
             Return 0D
         End If
@@ -517,7 +517,7 @@ Public Class CtrlPetiteAnnonceItem
         If Me.txtPrix_Jour_MS.Text <> "" Then
             txtPrix_Jour_MS.Text = txtPrix_Jour_MS.Text.Replace(".", ",")
 
-            Return txtPrix_Jour_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_MS.Text)
         Else
             Return 0D
         End If
@@ -526,7 +526,7 @@ Public Class CtrlPetiteAnnonceItem
         If Me.txtPrix_Jour_HS.Text <> "" Then
             txtPrix_Jour_HS.Text = txtPrix_Jour_HS.Text.Replace(".", ",")
 
-            Return txtPrix_Jour_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_HS.Text)
         Else
             Return 0D
         End If
@@ -538,7 +538,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceweekendBS() As Decimal
         If Me.txtPrix_Weekend_BS.Text <> "" Then
             txtPrix_Weekend_BS.Text = txtPrix_Weekend_BS.Text.Replace(".", ",")
-            Return txtPrix_Weekend_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_BS.Text)
         Else
             Return 0D
         End If
@@ -547,7 +547,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceweekendMS() As Decimal
         If Me.txtPrix_Weekend_MS.Text <> "" Then
             txtPrix_Weekend_MS.Text = txtPrix_Weekend_MS.Text.Replace(".", ",")
-            Return txtPrix_Weekend_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_MS.Text)
         Else
             Return 0D
         End If
@@ -556,7 +556,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnonceweekendHS() As Decimal
         If Me.txtPrix_Weekend_HS.Text <> "" Then
             txtPrix_Weekend_HS.Text = txtPrix_Weekend_HS.Text.Replace(".", ",")
-            Return txtPrix_Weekend_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_HS.Text)
         Else
             Return 0D
         End If
@@ -568,7 +568,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncesemaineBS() As Decimal
         If Me.txtPrix_Semaine_BS.Text <> "" Then
             txtPrix_Semaine_BS.Text = txtPrix_Semaine_BS.Text.Replace(".", ",")
-            Return txtPrix_Semaine_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_BS.Text)
         Else
             Return 0D
         End If
@@ -578,7 +578,7 @@ Public Class CtrlPetiteAnnonceItem
         If Me.txtPrix_Semaine_MS.Text <> "" Then
             txtPrix_Semaine_MS.Text = txtPrix_Semaine_MS.Text.Replace(".", ",")
 
-            Return txtPrix_Semaine_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_MS.Text)
         Else
             Return 0D
         End If
@@ -587,7 +587,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncesemaineHS() As Decimal
         If Me.txtPrix_Semaine_HS.Text <> "" Then
             txtPrix_Semaine_HS.Text = txtPrix_Semaine_HS.Text.Replace(".", ",")
-            Return txtPrix_Semaine_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_HS.Text)
         Else
             Return 0D
         End If
@@ -598,7 +598,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncemoisBS() As Decimal
         If Me.txtPrix_Mois_BS.Text <> "" Then
             txtPrix_Mois_BS.Text = txtPrix_Mois_BS.Text.Replace(".", ",")
-            Return txtPrix_Mois_BS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_BS.Text)
         Else
             Return 0D
         End If
@@ -607,7 +607,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncemoisMS() As Decimal
         If Me.txtPrix_Mois_MS.Text <> "" Then
             txtPrix_Mois_MS.Text = txtPrix_Mois_MS.Text.Replace(".", ",")
-            Return txtPrix_Mois_MS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_MS.Text)
         Else
             Return 0D
         End If
@@ -616,7 +616,7 @@ Public Class CtrlPetiteAnnonceItem
     Public Function GetPrixAnnoncemoisHS() As Decimal
         If Me.txtPrix_Mois_HS.Text <> "" Then
             txtPrix_Mois_HS.Text = txtPrix_Mois_HS.Text.Replace(".", ",")
-            Return txtPrix_Mois_HS.Text
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_HS.Text)
         Else
             Return 0D
         End If
