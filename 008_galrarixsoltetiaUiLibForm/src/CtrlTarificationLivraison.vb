@@ -91,11 +91,10 @@ Public Class CtrlTarificationLivraison
             ' field's error icon.
             Me.txtTarifBase.Text = Me.txtTarifBase.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtTarifBase.Text) Then
-                ' CDec reads the text with the current culture, so the comma form is read as a
-                ' decimal separator only where the culture uses a comma. Empty or non-matching
-                ' text gives 0, so a caller cannot tell an empty box from a bad entry without
-                ' running CheckValues first.
-                Return CDec(Me.txtTarifBase.Text)
+                ' The comma form is read as the decimal separator whatever the culture. Empty or
+                ' non-matching text gives 0, so a caller cannot tell an empty box from a bad entry
+                ' without running CheckValues first.
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTarifBase.Text)
             Else
                 Return 0
             End If
@@ -108,7 +107,7 @@ Public Class CtrlTarificationLivraison
         If Me.txtTauxTVA.Text <> "" Then
             Me.txtTauxTVA.Text = Me.txtTauxTVA.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtTauxTVA.Text) Then
-                Return CDec(Me.txtTauxTVA.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTauxTVA.Text)
             Else
                 Return 0
             End If
@@ -121,7 +120,7 @@ Public Class CtrlTarificationLivraison
         If Me.txtpourcentageReduc.Text <> "" Then
             Me.txtpourcentageReduc.Text = Me.txtpourcentageReduc.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtpourcentageReduc.Text) Then
-                Return CDec(Me.txtpourcentageReduc.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtpourcentageReduc.Text)
             Else
                 Return 0
             End If
@@ -134,7 +133,7 @@ Public Class CtrlTarificationLivraison
         If Me.txtDistance.Text <> "" Then
             Me.txtDistance.Text = Me.txtDistance.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtDistance.Text) Then
-                Return CDec(Me.txtDistance.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtDistance.Text)
             Else
                 Return 0
             End If
@@ -147,7 +146,7 @@ Public Class CtrlTarificationLivraison
         If Me.txtPrixKm.Text <> "" Then
             Me.txtPrixKm.Text = Me.txtPrixKm.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtPrixKm.Text) Then
-                Return CDec(Me.txtPrixKm.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrixKm.Text)
             Else
                 Return 0
             End If
@@ -160,7 +159,7 @@ Public Class CtrlTarificationLivraison
         If Me.txtTotalFixe.Text <> "" Then
             Me.txtTotalFixe.Text = Me.txtTotalFixe.Text.Replace(".", ",")
             If CheckRegexDecimal(Me.txtTotalFixe.Text) Then
-                Return CDec(Me.txtTotalFixe.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTotalFixe.Text)
             Else
                 Return 0
             End If
@@ -267,7 +266,7 @@ Public Class CtrlTarificationLivraison
             If bres = True Then
                 ' 100 passes and anything above 100 fails. The error goes on the "%" label, not
                 ' the box, and txtpourcentageReduc_TextChanged clears that same label.
-                If CDec(Me.txtpourcentageReduc.Text) > 100 Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(Me.txtpourcentageReduc.Text) > 100 Then
                     ErrorProvider1.SetError(lblPourcentReduc, "Le pourcentage doit être inférieur à 100% ")
                     reussi = False
                 Else
@@ -324,7 +323,7 @@ Public Class CtrlTarificationLivraison
             bres = CheckRegexDecimal(Me.txtTauxTVA.Text)
             reussi = reussi And bres
             If bres = True Then
-                If CDec(Me.txtTauxTVA.Text) > 100 Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTauxTVA.Text) > 100 Then
                     ErrorProvider1.SetError(lblPourcentTva, "Le taux de TVA doit être inférieur à 100% ")
                     reussi = False
                 Else
