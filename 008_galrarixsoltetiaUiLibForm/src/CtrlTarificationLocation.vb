@@ -99,10 +99,9 @@ Public Class CtrlTarificationLocation
         If Not txtMontantBase.Text = "" Then
             txtMontantBase.Text = txtMontantBase.Text.Replace(".", ",")
             If CheckRegexDecimal(txtMontantBase.Text) Then
-                ' CDec reads the text with the current culture, so the comma acts as a decimal
-                ' separator only where the culture uses it. Empty or badly formatted text gives 0,
-                ' so run CheckValues before relying on this value.
-                Return CDec(txtMontantBase.Text)
+                ' The comma is read as the decimal separator whatever the culture. Empty or badly
+                ' formatted text gives 0, so run CheckValues before relying on this value.
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantBase.Text)
             End If
         End If
         Return 0
@@ -113,7 +112,7 @@ Public Class CtrlTarificationLocation
         If Not txtTauxTVA.Text = "" Then
             txtTauxTVA.Text = txtTauxTVA.Text.Replace(".", ",")
             If CheckRegexDecimal(txtTauxTVA.Text) Then
-                Return CDec(txtTauxTVA.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtTauxTVA.Text)
             End If
         End If
         Return 0
@@ -124,7 +123,7 @@ Public Class CtrlTarificationLocation
         If Not txtpourcentageReduc.Text = "" Then
             txtpourcentageReduc.Text = txtpourcentageReduc.Text.Replace(".", ",")
             If CheckRegexDecimal(txtpourcentageReduc.Text) Then
-                Return CDec(txtpourcentageReduc.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtpourcentageReduc.Text)
             End If
         End If
 
@@ -137,7 +136,7 @@ Public Class CtrlTarificationLocation
         If Not TxtTotalPredefini.Text = "" Then
             TxtTotalPredefini.Text = TxtTotalPredefini.Text.Replace(".", ",")
             If CheckRegexDecimal(TxtTotalPredefini.Text) Then
-                Return CDec(TxtTotalPredefini.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(TxtTotalPredefini.Text)
             End If
         End If
 
@@ -150,7 +149,7 @@ Public Class CtrlTarificationLocation
         If Not TxtTotalPredefiniJournalier.Text = "" Then
             TxtTotalPredefiniJournalier.Text = TxtTotalPredefiniJournalier.Text.Replace(".", ",")
             If CheckRegexDecimal(TxtTotalPredefiniJournalier.Text) Then
-                Return CDec(TxtTotalPredefiniJournalier.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(TxtTotalPredefiniJournalier.Text)
             End If
         End If
 
@@ -316,7 +315,7 @@ Public Class CtrlTarificationLocation
 
             If isControlOk Then
                 ' 100 is accepted; only values above 100 fail.
-                If CDec(txtpourcentageReduc.Text) > 100 Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(txtpourcentageReduc.Text) > 100 Then
                     ErrorProvider1.SetError(LblReduc, "Le taux de TVA doit être inférieur à 100% ")
                     isOk = False
                 Else
@@ -359,7 +358,7 @@ Public Class CtrlTarificationLocation
             isOk = isOk And isControlOk
 
             If isControlOk Then
-                If CDec(txtTauxTVA.Text) > 100 Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(txtTauxTVA.Text) > 100 Then
                     ErrorProvider1.SetError(lblTva, "Le taux de TVA doit être inférieur à 100% ")
                     isOk = False
                 Else
