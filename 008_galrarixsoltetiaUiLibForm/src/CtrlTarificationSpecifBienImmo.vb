@@ -206,9 +206,10 @@ Public Class CtrlTarificationSpecifBienImmo
     Public Function GetMontantVehicule() As Decimal
         If txtMontantVehicule.Text <> "" Then
             txtMontantVehicule.Text = txtMontantVehicule.Text.Replace(".", ",")
-            ' The comma matches what CheckRegexDecimal accepts. Text the regex rejects can make
-            ' this conversion throw, so run CheckValues first.
-            Return CType(txtMontantVehicule.Text, Decimal)
+            ' The comma matches what CheckRegexDecimal accepts and is read as the decimal
+            ' separator whatever the culture. Text the regex rejects can make this conversion
+            ' throw, so run CheckValues first.
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantVehicule.Text)
         Else
             Return 0
         End If
@@ -217,7 +218,7 @@ Public Class CtrlTarificationSpecifBienImmo
     Public Function GetMontantLoisir() As Decimal
         If txtMontantLoisir.Text <> "" Then
             txtMontantLoisir.Text = txtMontantLoisir.Text.Replace(".", ",")
-            Return CType(txtMontantLoisir.Text, Decimal)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantLoisir.Text)
         Else
             Return 0
         End If
@@ -226,7 +227,7 @@ Public Class CtrlTarificationSpecifBienImmo
     Public Function GetMontantTel() As Decimal
         If txtMontantTel.Text <> "" Then
             txtMontantTel.Text = txtMontantTel.Text.Replace(".", ",")
-            Return CType(txtMontantTel.Text, Decimal)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantTel.Text)
         Else
             Return 0
         End If
@@ -235,7 +236,7 @@ Public Class CtrlTarificationSpecifBienImmo
     Public Function GetMontantFraisDivers() As Decimal
         If txtMontantFraisDivers.Text <> "" Then
             txtMontantFraisDivers.Text = txtMontantFraisDivers.Text.Replace(".", ",")
-            Return CType(txtMontantFraisDivers.Text, Decimal)
+            Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantFraisDivers.Text)
         Else
             Return 0
         End If
