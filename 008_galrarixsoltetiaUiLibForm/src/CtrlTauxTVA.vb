@@ -199,8 +199,9 @@ Public Class CtrlTauxTVA
         End If
 
         m_CurrentTauxTVA.Libelle = Me.txtLibelle.Text
-        ' Call checkValues first so the text holds a number accepted by CheckRegexDecimal.
-        m_CurrentTauxTVA.Taux = Me.txtTaux.Text
+        ' Call checkValues first so the text holds a number accepted by CheckRegexDecimal. Its
+        ' comma is read as the decimal separator whatever the culture.
+        m_CurrentTauxTVA.Taux = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTaux.Text)
 
         ' With no account selected, the rate keeps its previous account id and code.
         If Me.CboCompteComptable1.SelectedCompteComptable IsNot Nothing Then
