@@ -61,10 +61,10 @@ Public Class CtrlLigneComplementFacture
         If txtMontant.Text <> "" Then
             Dim _tmpStr As String
             ' The regex accepts only a comma separator, so a typed point becomes a comma before
-            ' checking and CDec.
+            ' checking and conversion, which reads the comma whatever the culture.
             _tmpStr = txtMontant.Text.Replace(".", ",")
             If CheckRegexDecimal(_tmpStr) Then
-                Return CDec(_tmpStr)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(_tmpStr)
             End If
         End If
         Return 0
@@ -75,7 +75,7 @@ Public Class CtrlLigneComplementFacture
             Dim _tmpStr As String
             _tmpStr = txtQty.Text.Replace(".", ",")
             If CheckRegexDecimal(_tmpStr) Then
-                Return CDec(_tmpStr)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(_tmpStr)
             End If
         End If
         Return 0
@@ -232,7 +232,7 @@ Public Class CtrlLigneComplementFacture
             End If
 
             If txtTotal.Text <> "" Then
-                Me.m_CurrentLigneComplementFacture.TotalHT = CDec(txtTotal.Text)
+                Me.m_CurrentLigneComplementFacture.TotalHT = CustomFonctionHelper.GetDecimalValue_FromString(txtTotal.Text)
             End If
 
             Me.m_CurrentLigneComplementFacture.Libelle = txtLibelle.Text
