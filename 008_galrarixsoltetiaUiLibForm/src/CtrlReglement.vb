@@ -124,7 +124,7 @@ Public Class CtrlReglement
             ' new checks run.
             txtMontant.Text = txtMontant.Text.Replace(".", ",")
             If CheckRegexDecimal(txtMontant.Text) Then
-                If CDec(txtMontant.Text) > 0 Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text) > 0 Then
                 Else
                     ErrorProvider1.SetError(txtMontant, "Le montant doit être suppérieur à zéro")
                     bRetour = False
@@ -139,7 +139,7 @@ Public Class CtrlReglement
             bRetour = False
         End If
 
-        ' Only reached once the amount has parsed, because CheckMontantTotal calls CDec on it
+        ' Only reached once the amount has parsed, because CheckMontantTotal parses it
         ' without checking.
         If bRetour Then
             bRetour = bRetour And CheckMontantTotal()
@@ -161,13 +161,13 @@ Public Class CtrlReglement
         If txtTotalFacture.Text <> "" AndAlso txtRestantARegler.Text <> "" Then
             'Update
             If m_EstUpdate Then
-                If CDec(txtMontant.Text) <= m_CurrentReglement.Montant Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text) <= m_CurrentReglement.Montant Then
                 Else
                     If CDec(txtRestantARegler.Text) = 0 Then
                         bRetour = False
                         ErrorProvider1.SetError(txtMontant, "Le total des règlements saisies est supérieur au montant de la facture, enregistrement impossible")
                     Else
-                        If CDec(txtMontant.Text) > CDec(txtRestantARegler.Text) + m_CurrentReglement.Montant Then
+                        If CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text) > CDec(txtRestantARegler.Text) + m_CurrentReglement.Montant Then
                             bRetour = False
                             ErrorProvider1.SetError(txtMontant, "Le total des règlements saisies est supérieur au montant de la facture, enregistrement impossible")
                         End If
@@ -176,7 +176,7 @@ Public Class CtrlReglement
 
             Else
 
-                If CDec(txtMontant.Text) > CDec(txtRestantARegler.Text) Then
+                If CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text) > CDec(txtRestantARegler.Text) Then
                     ErrorProvider1.SetError(txtMontant, "Le total des règlements saisies est supérieur au montant de la facture, enregistrement impossible")
                     bRetour = False
                 End If
@@ -395,7 +395,7 @@ Public Class CtrlReglement
     End Sub
 
     ''' <summary>
-    ''' Run only after checkValues succeeds, since CDec on the amount throws on invalid text.
+    ''' Run only after checkValues succeeds, since reading the amount throws on invalid text.
     ''' Creates a new payment with id 0 when none is set. Mode and invoice are overwritten only when
     ''' a selection exists.
     ''' </summary>
@@ -418,7 +418,7 @@ Public Class CtrlReglement
 
         m_CurrentReglement.DateReglement = DTP_DateReglement.GetDateTime
 
-        m_CurrentReglement.Montant = CDec(txtMontant.Text)
+        m_CurrentReglement.Montant = CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text)
 
         If m_EstCreationAcompteFacture Then
             m_CurrentReglement.TypeReglement = TypeReglementEnum.Acompte
