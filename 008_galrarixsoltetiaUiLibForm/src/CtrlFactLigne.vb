@@ -347,9 +347,9 @@ Public Class CtrlFactLigne
             ' Both IsNumeric and the regex must pass; anything else yields 0 with no error shown.
             If IsNumeric(txtMontantUnitaire.Text) Then
                 If CheckRegexDecimal(txtMontantUnitaire.Text) Then
-                    ' CDec parses with the current culture, so "12,5" reads as twelve and a half
-                    ' only where the comma is the decimal separator.
-                    _montant = CDec(txtMontantUnitaire.Text)
+                    ' The comma is read as the decimal separator whatever the culture, so "12,5"
+                    ' reads as twelve and a half.
+                    _montant = CustomFonctionHelper.GetDecimalValue_FromString(txtMontantUnitaire.Text)
                 Else
                     _montant = 0
                 End If
@@ -370,7 +370,7 @@ Public Class CtrlFactLigne
             txtQty.Text = txtQty.Text.Replace(".", ",")
             If IsNumeric(txtQty.Text) Then
                 If CheckRegexDecimal(txtQty.Text) Then
-                    _qty = CDec(txtQty.Text)
+                    _qty = CustomFonctionHelper.GetDecimalValue_FromString(txtQty.Text)
                 Else
                     _qty = 0
                 End If
@@ -391,7 +391,7 @@ Public Class CtrlFactLigne
             txtTauxTVA.Text = txtTauxTVA.Text.Replace(".", ",")
             If IsNumeric(txtTauxTVA.Text) Then
                 If CheckRegexDecimal(txtTauxTVA.Text) Then
-                    _TauxTVA = CDec(txtTauxTVA.Text)
+                    _TauxTVA = CustomFonctionHelper.GetDecimalValue_FromString(txtTauxTVA.Text)
                 Else
                     _TauxTVA = 0
                 End If
@@ -412,7 +412,7 @@ Public Class CtrlFactLigne
             If IsNumeric(txtReducClient.Text) Then
                 txtReducClient.Text = String.Format(txtReducClient.Text, ".00")
                 If CheckRegexDecimal(txtReducClient.Text) Then
-                    _pourcentage = CDec(txtReducClient.Text)
+                    _pourcentage = CustomFonctionHelper.GetDecimalValue_FromString(txtReducClient.Text)
                 Else
                     _pourcentage = 0
                 End If
@@ -433,7 +433,7 @@ Public Class CtrlFactLigne
             txtTotalLigne.Text = txtTotalLigne.Text.Replace(".", ",")
             If IsNumeric(txtTotalLigne.Text) Then
                 If CheckRegexDecimal(txtTotalLigne.Text) Then
-                    _totalLigne = CDec(txtTotalLigne.Text)
+                    _totalLigne = CustomFonctionHelper.GetDecimalValue_FromString(txtTotalLigne.Text)
                 Else
                     _totalLigne = 0
                 End If
