@@ -693,7 +693,7 @@ Public Class CtrlFactLigne2018
             Me.txtPrixUnitaire.Text = Me.txtPrixUnitaire.Text.Replace(".", ",")
             If IsNumeric(Me.txtPrixUnitaire.Text) Then
                 If CheckRegexDecimal(Me.txtPrixUnitaire.Text) Then
-                    MontantUnitaire = CDec(Me.txtPrixUnitaire.Text)
+                    MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrixUnitaire.Text)
                 Else
                     MontantUnitaire = Nothing
                 End If
@@ -716,7 +716,7 @@ Public Class CtrlFactLigne2018
             Me.txtQty.Text = Me.txtQty.Text.Replace(".", ",")
             If IsNumeric(Me.txtQty.Text) Then
                 If CheckRegexDecimal(Me.txtQty.Text) Then
-                    qty = CDec(Me.txtQty.Text)
+                    qty = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtQty.Text)
                 Else
                     qty = Nothing
                 End If
@@ -740,7 +740,7 @@ Public Class CtrlFactLigne2018
             Me.txtPourcentReducClient.Text = Me.txtPourcentReducClient.Text.Replace(".", ",")
             If IsNumeric(Me.txtPourcentReducClient.Text) Then
                 If CheckRegexDecimal(Me.txtPourcentReducClient.Text) Then
-                    PourcentageReduc = CDec(Me.txtPourcentReducClient.Text)
+                    PourcentageReduc = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPourcentReducClient.Text)
                 Else
                     PourcentageReduc = Nothing
                 End If
@@ -762,7 +762,7 @@ Public Class CtrlFactLigne2018
             Me.txtTotalLigne.Text = Me.txtTotalLigne.Text.Replace(".", ",")
             If IsNumeric(Me.txtTotalLigne.Text) Then
                 If CheckRegexDecimal(Me.txtTotalLigne.Text) Then
-                    totalLigne = CDec(Me.txtTotalLigne.Text)
+                    totalLigne = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtTotalLigne.Text)
                 Else
                     totalLigne = Nothing
                 End If
