@@ -538,10 +538,10 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
                     ' When a dot is present, commas are dropped as grouping characters; the dot
-                    ' then becomes the decimal comma before the implicit conversion to the line
-                    ' property. For example, "1,234.50" becomes "1234,50" and "12,5" stays.
+                    ' then becomes the decimal comma, read as such whatever the culture. For
+                    ' example, "1,234.50" becomes "1234,50" and "12,5" stays.
                     If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
-                    _ligne.MontantUnitaire = _TextBox.Text.Replace(".", ",")
+                    _ligne.MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
                 Else
                     _ligne.MontantUnitaire = 0
                 End If
@@ -552,7 +552,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.PourcentageReduction = _TextBox.Text.Replace(".", ",")
+                    _ligne.PourcentageReduction = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
                 Else
                     _ligne.PourcentageReduction = 0
                 End If
@@ -563,7 +563,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.Quantite = _TextBox.Text.Replace(".", ",")
+                    _ligne.Quantite = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
                 Else
                     _ligne.Quantite = 0
                 End If
@@ -574,7 +574,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.TauxTva = _TextBox.Text.Replace(".", ",")
+                    _ligne.TauxTva = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
                 Else
                     _ligne.TauxTva = 0
                 End If
@@ -1258,13 +1258,12 @@ Public Class CtrlFactureWpf
     ''' </summary>
     Public Function GetTotalHT() As Decimal
 
-        ' CDec reads the comma as the decimal separator only under a culture that uses one. The
-        ' stored totals therefore depend on the running culture.
+        ' The comma is read as the decimal separator whatever the culture.
         If txtTotalHT.Text <> "" Then
             txtTotalHT.Text = txtTotalHT.Text.Replace(".", ",")
             If IsNumeric(txtTotalHT.Text) = True Then
                 If CheckRegexDecimal(txtTotalHT.Text) = True Then
-                    Return CDec(txtTotalHT.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtTotalHT.Text)
                 End If
             End If
         End If
@@ -1277,7 +1276,7 @@ Public Class CtrlFactureWpf
             txtTotalTVA.Text = txtTotalTVA.Text.Replace(".", ",")
             If IsNumeric(txtTotalTVA.Text) = True Then
                 If CheckRegexDecimal(txtTotalTVA.Text) = True Then
-                    Return CDec(txtTotalTVA.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtTotalTVA.Text)
                 End If
             End If
         End If
@@ -1290,7 +1289,7 @@ Public Class CtrlFactureWpf
             txtTotalTTC.Text = txtTotalTTC.Text.Replace(".", ",")
             If IsNumeric(txtTotalTTC.Text) = True Then
                 If CheckRegexDecimal(txtTotalTTC.Text) = True Then
-                    Return CDec(txtTotalTTC.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtTotalTTC.Text)
                 End If
             End If
         End If
@@ -1307,7 +1306,7 @@ Public Class CtrlFactureWpf
             txtAhrresAcompte.Text = txtAhrresAcompte.Text.Replace(".", ",")
             If IsNumeric(txtAhrresAcompte.Text) = True Then
                 If CheckRegexDecimal(txtAhrresAcompte.Text) = True Then
-                    Return CDec(txtAhrresAcompte.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtAhrresAcompte.Text)
                 End If
             End If
         End If
@@ -1320,7 +1319,7 @@ Public Class CtrlFactureWpf
             txtFraisExpedition.Text = txtFraisExpedition.Text.Replace(".", ",")
             If IsNumeric(txtFraisExpedition.Text) = True Then
                 If CheckRegexDecimal(txtFraisExpedition.Text) = True Then
-                    Return CDec(txtFraisExpedition.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtFraisExpedition.Text)
                 End If
             End If
         End If
@@ -1333,7 +1332,7 @@ Public Class CtrlFactureWpf
             txtReductionSurTTC.Text = txtReductionSurTTC.Text.Replace(".", ",")
             If IsNumeric(txtReductionSurTTC.Text) = True Then
                 If CheckRegexDecimal(txtReductionSurTTC.Text) = True Then
-                    Return CDec(txtReductionSurTTC.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtReductionSurTTC.Text)
                 End If
             End If
         End If
@@ -1346,7 +1345,7 @@ Public Class CtrlFactureWpf
             txtNetAPayer.Text = txtNetAPayer.Text.Replace(".", ",")
             If IsNumeric(txtNetAPayer.Text) = True Then
                 If CheckRegexDecimal(txtNetAPayer.Text) = True Then
-                    Return CDec(txtNetAPayer.Text)
+                    Return CustomFonctionHelper.GetDecimalValue_FromString(txtNetAPayer.Text)
                 End If
             End If
         End If
@@ -1460,11 +1459,11 @@ Public Class CtrlFactureWpf
 
         Dim NetAPayerGlb As Decimal = 0
 
-        ' Shipping fees go through CDec in the current culture. Text that does not convert counts
-        ' as zero and the box is reset to 0.00.
+        ' Shipping fees are read with either separator whatever the culture. Text that does not
+        ' convert counts as zero and the box is reset to 0.00.
         If txtFraisExpedition.Text <> "" Then
             Try
-                TotalFraisGlb = CDec(txtFraisExpedition.Text)
+                TotalFraisGlb = CustomFonctionHelper.GetDecimalValue_FromString(txtFraisExpedition.Text)
             Catch ex As Exception
                 TotalFraisGlb = 0
                 If m_AppContext.LimiteA2Decimal Then
