@@ -766,13 +766,13 @@ Public Class CtrlLocation
     Public Function GetFraisMiseEnService() As Decimal
 
 
-        ' The dot is replaced by a comma and written back into the box, then parsed with CDec,
-        ' which follows the current culture. Under a comma culture, "12.5" becomes "12,5" and
-        ' 12.5. Empty or rejected text returns 0.
+        ' The dot is replaced by a comma and written back into the box, then parsed with the
+        ' comma as the decimal separator whatever the culture: "12.5" becomes "12,5" and 12.5.
+        ' Empty or rejected text returns 0.
         If txtFraisMiseEnService.Text <> "" Then
             txtFraisMiseEnService.Text = txtFraisMiseEnService.Text.Replace(".", ",")
             If Me.CheckRegexDecimal(txtFraisMiseEnService.Text) = True Then
-                Return CDec(txtFraisMiseEnService.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtFraisMiseEnService.Text)
 
             End If
         End If
@@ -788,7 +788,7 @@ Public Class CtrlLocation
             txtFraisNettoyage.Text = txtFraisNettoyage.Text.Replace(".", ",")
 
             If Me.CheckRegexDecimal(txtFraisNettoyage.Text) = True Then
-                Return CDec(txtFraisNettoyage.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtFraisNettoyage.Text)
 
             End If
         End If
@@ -803,7 +803,7 @@ Public Class CtrlLocation
         If txtFraisCarburant.Text <> "" Then
             txtFraisCarburant.Text = txtFraisCarburant.Text.Replace(".", ",")
             If Me.CheckRegexDecimal(txtFraisCarburant.Text) = True Then
-                Return CDec(txtFraisCarburant.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtFraisCarburant.Text)
 
             End If
         End If
@@ -820,7 +820,7 @@ Public Class CtrlLocation
             txtFraisReparation.Text = txtFraisReparation.Text.Replace(".", ",")
 
             If Me.CheckRegexDecimal(txtFraisReparation.Text) = True Then
-                Return CDec(txtFraisReparation.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtFraisReparation.Text)
 
             End If
         End If
@@ -835,7 +835,7 @@ Public Class CtrlLocation
 
             txtMontantDegat.Text = txtMontantDegat.Text.Replace(".", ",")
             If Me.CheckRegexDecimal(txtMontantDegat.Text) = True Then
-                Return CDec(txtMontantDegat.Text)
+                Return CustomFonctionHelper.GetDecimalValue_FromString(txtMontantDegat.Text)
 
             End If
         End If
