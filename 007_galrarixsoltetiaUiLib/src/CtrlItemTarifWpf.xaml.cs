@@ -1385,11 +1385,10 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiH_A.Text != "")
             {
                 txtTarifDemiH_A.Text = txtTarifDemiH_A.Text.Replace(".", ",");
-                // decimal.Parse reads the current culture. The value comes out right only when
-                // that culture uses the comma as decimal separator. For example, "12,5" gives 12.5
-                // in such a culture. Text that does not parse throws, so CheckValues should
+                // The comma is read as the decimal separator whatever the culture. For example,
+                // "12,5" gives 12.5. Text that does not parse throws, so CheckValues should
                 // succeed before any getter is used.
-                return decimal.Parse(txtTarifDemiH_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiH_A.Text);
             }
 
             // Empty means "no price", stored as 0. ShowTarifBase never displays a 0, so this
@@ -1403,7 +1402,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifH_A.Text != "")
             {
                 txtTarifH_A.Text = txtTarifH_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifH_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifH_A.Text);
             }
 
             return 0;
@@ -1414,7 +1413,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiJ_A.Text != "")
             {
                 txtTarifDemiJ_A.Text = txtTarifDemiJ_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDemiJ_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiJ_A.Text);
             }
 
             return 0;
@@ -1426,7 +1425,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifJ_A.Text != "")
             {
                 txtTarifJ_A.Text = txtTarifJ_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifJ_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifJ_A.Text);
             }
 
             return 0;
@@ -1437,7 +1436,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif_TTC_J_A.Text != "")
             {
                 txtTarif_TTC_J_A.Text = txtTarif_TTC_J_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif_TTC_J_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif_TTC_J_A.Text);
             }
 
             return 0;
@@ -1449,7 +1448,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif2J_A.Text != "")
             {
                 txtTarif2J_A.Text = txtTarif2J_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif2J_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif2J_A.Text);
             }
             return 0;
         }
@@ -1459,7 +1458,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif3J_A.Text != "")
             {
                 txtTarif3J_A.Text = txtTarif3J_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif3J_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif3J_A.Text);
             }
             return 0;
         }
@@ -1469,7 +1468,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif4J_A.Text != "")
             {
                 txtTarif4J_A.Text = txtTarif4J_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif4J_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif4J_A.Text);
             }
             return 0;
         }
@@ -1479,7 +1478,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif5J_A.Text != "")
             {
                 txtTarif5J_A.Text = txtTarif5J_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif5J_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif5J_A.Text);
             }
             return 0;
         }
@@ -1490,7 +1489,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifWeekend_A.Text != "")
             {
                 txtTarifWeekend_A.Text = txtTarifWeekend_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifWeekend_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifWeekend_A.Text);
             }
             return 0;
         }
@@ -1500,7 +1499,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifSemaine_A.Text != "")
             {
                 txtTarifSemaine_A.Text = txtTarifSemaine_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifSemaine_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSemaine_A.Text);
             }
             return 0;
         }
@@ -1510,7 +1509,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifMois_A.Text != "")
             {
                 txtTarifMois_A.Text = txtTarifMois_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifMois_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMois_A.Text);
             }
             return 0;
         }
@@ -1520,7 +1519,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifTrimestre_A.Text != "")
             {
                 txtTarifTrimestre_A.Text = txtTarifTrimestre_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifTrimestre_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTrimestre_A.Text);
             }
             return 0;
         }
@@ -1530,7 +1529,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifAnnee_A.Text != "")
             {
                 txtTarifAnnee_A.Text = txtTarifAnnee_A.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifAnnee_A.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnnee_A.Text);
             }
             return 0;
         }
@@ -1544,7 +1543,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiH_B.Text != "")
             {
                 txtTarifDemiH_B.Text = txtTarifDemiH_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDemiH_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiH_B.Text);
             }
 
             return 0;
@@ -1556,7 +1555,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifH_B.Text != "")
             {
                 txtTarifH_B.Text = txtTarifH_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifH_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifH_B.Text);
             }
 
             return 0;
@@ -1567,7 +1566,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiJ_B.Text != "")
             {
                 txtTarifDemiJ_B.Text = txtTarifDemiJ_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDemiJ_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiJ_B.Text);
             }
 
             return 0;
@@ -1579,7 +1578,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifJ_B.Text != "")
             {
                 txtTarifJ_B.Text = txtTarifJ_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifJ_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifJ_B.Text);
             }
 
             return 0;
@@ -1590,7 +1589,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif_TTC_J_B.Text != "")
             {
                 txtTarif_TTC_J_B.Text = txtTarif_TTC_J_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif_TTC_J_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif_TTC_J_B.Text);
             }
 
             return 0;
@@ -1600,7 +1599,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif2J_B.Text != "")
             {
                 txtTarif2J_B.Text = txtTarif2J_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif2J_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif2J_B.Text);
             }
             return 0;
         }
@@ -1610,7 +1609,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif3J_B.Text != "")
             {
                 txtTarif3J_B.Text = txtTarif3J_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif3J_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif3J_B.Text);
             }
             return 0;
         }
@@ -1620,7 +1619,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif4J_B.Text != "")
             {
                 txtTarif4J_B.Text = txtTarif4J_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif4J_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif4J_B.Text);
             }
             return 0;
         }
@@ -1630,7 +1629,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif5J_B.Text != "")
             {
                 txtTarif5J_B.Text = txtTarif5J_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif5J_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif5J_B.Text);
             }
             return 0;
         }
@@ -1641,7 +1640,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifWeekend_B.Text != "")
             {
                 txtTarifWeekend_B.Text = txtTarifWeekend_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifWeekend_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifWeekend_B.Text);
             }
             return 0;
         }
@@ -1651,7 +1650,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifSemaine_B.Text != "")
             {
                 txtTarifSemaine_B.Text = txtTarifSemaine_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifSemaine_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSemaine_B.Text);
             }
             return 0;
         }
@@ -1661,7 +1660,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifMois_B.Text != "")
             {
                 txtTarifMois_B.Text = txtTarifMois_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifMois_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMois_B.Text);
             }
             return 0;
         }
@@ -1671,7 +1670,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifTrimestre_B.Text != "")
             {
                 txtTarifTrimestre_B.Text = txtTarifTrimestre_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifTrimestre_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTrimestre_B.Text);
             }
             return 0;
         }
@@ -1681,7 +1680,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifAnnee_B.Text != "")
             {
                 txtTarifAnnee_B.Text = txtTarifAnnee_B.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifAnnee_B.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnnee_B.Text);
             }
             return 0;
         }
@@ -1695,7 +1694,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiH_C.Text != "")
             {
                 txtTarifDemiH_C.Text = txtTarifDemiH_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDemiH_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiH_C.Text);
             }
 
             return 0;
@@ -1707,7 +1706,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifH_C.Text != "")
             {
                 txtTarifH_C.Text = txtTarifH_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifH_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifH_C.Text);
             }
 
             return 0;
@@ -1718,7 +1717,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDemiJ_C.Text != "")
             {
                 txtTarifDemiJ_C.Text = txtTarifDemiJ_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDemiJ_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDemiJ_C.Text);
             }
 
             return 0;
@@ -1730,7 +1729,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifJ_C.Text != "")
             {
                 txtTarifJ_C.Text = txtTarifJ_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifJ_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifJ_C.Text);
             }
 
             return 0;
@@ -1741,7 +1740,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif_TTC_J_C.Text != "")
             {
                 txtTarif_TTC_J_C.Text = txtTarif_TTC_J_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif_TTC_J_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif_TTC_J_C.Text);
             }
 
             return 0;
@@ -1752,7 +1751,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif2J_C.Text != "")
             {
                 txtTarif2J_C.Text = txtTarif2J_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif2J_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif2J_C.Text);
             }
             return 0;
         }
@@ -1762,7 +1761,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif3J_C.Text != "")
             {
                 txtTarif3J_C.Text = txtTarif3J_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif3J_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif3J_C.Text);
             }
             return 0;
         }
@@ -1772,7 +1771,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif4J_C.Text != "")
             {
                 txtTarif4J_C.Text = txtTarif4J_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif4J_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif4J_C.Text);
             }
             return 0;
         }
@@ -1782,7 +1781,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarif5J_C.Text != "")
             {
                 txtTarif5J_C.Text = txtTarif5J_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarif5J_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarif5J_C.Text);
             }
             return 0;
         }
@@ -1793,7 +1792,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifWeekend_C.Text != "")
             {
                 txtTarifWeekend_C.Text = txtTarifWeekend_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifWeekend_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifWeekend_C.Text);
             }
             return 0;
         }
@@ -1803,7 +1802,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifSemaine_C.Text != "")
             {
                 txtTarifSemaine_C.Text = txtTarifSemaine_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifSemaine_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSemaine_C.Text);
             }
             return 0;
         }
@@ -1813,7 +1812,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifMois_C.Text != "")
             {
                 txtTarifMois_C.Text = txtTarifMois_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifMois_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMois_C.Text);
             }
             return 0;
         }
@@ -1823,7 +1822,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifTrimestre_C.Text != "")
             {
                 txtTarifTrimestre_C.Text = txtTarifTrimestre_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifTrimestre_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTrimestre_C.Text);
             }
             return 0;
         }
@@ -1833,7 +1832,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifAnnee_C.Text != "")
             {
                 txtTarifAnnee_C.Text = txtTarifAnnee_C.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifAnnee_C.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnnee_C.Text);
             }
             return 0;
         }
@@ -1846,7 +1845,7 @@ namespace galrarix.soltetia.UiLib
             if (txt1erLoyer.Text != "")
             {
                 txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", ",");
-                return decimal.Parse(txt1erLoyer.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txt1erLoyer.Text);
             }
             return 0;
         }
@@ -1856,7 +1855,7 @@ namespace galrarix.soltetia.UiLib
             if (txtLoyerSuivant.Text != "")
             {
                 txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", ",");
-                return decimal.Parse(txtLoyerSuivant.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtLoyerSuivant.Text);
             }
             return 0;
         }
@@ -1866,7 +1865,7 @@ namespace galrarix.soltetia.UiLib
             if (txtOptionAchat.Text != "")
             {
                 txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", ",");
-                return decimal.Parse(txtOptionAchat.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtOptionAchat.Text);
             }
             return 0;
         }
@@ -1876,7 +1875,7 @@ namespace galrarix.soltetia.UiLib
             if (txtAssur1erJour.Text != "")
             {
                 txtAssur1erJour.Text = txtAssur1erJour.Text.Replace(".", ",");
-                return decimal.Parse(txtAssur1erJour.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtAssur1erJour.Text);
             }
             return 0;
         }
@@ -1886,7 +1885,7 @@ namespace galrarix.soltetia.UiLib
             if (txtAssurJourSuivant.Text != "")
             {
                 txtAssurJourSuivant.Text = txtAssurJourSuivant.Text.Replace(".", ",");
-                return decimal.Parse(txtAssurJourSuivant.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtAssurJourSuivant.Text);
             }
             return 0;
         }
@@ -1896,7 +1895,7 @@ namespace galrarix.soltetia.UiLib
             if (txtAssur1erJour_TTC.Text != "")
             {
                 txtAssur1erJour_TTC.Text = txtAssur1erJour_TTC.Text.Replace(".", ",");
-                return decimal.Parse(txtAssur1erJour_TTC.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtAssur1erJour_TTC.Text);
             }
             return 0;
         }
@@ -1906,7 +1905,7 @@ namespace galrarix.soltetia.UiLib
             if (txtAssurJourSuivant_TTC.Text != "")
             {
                 txtAssurJourSuivant_TTC.Text = txtAssurJourSuivant_TTC.Text.Replace(".", ",");
-                return decimal.Parse(txtAssurJourSuivant_TTC.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtAssurJourSuivant_TTC.Text);
             }
             return 0;
         }
@@ -1917,7 +1916,7 @@ namespace galrarix.soltetia.UiLib
             if (txtRepasMatin.Text != "")
             {
                 txtRepasMatin.Text = txtRepasMatin.Text.Replace(".", ",");
-                return decimal.Parse(txtRepasMatin.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtRepasMatin.Text);
             }
             return 0;
         }
@@ -1927,7 +1926,7 @@ namespace galrarix.soltetia.UiLib
             if (txtRepasMidi.Text != "")
             {
                 txtRepasMidi.Text = txtRepasMidi.Text.Replace(".", ",");
-                return decimal.Parse(txtRepasMidi.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtRepasMidi.Text);
             }
             return 0;
         }
@@ -1937,7 +1936,7 @@ namespace galrarix.soltetia.UiLib
             if (txtRepasSoir.Text != "")
             {
                 txtRepasSoir.Text = txtRepasSoir.Text.Replace(".", ",");
-                return decimal.Parse(txtRepasSoir.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtRepasSoir.Text);
             }
             return 0;
         }
@@ -1948,7 +1947,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifHonorairesAgence.Text != "")
             {
                 txtTarifHonorairesAgence.Text = txtTarifHonorairesAgence.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifHonorairesAgence.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifHonorairesAgence.Text);
             }
             return 0;
         }
@@ -1962,7 +1961,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifAssurance.Text != "")
             {
                 txtTarifAssurance.Text = txtTarifAssurance.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifAssurance.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAssurance.Text);
             }
             return 0;
         }
@@ -1972,7 +1971,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifNettoyage.Text != "")
             {
                 txtTarifNettoyage.Text = txtTarifNettoyage.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifNettoyage.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifNettoyage.Text);
             }
             return 0;
         }
@@ -1982,7 +1981,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifTaxeSejour.Text != "")
             {
                 txtTarifTaxeSejour.Text = txtTarifTaxeSejour.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifTaxeSejour.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifTaxeSejour.Text);
             }
             return 0;
         }
@@ -1992,7 +1991,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifSuppAdulte.Text != "")
             {
                 txtTarifSuppAdulte.Text = txtTarifSuppAdulte.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifSuppAdulte.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSuppAdulte.Text);
             }
             return 0;
         }
@@ -2002,7 +2001,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifSuppEnfant.Text != "")
             {
                 txtTarifSuppEnfant.Text = txtTarifSuppEnfant.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifSuppEnfant.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifSuppEnfant.Text);
             }
             return 0;
         }
@@ -2012,7 +2011,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifAnimaux.Text != "")
             {
                 txtTarifAnimaux.Text = txtTarifAnimaux.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifAnimaux.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifAnimaux.Text);
             }
             return 0;
         }
@@ -2022,7 +2021,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifMenage.Text != "")
             {
                 txtTarifMenage.Text = txtTarifMenage.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifMenage.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifMenage.Text);
             }
             return 0;
         }
@@ -2032,7 +2031,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifDraps.Text != "")
             {
                 txtTarifDraps.Text = txtTarifDraps.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifDraps.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifDraps.Text);
             }
             return 0;
         }
@@ -2042,7 +2041,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifLinge.Text != "")
             {
                 txtTarifLinge.Text = txtTarifLinge.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifLinge.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifLinge.Text);
             }
             return 0;
         }
@@ -2052,7 +2051,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifVaisselle.Text != "")
             {
                 txtTarifVaisselle.Text = txtTarifVaisselle.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifVaisselle.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifVaisselle.Text);
             }
             return 0;
         }
@@ -2062,7 +2061,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifChauffage.Text != "")
             {
                 txtTarifChauffage.Text = txtTarifChauffage.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifChauffage.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifChauffage.Text);
             }
             return 0;
         }
@@ -2072,7 +2071,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifElec.Text != "")
             {
                 txtTarifElec.Text = txtTarifElec.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifElec.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifElec.Text);
             }
             return 0;
         }
@@ -2082,7 +2081,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifGaz.Text != "")
             {
                 txtTarifGaz.Text = txtTarifGaz.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifGaz.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifGaz.Text);
             }
             return 0;
         }
@@ -2092,7 +2091,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifEau.Text != "")
             {
                 txtTarifEau.Text = txtTarifEau.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifEau.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifEau.Text);
             }
             return 0;
         }
@@ -2102,7 +2101,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifInternet.Text != "")
             {
                 txtTarifInternet.Text = txtTarifInternet.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifInternet.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifInternet.Text);
             }
             return 0;
         }
@@ -2112,7 +2111,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifOrdi.Text != "")
             {
                 txtTarifOrdi.Text = txtTarifOrdi.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifOrdi.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifOrdi.Text);
             }
             return 0;
         }
@@ -2122,7 +2121,7 @@ namespace galrarix.soltetia.UiLib
             if (txtTarifWifi.Text != "")
             {
                 txtTarifWifi.Text = txtTarifWifi.Text.Replace(".", ",");
-                return decimal.Parse(txtTarifWifi.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(txtTarifWifi.Text);
             }
             return 0;
         }
