@@ -1392,10 +1392,10 @@ namespace galrarix.soltetia.UiLib
 
 
         /// <summary>
-        /// Like every Get method below, this rewrites the box's dot to a comma and parses with
-        /// decimal.Parse under the current culture. Empty text reads as 0. Text that would fail
-        /// CheckFormatTarif makes decimal.Parse throw FormatException, so these methods must only
-        /// run after CheckValues has returned true.
+        /// Like every Get method below, this rewrites the box's dot to a comma and parses it with
+        /// the comma as the decimal separator whatever the culture. Empty text reads as 0. Text
+        /// that would fail CheckFormatTarif makes the parse throw FormatException, so these methods
+        /// must only run after CheckValues has returned true.
         /// </summary>
         public decimal GetTarif_TarifBase()
         {
@@ -1403,7 +1403,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtTarifBase.Text = this.TxtTarifBase.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtTarifBase.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtTarifBase.Text);
             }
 
             return 0;
@@ -1415,7 +1415,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtTarifForfait.Text = this.TxtTarifForfait.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtTarifForfait.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtTarifForfait.Text);
             }
 
             return 0;
@@ -1427,7 +1427,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtTarifForfaitJournalier.Text = this.TxtTarifForfaitJournalier.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtTarifForfaitJournalier.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtTarifForfaitJournalier.Text);
             }
 
             return 0;
@@ -1439,7 +1439,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtpourcentageReduc.Text = this.TxtpourcentageReduc.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtpourcentageReduc.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtpourcentageReduc.Text);
             }
 
             return 0;
@@ -1451,7 +1451,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtTauxTVA.Text = this.TxtTauxTVA.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtTauxTVA.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtTauxTVA.Text);
             }
 
             return 0;
@@ -1463,7 +1463,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtTauxAssurance.Text = this.TxtTauxAssurance.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtTauxAssurance.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtTauxAssurance.Text);
             }
 
             return 0;
@@ -1475,7 +1475,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtFraisMiseEnService.Text = this.TxtFraisMiseEnService.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtFraisMiseEnService.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtFraisMiseEnService.Text);
             }
 
             return 0;
@@ -1487,7 +1487,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtFraisNettoyage.Text = this.TxtFraisNettoyage.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtFraisNettoyage.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtFraisNettoyage.Text);
             }
 
             return 0;
@@ -1499,7 +1499,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtFraisCarburant.Text = this.TxtFraisCarburant.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtFraisCarburant.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtFraisCarburant.Text);
             }
 
             return 0;
@@ -1511,7 +1511,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtFraisReparation.Text = this.TxtFraisReparation.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtFraisReparation.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtFraisReparation.Text);
             }
 
             return 0;
@@ -1523,7 +1523,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtFraistDivers.Text = this.TxtFraistDivers.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtFraistDivers.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtFraistDivers.Text);
             }
 
             return 0;
@@ -1535,7 +1535,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtMontantLoisir.Text = this.TxtMontantLoisir.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtMontantLoisir.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtMontantLoisir.Text);
             }
 
             return 0;
@@ -1547,7 +1547,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtMontantTel.Text = this.TxtMontantTel.Text.Replace(".", ",");
 
-                return decimal.Parse(this.TxtMontantTel.Text);
+                return CustomFonctionHelper.GetDecimalValue_FromString(this.TxtMontantTel.Text);
             }
 
             return 0;
@@ -1562,7 +1562,7 @@ namespace galrarix.soltetia.UiLib
                 // The count boxes pass the same decimal pattern as the amounts, so a fraction is
                 // accepted. The cast to Int32 drops it: "3,7" gives 3. The same holds for every
                 // count getter below.
-                return (Int32)decimal.Parse(this.TxtNbTaxeSejour.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbTaxeSejour.Text);
             }
 
             return 0;
@@ -1574,7 +1574,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbAnimaux.Text = this.TxtNbAnimaux.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbAnimaux.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbAnimaux.Text);
             }
 
             return 0;
@@ -1586,7 +1586,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbAdulteSup.Text = this.TxtNbAdulteSup.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbAdulteSup.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbAdulteSup.Text);
             }
 
             return 0;
@@ -1598,7 +1598,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbEnfantSup.Text = this.TxtNbEnfantSup.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbEnfantSup.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbEnfantSup.Text);
             }
 
             return 0;
@@ -1610,7 +1610,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbPetitDej.Text = this.TxtNbPetitDej.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbPetitDej.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbPetitDej.Text);
             }
 
             return 0;
@@ -1622,7 +1622,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbDej.Text = this.TxtNbDej.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbDej.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbDej.Text);
             }
 
             return 0;
@@ -1634,7 +1634,7 @@ namespace galrarix.soltetia.UiLib
             {
                 this.TxtNbDinner.Text = this.TxtNbDinner.Text.Replace(".", ",");
 
-                return (Int32)decimal.Parse(this.TxtNbDinner.Text);
+                return (Int32)CustomFonctionHelper.GetDecimalValue_FromString(this.TxtNbDinner.Text);
             }
 
             return 0;
