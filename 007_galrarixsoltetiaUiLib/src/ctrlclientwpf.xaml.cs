@@ -7,6 +7,7 @@ using System.Text.RegularExpressions;
 using System.Diagnostics;
 
 using galrarix.soltetia.CoreStd;
+using galrarix.soltetia.ServiceStd;
 
 using galrarix.soltetia.UiLibForm;
 
@@ -342,16 +343,16 @@ namespace galrarix.soltetia.UiLib
             this.m_CurrentClient.TypeClient = this.CboClientType1.SelectedClientType.IdClientType;
             this.m_CurrentClient.EstUtilisatriceDuLogiciel = this.m_estUserLogiciel;
 
-            // Convert.ToDecimal parses with the current culture and throws FormatException on text
-            // CheckValues would reject. Call UpdateClient only after CheckValues has returned
-            // true.
+            // The comma CheckValues leaves is read as the decimal separator whatever the culture;
+            // text CheckValues would reject throws FormatException. Call UpdateClient only after
+            // CheckValues has returned true.
             if (this.txtpourcentageReducLivr.Text != "")
-                this.m_CurrentClient.PourcentageReductionLivraison = Convert.ToDecimal(this.txtpourcentageReducLivr.Text);
+                this.m_CurrentClient.PourcentageReductionLivraison = CustomFonctionHelper.GetDecimalValue_FromString(this.txtpourcentageReducLivr.Text);
             else
                 this.m_CurrentClient.PourcentageReductionLivraison = 0;
 
             if (this.txtpourcentageReducLoc.Text != "")
-                this.m_CurrentClient.PourcentageReductionLocation = Convert.ToDecimal(this.txtpourcentageReducLoc.Text);
+                this.m_CurrentClient.PourcentageReductionLocation = CustomFonctionHelper.GetDecimalValue_FromString(this.txtpourcentageReducLoc.Text);
             else
                 this.m_CurrentClient.PourcentageReductionLocation = 0;
 
