@@ -13,7 +13,9 @@ Partial Public Class MaterielTPData
                         InsertTarifBase(value)
                         ' Reads the tariff id back by the new item id, so it must follow
                         ' InsertTarifBase.
-                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
+                        If value.TarifBaseItem IsNot Nothing Then
+                            value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
+                        End If
                         InsertDetail(value)
                     End If
                     ' Returns the item id, not a row count; 0 when value is Nothing.
