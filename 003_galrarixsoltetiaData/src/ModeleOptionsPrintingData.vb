@@ -1031,6 +1031,7 @@ Public Class ModeleOptionsPrintingData
             ' insert. It must be set before InsertModele, because InsertModele stores this value
             ' as the template's link to the options row.
             value.OptionsPrintingConfig.IdOption = CInt(cmd.LastInsertedId)
+            ModuleConnectManager.FermeConnection(conn)
             ' The two inserts run on separate connections, and no transaction covers both. If the
             ' template insert fails, the options row written above stays in the table with no
             ' template pointing at it. InsertModele throws a plain Exception, which the
@@ -1392,6 +1393,7 @@ Public Class ModeleOptionsPrintingData
             cmd.Parameters("@REMARQUE_LIBRE").Direction = ParameterDirection.Input
 
             Dim u As Integer = cmd.ExecuteNonQuery()
+            ModuleConnectManager.FermeConnection(conn)
             ' The label is updated after the options row, on its own connection and outside any
             ' transaction. If this step fails, the options changes are already stored.
             Dim m As Integer = UpdateModele(value)
@@ -1450,6 +1452,7 @@ Public Class ModeleOptionsPrintingData
             cmd.Parameters.AddWithValue("@ID_MODELE", value.IdModele)
             cmd.Parameters("@ID_MODELE").Direction = ParameterDirection.Input
             Dim u As Integer = cmd.ExecuteNonQuery
+            ModuleConnectManager.FermeConnection(conn)
             ' DeleteDetail runs whether or not a template row was deleted, so the options row is
             ' removed even when ID_MODELE matched nothing. The template row is deleted first
             ' because it holds the ID_OPTIONS link; once it is gone, nothing in these two tables
