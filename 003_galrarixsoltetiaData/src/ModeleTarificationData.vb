@@ -13,8 +13,8 @@ Public Class ModeleTarificationData
 #Region "SELECT"
     ''' <summary>
     ''' These fields are Shared and ThreadStatic, so every call on one thread uses the same Sql,
-    ''' conn, cmd and dr. A method called from another one reassigns them before the caller's
-    ''' Finally runs. For example, Insert calls InsertDetail.
+    ''' conn, cmd and dr. A method called from another one reassigns them, so the caller closes
+    ''' its own connection before that call. For example, Insert calls InsertDetail.
     ''' </summary>
     <System.ThreadStatic> Private Shared Sql As String
 
@@ -357,6 +357,7 @@ Public Class ModeleTarificationData
             ' The id is the one the database assigned to this command's insert. It is also
             ' written back into the caller's object.
             value.IdTarification = CInt(cmd.LastInsertedId)
+            FermeConnection(conn)
 
             ' The specific-pricing row gets only IdTarification. It must be created after the line
             ' above, because it needs the new id.
@@ -475,6 +476,7 @@ Public Class ModeleTarificationData
             ' The `tarification` update has already run on its own connection. If UpdateDetail
             ' throws, this change is not undone.
             Dim _update1 As Integer = cmd.ExecuteNonQuery
+            FermeConnection(conn)
 
             Dim _update2 As Integer = UpdateDetail(value)
 
@@ -539,6 +541,7 @@ Public Class ModeleTarificationData
             cmd.Parameters("@ID_MODELE").Direction = ParameterDirection.Input
 
             Dim _delete As Integer = cmd.ExecuteNonQuery
+            FermeConnection(conn)
 
             ' DeleteDetail is called with value.IdTarification, not IdModele. That id must be set
             ' on value, or no `tarification` row is removed.
