@@ -380,8 +380,10 @@ Public Class PaiementBaseData
                     value.IdUserRegister = _dr.GetInt32("ID_USER_LOGICIEL")
                     value.IdClient = _dr.GetInt32("ID_CLIENT_FACTURER")
                     value.PaiementStatut = _dr.GetInt16("PAIEMENT_STATUT")
-                    ' ID_DEVISE is written by Insert and Update but not read here, so
-                    ' IdDevisePaiement keeps its default on loaded objects.
+                    ' ID_DEVISE is written by Insert and Update and read back here.
+                    If _dr("ID_DEVISE") IsNot DBNull.Value Then
+                        value.IdDevisePaiement = _dr.GetInt16("ID_DEVISE")
+                    End If
                     value.MontantTotal = _dr.GetDecimal("MONTANT_TOTAL")
                     value.MethodePaiement = _dr.GetInt16("METHODE_PAIEMENT")
 
