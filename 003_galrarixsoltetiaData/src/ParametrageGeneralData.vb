@@ -242,7 +242,7 @@ Public Class ParametrageGeneralData
 
     ''' <summary>
     ''' Inserts one settings row using value.IdParamGeneral as its ID. No fact2018_compteur row
-    ''' is written. Returns the ID read back by GetMaxId.
+    ''' is written. Returns the inserted row's ID.
     ''' </summary>
     Public Shared Function Insert(ByVal value As ParametrageGeneral) As Integer
 
@@ -434,11 +434,9 @@ Public Class ParametrageGeneralData
 
             cmd.ExecuteNonQuery()
 
-            ' The returned ID is the highest ID_PARAM in the table after the insert, read by a
-            ' separate query. It equals the inserted row's ID only when value.IdParamGeneral
-            ' is the largest ID present. value.IdParamGeneral is overwritten with that number
-            ' before it is returned.
-            value.IdParamGeneral = GetMaxId()
+            ' The returned ID is the inserted row's ID. When the server reports an inserted
+            ' ID, value.IdParamGeneral is set to it before it is returned.
+            If cmd.LastInsertedId > 0 Then value.IdParamGeneral = CInt(cmd.LastInsertedId)
 
             Return value.IdParamGeneral
 
@@ -712,8 +710,7 @@ Public Class ParametrageGeneralData
 #Region "UTILITAIRE"
 
     ''' <summary>
-    ''' Returns the highest ID_PARAM in parametrage_general. Insert uses it to report the new
-    ''' row's ID.
+    ''' Returns the highest ID_PARAM in parametrage_general.
     ''' </summary>
     Public Shared Function GetMaxId() As Integer
 
