@@ -211,7 +211,8 @@ Public Class PersonneData
                     If Not _dr.Item("BATIMENT") Is System.DBNull.Value Then i.AdressePersonne.Batiment = dr.GetString("BATIMENT") Else i.AdressePersonne.Batiment = Nothing
                     If Not _dr.Item("ESCALIER") Is System.DBNull.Value Then i.AdressePersonne.Escalier = dr.GetString("ESCALIER") Else i.AdressePersonne.Escalier = Nothing
                     If Not _dr.Item("NOM_LIEU") Is System.DBNull.Value Then i.AdressePersonne.NomLieu = dr.GetString("NOM_LIEU") Else i.AdressePersonne.NomLieu = Nothing
-                    If Not _dr.Item("REMARQUE") Is System.DBNull.Value Then i.AdressePersonne.Remarque = _dr.GetString("REMARQUE") Else i.AdressePersonne.Remarque = Nothing
+                    Dim idxRemarqueAdresse As Integer = GetLastOrdinal(_dr, "REMARQUE")
+                    If Not _dr.IsDBNull(idxRemarqueAdresse) Then i.AdressePersonne.Remarque = _dr.GetString(idxRemarqueAdresse) Else i.AdressePersonne.Remarque = Nothing
 
                     i.TarifBaseItem.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
                     i.TarifBaseItem.IdItem = _dr.GetInt32("ID_ITEM")
@@ -277,6 +278,17 @@ Public Class PersonneData
             Throw
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' The ordinal of the last column named _name. With SELECT * over joined tables, that is the
+    ''' column of the last joined table that has the name, such as the REMARQUE of `adresse`.
+    ''' </summary>
+    Private Shared Function GetLastOrdinal(_dr As MySqlDataReader, _name As String) As Integer
+        For idx As Integer = _dr.FieldCount - 1 To 0 Step -1
+            If String.Equals(_dr.GetName(idx), _name, StringComparison.OrdinalIgnoreCase) Then Return idx
+        Next
+        Return _dr.GetOrdinal(_name)
     End Function
 
     ''' <summary>
