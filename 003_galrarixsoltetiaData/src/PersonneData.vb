@@ -358,7 +358,8 @@ Public Class PersonneData
                     If Not _dr.Item("BATIMENT") Is System.DBNull.Value Then i.AdressePersonne.Batiment = dr.GetString("BATIMENT") Else i.AdressePersonne.Batiment = Nothing
                     If Not _dr.Item("ESCALIER") Is System.DBNull.Value Then i.AdressePersonne.Escalier = dr.GetString("ESCALIER") Else i.AdressePersonne.Escalier = Nothing
                     If Not _dr.Item("NOM_LIEU") Is System.DBNull.Value Then i.AdressePersonne.NomLieu = dr.GetString("NOM_LIEU") Else i.AdressePersonne.NomLieu = Nothing
-                    If Not _dr.Item("REMARQUE") Is System.DBNull.Value Then i.AdressePersonne.Remarque = _dr.GetString("REMARQUE") Else i.AdressePersonne.Remarque = Nothing
+                    Dim idxRemarqueAdresse As Integer = GetLastOrdinal(_dr, "REMARQUE")
+                    If Not _dr.IsDBNull(idxRemarqueAdresse) Then i.AdressePersonne.Remarque = _dr.GetString(idxRemarqueAdresse) Else i.AdressePersonne.Remarque = Nothing
 
                     i.TarifBaseItem.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
                     i.TarifBaseItem.IdItem = _dr.GetInt32("ID_ITEM")
