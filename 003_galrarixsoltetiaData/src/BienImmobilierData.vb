@@ -211,10 +211,9 @@ Public Class BienImmobilierData
                     ' two are not joined on each other and may differ; the adresse table's value
                     ' is the one the object keeps.
                     newObj.AdresseBien.IdAdresse = _dr.GetInt32("ID_ADRESSE_BIEN")
-                    ' REMARQUE is read three times under the same name: here into Remarque, later
-                    ' into AdresseBien.Remarque, and once more into Remarque. All three resolve
-                    ' the same column, so the property note and the address note always end up
-                    ' identical after loading.
+                    ' REMARQUE is read by name here and once more into Remarque. Both resolve the
+                    ' first column of that name, the one of `bien_immo`. The address note is read
+                    ' from the last one, the one of `adresse`.
                     If _dr.Item("REMARQUE") IsNot DBNull.Value Then newObj.Remarque = _dr.GetString("REMARQUE") Else newObj.Remarque = Nothing
                     ' SURFACE and CAPACITE_MAX are kept as strings. No numeric parsing or range
                     ' check happens here.
@@ -430,9 +429,8 @@ Public Class BienImmobilierData
                     If _dr.Item("BATIMENT") IsNot DBNull.Value Then newObj.AdresseBien.Batiment = _dr.GetString("BATIMENT") Else newObj.AdresseBien.Batiment = Nothing
                     If _dr.Item("ESCALIER") IsNot DBNull.Value Then newObj.AdresseBien.Escalier = _dr.GetString("ESCALIER") Else newObj.AdresseBien.Escalier = Nothing
                     If _dr.Item("NOM_LIEU") IsNot DBNull.Value Then newObj.AdresseBien.NomLieu = _dr.GetString("NOM_LIEU") Else newObj.AdresseBien.NomLieu = Nothing
-                    ' Same column as the earlier REMARQUE reads, so the address note always equals
-                    ' the property note after loading.
-                    If _dr.Item("REMARQUE") IsNot DBNull.Value Then newObj.AdresseBien.Remarque = _dr.GetString("REMARQUE") Else newObj.AdresseBien.Remarque = Nothing
+                    Dim idxRemarqueAdresse As Integer = PersonneData.GetLastOrdinal(_dr, "REMARQUE")
+                    If Not _dr.IsDBNull(idxRemarqueAdresse) Then newObj.AdresseBien.Remarque = _dr.GetString(idxRemarqueAdresse) Else newObj.AdresseBien.Remarque = Nothing
 
                     ' Repeats the earlier assignment with the same column, so IdTarifsBaseItem is
                     ' unchanged by it.
@@ -546,8 +544,8 @@ Public Class BienImmobilierData
                     ' Replaced further down by adresse.ID_ADRESSE, which may be a different
                     ' number.
                     obj.AdresseBien.IdAdresse = _dr.GetInt32("ID_ADRESSE_BIEN")
-                    ' REMARQUE is read here, again for the address and once more at the end. All
-                    ' reads use the same column, so both notes carry the same text.
+                    ' REMARQUE is read by name here and once more at the end, both from the column
+                    ' of `bien_immo`. The address note is read from the column of `adresse`.
                     If _dr.Item("REMARQUE") IsNot DBNull.Value Then obj.Remarque = _dr.GetString("REMARQUE") Else obj.Remarque = Nothing
                     If _dr.Item("SURFACE") IsNot DBNull.Value Then obj.Surface = _dr.GetString("SURFACE") Else obj.Surface = Nothing
                     If _dr.Item("CAPACITE_MAX") IsNot DBNull.Value Then obj.CapaciteMax = _dr.GetString("CAPACITE_MAX") Else obj.CapaciteMax = Nothing
@@ -734,8 +732,8 @@ Public Class BienImmobilierData
                     If _dr.Item("ESCALIER") IsNot DBNull.Value Then obj.AdresseBien.Escalier = _dr.GetString("ESCALIER") Else obj.AdresseBien.Escalier = Nothing
                     If _dr.Item("NOM_LIEU") IsNot DBNull.Value Then obj.AdresseBien.NomLieu = _dr.GetString("NOM_LIEU") Else obj.AdresseBien.NomLieu = Nothing
 
-                    ' The address note reads the same REMARQUE column as the property note.
-                    If _dr.Item("REMARQUE") IsNot DBNull.Value Then obj.AdresseBien.Remarque = _dr.GetString("REMARQUE") Else obj.AdresseBien.Remarque = Nothing
+                    Dim idxRemarqueAdresse As Integer = PersonneData.GetLastOrdinal(_dr, "REMARQUE")
+                    If Not _dr.IsDBNull(idxRemarqueAdresse) Then obj.AdresseBien.Remarque = _dr.GetString(idxRemarqueAdresse) Else obj.AdresseBien.Remarque = Nothing
 
                     obj.TarifBaseItem.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
                     obj.TarifBaseItem.IdItem = _dr.GetInt32("ID_ITEM")
