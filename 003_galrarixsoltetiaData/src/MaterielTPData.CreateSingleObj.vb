@@ -182,10 +182,6 @@ Partial Public Class MaterielTPData
                     If _dr("TREUIL") IsNot DBNull.Value Then _objMateriel.Treuil = _dr.GetBoolean("TREUIL") Else _objMateriel.Treuil = Nothing
                     If _dr("ISOLATION") IsNot DBNull.Value Then _objMateriel.Isolation = _dr.GetBoolean("ISOLATION") Else _objMateriel.Isolation = Nothing
                     If _dr("ETANCHE") IsNot DBNull.Value Then _objMateriel.Etanche = _dr.GetBoolean("ETANCHE") Else _objMateriel.Etanche = Nothing
-                    ' From VOLUME down to CLASSEMENT_FEU, and again from TURBO to RENDEMENT, text
-                    ' columns assign False when null instead of Nothing. A test for Nothing
-                    ' therefore never detects a missing value in these properties. The flag
-                    ' columns between them keep the Nothing fallback.
                     If _dr("ROUE_MOTRICE") IsNot DBNull.Value Then _objMateriel.RoueMotrice = _dr.GetString("ROUE_MOTRICE") Else _objMateriel.RoueMotrice = Nothing
                     If _dr("ROUE_DIRECTRICE") IsNot DBNull.Value Then _objMateriel.RoueDirectrice = _dr.GetString("ROUE_DIRECTRICE") Else _objMateriel.RoueDirectrice = Nothing
                     If _dr("ESSIEU") IsNot DBNull.Value Then _objMateriel.Essieu = _dr.GetString("ESSIEU") Else _objMateriel.Essieu = Nothing
@@ -251,47 +247,47 @@ Partial Public Class MaterielTPData
                     'Données complementaires
 
                     '--- TRACTEU 
-                    If _dr("VOLUME") IsNot DBNull.Value Then _objMateriel.Volume = _dr.GetString("VOLUME") Else _objMateriel.Volume = False
-                    If _dr("GROUPE") IsNot DBNull.Value Then _objMateriel.Groupe = _dr.GetString("GROUPE") Else _objMateriel.Groupe = False
-                    If _dr("BOITE_VITESSE") IsNot DBNull.Value Then _objMateriel.BoiteVitesse = _dr.GetString("BOITE_VITESSE") Else _objMateriel.BoiteVitesse = False
-                    If _dr("PNEU_AV") IsNot DBNull.Value Then _objMateriel.PneuAvant = _dr.GetString("PNEU_AV") Else _objMateriel.PneuAvant = False
-                    If _dr("PNEU_AR") IsNot DBNull.Value Then _objMateriel.PneuArriere = _dr.GetString("PNEU_AR") Else _objMateriel.PneuArriere = False
-                    If _dr("NB_PLACE") IsNot DBNull.Value Then _objMateriel.NbPlace = _dr.GetString("NB_PLACE") Else _objMateriel.NbPlace = False
-                    If _dr("NB_PLACE_ASSISE") IsNot DBNull.Value Then _objMateriel.NbPlaceAssise = _dr.GetString("NB_PLACE_ASSISE") Else _objMateriel.NbPlaceAssise = False
+                    If _dr("VOLUME") IsNot DBNull.Value Then _objMateriel.Volume = _dr.GetString("VOLUME") Else _objMateriel.Volume = Nothing
+                    If _dr("GROUPE") IsNot DBNull.Value Then _objMateriel.Groupe = _dr.GetString("GROUPE") Else _objMateriel.Groupe = Nothing
+                    If _dr("BOITE_VITESSE") IsNot DBNull.Value Then _objMateriel.BoiteVitesse = _dr.GetString("BOITE_VITESSE") Else _objMateriel.BoiteVitesse = Nothing
+                    If _dr("PNEU_AV") IsNot DBNull.Value Then _objMateriel.PneuAvant = _dr.GetString("PNEU_AV") Else _objMateriel.PneuAvant = Nothing
+                    If _dr("PNEU_AR") IsNot DBNull.Value Then _objMateriel.PneuArriere = _dr.GetString("PNEU_AR") Else _objMateriel.PneuArriere = Nothing
+                    If _dr("NB_PLACE") IsNot DBNull.Value Then _objMateriel.NbPlace = _dr.GetString("NB_PLACE") Else _objMateriel.NbPlace = Nothing
+                    If _dr("NB_PLACE_ASSISE") IsNot DBNull.Value Then _objMateriel.NbPlaceAssise = _dr.GetString("NB_PLACE_ASSISE") Else _objMateriel.NbPlaceAssise = Nothing
 
                     '--- MOTO 
-                    If _dr("TPS_0_100KMH") IsNot DBNull.Value Then _objMateriel.Temps0a100kmh = _dr.GetString("TPS_0_100KMH") Else _objMateriel.Temps0a100kmh = False
-                    If _dr("TPS_KM_DA") IsNot DBNull.Value Then _objMateriel.Temps1000mDA = _dr.GetString("TPS_KM_DA") Else _objMateriel.Temps1000mDA = False
+                    If _dr("TPS_0_100KMH") IsNot DBNull.Value Then _objMateriel.Temps0a100kmh = _dr.GetString("TPS_0_100KMH") Else _objMateriel.Temps0a100kmh = Nothing
+                    If _dr("TPS_KM_DA") IsNot DBNull.Value Then _objMateriel.Temps1000mDA = _dr.GetString("TPS_KM_DA") Else _objMateriel.Temps1000mDA = Nothing
 
                     '--- BATEAU 
-                    If _dr("UTILISATION") IsNot DBNull.Value Then _objMateriel.Utilisation = _dr.GetString("UTILISATION") Else _objMateriel.Utilisation = False
-                    If _dr("CATEGORIE") IsNot DBNull.Value Then _objMateriel.Categorie = _dr.GetString("CATEGORIE") Else _objMateriel.Categorie = False
-                    If _dr("DISCIPLINE") IsNot DBNull.Value Then _objMateriel.Discipline = _dr.GetString("DISCIPLINE") Else _objMateriel.Discipline = False
-                    If _dr("DIMENSION") IsNot DBNull.Value Then _objMateriel.Dimension = _dr.GetString("DIMENSION") Else _objMateriel.Dimension = False
-                    If _dr("TAILLE") IsNot DBNull.Value Then _objMateriel.Taille = _dr.GetString("TAILLE") Else _objMateriel.Taille = False
-                    If _dr("AGE") IsNot DBNull.Value Then _objMateriel.Age = _dr.GetString("AGE") Else _objMateriel.Age = False
-                    If _dr("CAPACITE") IsNot DBNull.Value Then _objMateriel.Capacite = _dr.GetString("CAPACITE") Else _objMateriel.Capacite = False
-                    If _dr("NB_COUCHAGE") IsNot DBNull.Value Then _objMateriel.NbCouchage = _dr.GetString("NB_COUCHAGE") Else _objMateriel.NbCouchage = False
-                    If _dr("MOTEUR_MARQUE") IsNot DBNull.Value Then _objMateriel.MarqueMoteur = _dr.GetString("MOTEUR_MARQUE") Else _objMateriel.MarqueMoteur = False
-                    If _dr("MOTEUR_PUISSANCE_CV") IsNot DBNull.Value Then _objMateriel.PuissanceMoteurCV = _dr.GetString("MOTEUR_PUISSANCE_CV") Else _objMateriel.PuissanceMoteurCV = False
-                    If _dr("PALMARES") IsNot DBNull.Value Then _objMateriel.Palmares = _dr.GetString("PALMARES") Else _objMateriel.Palmares = False
-                    If _dr("TIRANT_EAU") IsNot DBNull.Value Then _objMateriel.TirantEau = _dr.GetString("TIRANT_EAU") Else _objMateriel.TirantEau = False
-                    If _dr("COULEUR") IsNot DBNull.Value Then _objMateriel.Couleur = _dr.GetString("COULEUR") Else _objMateriel.Couleur = False
-                    If _dr("COFFRE") IsNot DBNull.Value Then _objMateriel.Coffre = _dr.GetString("COFFRE") Else _objMateriel.Coffre = False
-                    If _dr("EQUIPEMENT_COMPLEMENT") IsNot DBNull.Value Then _objMateriel.EquipementComplement = _dr.GetString("EQUIPEMENT_COMPLEMENT") Else _objMateriel.EquipementComplement = False
+                    If _dr("UTILISATION") IsNot DBNull.Value Then _objMateriel.Utilisation = _dr.GetString("UTILISATION") Else _objMateriel.Utilisation = Nothing
+                    If _dr("CATEGORIE") IsNot DBNull.Value Then _objMateriel.Categorie = _dr.GetString("CATEGORIE") Else _objMateriel.Categorie = Nothing
+                    If _dr("DISCIPLINE") IsNot DBNull.Value Then _objMateriel.Discipline = _dr.GetString("DISCIPLINE") Else _objMateriel.Discipline = Nothing
+                    If _dr("DIMENSION") IsNot DBNull.Value Then _objMateriel.Dimension = _dr.GetString("DIMENSION") Else _objMateriel.Dimension = Nothing
+                    If _dr("TAILLE") IsNot DBNull.Value Then _objMateriel.Taille = _dr.GetString("TAILLE") Else _objMateriel.Taille = Nothing
+                    If _dr("AGE") IsNot DBNull.Value Then _objMateriel.Age = _dr.GetString("AGE") Else _objMateriel.Age = Nothing
+                    If _dr("CAPACITE") IsNot DBNull.Value Then _objMateriel.Capacite = _dr.GetString("CAPACITE") Else _objMateriel.Capacite = Nothing
+                    If _dr("NB_COUCHAGE") IsNot DBNull.Value Then _objMateriel.NbCouchage = _dr.GetString("NB_COUCHAGE") Else _objMateriel.NbCouchage = Nothing
+                    If _dr("MOTEUR_MARQUE") IsNot DBNull.Value Then _objMateriel.MarqueMoteur = _dr.GetString("MOTEUR_MARQUE") Else _objMateriel.MarqueMoteur = Nothing
+                    If _dr("MOTEUR_PUISSANCE_CV") IsNot DBNull.Value Then _objMateriel.PuissanceMoteurCV = _dr.GetString("MOTEUR_PUISSANCE_CV") Else _objMateriel.PuissanceMoteurCV = Nothing
+                    If _dr("PALMARES") IsNot DBNull.Value Then _objMateriel.Palmares = _dr.GetString("PALMARES") Else _objMateriel.Palmares = Nothing
+                    If _dr("TIRANT_EAU") IsNot DBNull.Value Then _objMateriel.TirantEau = _dr.GetString("TIRANT_EAU") Else _objMateriel.TirantEau = Nothing
+                    If _dr("COULEUR") IsNot DBNull.Value Then _objMateriel.Couleur = _dr.GetString("COULEUR") Else _objMateriel.Couleur = Nothing
+                    If _dr("COFFRE") IsNot DBNull.Value Then _objMateriel.Coffre = _dr.GetString("COFFRE") Else _objMateriel.Coffre = Nothing
+                    If _dr("EQUIPEMENT_COMPLEMENT") IsNot DBNull.Value Then _objMateriel.EquipementComplement = _dr.GetString("EQUIPEMENT_COMPLEMENT") Else _objMateriel.EquipementComplement = Nothing
 
                     '--- SONORISATION 
-                    If _dr("FINITION") IsNot DBNull.Value Then _objMateriel.Finition = _dr.GetString("FINITION") Else _objMateriel.Finition = False
-                    If _dr("CONNECTIQUE") IsNot DBNull.Value Then _objMateriel.ConnectiqueProtocole = _dr.GetString("CONNECTIQUE") Else _objMateriel.ConnectiqueProtocole = False
-                    If _dr("AMPLIFICATION") IsNot DBNull.Value Then _objMateriel.Amplification = _dr.GetString("AMPLIFICATION") Else _objMateriel.Amplification = False
-                    If _dr("EFFET") IsNot DBNull.Value Then _objMateriel.Effets = _dr.GetString("EFFET") Else _objMateriel.Effets = False
-                    If _dr("ALIMENTATION") IsNot DBNull.Value Then _objMateriel.Alimentation = _dr.GetString("ALIMENTATION") Else _objMateriel.Alimentation = False
+                    If _dr("FINITION") IsNot DBNull.Value Then _objMateriel.Finition = _dr.GetString("FINITION") Else _objMateriel.Finition = Nothing
+                    If _dr("CONNECTIQUE") IsNot DBNull.Value Then _objMateriel.ConnectiqueProtocole = _dr.GetString("CONNECTIQUE") Else _objMateriel.ConnectiqueProtocole = Nothing
+                    If _dr("AMPLIFICATION") IsNot DBNull.Value Then _objMateriel.Amplification = _dr.GetString("AMPLIFICATION") Else _objMateriel.Amplification = Nothing
+                    If _dr("EFFET") IsNot DBNull.Value Then _objMateriel.Effets = _dr.GetString("EFFET") Else _objMateriel.Effets = Nothing
+                    If _dr("ALIMENTATION") IsNot DBNull.Value Then _objMateriel.Alimentation = _dr.GetString("ALIMENTATION") Else _objMateriel.Alimentation = Nothing
 
                     '--- BOUTEILLE PLONGEE 
-                    If _dr("COMPOSITION_PACK") IsNot DBNull.Value Then _objMateriel.CompositionPack = _dr.GetString("COMPOSITION_PACK") Else _objMateriel.CompositionPack = False
+                    If _dr("COMPOSITION_PACK") IsNot DBNull.Value Then _objMateriel.CompositionPack = _dr.GetString("COMPOSITION_PACK") Else _objMateriel.CompositionPack = Nothing
 
                     '--- EXTINCTEUR 
-                    If _dr("CLASSEMENT_FEU") IsNot DBNull.Value Then _objMateriel.ClassementFeu = _dr.GetString("CLASSEMENT_FEU") Else _objMateriel.ClassementFeu = False
+                    If _dr("CLASSEMENT_FEU") IsNot DBNull.Value Then _objMateriel.ClassementFeu = _dr.GetString("CLASSEMENT_FEU") Else _objMateriel.ClassementFeu = Nothing
 
                     ' Commercial
                     If _dr("TARIF_ACHAT") IsNot DBNull.Value Then _objMateriel.TarifAchat = _dr.GetDecimal("TARIF_ACHAT") Else _objMateriel.TarifAchat = Nothing
@@ -327,28 +323,28 @@ Partial Public Class MaterielTPData
                     If _dr("DEMARREUR") IsNot DBNull.Value Then _objMateriel.Demarreur = _dr.GetBoolean("DEMARREUR") Else _objMateriel.Demarreur = Nothing
 
                     '--- COMPRESSEUR
-                    If _dr("TURBO") IsNot DBNull.Value Then _objMateriel.Turbo = _dr.GetString("TURBO") Else _objMateriel.Turbo = False
+                    If _dr("TURBO") IsNot DBNull.Value Then _objMateriel.Turbo = _dr.GetString("TURBO") Else _objMateriel.Turbo = Nothing
 
                     '--- NACELLE
-                    If _dr("ENVERGURE") IsNot DBNull.Value Then _objMateriel.Envergure = _dr.GetString("ENVERGURE") Else _objMateriel.Envergure = False
-                    If _dr("CHARGE_UTILE") IsNot DBNull.Value Then _objMateriel.ChargeUtile = _dr.GetString("CHARGE_UTILE") Else _objMateriel.ChargeUtile = False
-                    If _dr("CHARGE_MAXI") IsNot DBNull.Value Then _objMateriel.ChargeMaxi = _dr.GetString("CHARGE_MAXI") Else _objMateriel.ChargeMaxi = False
-                    If _dr("FORCE_ARRACHEMENT") IsNot DBNull.Value Then _objMateriel.ForceArrachement = _dr.GetString("FORCE_ARRACHEMENT") Else _objMateriel.ForceArrachement = False
-                    If _dr("RAYON_FOUILLE") IsNot DBNull.Value Then _objMateriel.RayonFouille = _dr.GetString("RAYON_FOUILLE") Else _objMateriel.RayonFouille = False
+                    If _dr("ENVERGURE") IsNot DBNull.Value Then _objMateriel.Envergure = _dr.GetString("ENVERGURE") Else _objMateriel.Envergure = Nothing
+                    If _dr("CHARGE_UTILE") IsNot DBNull.Value Then _objMateriel.ChargeUtile = _dr.GetString("CHARGE_UTILE") Else _objMateriel.ChargeUtile = Nothing
+                    If _dr("CHARGE_MAXI") IsNot DBNull.Value Then _objMateriel.ChargeMaxi = _dr.GetString("CHARGE_MAXI") Else _objMateriel.ChargeMaxi = Nothing
+                    If _dr("FORCE_ARRACHEMENT") IsNot DBNull.Value Then _objMateriel.ForceArrachement = _dr.GetString("FORCE_ARRACHEMENT") Else _objMateriel.ForceArrachement = Nothing
+                    If _dr("RAYON_FOUILLE") IsNot DBNull.Value Then _objMateriel.RayonFouille = _dr.GetString("RAYON_FOUILLE") Else _objMateriel.RayonFouille = Nothing
 
                     '--- TRONCONNEUSE
-                    If _dr("REGIME_MOTEUR") IsNot DBNull.Value Then _objMateriel.RegimeMoteur = _dr.GetString("REGIME_MOTEUR") Else _objMateriel.RegimeMoteur = False
+                    If _dr("REGIME_MOTEUR") IsNot DBNull.Value Then _objMateriel.RegimeMoteur = _dr.GetString("REGIME_MOTEUR") Else _objMateriel.RegimeMoteur = Nothing
 
                     '--- TOURNEUSE
-                    If _dr("BATTERIE") IsNot DBNull.Value Then _objMateriel.Batterie = _dr.GetString("BATTERIE") Else _objMateriel.Batterie = False
+                    If _dr("BATTERIE") IsNot DBNull.Value Then _objMateriel.Batterie = _dr.GetString("BATTERIE") Else _objMateriel.Batterie = Nothing
 
                     '--- PLONGEUSE
-                    If _dr("DIMENSION_CHENILLE") IsNot DBNull.Value Then _objMateriel.DimensionChenille = _dr.GetString("DIMENSION_CHENILLE") Else _objMateriel.DimensionChenille = False
-                    If _dr("DIMENSION_CABINE") IsNot DBNull.Value Then _objMateriel.DimensionCabine = _dr.GetString("DIMENSION_CABINE") Else _objMateriel.DimensionCabine = False
+                    If _dr("DIMENSION_CHENILLE") IsNot DBNull.Value Then _objMateriel.DimensionChenille = _dr.GetString("DIMENSION_CHENILLE") Else _objMateriel.DimensionChenille = Nothing
+                    If _dr("DIMENSION_CABINE") IsNot DBNull.Value Then _objMateriel.DimensionCabine = _dr.GetString("DIMENSION_CABINE") Else _objMateriel.DimensionCabine = Nothing
 
 
                     '--- BROYEUR ET MELANGEUR ET DECOMPACTEUR
-                    If _dr("RENDEMENT") IsNot DBNull.Value Then _objMateriel.Rendement = _dr.GetString("RENDEMENT") Else _objMateriel.Rendement = False
+                    If _dr("RENDEMENT") IsNot DBNull.Value Then _objMateriel.Rendement = _dr.GetString("RENDEMENT") Else _objMateriel.Rendement = Nothing
 
                     ' *************************************************
                     ' T A R I F
