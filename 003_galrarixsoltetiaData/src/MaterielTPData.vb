@@ -592,242 +592,239 @@ Partial Public Class MaterielTPData
                End If
 
 
-               ' From here on, text specifications default to CStr(False), which is the literal
-               ' string "False", not Nothing as in the text block above. Code checking for a
-               ' missing value must compare with "False", and a row that really stores "False"
-               ' looks the same.
+               ' From here on, text specifications default to Nothing, as in the text block above.
                If _dr("ROUE_MOTRICE") IsNot DBNull.Value Then
                   objMatT.RoueMotrice = _dr.GetString("ROUE_MOTRICE")
                Else
-                  objMatT.RoueMotrice = CStr(False)
+                  objMatT.RoueMotrice = Nothing
                End If
 
                If _dr("ROUE_DIRECTRICE") IsNot DBNull.Value Then
                   objMatT.RoueDirectrice = _dr.GetString("ROUE_DIRECTRICE")
                Else
-                  objMatT.RoueDirectrice = CStr(False)
+                  objMatT.RoueDirectrice = Nothing
                End If
 
                If _dr("ESSIEU") IsNot DBNull.Value Then
                   objMatT.Essieu = _dr.GetString("ESSIEU")
                Else
-                  objMatT.Essieu = CStr(False)
+                  objMatT.Essieu = Nothing
                End If
 
                If _dr("EMPATTEMENT") IsNot DBNull.Value Then
                   objMatT.Empattement = _dr.GetString("EMPATTEMENT")
                Else
-                  objMatT.Empattement = CStr(False)
+                  objMatT.Empattement = Nothing
                End If
 
                If _dr("CHASSIS") IsNot DBNull.Value Then
                   objMatT.Chassis = _dr.GetString("CHASSIS")
                Else
-                  objMatT.Chassis = CStr(False)
+                  objMatT.Chassis = Nothing
                End If
 
                If _dr("FREIN") IsNot DBNull.Value Then
                   objMatT.Freins = _dr.GetString("FREIN")
                Else
-                  objMatT.Freins = CStr(False)
+                  objMatT.Freins = Nothing
                End If
 
                If _dr("LARGEUR_TRAVAIL") IsNot DBNull.Value Then
                   objMatT.LargeurTravail = _dr.GetString("LARGEUR_TRAVAIL")
                Else
-                  objMatT.LargeurTravail = CStr(False)
+                  objMatT.LargeurTravail = Nothing
                End If
 
                If _dr("HAUTEUR_TRAVAIL") IsNot DBNull.Value Then
                   objMatT.HauteurTravail = _dr.GetString("HAUTEUR_TRAVAIL")
                Else
-                  objMatT.HauteurTravail = CStr(False)
+                  objMatT.HauteurTravail = Nothing
                End If
 
                If _dr("DIAMETRE_TRAVAIL") IsNot DBNull.Value Then
                   objMatT.DiametreTravail = _dr.GetString("DIAMETRE_TRAVAIL")
                Else
-                  objMatT.DiametreTravail = CStr(False)
+                  objMatT.DiametreTravail = Nothing
                End If
 
                If _dr("DIMENSION_REPLIER") IsNot DBNull.Value Then
                   objMatT.DimensionReplier = _dr.GetString("DIMENSION_REPLIER")
                Else
-                  objMatT.DimensionReplier = CStr(False)
+                  objMatT.DimensionReplier = Nothing
                End If
 
                If _dr("TRANSMISSION") IsNot DBNull.Value Then
                   objMatT.Transmission = _dr.GetString("TRANSMISSION")
                Else
-                  objMatT.Transmission = CStr(False)
+                  objMatT.Transmission = Nothing
                End If
 
                If _dr("GARDE_SOL") IsNot DBNull.Value Then
                   objMatT.GardeAuSol = _dr.GetString("GARDE_SOL")
                Else
-                  objMatT.GardeAuSol = CStr(False)
+                  objMatT.GardeAuSol = Nothing
                End If
 
                If _dr("SUSPENSION") IsNot DBNull.Value Then
                   objMatT.Suspension = _dr.GetString("SUSPENSION")
                Else
-                  objMatT.Suspension = CStr(False)
+                  objMatT.Suspension = Nothing
                End If
 
                If _dr("DENT_COUTEAU") IsNot DBNull.Value Then
                   objMatT.DentCouteaux = _dr.GetString("DENT_COUTEAU")
                Else
-                  objMatT.DentCouteaux = CStr(False)
+                  objMatT.DentCouteaux = Nothing
                End If
 
                If _dr("PORTE") IsNot DBNull.Value Then
                   objMatT.Porte = _dr.GetString("PORTE")
                Else
-                  objMatT.Porte = CStr(False)
+                  objMatT.Porte = Nothing
                End If
 
                If _dr("ATTELAGE") IsNot DBNull.Value Then
                   objMatT.Attelage = _dr.GetString("ATTELAGE")
                Else
-                  objMatT.Attelage = CStr(False)
+                  objMatT.Attelage = Nothing
                End If
 
                If _dr("CONTENANCE") IsNot DBNull.Value Then
                   objMatT.Contenance = _dr.GetString("CONTENANCE")
                Else
-                  objMatT.Contenance = CStr(False)
+                  objMatT.Contenance = Nothing
                End If
 
                If _dr("CYLINDREE") IsNot DBNull.Value Then
                   objMatT.Cylindree = _dr.GetString("CYLINDREE")
                Else
-                  objMatT.Cylindree = CStr(False)
+                  objMatT.Cylindree = Nothing
                End If
 
                If _dr("MOTEUR") IsNot DBNull.Value Then
                   objMatT.Moteur = _dr.GetString("MOTEUR")
                Else
-                  objMatT.Moteur = CStr(False)
+                  objMatT.Moteur = Nothing
                End If
 
                If _dr("CARBURANT") IsNot DBNull.Value Then
                   objMatT.Carburant = _dr.GetString("CARBURANT")
                Else
-                  objMatT.Carburant = CStr(False)
+                  objMatT.Carburant = Nothing
                End If
 
                If _dr("DEPORT") IsNot DBNull.Value Then
                   objMatT.Deport = _dr.GetString("DEPORT")
                Else
-                  objMatT.Deport = CStr(False)
+                  objMatT.Deport = Nothing
                End If
 
                If _dr("INCLINAISON") IsNot DBNull.Value Then
                   objMatT.Inclinaison = _dr.GetString("INCLINAISON")
                Else
-                  objMatT.Inclinaison = CStr(False)
+                  objMatT.Inclinaison = Nothing
                End If
 
                If _dr("PRECISION") IsNot DBNull.Value Then
                   objMatT.Precision = _dr.GetString("PRECISION")
                Else
-                  objMatT.Precision = CStr(False)
+                  objMatT.Precision = Nothing
                End If
 
                If _dr("BENNAGE") IsNot DBNull.Value Then
                   objMatT.Bennage = _dr.GetString("BENNAGE")
                Else
-                  objMatT.Bennage = CStr(False)
+                  objMatT.Bennage = Nothing
                End If
 
                If _dr("PRESSION") IsNot DBNull.Value Then
                   objMatT.Pression = _dr.GetString("PRESSION")
                Else
-                  objMatT.Pression = CStr(False)
+                  objMatT.Pression = Nothing
                End If
 
                If _dr("EFFORT_RELEVAGE") IsNot DBNull.Value Then
                   objMatT.EffortRelevage = _dr.GetString("EFFORT_RELEVAGE")
                Else
-                  objMatT.EffortRelevage = CStr(False)
+                  objMatT.EffortRelevage = Nothing
                End If
 
                If _dr("SURFACE") IsNot DBNull.Value Then
                   objMatT.Surface = _dr.GetString("SURFACE")
                Else
-                  objMatT.Surface = CStr(False)
+                  objMatT.Surface = Nothing
                End If
 
                If _dr("NACELLE") IsNot DBNull.Value Then
                   objMatT.Nacelle = _dr.GetString("NACELLE")
                Else
-                  objMatT.Nacelle = CStr(False)
+                  objMatT.Nacelle = Nothing
                End If
 
                If _dr("VITESSE_ROTATION") IsNot DBNull.Value Then
                   objMatT.VitesseRotation = _dr.GetString("VITESSE_ROTATION")
                Else
-                  objMatT.VitesseRotation = CStr(False)
+                  objMatT.VitesseRotation = Nothing
                End If
 
                If _dr("POSITION") IsNot DBNull.Value Then
                   objMatT.Position = _dr.GetString("POSITION")
                Else
-                  objMatT.Position = CStr(False)
+                  objMatT.Position = Nothing
                End If
 
                If _dr("STRUCTURE") IsNot DBNull.Value Then
                   objMatT.StructureItem = _dr.GetString("STRUCTURE")
                Else
-                  objMatT.StructureItem = CStr(False)
+                  objMatT.StructureItem = Nothing
                End If
 
                If _dr("VOLTAGE") IsNot DBNull.Value Then
                   objMatT.Voltage = _dr.GetString("VOLTAGE")
                Else
-                  objMatT.Voltage = CStr(False)
+                  objMatT.Voltage = Nothing
                End If
 
                If _dr("AMPERAGE") IsNot DBNull.Value Then
                   objMatT.Amperage = _dr.GetString("AMPERAGE")
                Else
-                  objMatT.Amperage = CStr(False)
+                  objMatT.Amperage = Nothing
                End If
 
                If _dr("COUPLE") IsNot DBNull.Value Then
                   objMatT.Couple = _dr.GetString("COUPLE")
                Else
-                  objMatT.Couple = CStr(False)
+                  objMatT.Couple = Nothing
                End If
 
                If _dr("TEMPERATURE") IsNot DBNull.Value Then
                   objMatT.Temperature = _dr.GetString("TEMPERATURE")
                Else
-                  objMatT.Temperature = CStr(False)
+                  objMatT.Temperature = Nothing
                End If
 
                If _dr("PUISSANCE_REQUIS") IsNot DBNull.Value Then
                   objMatT.PuissanceRequise = _dr.GetString("PUISSANCE_REQUIS")
                Else
-                  objMatT.PuissanceRequise = CStr(False)
+                  objMatT.PuissanceRequise = Nothing
                End If
 
                If _dr("PUISSANCE_FOURNI") IsNot DBNull.Value Then
                   objMatT.PuissanceFournie = _dr.GetString("PUISSANCE_FOURNI")
                Else
-                  objMatT.PuissanceFournie = CStr(False)
+                  objMatT.PuissanceFournie = Nothing
                End If
 
                If _dr("PALIER") IsNot DBNull.Value Then
                   objMatT.Palier = _dr.GetString("PALIER")
                Else
-                  objMatT.Palier = CStr(False)
+                  objMatT.Palier = Nothing
                End If
 
                If _dr("MATIERE") IsNot DBNull.Value Then
                   objMatT.Matiere = _dr.GetString("MATIERE")
                Else
-                  objMatT.Matiere = CStr(False)
+                  objMatT.Matiere = Nothing
                End If
 
                ' These flags follow the same rule as the earlier ones: NULL becomes False.
@@ -939,192 +936,192 @@ Partial Public Class MaterielTPData
                   objMatT.Radio = False
                End If
 
-               ' The text fields resume here with the same "False" default as the block that
+               ' The text fields resume here with the same Nothing default as the block that
                ' starts at ROUE_MOTRICE.
                If _dr("VOLUME") IsNot DBNull.Value Then
                   objMatT.Volume = _dr.GetString("VOLUME")
                Else
-                  objMatT.Volume = CStr(False)
+                  objMatT.Volume = Nothing
                End If
 
                If _dr("GROUPE") IsNot DBNull.Value Then
                   objMatT.Groupe = _dr.GetString("GROUPE")
                Else
-                  objMatT.Groupe = CStr(False)
+                  objMatT.Groupe = Nothing
                End If
 
                If _dr("BOITE_VITESSE") IsNot DBNull.Value Then
                   objMatT.BoiteVitesse = _dr.GetString("BOITE_VITESSE")
                Else
-                  objMatT.BoiteVitesse = CStr(False)
+                  objMatT.BoiteVitesse = Nothing
                End If
 
                If _dr("PNEU_AV") IsNot DBNull.Value Then
                   objMatT.PneuAvant = _dr.GetString("PNEU_AV")
                Else
-                  objMatT.PneuAvant = CStr(False)
+                  objMatT.PneuAvant = Nothing
                End If
 
                If _dr("PNEU_AR") IsNot DBNull.Value Then
                   objMatT.PneuArriere = _dr.GetString("PNEU_AR")
                Else
-                  objMatT.PneuArriere = CStr(False)
+                  objMatT.PneuArriere = Nothing
                End If
 
                If _dr("NB_PLACE") IsNot DBNull.Value Then
                   objMatT.NbPlace = _dr.GetString("NB_PLACE")
                Else
-                  objMatT.NbPlace = CStr(False)
+                  objMatT.NbPlace = Nothing
                End If
 
                If _dr("NB_PLACE_ASSISE") IsNot DBNull.Value Then
                   objMatT.NbPlaceAssise = _dr.GetString("NB_PLACE_ASSISE")
                Else
-                  objMatT.NbPlaceAssise = CStr(False)
+                  objMatT.NbPlaceAssise = Nothing
                End If
 
                If _dr("TPS_0_100KMH") IsNot DBNull.Value Then
                   objMatT.Temps0a100kmh = _dr.GetString("TPS_0_100KMH")
                Else
-                  objMatT.Temps0a100kmh = CStr(False)
+                  objMatT.Temps0a100kmh = Nothing
                End If
 
                If _dr("TPS_KM_DA") IsNot DBNull.Value Then
                   objMatT.Temps1000mDA = _dr.GetString("TPS_KM_DA")
                Else
-                  objMatT.Temps1000mDA = CStr(False)
+                  objMatT.Temps1000mDA = Nothing
                End If
 
                If _dr("UTILISATION") IsNot DBNull.Value Then
                   objMatT.Utilisation = _dr.GetString("UTILISATION")
                Else
-                  objMatT.Utilisation = CStr(False)
+                  objMatT.Utilisation = Nothing
                End If
 
                If _dr("CATEGORIE") IsNot DBNull.Value Then
                   objMatT.Categorie = _dr.GetString("CATEGORIE")
                Else
-                  objMatT.Categorie = CStr(False)
+                  objMatT.Categorie = Nothing
                End If
 
                If _dr("DISCIPLINE") IsNot DBNull.Value Then
                   objMatT.Discipline = _dr.GetString("DISCIPLINE")
                Else
-                  objMatT.Discipline = CStr(False)
+                  objMatT.Discipline = Nothing
                End If
 
                If _dr("DIMENSION") IsNot DBNull.Value Then
                   objMatT.Dimension = _dr.GetString("DIMENSION")
                Else
-                  objMatT.Dimension = CStr(False)
+                  objMatT.Dimension = Nothing
                End If
 
                If _dr("TAILLE") IsNot DBNull.Value Then
                   objMatT.Taille = _dr.GetString("TAILLE")
                Else
-                  objMatT.Taille = CStr(False)
+                  objMatT.Taille = Nothing
                End If
 
                If _dr("AGE") IsNot DBNull.Value Then
                   objMatT.Age = _dr.GetString("AGE")
                Else
-                  objMatT.Age = CStr(False)
+                  objMatT.Age = Nothing
                End If
 
                If _dr("CAPACITE") IsNot DBNull.Value Then
                   objMatT.Capacite = _dr.GetString("CAPACITE")
                Else
-                  objMatT.Capacite = CStr(False)
+                  objMatT.Capacite = Nothing
                End If
 
                If _dr("NB_COUCHAGE") IsNot DBNull.Value Then
                   objMatT.NbCouchage = _dr.GetString("NB_COUCHAGE")
                Else
-                  objMatT.NbCouchage = CStr(False)
+                  objMatT.NbCouchage = Nothing
                End If
 
                If _dr("MOTEUR_MARQUE") IsNot DBNull.Value Then
                   objMatT.MarqueMoteur = _dr.GetString("MOTEUR_MARQUE")
                Else
-                  objMatT.MarqueMoteur = CStr(False)
+                  objMatT.MarqueMoteur = Nothing
                End If
 
                If _dr("MOTEUR_PUISSANCE_CV") IsNot DBNull.Value Then
                   objMatT.PuissanceMoteurCV = _dr.GetString("MOTEUR_PUISSANCE_CV")
                Else
-                  objMatT.PuissanceMoteurCV = CStr(False)
+                  objMatT.PuissanceMoteurCV = Nothing
                End If
 
                If _dr("PALMARES") IsNot DBNull.Value Then
                   objMatT.Palmares = _dr.GetString("PALMARES")
                Else
-                  objMatT.Palmares = CStr(False)
+                  objMatT.Palmares = Nothing
                End If
 
                If _dr("TIRANT_EAU") IsNot DBNull.Value Then
                   objMatT.TirantEau = _dr.GetString("TIRANT_EAU")
                Else
-                  objMatT.TirantEau = CStr(False)
+                  objMatT.TirantEau = Nothing
                End If
 
                If _dr("COULEUR") IsNot DBNull.Value Then
                   objMatT.Couleur = _dr.GetString("COULEUR")
                Else
-                  objMatT.Couleur = CStr(False)
+                  objMatT.Couleur = Nothing
                End If
 
                If _dr("COFFRE") IsNot DBNull.Value Then
                   objMatT.Coffre = _dr.GetString("COFFRE")
                Else
-                  objMatT.Coffre = CStr(False)
+                  objMatT.Coffre = Nothing
                End If
 
                If _dr("EQUIPEMENT_COMPLEMENT") IsNot DBNull.Value Then
                   objMatT.EquipementComplement = _dr.GetString("EQUIPEMENT_COMPLEMENT")
                Else
-                  objMatT.EquipementComplement = CStr(False)
+                  objMatT.EquipementComplement = Nothing
                End If
 
                If _dr("FINITION") IsNot DBNull.Value Then
                   objMatT.Finition = _dr.GetString("FINITION")
                Else
-                  objMatT.Finition = CStr(False)
+                  objMatT.Finition = Nothing
                End If
 
                If _dr("CONNECTIQUE") IsNot DBNull.Value Then
                   objMatT.ConnectiqueProtocole = _dr.GetString("CONNECTIQUE")
                Else
-                  objMatT.ConnectiqueProtocole = CStr(False)
+                  objMatT.ConnectiqueProtocole = Nothing
                End If
 
                If _dr("AMPLIFICATION") IsNot DBNull.Value Then
                   objMatT.Amplification = _dr.GetString("AMPLIFICATION")
                Else
-                  objMatT.Amplification = CStr(False)
+                  objMatT.Amplification = Nothing
                End If
 
                If _dr("EFFET") IsNot DBNull.Value Then
                   objMatT.Effets = _dr.GetString("EFFET")
                Else
-                  objMatT.Effets = CStr(False)
+                  objMatT.Effets = Nothing
                End If
 
                If _dr("ALIMENTATION") IsNot DBNull.Value Then
                   objMatT.Alimentation = _dr.GetString("ALIMENTATION")
                Else
-                  objMatT.Alimentation = CStr(False)
+                  objMatT.Alimentation = Nothing
                End If
 
                If _dr("COMPOSITION_PACK") IsNot DBNull.Value Then
                   objMatT.CompositionPack = _dr.GetString("COMPOSITION_PACK")
                Else
-                  objMatT.CompositionPack = CStr(False)
+                  objMatT.CompositionPack = Nothing
                End If
 
                If _dr("CLASSEMENT_FEU") IsNot DBNull.Value Then
                   objMatT.ClassementFeu = _dr.GetString("CLASSEMENT_FEU")
                Else
-                  objMatT.ClassementFeu = CStr(False)
+                  objMatT.ClassementFeu = Nothing
                End If
 
                ' Prices are Decimal and a NULL reads as 0, so a zero price can mean either unset
@@ -1159,8 +1156,8 @@ Partial Public Class MaterielTPData
                   objMatT.DateDisponibiliteVente = Nothing
                End If
 
-               ' Sale remarks and accessories default to Nothing, unlike the "False" default used
-               ' by the specification text above.
+               ' Sale remarks and accessories default to Nothing, like the specification text
+               ' above.
                If _dr("ACC_VENTE_FOURNI") IsNot DBNull.Value Then
                   objMatT.AccessoireFourniVente = _dr.GetString("ACC_VENTE_FOURNI")
                Else
@@ -1243,72 +1240,72 @@ Partial Public Class MaterielTPData
                   objMatT.Demarreur = False
                End If
 
-               ' TURBO is text, not a flag, and follows the "False" default of the text
+               ' TURBO is text, not a flag, and follows the Nothing default of the text
                ' specifications.
                If _dr("TURBO") IsNot DBNull.Value Then
                   objMatT.Turbo = _dr.GetString("TURBO")
                Else
-                  objMatT.Turbo = CStr(False)
+                  objMatT.Turbo = Nothing
                End If
 
                If _dr("ENVERGURE") IsNot DBNull.Value Then
                   objMatT.Envergure = _dr.GetString("ENVERGURE")
                Else
-                  objMatT.Envergure = CStr(False)
+                  objMatT.Envergure = Nothing
                End If
 
                If _dr("CHARGE_UTILE") IsNot DBNull.Value Then
                   objMatT.ChargeUtile = _dr.GetString("CHARGE_UTILE")
                Else
-                  objMatT.ChargeUtile = CStr(False)
+                  objMatT.ChargeUtile = Nothing
                End If
 
                If _dr("CHARGE_MAXI") IsNot DBNull.Value Then
                   objMatT.ChargeMaxi = _dr.GetString("CHARGE_MAXI")
                Else
-                  objMatT.ChargeMaxi = CStr(False)
+                  objMatT.ChargeMaxi = Nothing
                End If
 
                If _dr("FORCE_ARRACHEMENT") IsNot DBNull.Value Then
                   objMatT.ForceArrachement = _dr.GetString("FORCE_ARRACHEMENT")
                Else
-                  objMatT.ForceArrachement = CStr(False)
+                  objMatT.ForceArrachement = Nothing
                End If
 
                If _dr("RAYON_FOUILLE") IsNot DBNull.Value Then
                   objMatT.RayonFouille = _dr.GetString("RAYON_FOUILLE")
                Else
-                  objMatT.RayonFouille = CStr(False)
+                  objMatT.RayonFouille = Nothing
                End If
 
                If _dr("REGIME_MOTEUR") IsNot DBNull.Value Then
                   objMatT.RegimeMoteur = _dr.GetString("REGIME_MOTEUR")
                Else
-                  objMatT.RegimeMoteur = CStr(False)
+                  objMatT.RegimeMoteur = Nothing
                End If
 
                If _dr("BATTERIE") IsNot DBNull.Value Then
                   objMatT.Batterie = _dr.GetString("BATTERIE")
                Else
-                  objMatT.Batterie = CStr(False)
+                  objMatT.Batterie = Nothing
                End If
 
                If _dr("DIMENSION_CHENILLE") IsNot DBNull.Value Then
                   objMatT.DimensionChenille = _dr.GetString("DIMENSION_CHENILLE")
                Else
-                  objMatT.DimensionChenille = CStr(False)
+                  objMatT.DimensionChenille = Nothing
                End If
 
                If _dr("DIMENSION_CABINE") IsNot DBNull.Value Then
                   objMatT.DimensionCabine = _dr.GetString("DIMENSION_CABINE")
                Else
-                  objMatT.DimensionCabine = CStr(False)
+                  objMatT.DimensionCabine = Nothing
                End If
 
                If _dr("RENDEMENT") IsNot DBNull.Value Then
                   objMatT.Rendement = _dr.GetString("RENDEMENT")
                Else
-                  objMatT.Rendement = CStr(False)
+                  objMatT.Rendement = Nothing
                End If
 
                '---- HERITAGE VERS OBJET "TARIF BASE ITEM" ----
