@@ -1107,7 +1107,9 @@ Public Class GenericItemData
                         ' The insert does not hand back the new tarif id. It is read back by the
                         ' new item id, so this line must stay after InsertTarifBase, whose row is
                         ' the one it expects to find.
-                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
+                        If Not (value.TarifBaseItem Is Nothing) Then
+                            value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
+                        End If
                         ' The generic_item row is stored under the same ID_ITEM as the item row
                         ' written above.
                         InsertDetail(value)
