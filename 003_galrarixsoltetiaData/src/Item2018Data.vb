@@ -1408,7 +1408,9 @@ Public Class Item2018Data
                 InsertTarifBase(value)
                 ' The new price id is read back as the highest ID_TARIF_BASE among the rows that
                 ' carry this new item's ID_ITEM.
-                value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(CType(value.IdItem, Integer))
+                If value.TarifBaseItem IsNot Nothing Then
+                    value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(CType(value.IdItem, Integer))
+                End If
 
                 InsertDetail(value)
 
