@@ -106,6 +106,14 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub EquipmentWithoutTechnicalTextReadsItAsEmpty()
+        Dim id As Integer = MaterielTPData.Insert(New MaterielTP() With {.Libelle = "Pelle", .IdItemGroup = 2})
+        Dim lu As MaterielTP = MaterielTPData.GetMaterielTPByIdItem(id)
+        Dim liste As MaterielTP = MaterielTPData.GetMaterielTPList().Single(Function(m) m.IdItem = id)
+        Assert.All({lu.RoueMotrice, lu.Volume, lu.Turbo, liste.RoueMotrice, liste.Volume, liste.Turbo}, Sub(t) Assert.Null(t))
+    End Sub
+
+    <Fact>
     Public Sub MaxIdOfAnEmptyTableIsZero()
         Assert.Equal({0, 0}, {ArrhesData.GetMaxId(), DepotGarantieData.GetMaxId()})
     End Sub
