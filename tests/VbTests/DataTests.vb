@@ -114,6 +114,24 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub PersonAndPropertyKeepTheRemarkOfTheirAddress()
+        Dim p As New Personne() With {.Libelle = "Martin", .IdItemGroup = 4, .Remarque = "Chauffeur"}
+        p.AdressePersonne.Remarque = "Sonner deux fois"
+        Dim idPersonne As Integer = PersonneData.Insert(p)
+        ' Insert leaves the address without its item; saving the person again ties it.
+        p.AdressePersonne.IdItem = idPersonne
+        PersonneData.Update(p)
+        Dim bien As New BienImmobilier() With {.Libelle = "Loft", .IdItemGroup = 3, .Remarque = "Vue"}
+        bien.AdresseBien.Remarque = "Code 1234"
+        Dim idBien As Integer = BienImmobilierData.Insert(bien)
+
+        Assert.Equal({"Chauffeur", "Sonner deux fois"}, {PersonneData.GetPersonneByIdItem(idPersonne).Remarque, PersonneData.GetPersonneByIdItem(idPersonne).AdressePersonne.Remarque})
+        Assert.Equal("Sonner deux fois", PersonneData.GetPersonneList().Single(Function(x) x.IdItem = idPersonne).AdressePersonne.Remarque)
+        Assert.Equal({"Vue", "Code 1234"}, {BienImmobilierData.GetBienImmobilierByIdItem(idBien).Remarque, BienImmobilierData.GetBienImmobilierByIdItem(idBien).AdresseBien.Remarque})
+        Assert.Equal("Code 1234", BienImmobilierData.GetBienImmobilierList().Single(Function(x) x.IdItem = idBien).AdresseBien.Remarque)
+    End Sub
+
+    <Fact>
     Public Sub MaxIdOfAnEmptyTableIsZero()
         Assert.Equal({0, 0}, {ArrhesData.GetMaxId(), DepotGarantieData.GetMaxId()})
     End Sub
