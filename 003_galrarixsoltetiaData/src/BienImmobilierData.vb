@@ -1848,8 +1848,7 @@ Public Class BienImmobilierData
         End Try
     End Function
     ''' <summary>
-    ''' Returns the largest ID_TARIF_BASE at query time, or 0 when the table is empty. Insert relies
-    ''' on this value being the tariff row it has just written.
+    ''' Returns the largest ID_TARIF_BASE at query time, or 0 when the table is empty.
     ''' </summary>
     Public Shared Function GetMaxIdTarifBase() As Integer
         Dim result As Integer = 0

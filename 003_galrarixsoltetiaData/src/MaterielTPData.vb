@@ -230,7 +230,7 @@ Partial Public Class MaterielTPData
                   ' This value arrives as text and goes through CBool. CBool accepts "True" and
                   ' "False" in any letter case, and also numeric text, where "0" gives False and
                   ' "1" or any other non-zero number gives True. Any other text raises an
-                  ' exception and empties the result.
+                  ' exception, which is passed on to the caller.
                   objMatT.NecessiteConvoiExceptionnel = CBool(_dr.GetString("CONVOI_EXCEPTIONNEL"))
                Else
                   objMatT.NecessiteConvoiExceptionnel = False
@@ -1148,7 +1148,7 @@ Partial Public Class MaterielTPData
 
                ' The date is read as text and parsed by CDate using the current culture. The same
                ' day-month string can therefore give a different date under a month-first culture.
-               ' Text that does not parse raises an exception and empties the result. A NULL
+               ' Text that does not parse raises an exception for the caller. A NULL
                ' assigns Nothing, the default of the property's type.
                If _dr("DATE_DISPO_VENTE") IsNot DBNull.Value Then
                   objMatT.DateDisponibiliteVente = CDate(_dr.GetString("DATE_DISPO_VENTE"))
@@ -1581,7 +1581,7 @@ Partial Public Class MaterielTPData
                If _dr("LLD_NB_LOYER") IsNot DBNull.Value Then
                   ' The count is read as Decimal and converted with Convert.ToInt16, which rounds
                   ' half to even: 12.5 gives 12 and 13.5 gives 14. A value above 32767 or below
-                  ' -32768 raises OverflowException, which empties the whole result.
+                  ' -32768 raises OverflowException, which is passed on to the caller.
                   objMatT.TarifBaseItem.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                Else
                   objMatT.TarifBaseItem.LLD_NbLoyer = 0
