@@ -823,9 +823,8 @@ Public Class BienImmobilierData
                     If value.IdItem > 0 Then
                         ' The tariff row is written before the detail row because InsertDetail
                         ' stores TarifBaseItem.IdTarifsBaseItem in bien_immo.ID_TARIF_BASE.
+                        ' The insert writes the new tariff id into TarifBaseItem.
                         InsertTarifBase(value)
-                        ' The new tariff id is read back by the new item id, after the insert has returned.
-                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
 
                         ' The address must also be written before InsertDetail, which stores
                         ' AdresseBien.IdAdresse in bien_immo.ID_ADRESSE_BIEN.

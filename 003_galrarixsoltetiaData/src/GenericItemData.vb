@@ -1103,13 +1103,8 @@ Public Class GenericItemData
                     value.IdItem = ItemData.Insert(itemTypeObj)
 
                     If (value.IdItem > 0) Then
+                        ' The insert writes the new tarif id into TarifBaseItem.
                         InsertTarifBase(value)
-                        ' The insert does not hand back the new tarif id. It is read back by the
-                        ' new item id, so this line must stay after InsertTarifBase, whose row is
-                        ' the one it expects to find.
-                        If Not (value.TarifBaseItem Is Nothing) Then
-                            value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
-                        End If
                         ' The generic_item row is stored under the same ID_ITEM as the item row
                         ' written above.
                         InsertDetail(value)

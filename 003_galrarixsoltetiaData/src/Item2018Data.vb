@@ -1404,13 +1404,8 @@ Public Class Item2018Data
             If value.IdItem > 0 Then
 
                 ' The price row is written before the detail row. Its own return value is not
-                ' used; the id comes from GetIdTarifBaseByIdItem below.
+                ' used; the insert writes the new price id into TarifBaseItem.
                 InsertTarifBase(value)
-                ' The new price id is read back as the highest ID_TARIF_BASE among the rows that
-                ' carry this new item's ID_ITEM.
-                If value.TarifBaseItem IsNot Nothing Then
-                    value.TarifBaseItem.IdTarifsBaseItem = GetIdTarifBaseByIdItem(CType(value.IdItem, Integer))
-                End If
 
                 InsertDetail(value)
 
@@ -1859,34 +1854,6 @@ Public Class Item2018Data
         Catch ex As MySqlException
 
             Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-
-        Finally
-            ModuleConnectManager.FermeConnection(conn)
-
-        End Try
-
-    End Function
-
-    Friend Shared Function GetIdTarifBaseByIdItem(ByVal _idItem As Integer) As Integer
-
-        Dim ID As Integer = 0
-
-        Dim sql As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM " & m_NomTableTarif & " WHERE `ID_ITEM` = @ID_ITEM"
-
-        Try
-
-            conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
-            cmd = ModuleConnectManager.CreateCommande(conn, sql)
-            cmd.Parameters.AddWithValue("@ID_ITEM", _idItem)
-            dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-
-            While (dr.Read)
-                If dr.Item("MAX_ID") IsNot DBNull.Value Then
-                    ID = dr.GetInt32("MAX_ID")
-                End If
-            End While
-
-            Return ID
 
         Finally
             ModuleConnectManager.FermeConnection(conn)

@@ -10,12 +10,8 @@ Partial Public Class MaterielTPData
                 If baseItem IsNot Nothing Then
                     value.IdItem = ItemData.Insert(baseItem)
                     If value.IdItem > 0 Then
+                        ' The insert writes the new tariff id into TarifBaseItem.
                         InsertTarifBase(value)
-                        ' Reads the tariff id back by the new item id, so it must follow
-                        ' InsertTarifBase.
-                        If value.TarifBaseItem IsNot Nothing Then
-                            value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
-                        End If
                         InsertDetail(value)
                     End If
                     ' Returns the item id, not a row count; 0 when value is Nothing.

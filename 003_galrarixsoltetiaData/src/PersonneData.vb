@@ -438,9 +438,8 @@ Public Class PersonneData
                         ' The rate row and the address row are inserted before the person row,
                         ' since InsertDetail stores their ids in ID_TARIF_BASE and
                         ' ID_ADRESSE_BIEN.
+                        ' The insert writes the new rate id into TarifBaseItem.
                         InsertTarifBase(value)
-                        ' The new rate id is read back by the new item id, after the insert.
-                        value.TarifBaseItem.IdTarifsBaseItem = Item2018Data.GetIdTarifBaseByIdItem(value.IdItem)
                         ' InsertAdresse leaves the new address id on AdressePersonne, and
                         ' InsertDetail stores it in ID_ADRESSE_BIEN.
                         InsertAdresse(value)

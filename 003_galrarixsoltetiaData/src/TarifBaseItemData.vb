@@ -899,7 +899,8 @@ Public Class TarifBaseItemData
     End Function
 
     ''' <summary>
-    ''' This method inserts one new price sheet. It returns the affected-row count, normally 1. A
+    ''' This method inserts one new price sheet and writes its new id into value.IdTarifsBaseItem.
+    ''' It returns the affected-row count, normally 1. A
     ''' MySqlException is rethrown as a plain Exception carrying only the message, so callers cannot
     ''' catch it by its MySQL type.
     ''' </summary>
@@ -918,9 +919,9 @@ Public Class TarifBaseItemData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
 
-            ' ID_TARIF_BASE is sent with no value, so this call never sets the key itself. The key
-            ' of the new row is not read back. The return value is only the affected-row count, so
-            ' a caller that needs the new ID_TARIF_BASE must query for it afterwards.
+            ' ID_TARIF_BASE is sent with no value, so the database assigns the key. The key of the
+            ' new row is written back into value.IdTarifsBaseItem; the return value is only the
+            ' affected-row count.
             cmd.Parameters.AddWithValue("@ID_TARIF_BASE", Nothing)
             cmd.Parameters("@ID_TARIF_BASE").Direction = ParameterDirection.Input
             ' ID_ITEM links the sheet to its item. Nothing here checks whether that item already
@@ -1128,7 +1129,10 @@ Public Class TarifBaseItemData
             cmd.Parameters("@TARIF_WIFI").Direction = ParameterDirection.Input
 
 
-            Return cmd.ExecuteNonQuery()
+            Dim nbRows As Integer = cmd.ExecuteNonQuery()
+            ' The new id is the one the database assigned to this command's insert.
+            value.IdTarifsBaseItem = CInt(cmd.LastInsertedId)
+            Return nbRows
 
         Catch ex As MySqlException
             Throw New Exception("Error request inserting tarifBaseItem2018 to Database: " + ex.Message)
