@@ -1847,57 +1847,6 @@ Public Class BienImmobilierData
         End Try
     End Function
     ''' <summary>
-    ''' Returns the largest ID_TARIF_BASE at query time, or 0 when the table is empty.
-    ''' </summary>
-    Public Shared Function GetMaxIdTarifBase() As Integer
-        Dim result As Integer = 0
-        Dim Sql As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM `tarif_base_item`"
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-            cmd = CreateCommande(conn, Sql)
-            dr = ExecuteSelectRequete(cmd)
-            ' An empty table gives a NULL maximum, which makes GetInt32 throw. It is swallowed
-            ' here, so 0 is returned.
-            Try
-                While dr.Read
-                    result = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-
-            End Try
-            Return result
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-    End Function
-    ''' <summary>
-    ''' Returns the largest ID_ADRESSE at query time, or 0 when the table is empty.
-    ''' </summary>
-    Public Shared Function GetMaxIdAdresse() As Integer
-        Dim result As Integer = 0
-        Dim Sql As String = "SELECT MAX(`ID_ADRESSE`) AS MAX_ID FROM `adresse`"
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-            cmd = CreateCommande(conn, Sql)
-            dr = ExecuteSelectRequete(cmd)
-            ' A NULL maximum from an empty table is swallowed here and leaves 0.
-            Try
-                While dr.Read
-                    result = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-
-            End Try
-            Return result
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-    End Function
-    ''' <summary>
     ''' Returns the highest display order over all items, not only the property group. An empty
     ''' table gives 0.
     ''' </summary>

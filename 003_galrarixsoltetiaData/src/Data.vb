@@ -125,38 +125,6 @@ Partial Public Class MaterielTPData
         End Try
     End Function
     ''' <summary>
-    ''' Same pattern as GetMaxId, applied to `tarif_base_item`. It returns 0 when that table is
-    ''' empty.
-    ''' </summary>
-    Public Shared Function GetMaxIdTarifBase() As Integer
-        Dim id As Integer = 0
-        Dim Sql As String
-        Sql = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM `tarif_base_item`"
-
-        Try
-            ' Initialisation de la connexion
-            conn = InitialiseConnectionInXmlFile(True)
-            ' initialisation de cmd
-            cmd = CreateCommande(conn, Sql)
-
-            dr = ExecuteSelectRequete(cmd)
-            Try
-                While dr.Read
-                    id = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-
-            End Try
-
-            Return id
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            ' Nettoyage
-            FermeConnection(conn)
-        End Try
-    End Function
-    ''' <summary>
     ''' Returns the highest display order in `item`, or 0 when the table is empty or the value is
     ''' NULL.
     ''' </summary>

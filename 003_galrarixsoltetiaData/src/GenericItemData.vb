@@ -1462,38 +1462,6 @@ Public Class GenericItemData
     End Function
 
     ''' <summary>
-    ''' Returns the highest ID_TARIF_BASE in the tarif table.
-    ''' </summary>
-    Public Shared Function GetMaxIdTarifBase() As Integer
-        Dim returnvalue As Integer = 0
-
-        Dim _sql As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM `tarif_base_item`"
-
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-
-            cmd = CreateCommande(conn, _sql)
-
-            dr = ExecuteSelectRequete(cmd)
-
-            ' An empty tarif table gives a NULL maximum, which this inner Catch turns into 0.
-            Try
-                While dr.Read()
-                    returnvalue = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-            End Try
-
-            Return returnvalue
-
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-    End Function
-
-    ''' <summary>
     ''' Returns the highest display order across every item of any group. It returns 0 when the item
     ''' table is empty.
     ''' </summary>

@@ -1828,40 +1828,6 @@ Public Class Item2018Data
 
     End Function
 
-    Public Shared Function GetMaxIdTarifBase() As Integer
-
-        Dim ID As Integer = 0
-
-        Dim sql As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM " & m_NomTableTarif
-
-        Try
-
-            conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
-            cmd = ModuleConnectManager.CreateCommande(conn, sql)
-            dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-
-            Try
-                ' An empty price table gives NULL here. The exception is swallowed and 0 is
-                ' returned.
-                While (dr.Read)
-                    ID = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-            End Try
-
-            Return ID
-
-        Catch ex As MySqlException
-
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-
-        Finally
-            ModuleConnectManager.FermeConnection(conn)
-
-        End Try
-
-    End Function
-
     Public Shared Function GetMaxOrdreAffichage() As Integer
 
         Dim OrdreAffichage As Integer = 0

@@ -502,39 +502,6 @@ Public Class ItemPropertyAnnonceData
 
 	End Function
 
-	''' <summary>
-	''' Takes the largest id currently in the table. It is read on its own connection, separate
-	''' from any insert.
-	''' </summary>
-	Public Shared Function GetMaxId() As Integer
-		Dim iMaxId As Integer
-		' Recup le dernier ID
-		Dim requete As String = "SELECT MAX(`id`) AS MAX_ID FROM `www_item_property`"
-
-		Try
-			conn = ModuleConnectManager.InitialiseConnection(New List(Of String) From {m_ConnectionStringWWWAnnonce_Principal}, False)
-
-			cmd = ModuleConnectManager.CreateCommande(conn, requete)
-			dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-			While dr.Read
-				If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
-					iMaxId = dr.GetInt32("MAX_ID")
-				End If
-			End While
-
-			Return iMaxId
-
-		Catch ex As MySqlException
-			Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-		Finally
-			If conn IsNot Nothing Then
-				ModuleConnectManager.FermeConnection(conn)
-			End If
-
-		End Try
-
-	End Function
-
 	Public Shared Function GetSqlConditions(_filtre As ItemPropertyAnnonceFiltre) As String
 
 		If _filtre.HasRestriction Then

@@ -1490,36 +1490,8 @@ Public Class ModeleOptionsPrintingData
     End Function
 
     ''' <summary>
-    ''' Returns the largest ID_OPTIONS. On an empty table, MAX yields a single NULL row and the
-    ''' method returns 0.
-    ''' </summary>
-    Public Shared Function GetMaxIdOptionsPrinting() As Int32
-        Dim MaxId As Int32
-        Dim requeteMax As String = "SELECT MAX(`" & "ID_OPTIONS" & "`) AS MAX_ID FROM " & m_NomTable2
-        Try
-            conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
-            cmd = ModuleConnectManager.CreateCommande(conn, requeteMax)
-
-            dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-
-            ' MAX always returns exactly one row, so the loop body runs once. MaxId stays 0 if
-            ' no row comes back or the maximum is NULL.
-            While dr.Read
-                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
-                    MaxId = dr.GetInt32("MAX_ID")
-                End If
-            End While
-
-            Return MaxId
-        Catch myerror As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & myerror.ToString)
-        Finally
-            ModuleConnectManager.FermeConnection(conn)
-        End Try
-    End Function
-
-    ''' <summary>
-    ''' Works like GetMaxIdOptionsPrinting, but for ID_MODELE, and returns Int16 to match IdModele.
+    ''' Returns the largest ID_MODELE as Int16, to match IdModele. On an empty table, MAX yields a
+    ''' single NULL row and the method returns 0.
     ''' </summary>
     Public Shared Function GetMaxIdModele() As Int16
         Dim MaxId As Int16

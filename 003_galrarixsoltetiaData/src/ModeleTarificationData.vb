@@ -589,43 +589,8 @@ Public Class ModeleTarificationData
 
 
     ''' <summary>
-    ''' Returns the highest ID_TARIFICATION in the table. MAX gives one row, so the loop runs
+    ''' Returns the highest ID_MODELE in `modele_tarification`. MAX gives one row, so the loop runs
     ''' once. On an empty table MAX is NULL and the method returns 0.
-    ''' </summary>
-    Public Shared Function GetMaxIdTarification() As Integer
-
-        Dim _SQL As String = "SELECT MAX(`ID_TARIFICATION`) AS MAX_ID FROM `tarification`"
-
-        Dim _id As Integer
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-
-            cmd = CreateCommande(conn, _SQL)
-
-
-            dr = ExecuteSelectRequete(cmd)
-
-            While dr.Read()
-                Dim p_obj As Integer
-
-                If Not dr.IsDBNull(dr.GetOrdinal("MAX_ID")) Then
-                    p_obj = dr.GetInt32("MAX_ID")
-                End If
-
-                _id = p_obj
-
-            End While
-            Return _id
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-
-    End Function
-
-    ''' <summary>
-    ''' Same rule as GetMaxIdTarification, for ID_MODELE in `modele_tarification`.
     ''' </summary>
     Public Shared Function GetMaxIdModele() As Integer
 

@@ -1012,57 +1012,6 @@ Public Class PersonneData
     End Function
 
     ''' <summary>
-    ''' Works the same way for ID_TARIF_BASE in `tarif_base_item`, returning 0 on an empty
-    ''' table.
-    ''' </summary>
-    Public Shared Function GetMaxIdTarifBase() As Integer
-        Dim lastIdTarif As Integer = 0
-        Dim sqlMax As String = "SELECT MAX(`ID_TARIF_BASE`) AS MAX_ID FROM `tarif_base_item`"
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-            cmd = CreateCommande(conn, sqlMax)
-            dr = ExecuteSelectRequete(cmd)
-            Try
-                While dr.Read()
-                    lastIdTarif = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-            End Try
-            Return lastIdTarif
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-
-    End Function
-
-    ''' <summary>
-    ''' Works the same way for ID_ADRESSE in `adresse`, returning 0 on an empty table.
-    ''' </summary>
-    Public Shared Function GetMaxIdAdresse() As Integer
-        Dim lastIdAdresse As Integer = 0
-        Dim sqlMax As String = "SELECT MAX(`ID_ADRESSE`) AS MAX_ID FROM `adresse`"
-        Try
-            conn = InitialiseConnectionInXmlFile(True)
-            cmd = CreateCommande(conn, sqlMax)
-            dr = ExecuteSelectRequete(cmd)
-            Try
-                While dr.Read()
-                    lastIdAdresse = dr.GetInt32("MAX_ID")
-                End While
-            Catch ex As Exception
-            End Try
-            Return lastIdAdresse
-        Catch ex As MySqlException
-            Throw New Exception("Error request getmaxid to Database: " & ex.ToString)
-        Finally
-            FermeConnection(conn)
-        End Try
-
-    End Function
-
-    ''' <summary>
     ''' Returns the highest ORDRE_AFFICHAGE across items of every group, not only people, or 0
     ''' on an empty table.
     ''' </summary>
