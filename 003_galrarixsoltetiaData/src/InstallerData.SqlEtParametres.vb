@@ -737,8 +737,6 @@ Partial Public Class InstallerData
             Return __LastId
         Catch ex As MySqlException
             Throw New Exception("Error request GetLastInsertEnteteId to Database: " & ex.ToString)
-        Finally
-            ModuleConnectManager.FermeConnection(_conn)
         End Try
     End Function
 
