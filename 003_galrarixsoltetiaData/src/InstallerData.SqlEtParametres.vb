@@ -237,8 +237,6 @@ Partial Public Class InstallerData
                         Sql = "SELECT * FROM `parametrage_installer`" & _
                                 "WHERE `ID_PARAM` = @ID_PARAM "
 
-                        ModuleConnectManager.FermeConnection(conn)
-                        conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
                         cmd = ModuleConnectManager.CreateCommande(conn, Sql)
                         cmd.Parameters.AddWithValue("@ID_PARAM", _idInstallerParam)
                         cmd.Parameters("@ID_PARAM").Direction = ParameterDirection.Input
