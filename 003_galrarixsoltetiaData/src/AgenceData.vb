@@ -24,12 +24,12 @@ Public Class AgenceData
     <System.ThreadStatic> Private Shared conn As MySqlConnection
     <System.ThreadStatic> Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
-    Private Shared conn2 As MySqlConnection
-    Private Shared cmd2 As MySqlCommand
+    <System.ThreadStatic> Private Shared conn2 As MySqlConnection
+    <System.ThreadStatic> Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
     <System.ThreadStatic> Private Shared dr As MySqlDataReader
-    Private Shared dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr2 As MySqlDataReader
 
     Private Shared InfoConn As New CoreStd.InfoConnection
 
@@ -723,9 +723,7 @@ Public Class AgenceData
         Dim listIdMax As Integer
 
         Try
-            ' This uses conn2, cmd2 and dr2 rather than the shared conn, cmd and dr because a caller
-            ' may still hold conn open when it calls this, and reusing those fields would replace its
-            ' connection.
+            ' This uses conn2, cmd2 and dr2, so conn, cmd and dr are left as they were.
             conn2 = InitialiseConnectionInXmlFile(True)
             cmd2 = CreateCommande(conn2, Sql)
             dr2 = ExecuteSelectRequete(cmd2)

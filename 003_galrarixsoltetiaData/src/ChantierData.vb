@@ -43,12 +43,12 @@ Public Class ChantierData
     ''' <summary>
     ''' Connection 2
     ''' </summary>
-    Private Shared conn2 As MySqlConnection
+    <System.ThreadStatic> Private Shared conn2 As MySqlConnection
 
     ''' <summary>
     ''' Commande 2
     ''' </summary>
-    Private Shared cmd2 As MySqlCommand
+    <System.ThreadStatic> Private Shared cmd2 As MySqlCommand
 
 
     Private Shared InfoConn As New InfoConnection
@@ -68,7 +68,7 @@ Public Class ChantierData
     ''' <summary>
     ''' Lecteur de données 2
     ''' </summary>
-    Private Shared dr2 As MySqlDataReader
+    <System.ThreadStatic> Private Shared dr2 As MySqlDataReader
 
 #End Region
 
@@ -526,8 +526,7 @@ Public Class ChantierData
         ' Stays 0 only if the reader yields no row; MAX always yields one row.
         Dim maxid As Integer
         Dim requete As String = "SELECT MAX(`ID_CHANTIER`) AS MAX_ID FROM " + m_NomTable
-        ' conn2, cmd2 and dr2 are used here so that a call from Insert leaves Insert's
-        ' connection in conn untouched.
+        ' conn2, cmd2 and dr2 are used here, so conn, cmd and dr are left as they were.
         Try
             ' Initialisation de la connexion en fonction du fichier xml
             conn2 = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
