@@ -187,11 +187,10 @@ Public Class Item2018Data
                     ' IdActiviteType.
                     If _dr.GetInt16("ID_ACTIVITE") > 0 And _dr.GetInt16("ID_GROUP") > 0 Then
                         l_item.IdActiviteType = _dr.GetInt16("ID_ACTIVITE")
-                        l_item.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     Else
                         l_item.IdActiviteType = 0
-                        l_item.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     End If
+                    l_item.IdItemGroup = _dr.GetInt16("ID_GROUP")
 
                     ' These identity text columns map NULL to Nothing. The description and remark
                     ' columns below map it to String.Empty instead.
@@ -797,11 +796,10 @@ Public Class Item2018Data
 
                     If _dr.GetInt16("ID_ACTIVITE") > 0 And _dr.GetInt16("ID_GROUP") > 0 Then
                         l_item2018.IdActiviteType = _dr.GetInt16("ID_ACTIVITE")
-                        l_item2018.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     Else
                         l_item2018.IdActiviteType = 0
-                        l_item2018.IdItemGroup = _dr.GetInt16("ID_GROUP")
                     End If
+                    l_item2018.IdItemGroup = _dr.GetInt16("ID_GROUP")
 
                     If _dr.Item("LIBELLE") IsNot DBNull.Value Then
                         l_item2018.Libelle = _dr.GetString("LIBELLE")
