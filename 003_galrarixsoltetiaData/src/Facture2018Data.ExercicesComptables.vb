@@ -178,14 +178,11 @@ Partial Public Class Facture2018Data
         If _filtre.HasRestriction() Then
 
             Dim sqlBuilder As New StringBuilder
-            Dim str As String = ""
 
             If (_filtre.HasRestrictionById()) Then AddCondition(sqlBuilder, " `ID` = @ID ")
 
-            If (_filtre.HasRestrictionByDateDeSaisie()) Then str &= " (`DATE_DEBUT` <= @DATE_SAISIE AND `DATE_FIN` >= @DATE_SAISIE ) "
-            If str <> "" Then AddCondition(sqlBuilder, str)
-            If (_filtre.HasRestrictionByDateDebutAndDateFin()) Then str = " (`DATE_DEBUT` >= @DATE_DEBUT AND `DATE_FIN` <= @DATE_FIN ) " Else str = ""
-            If str <> "" Then AddCondition(sqlBuilder, str)
+            If (_filtre.HasRestrictionByDateDeSaisie()) Then AddCondition(sqlBuilder, " (`DATE_DEBUT` <= @DATE_SAISIE AND `DATE_FIN` >= @DATE_SAISIE ) ")
+            If (_filtre.HasRestrictionByDateDebutAndDateFin()) Then AddCondition(sqlBuilder, " (`DATE_DEBUT` >= @DATE_DEBUT AND `DATE_FIN` <= @DATE_FIN ) ")
             If (_filtre.HasRestrictionByEstExerciceCourant()) Then AddCondition(sqlBuilder, " `EST_COURANT` = @EST_COURANT ")
 
             Return sqlBuilder.ToString()
