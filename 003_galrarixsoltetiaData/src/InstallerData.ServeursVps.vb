@@ -46,7 +46,6 @@ Partial Public Class InstallerData
                             ' retour des resultats
                             Return lesServeursVPS
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -361,7 +360,6 @@ Partial Public Class InstallerData
                             boucle = False
                             Return value.IdServeurVPS
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -482,7 +480,6 @@ Partial Public Class InstallerData
                             boucle = False
                             Return retour
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -537,7 +534,6 @@ Partial Public Class InstallerData
                             boucle = False
                             Return retour
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -599,7 +595,6 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return retour
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If

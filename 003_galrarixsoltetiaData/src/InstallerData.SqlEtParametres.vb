@@ -35,7 +35,6 @@ Partial Public Class InstallerData
                             End If
                             ModuleConnectManager.FermeConnection(conn)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
@@ -90,7 +89,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
@@ -139,7 +137,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
@@ -196,7 +193,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return __objListiteminstallerParam
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
@@ -250,7 +246,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return __objListiteminstallerParam
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             __recursiveTest = True
                         End If
@@ -394,7 +389,6 @@ Partial Public Class InstallerData
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
@@ -461,7 +455,6 @@ Partial Public Class InstallerData
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
@@ -515,7 +508,6 @@ Partial Public Class InstallerData
                             nonQueryResult = cmd.ExecuteNonQuery()
                             recursiveTest = False
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             recursiveTest = True
                         End If
@@ -569,7 +561,6 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             testConnect = True
                         End If
@@ -624,7 +615,6 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             testConnect = True
                         End If
@@ -678,7 +668,6 @@ Partial Public Class InstallerData
                             testConnect = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             testConnect = True
                         End If

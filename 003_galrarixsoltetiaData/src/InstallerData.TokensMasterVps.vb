@@ -43,7 +43,6 @@ Partial Public Class InstallerData
                             flagRecommence = False
                             Return lRowAffeted
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -109,7 +108,6 @@ Partial Public Class InstallerData
 
                             Return _ret
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -180,7 +178,6 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return liste
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -381,7 +378,6 @@ Partial Public Class InstallerData
                             flagRecommence = False
                             Return value.Id
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -442,7 +438,6 @@ Partial Public Class InstallerData
                             flagRecommence = False
                             Return _ret
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -495,7 +490,6 @@ Partial Public Class InstallerData
                             flagRecommence = False
                             Return lRowAffeted
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If
@@ -551,7 +545,6 @@ Partial Public Class InstallerData
 
                             Return _ret
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             flagRecommence = True
                         End If

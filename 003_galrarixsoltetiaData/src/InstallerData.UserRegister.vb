@@ -153,7 +153,6 @@ Partial Public Class InstallerData
                         Else
                             ' probléme de connection
                             ' onretente la connection 
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             i_retry = True
                         End If
@@ -366,7 +365,6 @@ Partial Public Class InstallerData
 
                             i_retry = False
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             ' probléme de connection
                             ' onretente la connection 

@@ -34,7 +34,6 @@ Partial Public Class InstallerData
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
@@ -86,7 +85,6 @@ Partial Public Class InstallerData
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
@@ -156,7 +154,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.CloseDataReader(dr)
                             ModuleConnectManager.FermeConnection(conn)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
@@ -212,7 +209,6 @@ Partial Public Class InstallerData
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If
@@ -267,7 +263,6 @@ Partial Public Class InstallerData
                             bRetry = False
                             ModuleConnectManager.CloseDataReader(dr)
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             bRetry = True
                         End If

@@ -131,7 +131,6 @@ Partial Public Class InstallerData
 
                             Return objFound
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
@@ -227,7 +226,6 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return retour
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
@@ -433,7 +431,6 @@ Partial Public Class InstallerData
                             ModuleConnectManager.FermeConnection(conn)
                             Return objFound
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
@@ -667,7 +664,6 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return value.Id
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If
@@ -746,7 +742,6 @@ Partial Public Class InstallerData
                             loopTestConnexion = False
                             Return retour
                         Else
-                            ModuleConnectManager.FermeConnection(conn)
                             m_nbTentativeConnection += 1
                             loopTestConnexion = True
                         End If

@@ -89,7 +89,6 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return _value.IdVpsConfig
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -199,7 +198,6 @@ Partial Public Class InstallerData
 
                             Return retour
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -258,7 +256,6 @@ Partial Public Class InstallerData
 
                             Return resultat
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             boucle = True
                         End If
@@ -353,7 +350,6 @@ Partial Public Class InstallerData
                             boucle = False
                             TraitemensEffectuer = True
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
@@ -426,7 +422,6 @@ Partial Public Class InstallerData
                             boucle = False
                             TraitemensEffectuer = True
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
@@ -521,7 +516,6 @@ Partial Public Class InstallerData
                             boucle = False
                             TraitemensEffectuer = True
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
@@ -594,7 +588,6 @@ Partial Public Class InstallerData
                             boucle = False
                             TraitemensEffectuer = True
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True
@@ -663,7 +656,6 @@ Partial Public Class InstallerData
                             FermeConnection(conn)
                             Return _liste
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
 
                             boucle = True

@@ -400,7 +400,6 @@ Partial Public Class InstallerData
                             Return _userVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
@@ -514,7 +513,6 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             ' In API mode a failed VerifyEtatConnexion ends the loop, and the
                             ' method returns Nothing instead of trying again.
@@ -621,7 +619,6 @@ Partial Public Class InstallerData
                             Return _userVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             If _estmodeApi Then
                                 estRetryConnection = False
@@ -736,7 +733,6 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             If _estmodeApi Then
                                 estRetryConnection = False
@@ -849,7 +845,6 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
@@ -954,7 +949,6 @@ Partial Public Class InstallerData
                             Return _listUserVps
 
                         Else
-                            FermeConnection(conn)
                             m_nbTentativeConnection = m_nbTentativeConnection + 1
                             estRetryConnection = True
                         End If
