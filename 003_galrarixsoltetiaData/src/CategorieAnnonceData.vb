@@ -22,15 +22,11 @@ Public Class CategorieAnnonceData
 
     Private Shared m_HostBddWWWAnnonce_Principal As String
     Private Shared m_HostBddWWWAnnonce_Secondaire As String
-    Private Shared Sql As String
-    Private Shared conn As MySqlConnection
-    Private Shared cmd As MySqlCommand
     Private Shared sql2 As String
     Private Shared conn2 As MySqlConnection
     Private Shared cmd2 As MySqlCommand
     Private Shared ad As MySqlDataAdapter
     Private Shared ds As DataSet
-    Private Shared dr As MySqlDataReader
     Private Shared dr2 As MySqlDataReader
 
     ''' <summary>
@@ -255,7 +251,6 @@ Public Class CategorieAnnonceData
     End Function
 
     Public Shared Function Delete (ByVal value As CategorieAnnonce) As Integer
-        ' This local Sql hides the shared field of the same name.
         Dim Sql As String = "DELETE FROM " & m_NomTable & " WHERE `id_cat` = @id_cat "
         Dim conn As MySqlConnection = Nothing
         Dim cmd As MySqlCommand
