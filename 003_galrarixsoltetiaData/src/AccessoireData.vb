@@ -46,7 +46,7 @@ Public Class AccessoireData
             Throw New System.Exception("Error getAccessoireList to Database: " & ex.Message)
 
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
 
@@ -79,7 +79,7 @@ Public Class AccessoireData
             Throw New System.Exception("Error getAccessoireById to Database: " & ex.Message)
 
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
 
@@ -303,7 +303,7 @@ Public Class AccessoireData
             Throw New System.Exception("Error request getmaxid to Database: " & ex.ToString)
 
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
 

@@ -158,14 +158,11 @@ Partial Public Class Facture2018Data
             ' The mapper rethrows an error when a row cannot be read, so callers must catch it
             ' as well.
             value = CreateListObjModeReglement(dr)
-            ' The reader is closed only after the mapper has consumed it, because the mapper reads
-            ' its rows from dr. Closing first would leave nothing to read.
-            CloseDataReader(dr)
             Return value
         Catch ex As MySqlException
             Throw New Exception("Error GetModeReglementList() to Database: " & ex.Message)
         Finally
-            If dr IsNot Nothing Then CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function

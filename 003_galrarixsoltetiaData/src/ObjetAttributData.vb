@@ -52,7 +52,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributList to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -80,7 +80,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -566,7 +566,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -592,7 +592,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributList to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -616,7 +616,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -1005,7 +1005,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -1028,7 +1028,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error CreateListGoupeObjetAttribut to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -1053,7 +1053,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error getObjetAttributById to Database: " & m_ErrSQL.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -1300,7 +1300,7 @@ Public Class ObjetAttributData
             ' Gestion des erreurs de connexion renvoyé par SQL
             Throw New Exception("Error request getmaxid to Database: " & m_ErrSQL.ToString)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function

@@ -60,7 +60,7 @@ Public Class UtilisateurDroitData
             ' attached as an inner exception. Other exceptions pass through unchanged.
             Throw New Exception("Error getUtilisateurDroitList to Database: " & myerror.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -93,7 +93,7 @@ Public Class UtilisateurDroitData
         Catch myerror As MySqlException
             Throw New Exception("Error getUtilisateurDroitById to Database: " & myerror.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -130,7 +130,7 @@ Public Class UtilisateurDroitData
             ' the two lookups apart.
             Throw New Exception("Error getUtilisateurDroitById to Database: " & myerror.Message)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
@@ -629,7 +629,7 @@ Public Class UtilisateurDroitData
         Catch myerror As MySqlException
             Throw New Exception("Error request getmaxid to Database: " & myerror.ToString)
         Finally
-            If Not dr Is Nothing Then Call CloseDataReader(dr)
+            CloseDataReader(dr)
             FermeConnection(conn)
         End Try
     End Function
