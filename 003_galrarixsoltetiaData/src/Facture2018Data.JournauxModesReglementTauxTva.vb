@@ -66,7 +66,7 @@ Partial Public Class Facture2018Data
             cmd.ExecuteNonQuery()
             ' The identifier returned is the one the server generated for this insert on this
             ' command's connection.
-            value.Id = cmd.LastInsertedId
+            value.Id = CShort(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             ' Only MySqlException is rewrapped, keeping its Message. Other exceptions propagate
@@ -254,7 +254,7 @@ Partial Public Class Facture2018Data
             cmd.ExecuteNonQuery()
             ' The returned ID is the one the server generated for this insert on this
             ' command's connection.
-            value.Id = cmd.LastInsertedId
+            value.Id = CShort(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request InsertModeReglement to Database: " & ex.Message)
@@ -445,7 +445,7 @@ Partial Public Class Facture2018Data
             cmd.ExecuteNonQuery()
             ' The returned ID is the one the server generated for this insert on this
             ' command's connection.
-            value.Id = cmd.LastInsertedId
+            value.Id = CShort(cmd.LastInsertedId)
             Return value.Id
         Catch ex As MySqlException
             Throw New Exception("Error request InsertTauxTva to Database: " & ex.Message)
