@@ -347,10 +347,10 @@ Partial Public Class Facture2018Data
 
             cmd.ExecuteNonQuery()
 
-            ' The new key is read back on the same connection, before the Finally closes it. It is
-            ' also written into the caller's object. The ID parameter is sent as Nothing, so this
-            ' code supplies no key for the new row.
-            value.Id = GetLastInsertEnteteId(conn)
+            ' The new key is the one the database assigned to this command's insert. It is also
+            ' written into the caller's object. The ID parameter is sent as Nothing, so this code
+            ' supplies no key for the new row.
+            value.Id = CInt(cmd.LastInsertedId)
             Return value.Id
 
         Catch ex As MySqlException

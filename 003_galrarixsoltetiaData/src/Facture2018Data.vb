@@ -46,33 +46,6 @@ Partial Public Class Facture2018Data
 
     End Function
 
-    ''' <summary>
-    ''' LAST_INSERT_ID is kept per MySQL connection, so the caller must pass the same connection
-    ''' that did the header insert. When _conn is Nothing, 0 is returned without a query.
-    ''' </summary>
-    Public Shared Function GetLastInsertEnteteId(_conn As MySqlConnection) As Integer
-        ' The FROM clause makes this return one row per header row, all with the same value. The
-        ' loop keeps the last one, and an empty header table gives 0.
-        Dim sqlGetLastId As String = "SELECT LAST_INSERT_ID() AS LAST_ID FROM `fact2018_entete`"
-        Dim result As Integer
-        Dim drLast As MySqlDataReader = Nothing
-        Try
-            If _conn IsNot Nothing Then
-                cmd = CreateCommande(_conn, sqlGetLastId)
-                drLast = ExecuteSelectRequete(cmd)
-                Do While drLast.Read
-                    result = drLast.GetInt32("LAST_ID")
-                Loop
-            End If
-
-            Return result
-        Catch ex As MySqlException
-            Throw New Exception("Error request GetLastInsertEnteteId to Database: " & ex.ToString)
-        Finally
-            ' This closes only the reader; the _conn passed in stays open for the caller.
-            If drLast IsNot Nothing Then drLast.Close()
-        End Try
-    End Function
 
 #End Region
 
