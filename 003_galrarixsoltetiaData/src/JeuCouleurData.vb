@@ -329,10 +329,8 @@ Public Class JeuCouleurData
         ' values). Adding, removing or reordering a column in the table breaks this insert or
         ' shifts values into the wrong columns.
         Sql = "INSERT INTO `jeu_couleur` VALUES (@id,@code_coul1,@lib_coul1,@stat_coul1,@code_coul2,@lib_coul2,@stat_coul2,@code_coul3,@lib_coul3,@stat_coul3,@code_coul4,@lib_coul4,@stat_coul4,@code_coul5,@lib_coul5,@stat_coul5,@code_coul6,@lib_coul6,@stat_coul6,@code_coul7,@lib_coul7,@stat_coul7,@code_coul8,@lib_coul8,@stat_coul8)"
-        Dim insertConn As MySqlConnection = conn
         Try
             conn = InitialiseConnectionInXmlFile(True)
-            insertConn = conn
 
             cmd = CreateCommande(conn, Sql)
             ' Every parameter is added with AddWithValue, so its type is taken from the property
@@ -390,6 +388,7 @@ Public Class JeuCouleurData
 
             ' The insert must run before GetMaxId so that the new row is counted in the maximum.
             cmd.ExecuteNonQuery()
+            FermeConnection(conn)
             ' The returned id is MAX(id) read after the insert, not a key reported by the insert
             ' itself. It equals the new row's id only while no row holds a higher id. The object
             ' passed in is changed too, since its Id is overwritten with that maximum.
@@ -399,7 +398,7 @@ Public Class JeuCouleurData
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " & ex.Message)
         Finally
-            FermeConnection(insertConn)
+            FermeConnection(conn)
         End Try
     End Function
 
