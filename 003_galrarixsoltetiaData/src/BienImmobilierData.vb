@@ -429,7 +429,7 @@ Public Class BienImmobilierData
                     If _dr.Item("BATIMENT") IsNot DBNull.Value Then newObj.AdresseBien.Batiment = _dr.GetString("BATIMENT") Else newObj.AdresseBien.Batiment = Nothing
                     If _dr.Item("ESCALIER") IsNot DBNull.Value Then newObj.AdresseBien.Escalier = _dr.GetString("ESCALIER") Else newObj.AdresseBien.Escalier = Nothing
                     If _dr.Item("NOM_LIEU") IsNot DBNull.Value Then newObj.AdresseBien.NomLieu = _dr.GetString("NOM_LIEU") Else newObj.AdresseBien.NomLieu = Nothing
-                    Dim idxRemarqueAdresse As Integer = PersonneData.GetLastOrdinal(_dr, "REMARQUE")
+                    Dim idxRemarqueAdresse As Integer = GetLastOrdinal(_dr, "REMARQUE")
                     If Not _dr.IsDBNull(idxRemarqueAdresse) Then newObj.AdresseBien.Remarque = _dr.GetString(idxRemarqueAdresse) Else newObj.AdresseBien.Remarque = Nothing
 
                     ' Repeats the earlier assignment with the same column, so IdTarifsBaseItem is
@@ -732,7 +732,7 @@ Public Class BienImmobilierData
                     If _dr.Item("ESCALIER") IsNot DBNull.Value Then obj.AdresseBien.Escalier = _dr.GetString("ESCALIER") Else obj.AdresseBien.Escalier = Nothing
                     If _dr.Item("NOM_LIEU") IsNot DBNull.Value Then obj.AdresseBien.NomLieu = _dr.GetString("NOM_LIEU") Else obj.AdresseBien.NomLieu = Nothing
 
-                    Dim idxRemarqueAdresse As Integer = PersonneData.GetLastOrdinal(_dr, "REMARQUE")
+                    Dim idxRemarqueAdresse As Integer = GetLastOrdinal(_dr, "REMARQUE")
                     If Not _dr.IsDBNull(idxRemarqueAdresse) Then obj.AdresseBien.Remarque = _dr.GetString(idxRemarqueAdresse) Else obj.AdresseBien.Remarque = Nothing
 
                     obj.TarifBaseItem.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")

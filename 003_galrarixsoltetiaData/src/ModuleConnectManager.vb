@@ -344,6 +344,17 @@ Public Class ModuleConnectManager
         End If
     End Sub
 
+    ''' <summary>
+    ''' The ordinal of the last column named _name. With SELECT * over joined tables, that is the
+    ''' column of the last joined table that has the name, such as the REMARQUE of `adresse`.
+    ''' </summary>
+    Public Shared Function GetLastOrdinal(_dr As MySqlDataReader, _name As String) As Integer
+        For idx As Integer = _dr.FieldCount - 1 To 0 Step -1
+            If String.Equals(_dr.GetName(idx), _name, StringComparison.OrdinalIgnoreCase) Then Return idx
+        Next
+        Return _dr.GetOrdinal(_name)
+    End Function
+
     Public Shared Sub CloseMysqlCommand(_cmd As MySqlCommand)
         If Not IsNothing(_cmd) Then
             _cmd.Dispose()

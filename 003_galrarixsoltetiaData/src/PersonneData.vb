@@ -281,17 +281,6 @@ Public Class PersonneData
     End Function
 
     ''' <summary>
-    ''' The ordinal of the last column named _name. With SELECT * over joined tables, that is the
-    ''' column of the last joined table that has the name, such as the REMARQUE of `adresse`.
-    ''' </summary>
-    Friend Shared Function GetLastOrdinal(_dr As MySqlDataReader, _name As String) As Integer
-        For idx As Integer = _dr.FieldCount - 1 To 0 Step -1
-            If String.Equals(_dr.GetName(idx), _name, StringComparison.OrdinalIgnoreCase) Then Return idx
-        Next
-        Return _dr.GetOrdinal(_name)
-    End Function
-
-    ''' <summary>
     ''' Maps the rows of a reader onto one Personne. Each row overwrites the same object, so
     ''' with several rows the last one wins. With no rows, the result is a Personne holding only
     ''' its constructor defaults. Passes on the error when any read fails.
