@@ -314,8 +314,7 @@ Public Class MailingSuscriberData
     ''' <returns>Return  Integer</returns>
     Public Shared Function GetMaxId() As Integer
 
-        ' MAX over an empty table yields NULL, and 0 is returned. Insert calls this only after
-        ' adding a row.
+        ' MAX over an empty table yields NULL, and 0 is returned.
         Dim Sql As String = "SELECT MAX(`ID_SUSCRIBER`) AS MAX_ID FROM " & m_NomTable
 
         Try

@@ -221,8 +221,6 @@ Partial Public Class MaterielTPData
                     If _dr("PUISSANCE_FOURNI") IsNot DBNull.Value Then _objMateriel.PuissanceFournie = _dr.GetString("PUISSANCE_FOURNI") Else _objMateriel.PuissanceFournie = Nothing
                     If _dr("PALIER") IsNot DBNull.Value Then _objMateriel.Palier = _dr.GetString("PALIER") Else _objMateriel.Palier = Nothing
                     If _dr("MATIERE") IsNot DBNull.Value Then _objMateriel.Matiere = _dr.GetString("MATIERE") Else _objMateriel.Matiere = Nothing
-                    ' The flag columns here use the Nothing fallback used for the options
-                    ' above. The text columns before them also use Nothing.
                     If _dr("DECAPOTABLE") IsNot DBNull.Value Then _objMateriel.Decapotable = _dr.GetBoolean("DECAPOTABLE") Else _objMateriel.Decapotable = Nothing
                     If _dr("POSSIBILITE_CHAUFFEUR") IsNot DBNull.Value Then _objMateriel.PossibiliteChauffeur = _dr.GetBoolean("POSSIBILITE_CHAUFFEUR") Else _objMateriel.PossibiliteChauffeur = Nothing
                     If _dr("SANITAIRE") IsNot DBNull.Value Then _objMateriel.Sanitaire = _dr.GetBoolean("SANITAIRE") Else _objMateriel.Sanitaire = Nothing

@@ -592,7 +592,6 @@ Partial Public Class MaterielTPData
                End If
 
 
-               ' From here on, text specifications default to Nothing, as in the text block above.
                If _dr("ROUE_MOTRICE") IsNot DBNull.Value Then
                   objMatT.RoueMotrice = _dr.GetString("ROUE_MOTRICE")
                Else
@@ -936,8 +935,6 @@ Partial Public Class MaterielTPData
                   objMatT.Radio = False
                End If
 
-               ' The text fields resume here with the same Nothing default as the block that
-               ' starts at ROUE_MOTRICE.
                If _dr("VOLUME") IsNot DBNull.Value Then
                   objMatT.Volume = _dr.GetString("VOLUME")
                Else
@@ -1156,8 +1153,6 @@ Partial Public Class MaterielTPData
                   objMatT.DateDisponibiliteVente = Nothing
                End If
 
-               ' Sale remarks and accessories default to Nothing, like the specification text
-               ' above.
                If _dr("ACC_VENTE_FOURNI") IsNot DBNull.Value Then
                   objMatT.AccessoireFourniVente = _dr.GetString("ACC_VENTE_FOURNI")
                Else
@@ -1240,8 +1235,6 @@ Partial Public Class MaterielTPData
                   objMatT.Demarreur = False
                End If
 
-               ' TURBO is text, not a flag, and follows the Nothing default of the text
-               ' specifications.
                If _dr("TURBO") IsNot DBNull.Value Then
                   objMatT.Turbo = _dr.GetString("TURBO")
                Else

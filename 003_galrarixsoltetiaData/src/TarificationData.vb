@@ -485,10 +485,10 @@ Public Class TarificationData
             cmd.Parameters("@ID_TARIFICATION").Direction = ParameterDirection.Input
 
             Dim nbLigneAffect As Integer = cmd.ExecuteNonQuery
+            ModuleConnectManager.FermeConnection(conn)
 
             ' A TarificationSpecifique whose id is 0 or unknown deletes nothing here and adds
             ' 0 to the count.
-            ModuleConnectManager.FermeConnection(conn)
             Dim nbLigneAffectTarifSpecif As Integer = TarificationData.DeleteTarificationSpecifique(value.TarificationSpecifique)
 
             Return (nbLigneAffect + nbLigneAffectTarifSpecif)
