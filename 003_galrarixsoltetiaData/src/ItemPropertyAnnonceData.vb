@@ -23,14 +23,14 @@ Public Class ItemPropertyAnnonceData
 	<System.ThreadStatic> Private Shared Sql As String
 	<System.ThreadStatic> Private Shared conn As MySqlConnection
 	<System.ThreadStatic> Private Shared cmd As MySqlCommand
-	<System.ThreadStatic> Private Shared sql2 As String
-	<System.ThreadStatic> Private Shared conn2 As MySqlConnection
-	<System.ThreadStatic> Private Shared cmd2 As MySqlCommand
-	<System.ThreadStatic> Private Shared ad As MySqlDataAdapter
-	<System.ThreadStatic> Private Shared ds As DataSet
+	Private Shared sql2 As String
+	Private Shared conn2 As MySqlConnection
+	Private Shared cmd2 As MySqlCommand
+	Private Shared ad As MySqlDataAdapter
+	Private Shared ds As DataSet
 
 	<System.ThreadStatic> Private Shared dr As MySqlDataReader
-	<System.ThreadStatic> Private Shared dr2 As MySqlDataReader
+	Private Shared dr2 As MySqlDataReader
 
 #End Region
 

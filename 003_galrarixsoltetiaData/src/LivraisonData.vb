@@ -17,13 +17,13 @@ Public Class LivraisonData
 	<ThreadStatic()> Private Shared Sql As String
 	<ThreadStatic()> Private Shared conn As MySqlConnection
 	<ThreadStatic()> Private Shared cmd As MySqlCommand
-	<ThreadStatic()> Private Shared sql2 As String
-	<ThreadStatic()> Private Shared conn2 As MySqlConnection
-	<ThreadStatic()> Private Shared cmd2 As MySqlCommand
-	<ThreadStatic()> Private Shared ad As MySqlDataAdapter
-	<ThreadStatic()> Private Shared ds As DataSet
+	Private Shared sql2 As String
+	Private Shared conn2 As MySqlConnection
+	Private Shared cmd2 As MySqlCommand
+	Private Shared ad As MySqlDataAdapter
+	Private Shared ds As DataSet
 	<ThreadStatic()> Private Shared dr As MySqlDataReader
-	<ThreadStatic()> Private Shared dr2 As MySqlDataReader
+	Private Shared dr2 As MySqlDataReader
 	
 	
 	Public Sub New()
