@@ -113,7 +113,7 @@ Public Class AcompteData
             End If
             Return listAcompte
         Catch ex As Exception
-            Throw New Exception("Error reading acompte list: " & ex.Message, ex)
+            Throw
         End Try
 
     End Function
@@ -148,7 +148,7 @@ Public Class AcompteData
             End If
             Return obj
         Catch ex As Exception
-            Throw New Exception("Error reading acompte: " & ex.Message, ex)
+            Throw
         End Try
 
     End Function
