@@ -158,7 +158,7 @@ Public Class CtrlArrhes
         ' Requires a successful checkValues first: otherwise the selected type can be Nothing and
         ' the amount text may not convert. The comma CheckMontant accepts is read as the decimal
         ' separator whatever the current culture, so "12,5" and "12.5" both give 12.5.
-        Me.m_CurrentArrhes.Montant = Decimal.Parse(Me.txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        Me.m_CurrentArrhes.Montant = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtMontant.Text)
         If ChkArrhes.Checked Then
             Me.m_CurrentArrhes.ArrhesRendu = True
             Me.m_CurrentArrhes.DateRenduArrhes = Me.m_DateRenduArrhes

@@ -448,8 +448,8 @@ Public Class CtrlArticleComptable
         Me.CurrentArticleComptable.EstDefaut = Me.chkEstDefaut.Checked
         ' The comma in the text is read as the decimal separator whatever the current culture. Run
         ' checkValues first so the box holds digits with at most one comma.
-        Me.CurrentArticleComptable.PrixParDefaut = Decimal.Parse(Me.txtPrixDefaut.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
-        Me.CurrentArticleComptable.QtyParDefaut = Decimal.Parse(Me.TxtQtyDefaut.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        Me.CurrentArticleComptable.PrixParDefaut = CustomFonctionHelper.GetDecimalValue_FromString(Me.txtPrixDefaut.Text)
+        Me.CurrentArticleComptable.QtyParDefaut = CustomFonctionHelper.GetDecimalValue_FromString(Me.TxtQtyDefaut.Text)
         Me.CurrentArticleComptable.EstMasquer = Me.ChkMasqueArticle.Checked
     End Sub
 

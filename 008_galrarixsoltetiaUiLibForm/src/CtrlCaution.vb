@@ -159,7 +159,7 @@ Public Class CtrlCaution
         m_CurrentCaution.TypeCaution = CboTypeCaution1.SelectedCautionType.IdCautionType
         ' Precondition: checkValues returned True. The comma CheckMontant accepts is read as the
         ' decimal separator whatever the current culture, so "12,5" and "12.5" both give 12.5.
-        m_CurrentCaution.Montant = Decimal.Parse(txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        m_CurrentCaution.Montant = CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text)
         If Me.ChkCaution.Checked Then
             m_CurrentCaution.CautionRendu = True
             m_CurrentCaution.DateRenduCaution = m_DateRenduCaution

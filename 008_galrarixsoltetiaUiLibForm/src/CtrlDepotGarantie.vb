@@ -264,9 +264,9 @@ Public Class CtrlDepotGarantie
         ' NullReferenceException.
         m_CurrentDepotGarantie.TypeDepotGarantie = CboTypeDepotGarantie1.SelectedCautionType.IdCautionType
 
-        ' Assumes CheckMontant passed; the parse throws on empty or malformed text. Its comma is
-        ' read as the decimal separator whatever the current culture.
-        m_CurrentDepotGarantie.Montant = Decimal.Parse(txtMontant.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        ' Assumes CheckMontant passed; malformed text throws, while an empty box would give 0. Its
+        ' comma is read as the decimal separator whatever the current culture.
+        m_CurrentDepotGarantie.Montant = CustomFonctionHelper.GetDecimalValue_FromString(txtMontant.Text)
 
         If ChkDepotGarantie.Checked Then
             m_CurrentDepotGarantie.DepotGarantieRendu = True

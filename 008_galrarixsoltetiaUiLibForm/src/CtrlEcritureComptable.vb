@@ -326,10 +326,10 @@ Public Class CtrlEcritureComptable
         m_CurrentEcritureComptable.ReferencePiece = txtRefPiece.Text
         ' The comma tested by checkValues is read as the decimal separator whatever the current
         ' culture.
-        m_CurrentEcritureComptable.Debit = Decimal.Parse(txtDebit.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        m_CurrentEcritureComptable.Debit = CustomFonctionHelper.GetDecimalValue_FromString(txtDebit.Text)
 
 
-        m_CurrentEcritureComptable.Credit = Decimal.Parse(txtCredit.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+        m_CurrentEcritureComptable.Credit = CustomFonctionHelper.GetDecimalValue_FromString(txtCredit.Text)
         m_CurrentEcritureComptable.DateEcriture = DTP_DateEcriture.GetDateTime
         m_CurrentEcritureComptable.CodeComptable = txtCodeComptable.Text
     End Sub
