@@ -28,7 +28,6 @@ Public Class CtrlLivraison
     ''' </summary>
     Public _IdTarificationBeforUpdate As Integer = 0
     Public _IdAlarmeBeforUpdate As Integer = 0
-    Public _IdLivraisonBeforUpdate As Integer = 0
     Public _lstLienItemAccessoireEvtALivrerBeforUpdate As New LienItemAccessoireChantierEventEtapeList
     Private m_MessageConflit As String
     Private m_CurrentLivraison As Livraison
@@ -712,10 +711,7 @@ Public Class CtrlLivraison
                     CtrlItemsTV1.SetItemAccessoireACheckedByLstLien(m_CurrentLivraison.LstLienItemAccessoireALivrer)
                     ' This replaces the list built in ChercheInfosLivraison with a copy of the
                     ' delivery's list.
-                    Me._lstLienItemAccessoireEvtALivrerBeforUpdate = New LienItemAccessoireChantierEventEtapeList
-                    For Each _llAccAvant As LienItemAccessoireChantierEtapeEvent In m_CurrentLivraison.LstLienItemAccessoireALivrer
-                        Me._lstLienItemAccessoireEvtALivrerBeforUpdate.Add(_llAccAvant)
-                    Next
+                    Me._lstLienItemAccessoireEvtALivrerBeforUpdate = New LienItemAccessoireChantierEventEtapeList(m_CurrentLivraison.LstLienItemAccessoireALivrer)
                 End If
             Else
                 If ChkItemIdentiqueALocation.Checked = True And Me.m_ListLienItemAccessoireDeLALoc IsNot Nothing Then
@@ -894,7 +890,6 @@ Public Class CtrlLivraison
         If m_CurrentLivraison Is Nothing Then
             Throw New NullReferenceException("Aucune livraison assigné au control ")
         End If
-        _IdLivraisonBeforUpdate = m_CurrentLivraison.IdEvenement
         txtIdLivraison.Text = m_CurrentLivraison.IdEvenement
         ' An empty title falls back to the title supplied by the location.
         If m_CurrentLivraison.Libelle <> "" Then
