@@ -611,16 +611,6 @@ Public Class CtrlInfosRapideLocation
 
     End Sub
 
-    ''' <summary>
-    ''' Fire-and-forget wrapper around LoadInfoseventSelectedAsync. It returns at
-    ''' the first Await that does not complete at once, so only the work before that Await is done
-    ''' when the caller's Wait returns.
-    ''' </summary>
-    Public Async Sub LoadInfoseventSelected(ByVal _IdEventSelectedInPlanning As Integer)
-        Await LoadInfoseventSelectedAsync(_IdEventSelectedInPlanning)
-
-    End Sub
-
     Public Async Function LoadInfoseventSelectedAsync(ByVal _IdEventSelectedInPlanning As Integer) As Task(Of Integer)
         If _IdEventSelectedInPlanning > 0 Then
             ' A fresh instance is created for each selection. For event types other than Location,
