@@ -71,7 +71,7 @@ Public Class CtrlCautions
 
 
     Public Sub Ajouter()
-        Using formCaution As New CtrlCaution()
+        Dim formCaution As New CtrlCaution()
         formCaution.PerformLoad()
         Using containerForm As New FrmContainer(formCaution)
         If containerForm.ShowDialog = DialogResult.OK Then
@@ -86,12 +86,11 @@ Public Class CtrlCautions
             m_Cautions.Add(newCaution)
         End If
         End Using
-        End Using
 
     End Sub
 
     Public Sub Modifier(tmpCaution As Caution)
-        Using formCaution As New CtrlCaution()
+        Dim formCaution As New CtrlCaution()
         formCaution.PerformLoad()
         ' CurrentCaution is set after PerformLoad and before ShowCaution, so the fields show this
         ' caution.
@@ -105,7 +104,6 @@ Public Class CtrlCautions
             ' The list is not touched, so the grid is redrawn to show the edited values.
             DataGridView1.Refresh()
         End If
-        End Using
         End Using
     End Sub
 
