@@ -97,33 +97,29 @@ Public Class CtrlFactLignes : Implements IContainable
     End Sub
 
     Private Sub btnAfficher_Click(sender As Object, e As EventArgs) Handles btnAfficher.Click
-        Try
-            AfficheListeFactLigne()
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Afficher", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
+        AfficheListeFactLigne()
     End Sub
 
     Private Sub AfficheListeFactLigne()
 
         ' Empty or non-numeric text keeps the current grid and flags the box instead. The text
         ' is parsed as an Integer before it reaches ShowFactLignesByNumFac.
-        Dim numFacture As Integer
-        If txtNumFacture.Text <> "" AndAlso Integer.TryParse(txtNumFacture.Text, numFacture) Then
-            ShowFactLignesByNumFac(numFacture)
-        Else
-            ErrorProvider1.SetError(txtNumFacture, "N° facture obligatoire")
-        End If
+        Try
+            Dim numFacture As Integer
+            If txtNumFacture.Text <> "" AndAlso Integer.TryParse(txtNumFacture.Text, numFacture) Then
+                ShowFactLignesByNumFac(numFacture)
+            Else
+                ErrorProvider1.SetError(txtNumFacture, "N° facture obligatoire")
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Afficher", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
 
     Private Sub txtNumFacture_KeyUp(sender As Object, e As KeyEventArgs) Handles txtNumFacture.KeyUp
         If e.KeyCode = Keys.Enter Then
-            Try
-                AfficheListeFactLigne()
-            Catch ex As Exception
-                MessageBox.Show(ex.Message, "Afficher", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End Try
+            AfficheListeFactLigne()
         End If
 
     End Sub
