@@ -71,8 +71,8 @@ Public Class CtrlBienImmoTab3
 
 #Region " Gestion des loisirs à proximité "
     Private Sub ChargeAllCboKm()
-        ' The filter fields must be set before the first InvokeSequentiel call, because every
-        ' ChargeCbo method reads m_filtreCbo when it runs.
+        ' The filter fields must be set before the first ChargeCbo call, because every ChargeCbo
+        ' method reads m_filtreCbo when it runs.
         m_filtreCbo.IntDebutPas1 = 1
         m_filtreCbo.IntFinPas1 = 9
         m_filtreCbo.Pas1 = 2
@@ -81,59 +81,42 @@ Public Class CtrlBienImmoTab3
         m_filtreCbo.IntFinPas2 = 50
         m_filtreCbo.Pas2 = 20
 
-        ' InvokeSequentiel runs every delegate of its list in turn on the calling thread. So the five
-        ' groups run one after another, and every km combo has been filled by the time
-        ' ChargeAllCboKm returns.
-        InvokeSequentiel(
-            AddressOf ChargeCboCboKmMer,
-            AddressOf ChargeCboCboKmMontagne,
-            AddressOf ChargeCboCboKmLac,
-             AddressOf ChargeCboCboKmRiviere,
-             AddressOf ChargeCboCboKmCampagne,
-             AddressOf ChargeCboKmForetParc
-            )
+        ' The combos are filled one after another on the calling thread, so every km combo has been
+        ' filled by the time ChargeAllCboKm returns.
+        ChargeCboCboKmMer()
+        ChargeCboCboKmMontagne()
+        ChargeCboCboKmLac()
+        ChargeCboCboKmRiviere()
+        ChargeCboCboKmCampagne()
+        ChargeCboKmForetParc()
 
-        InvokeSequentiel(
-            AddressOf ChargeCboCboKmEquitation,
-            AddressOf ChargeCboCboKmVelo,
-            AddressOf ChargeCboCboKmRandonnee,
-            AddressOf ChargeCboCboKmTennis,
-            AddressOf ChargeCboCboKmBaignade,
-            AddressOf ChargeCboCboKmPlongee
-            )
+        ChargeCboCboKmEquitation()
+        ChargeCboCboKmVelo()
+        ChargeCboCboKmRandonnee()
+        ChargeCboCboKmTennis()
+        ChargeCboCboKmBaignade()
+        ChargeCboCboKmPlongee()
 
-        InvokeSequentiel(
-            AddressOf ChargeCboCboKmSportAerien,
-            AddressOf ChargeCboCboKmSportNautique,
-            AddressOf ChargeCboCboKmSkiFond,
-            AddressOf ChargeCboCboKmSkiPiste,
-            AddressOf ChargeCboCboKmEscalade,
-            AddressOf ChargeCboCboKmPeche
-            )
+        ChargeCboCboKmSportAerien()
+        ChargeCboCboKmSportNautique()
+        ChargeCboCboKmSkiFond()
+        ChargeCboCboKmSkiPiste()
+        ChargeCboCboKmEscalade()
+        ChargeCboCboKmPeche()
 
-        InvokeSequentiel(
-            AddressOf ChargeCboCboKmCommerce,
-            AddressOf ChargeCboCboKmGare,
-            AddressOf ChargeCboCboKmAeroport,
-            AddressOf ChargeCboCboKmSkiPiste,
-            AddressOf ChargeCboCboKmMetro,
-            AddressOf ChargeCboCboKmDiscotheque
-            )
+        ChargeCboCboKmCommerce()
+        ChargeCboCboKmGare()
+        ChargeCboCboKmAeroport()
+        ChargeCboCboKmSkiPiste()
+        ChargeCboCboKmMetro()
+        ChargeCboCboKmDiscotheque()
 
-        InvokeSequentiel(
-            AddressOf ChargeCboCboKmPiscine,
-            AddressOf ChargeCboCboKmRestaurant,
-            AddressOf ChargeCboCboKmThalasso,
-            AddressOf ChargeCboCboKmCboKmDiscotheque,
-            AddressOf ChargeCboCboKmCasino,
-            AddressOf ChargeCboCboKmFerme
-            )
-    End Sub
-
-    Private Sub InvokeSequentiel(ByVal ParamArray actions As Action())
-        For Each action As Action In actions
-            action()
-        Next
+        ChargeCboCboKmPiscine()
+        ChargeCboCboKmRestaurant()
+        ChargeCboCboKmThalasso()
+        ChargeCboCboKmCboKmDiscotheque()
+        ChargeCboCboKmCasino()
+        ChargeCboCboKmFerme()
     End Sub
 
     ''' <summary>
