@@ -305,9 +305,6 @@ Public Class CboFacturesMultiWpf
             Me.m_Factentetes.Clear()
         End If
         Me.ShowFactures(Me.m_Factentetes)
-        If Me.Cbo.Items IsNot Nothing Then
-            Me.Cbo.Items.Refresh()
-        End If
     End Sub
 
     ''' <summary>
