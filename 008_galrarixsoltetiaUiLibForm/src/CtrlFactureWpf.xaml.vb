@@ -538,10 +538,10 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
                     ' When a dot is present, commas are dropped as grouping characters; the dot
-                    ' then becomes the decimal comma, read as such whatever the culture. For
-                    ' example, "1,234.50" becomes "1234,50" and "12,5" stays.
+                    ' is then read as the decimal separator whatever the culture. For example,
+                    ' "1,234.50" reads as 1234.50 and "12,5" as 12.5.
                     If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
-                    _ligne.MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
+                    _ligne.MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text)
                 Else
                     _ligne.MontantUnitaire = 0
                 End If
@@ -552,7 +552,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.PourcentageReduction = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
+                    _ligne.PourcentageReduction = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text)
                 Else
                     _ligne.PourcentageReduction = 0
                 End If
@@ -563,7 +563,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.Quantite = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
+                    _ligne.Quantite = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text)
                 Else
                     _ligne.Quantite = 0
                 End If
@@ -574,7 +574,7 @@ Public Class CtrlFactureWpf
                 Dim _TextBox As TextBox = TryCast(e.EditingElement, TextBox)
                 If _TextBox.Text.Contains(".") Then _TextBox.Text = _TextBox.Text.Replace(",", "")
                 If Not _ligne Is Nothing AndAlso Not _TextBox Is Nothing AndAlso _TextBox.Text <> "" Then
-                    _ligne.TauxTva = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text.Replace(".", ","))
+                    _ligne.TauxTva = CustomFonctionHelper.GetDecimalValue_FromString(_TextBox.Text)
                 Else
                     _ligne.TauxTva = 0
                 End If
