@@ -313,7 +313,7 @@ Public Class CtrlParamFacturation
 		fc.Dock = DockStyle.Fill
 		fc.AppContext = Me.AppContext
 		fc.ShowArticleComptables()
-		Dim myCont As New FrmContainer(fc)
+		Using myCont As New FrmContainer(fc)
 		' Modal, unlike most sibling screens. Article changes are saved only when the container
 		' closes with OK.
 		Dim res As DialogResult = myCont.ShowDialog
@@ -321,7 +321,7 @@ Public Class CtrlParamFacturation
 		If res = Windows.Forms.DialogResult.OK Then
 			fc.UpdateAndSaveArticleComptableForContrat()
 		End If
-		myCont.Dispose()
+		End Using
 	End Sub
 
 	Private Sub btnJournaux_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJournaux.Click
@@ -339,12 +339,12 @@ Public Class CtrlParamFacturation
 		fc.AppContext = Me.AppContext
 		fc.PerformLoad()
 		fc.ShowJourFeries()
-		Dim myCont As New FrmContainer(fc)
+		Using myCont As New FrmContainer(fc)
 		' Modal: this panel stays blocked until the holiday screen closes.
 		Dim res As DialogResult = myCont.ShowDialog()
 		If res = Windows.Forms.DialogResult.OK Then
 		End If
-		myCont.Dispose()
+		End Using
 	End Sub
 
 	Private Sub btnExerciceComptable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExerciceComptable.Click
@@ -353,7 +353,7 @@ Public Class CtrlParamFacturation
 		fc.Performload()
 		fc.ShowExerciceComptables()
 		' Hosted in the WPF container. The minimum size keeps the window at least 800 by 600.
-		Dim myCont As New FrmContainerWpf(fc, True)
+		Using myCont As New FrmContainerWpf(fc, True)
 		myCont.Dock = DockStyle.Fill
 		myCont.MinimumSize = New System.Drawing.Size(800, 600)
 		Dim res As DialogResult = myCont.ShowDialog
@@ -361,6 +361,6 @@ Public Class CtrlParamFacturation
 
 
 		End If
-		myCont.Dispose()
+		End Using
 	End Sub
 End Class
