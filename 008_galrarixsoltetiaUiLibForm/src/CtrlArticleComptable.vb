@@ -117,10 +117,10 @@ Public Class CtrlArticleComptable
                 ' Counter record 1 holds the last article number used. If it cannot be read, the
                 ' check fails with the code left empty.
                 Dim cmpt As CompteurFacture = Me.m_svcFact2018.GetCompteurFactureById(1)
+                Dim bUniq As Boolean = False
+                Dim sNewCode As String = ""
                 If cmpt IsNot Nothing Then
                     ' donner un nouveau n°
-                    Dim bUniq As Boolean = False
-                    Dim sNewCode As String = ""
                     Dim i As Integer = 0
                     While Not bUniq
                         ' The counter is written back on every attempt, so numbers tried against
@@ -146,17 +146,14 @@ Public Class CtrlArticleComptable
                         End If
                         i = i + 1
                     End While
-                    ' retour
-                    If bUniq Then
-                        ' Setting the text also fires txtCodeArticle_TextChanged, which clears the
-                        ' marker on the checkbox.
-                        Me.txtCodeArticle.Text = sNewCode
-                        Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, String.Empty)
-                        bRet = True
-                    Else
-                        Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, "Impossible d'attribuer un n° d'article automatiquement, merci de renseigner un code article manuellement ")
-                        bRet = False
-                    End If
+                End If
+                ' retour
+                If bUniq Then
+                    ' Setting the text also fires txtCodeArticle_TextChanged, which clears the
+                    ' marker on the checkbox.
+                    Me.txtCodeArticle.Text = sNewCode
+                    Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, String.Empty)
+                    bRet = True
                 Else
                     Me.ErrorProvider1.SetError(Me.chkGenererCodeArticle, "Impossible d'attribuer un n° d'article automatiquement, merci de renseigner un code article manuellement ")
                     bRet = False
