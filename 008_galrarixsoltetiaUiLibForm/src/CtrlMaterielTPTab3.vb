@@ -189,7 +189,9 @@ Public Class CtrlMaterielTPTab3
         ' 32767), and an empty box stores 0. IsNumeric accepts larger values and MaxLength allows
         ' 11 characters, so such a value, like a non-numeric one, leaves the previous LLD_NbLoyer
         ' in place.
-        If Me.txtNbLoyer.Text <> String.Empty AndAlso IsNumeric(Me.txtNbLoyer.Text) AndAlso Math.Round(CDbl(Me.txtNbLoyer.Text)) <= Short.MaxValue AndAlso Math.Round(CDbl(Me.txtNbLoyer.Text)) >= Short.MinValue Then
+        Dim bNbLoyerNumerique As Boolean = Me.txtNbLoyer.Text <> String.Empty AndAlso IsNumeric(Me.txtNbLoyer.Text)
+        Dim dNbLoyer As Double = If(bNbLoyerNumerique, Math.Round(CDbl(Me.txtNbLoyer.Text)), 0)
+        If bNbLoyerNumerique AndAlso dNbLoyer <= Short.MaxValue AndAlso dNbLoyer >= Short.MinValue Then
             Me.m_CurrentMaterielTP.TarifBaseItem.LLD_NbLoyer = CShort(Me.txtNbLoyer.Text)
         ElseIf Me.txtNbLoyer.Text = String.Empty Then
             Me.m_CurrentMaterielTP.TarifBaseItem.LLD_NbLoyer = 0
