@@ -23,9 +23,6 @@ Partial Public Class CtrlImgPlanningAbstract
         Dim oEcartheure As Double = 24 / m_AppContext.NbPeriodeInJour
         Dim oDateDebCase As Date
         Dim oDateFinCase As Date
-        ' This list spans the whole scan and is never cleared, so an event/item pair is stored
-        ' once. It does not keep the item out of the duplicates of later slots.
-        Dim oListeCoupleEvtItem As New CoupleEvtItemEnDoubleInPlanningList
         Dim oListTempExtraction As New Dictionary(Of Integer, Integer)
 
         oDateColonneEnCours = m_DateDebutMois2
@@ -49,8 +46,8 @@ Partial Public Class CtrlImgPlanningAbstract
 
                         If oListTempExtraction.ContainsKey(oItem.IdItem) Then
                             ' Every occurrence of the item in this slot is counted, including
-                            ' the first one and pairs already flagged, so the value is the
-                            ' number of lines the item needs here.
+                            ' the first one, so the value is the number of lines the item
+                            ' needs here.
                             oListTempExtraction(oItem.IdItem) += 1
                         Else
                             oListTempExtraction.Add(oItem.IdItem, 1)
@@ -58,15 +55,12 @@ Partial Public Class CtrlImgPlanningAbstract
 
                         'test si l'item est déjà present dans la liste des doublons pour la meme journée, si il ne l'est pas on le rajoute
                         'Si l'item en cours est deja present dans la liste, 
-                        'on le rajoute dans la liste des doublons detecté sur la journée et on rajoute l'evt/item dans la liste des couple Evt/Item
+                        'on le rajoute dans la liste des doublons detecté sur la journée
                         If oListTemp.Contains(oItem.IdItem) Then
                             ' An item seen three times in one slot is added twice. This
                             ' does no harm because the dictionary update below only keeps
                             ' the highest count.
                             oListeItemsEnDoublonDeLaJournee.Add(oItem)
-                            If Not oListeCoupleEvtItem.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) Then
-                                oListeCoupleEvtItem.Add(New CoupleEvtItemEnDoubleInPlanning(oLoc.IdEvenement, oItem.IdItem))
-                            End If
                         Else
                             'sinon on l'ajoute à la liste temporaire des items traités
                             oListTemp.Add(oItem.IdItem)

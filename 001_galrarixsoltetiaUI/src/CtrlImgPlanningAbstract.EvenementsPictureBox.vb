@@ -583,7 +583,6 @@ Partial Public Class CtrlImgPlanningAbstract
         If _Chantier.ParamCal1.LocationList.Count > 0 Then
             Dim oItemIdList As New List(Of Integer)
             Dim oItemListWithDoublons As New ItemList
-            Dim oCoupleList As New CoupleEvtItemEnDoubleInPlanningList
             Dim nbItemAsigned As Integer
             Dim dbDureeCasesDuCalendrier As Double
 
@@ -627,24 +626,18 @@ Partial Public Class CtrlImgPlanningAbstract
                                 'Compte le nombre de ligne d'item dans une seule case Time (periode possiblement > 1 jour)
                                 If dictItemCounter.ContainsKey(oItem.IdItem) Then
                                     ' This counter takes every line of the item in the slot,
-                                    ' including pairs already recorded as duplicates in earlier
-                                    ' slots. That is why it, not the duplicate list, gives the
-                                    ' count stored below.
+                                    ' including the first one. That is why it, not the duplicate
+                                    ' list, gives the count stored below.
                                     dictItemCounter(oItem.IdItem) += 1
                                 Else
                                     dictItemCounter.Add(oItem.IdItem, 1)
                                 End If
 
-                                ' Couples are never cleared between slots, so a booking and item
-                                ' pair is stored once; it still counts as a duplicate in later
-                                ' slots. The same item listed twice in one booking also counts as
-                                ' a duplicate.
+                                ' The same item listed twice in one booking also counts as a
+                                ' duplicate.
                                 If oItemIdList.Contains(oItem.IdItem) Then
                                     'duplicata trouvé => stockage
                                     oItemListWithDoublons.Add(oItem)
-                                    If oCoupleList.IsCoupleDejaPresent(oLoc.IdEvenement, oItem.IdItem) = False Then
-                                        oCoupleList.Add(New CoupleEvtItemEnDoubleInPlanning(oLoc.IdEvenement, oItem.IdItem))
-                                    End If
                                 Else
                                     oItemIdList.Add(oItem.IdItem)
                                 End If
@@ -676,8 +669,8 @@ Partial Public Class CtrlImgPlanningAbstract
                 'RaZ
                 oItemIdList.Clear()
                 oItemListWithDoublons.Clear()
-                ' All per-slot lists are reset here. Only oCoupleList and the Chantier dictionary
-                ' carry over to the next slot.
+                ' All per-slot lists are reset here. Only the Chantier dictionary carries over to
+                ' the next slot.
                 dictItemCounter.Clear()
                 dtJourEnCours = dtJourEnCours.AddHours(dbDureeCasesDuCalendrier) 'changement de case de temps => jour actuel -> jour suivant si 1 case jour
 
