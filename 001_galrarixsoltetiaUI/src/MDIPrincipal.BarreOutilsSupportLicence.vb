@@ -208,7 +208,6 @@ Partial Public Class MDIPrincipal
                 ctrlInfoMaj.AfficheUniquementBoutonFermer = True
 
 
-                Dim frmMajInit As New FrmContainer(ctrlInfoLoad) With {.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
                 Dim frmLoad As New FrmContainer(ctrlInfoLoad) With {.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
                 Dim ctrlOngletParam As New CtrlOngletParametrageGeneral
                 frmLoad.Show()
@@ -226,7 +225,6 @@ Partial Public Class MDIPrincipal
                     ' opens, and also when loading fails.
                     frmLoad.Hide()
                     frmLoad.Dispose()
-                    frmMajInit.Dispose()
                 End Try
                 Dim frmGereParam As New FrmContainer(ctrlOngletParam)
                 If frmGereParam.ShowDialog() = DialogResult.OK Then
