@@ -492,10 +492,10 @@ namespace galrarix.soltetia.UiLib
                         {
                             textBox.Text = textBox.Text.Replace(",", "");
                         }
-                        // Commas are stripped first when a dot is also present, then dots become
-                        // commas, read as the decimal separator whatever the culture. For example,
-                        // "1,234.5" becomes "1234.5" and then "1234,5".
-                        wRowObject.MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text.Replace(".", ","));
+                        // Commas are stripped first when a dot is also present; the helper reads
+                        // the dot or comma left as the decimal separator whatever the culture, so
+                        // "1,234.5" gives 1234.5.
+                        wRowObject.MontantUnitaire = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text);
                     }
                     else
                     {
@@ -511,7 +511,7 @@ namespace galrarix.soltetia.UiLib
                     if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
-                        wRowObject.PourcentageReduction = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text.Replace(".", ","));
+                        wRowObject.PourcentageReduction = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text);
                     }
                     else
                     {
@@ -526,7 +526,7 @@ namespace galrarix.soltetia.UiLib
                     if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
-                        wRowObject.Quantite = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text.Replace(".", ","));
+                        wRowObject.Quantite = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text);
                     }
                     else
                     {
@@ -542,7 +542,7 @@ namespace galrarix.soltetia.UiLib
                     if (textBox.Text.Contains(".")) textBox.Text = textBox.Text.Replace(",", "");
                     if ((wRowObject != null) && (textBox != null) && textBox.Text != "")
                     {
-                        wRowObject.TauxTva = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text.Replace(".", ","));
+                        wRowObject.TauxTva = CustomFonctionHelper.GetDecimalValue_FromString(textBox.Text);
                     }
                     else
                     {
