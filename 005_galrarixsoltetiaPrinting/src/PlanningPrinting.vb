@@ -2706,7 +2706,6 @@ Public Class PlanningPrinting
     Private Sub DecoupeImageForMultiplePage()
         Dim srcR As Rectangle
         Dim destR As Rectangle
-        Dim g As Graphics = Graphics.FromImage(m_ImageCalendrierVierge)
         Dim HeightA4 As Decimal = m_ImagePageVierge.Height - 100
         Dim HeightPrint As Integer = m_ImageCalendrierVierge.Height
         Dim NbPage As Double = (HeightPrint - 20) / HeightA4
@@ -2714,7 +2713,8 @@ Public Class PlanningPrinting
         ' NbPage divides the image height, less the 20 rows each strip repeats from the one
         ' before, by the 727 px step. An image 2000 px high gives 2.7, rounded up to 3 strips:
         ' 0, 1 and 2.
-        For NumPage As Integer = 0 To Math.Ceiling(NbPage) - 1
+        Dim DernierePage As Integer = Math.Ceiling(NbPage) - 1
+        For NumPage As Integer = 0 To DernierePage
             If NumPage > 0 Then
                 ' Each later strip starts 727 px (827 - 100) below the previous one but is 747 px
                 ' high, so the last 20 rows of one page are repeated at the top of the next. For
@@ -2725,18 +2725,17 @@ Public Class PlanningPrinting
             destR = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
             ' AddPage replaced m_ImagePageVierge with a new transparent bitmap, so rows below the
             ' end of the calendar image stay empty instead of showing the previous strip.
-            g.Dispose()
-            g = Graphics.FromImage(m_ImagePageVierge)
-            g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
-            ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
-            ' here, before AddPage below moves m_gfx to the next page.
-            m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New PdfSharp.Drawing.XPoint(20, 0))
-            ' A page is added after every strip but the last.
-            If NumPage < Math.Ceiling(NbPage) - 1 Then
-                AddPage()
-            End If
+            Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
+                g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
+                ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
+                ' here, before AddPage below moves m_gfx to the next page.
+                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New PdfSharp.Drawing.XPoint(20, 0))
+                ' A page is added after every strip but the last.
+                If NumPage < DernierePage Then
+                    AddPage()
+                End If
+            End Using
         Next
-        g.Dispose()
     End Sub
 
 #End Region

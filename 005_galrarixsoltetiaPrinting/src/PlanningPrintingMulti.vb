@@ -3716,7 +3716,6 @@ Public Class PlanningPrintingMulti
 
         ' Cuts the assembled image into horizontal strips, one per PDF page. Each strip goes
         ' through the page-sized bitmap of the current page.
-        Dim g As Graphics = Graphics.FromImage(m_ImageCalendrierVierge)
 
         ''... Determine la capacité à stocker l'ensemble du calendrier en une page
         ''... la copie est fortement liée au format de page, dans notre cas, nous somme en impression format A4
@@ -3746,19 +3745,18 @@ Public Class PlanningPrintingMulti
             ' The strip lands 20 pixels in from the left and top of the page bitmap.
             rectDest = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
 
-            g.Dispose()
-            g = Graphics.FromImage(m_ImagePageVierge)
-            g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
-            ' The page bitmap is placed on the PDF page 20 units from the left, through the
-            ' current page's XGraphics.
-            m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New XPoint(20, 0))
+            Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
+                g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
+                ' The page bitmap is placed on the PDF page 20 units from the left, through the
+                ' current page's XGraphics.
+                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New XPoint(20, 0))
 
-            ' A page is added after every strip but the last: with 1.6, after strip 0 but not
-            ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip
-            ' uses.
-            If i < pas Then AddPage()
+                ' A page is added after every strip but the last: with 1.6, after strip 0 but not
+                ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip
+                ' uses.
+                If i < pas Then AddPage()
+            End Using
         Next
-        g.Dispose()
 
     End Sub
 
