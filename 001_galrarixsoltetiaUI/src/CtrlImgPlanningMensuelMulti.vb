@@ -795,7 +795,6 @@ Public Class CtrlImgPlanningMensuelMulti
         _g.SmoothingMode = SmoothingMode.HighQuality
         _g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         _g.CompositingQuality = CompositingQuality.HighQuality
-        Dim penNormal As New Pen(Color.Red, 1)
         Dim SolidBrushNormal As New SolidBrush(Color.Silver)
         Dim SolidBrushLettreNormal As New SolidBrush(Color.DarkSlateGray)
 
@@ -825,7 +824,6 @@ Public Class CtrlImgPlanningMensuelMulti
             _g.DrawString(m_ListChantier.GetById(_objParamCal.IdChantier).CodeAffaire, m_FontForNomMois, SolidBrushLettreNormal, Cadre, m_FormatTextMiddleAndCenter)
             gp.Dispose()
         End If
-        penNormal.Dispose()
         SolidBrushNormal.Dispose()
         SolidBrushLettreNormal.Dispose()
 
@@ -888,7 +886,6 @@ Public Class CtrlImgPlanningMensuelMulti
         Dim Cadre As Rectangle
 
         Cadre = New Rectangle(_xDebutCase, _yDebutCase, _largeurCase, _hauteurCase)
-        Dim penNormal As New Pen(Color.Red, 1)
         Dim SolidBrushNormal As New SolidBrush(Color.DarkSlateGray)
         Dim SolidBrushLettreNormal As New SolidBrush(Color.White)
 
@@ -910,7 +907,6 @@ Public Class CtrlImgPlanningMensuelMulti
 
 
         _g.DrawString(_objParamCal.NomMoisCourant & " " & _objParamCal.AnneeCourante, m_FontForNomMois, SolidBrushLettreNormal, Cadre, m_FormatTextMiddleAndCenter)
-        penNormal.Dispose()
         SolidBrushNormal.Dispose()
         SolidBrushLettreNormal.Dispose()
         gp.Dispose()
@@ -943,7 +939,6 @@ Public Class CtrlImgPlanningMensuelMulti
             _g.DrawRectangle(penNormal, Cadre)
             _g.FillRectangle(SolidBrushNormal, Cadre)
 
-            Dim PenDuCadreNormalSansDoublon As New Pen(Color.Red, 1)
             _g.DrawEllipse(penNormal2, CadrePotentiel)
             _g.FillEllipse(SolidBrushNormal2, CadrePotentiel)
 
@@ -973,7 +968,6 @@ Public Class CtrlImgPlanningMensuelMulti
             SolidBrushLettreNormal2.Dispose()
             penNormal2.Dispose()
             SolidBrushNormal2.Dispose()
-            PenDuCadreNormalSansDoublon.Dispose()
 
         End If
 
@@ -1421,7 +1415,7 @@ Public Class CtrlImgPlanningMensuelMulti
         End If
 
         g.SmoothingMode = SmoothingMode.HighQuality
-        Dim SolidBrushTexteBarre = New SolidBrush(Color.Black)
+        Dim SolidBrushTexteBarre As SolidBrush
         Dim PenduCadre As New Pen(Color.DarkOliveGreen, 2)
         Dim PenDebutDeLoc As New Pen(Color.FromArgb(_couleurAgenceDebut), 2)
         Dim PenFinDeLoc As New Pen(Color.FromArgb(_couleurAgenceFin), 2)
@@ -1450,8 +1444,6 @@ Public Class CtrlImgPlanningMensuelMulti
 
         'fin agence
         g.DrawLine(PenFinDeLoc, New Point(_XDebutLoc + _XFinLoc - margeDX, _YDebutLoc + margeHY), New Point(_XDebutLoc + _XFinLoc - margeDX, _YDebutLoc + _YFinLoc - margeHY))
-
-        SolidBrushTexteBarre.Dispose()
 
         ' The text is white when at least two of R, G and B are 50 or less, which makes the fill
         ' dark. Otherwise the text is black.
