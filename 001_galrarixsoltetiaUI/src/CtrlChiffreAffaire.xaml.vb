@@ -45,9 +45,6 @@ Public Class CtrlChiffreAffaire
 
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
         Me.DataContext = m_CA
-        ' The helper receives m_AppContext as it is during construction; a later assignment to
-        ' AppContext passes it on through the setter.
-        m_HelperFact2018.AppContext = m_AppContext
 
     End Sub
 

@@ -135,7 +135,8 @@ Public Class CtrlImgPlanningMensuelMulti
                     If m_NbPlanningAAfficher = 2 Then ChercheCaseUtiliseeCalendrier2()
 
                     ' The two regroupings run one after the other, one per calendar. Each one draws
-                    ' on its own bitmap through its own Graphics.
+                    ' on its own bitmap, but both draw text with the shared m_FontForBarreEvent, and
+                    ' a GDI+ object must not be used from two threads at once.
                     RegroupeCaseUtiliseeCalendrier1()
                     RegroupeCaseUtiliseeCalendrier2()
 

@@ -1136,9 +1136,10 @@ Public Class CtrlItemsGrid
             If m_ItemTmp IsNot Nothing AndAlso m_ItemTmp.IdItem > 0 Then
                 m_IdGroupeItem = m_ItemTmp.IdItemGroup
 
-                ' Each branch asks for confirmation inside the type-specific Supprimer method. The
-                ' chantier-link removal and the accounting update that follow are called after
-                ' that method returns.
+                ' Each branch asks for confirmation inside the type-specific Supprimer method,
+                ' which takes the item out of m_ItemsAll on Yes. The chantier-link removal and the
+                ' accounting update that follow are skipped when the item is still in m_ItemsAll,
+                ' i.e. the user answered No (or an Item2018 could not be loaded).
                 Select Case m_IdGroupeItem
                     Case CShort(ItemGroupTypeEnum.Generic)
                         Dim tmp As New GenericItem
