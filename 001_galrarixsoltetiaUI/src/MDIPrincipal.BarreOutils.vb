@@ -190,7 +190,6 @@ Partial Public Class MDIPrincipal
             DirectCast(_frmSimpleProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
         Finally
             _frmSimpleProgressBar.Close()
-            _frmSimpleProgressBar.Dispose()
         End Try
         Dim frm As New galrarix.soltetia.UiLib.WpfContainer(CtrlLocationWPf1)
         Dim Resultat As Boolean
