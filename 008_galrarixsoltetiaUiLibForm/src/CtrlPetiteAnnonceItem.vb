@@ -4,8 +4,8 @@ Public Class CtrlPetiteAnnonceItem
     ''' <summary>
     ''' When True, txtCodePostalLieuObjet_TextChanged takes its else path: the city list is disabled
     ''' and emptied instead of being reloaded and set to its first entry. ShowPetiteAnnonce sets the
-    ''' flag around writing the stored postal code, then loads the list and selects the stored city
-    ''' itself.
+    ''' flag around writing the stored postal code, then enables and loads the list and selects the
+    ''' stored city itself.
     ''' </summary>
     Private bloqueFiredEventCboVille As Boolean = False
     ''' <summary>
@@ -214,6 +214,7 @@ Public Class CtrlPetiteAnnonceItem
             ' A positive IdVille means a city from the list; otherwise NomVille holds the free
             ' text from txtVille.
             If m_CurrentItem2018.PetiteAnnonce.IdVille > 0 Then
+                Me.CboVille1.Enabled = True
                 Me.CboVille1.ShowVillesByCP(m_CurrentItem2018.PetiteAnnonce.CodePostal)
                 Me.CboVille1.SelectVilleById(m_CurrentItem2018.PetiteAnnonce.IdVille)
             Else
@@ -472,11 +473,12 @@ Public Class CtrlPetiteAnnonceItem
 
 #Region " Prix Heure "
     ''' <summary>
-    ''' Follows the same rule as GetPrixAnnonce for the low-season hourly price; each price getter
-    ''' below does the same for its own box.
+    ''' Follows the same rule as GetPrixAnnonce for the low-season hourly price, except that a
+    ''' non-numeric text, which CheckPrixComplementaires skips, also gives 0 and stays as typed.
+    ''' Each price getter below does the same for its own box.
     ''' </summary>
     Public Function GetPrixAnnonceHeureBS() As Decimal
-        If txtPrix_Heure_BS.Text <> "" Then
+        If txtPrix_Heure_BS.Text <> "" AndAlso IsNumeric(txtPrix_Heure_BS.Text.Replace(".", ",")) Then
             txtPrix_Heure_BS.Text = txtPrix_Heure_BS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_BS.Text)
         Else
@@ -485,7 +487,7 @@ Public Class CtrlPetiteAnnonceItem
     End Function
 
     Public Function GetPrixAnnonceHeureMS() As Decimal
-        If Me.txtPrix_Heure_MS.Text <> "" Then
+        If Me.txtPrix_Heure_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Heure_MS.Text.Replace(".", ",")) Then
             txtPrix_Heure_MS.Text = txtPrix_Heure_MS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_MS.Text)
         Else
@@ -494,7 +496,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnonceHeureHS() As Decimal
-        If Me.txtPrix_Heure_HS.Text <> "" Then
+        If Me.txtPrix_Heure_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Heure_HS.Text.Replace(".", ",")) Then
             txtPrix_Heure_HS.Text = txtPrix_Heure_HS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Heure_HS.Text)
         Else
@@ -506,7 +508,7 @@ Public Class CtrlPetiteAnnonceItem
 
 #Region " Prix Jour "
     Public Function GetPrixAnnoncejourBS() As Decimal
-        If Me.txtPrix_Jour_BS.Text <> "" Then
+        If Me.txtPrix_Jour_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_BS.Text.Replace(".", ",")) Then
             txtPrix_Jour_BS.Text = txtPrix_Jour_BS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_BS.Text)
         Else
@@ -514,7 +516,7 @@ Public Class CtrlPetiteAnnonceItem
         End If
     End Function
     Public Function GetPrixAnnoncejourMS() As Decimal
-        If Me.txtPrix_Jour_MS.Text <> "" Then
+        If Me.txtPrix_Jour_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_MS.Text.Replace(".", ",")) Then
             txtPrix_Jour_MS.Text = txtPrix_Jour_MS.Text.Replace(".", ",")
 
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_MS.Text)
@@ -523,7 +525,7 @@ Public Class CtrlPetiteAnnonceItem
         End If
     End Function
     Public Function GetPrixAnnoncejourHS() As Decimal
-        If Me.txtPrix_Jour_HS.Text <> "" Then
+        If Me.txtPrix_Jour_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Jour_HS.Text.Replace(".", ",")) Then
             txtPrix_Jour_HS.Text = txtPrix_Jour_HS.Text.Replace(".", ",")
 
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Jour_HS.Text)
@@ -536,7 +538,7 @@ Public Class CtrlPetiteAnnonceItem
 
 #Region " Prix Weekend "
     Public Function GetPrixAnnonceweekendBS() As Decimal
-        If Me.txtPrix_Weekend_BS.Text <> "" Then
+        If Me.txtPrix_Weekend_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_BS.Text.Replace(".", ",")) Then
             txtPrix_Weekend_BS.Text = txtPrix_Weekend_BS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_BS.Text)
         Else
@@ -545,7 +547,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnonceweekendMS() As Decimal
-        If Me.txtPrix_Weekend_MS.Text <> "" Then
+        If Me.txtPrix_Weekend_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_MS.Text.Replace(".", ",")) Then
             txtPrix_Weekend_MS.Text = txtPrix_Weekend_MS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_MS.Text)
         Else
@@ -554,7 +556,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnonceweekendHS() As Decimal
-        If Me.txtPrix_Weekend_HS.Text <> "" Then
+        If Me.txtPrix_Weekend_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Weekend_HS.Text.Replace(".", ",")) Then
             txtPrix_Weekend_HS.Text = txtPrix_Weekend_HS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Weekend_HS.Text)
         Else
@@ -566,7 +568,7 @@ Public Class CtrlPetiteAnnonceItem
 
 #Region " Prix Semaine "
     Public Function GetPrixAnnoncesemaineBS() As Decimal
-        If Me.txtPrix_Semaine_BS.Text <> "" Then
+        If Me.txtPrix_Semaine_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_BS.Text.Replace(".", ",")) Then
             txtPrix_Semaine_BS.Text = txtPrix_Semaine_BS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_BS.Text)
         Else
@@ -575,7 +577,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnoncesemaineMS() As Decimal
-        If Me.txtPrix_Semaine_MS.Text <> "" Then
+        If Me.txtPrix_Semaine_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_MS.Text.Replace(".", ",")) Then
             txtPrix_Semaine_MS.Text = txtPrix_Semaine_MS.Text.Replace(".", ",")
 
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_MS.Text)
@@ -585,7 +587,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnoncesemaineHS() As Decimal
-        If Me.txtPrix_Semaine_HS.Text <> "" Then
+        If Me.txtPrix_Semaine_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Semaine_HS.Text.Replace(".", ",")) Then
             txtPrix_Semaine_HS.Text = txtPrix_Semaine_HS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Semaine_HS.Text)
         Else
@@ -596,7 +598,7 @@ Public Class CtrlPetiteAnnonceItem
 
 #Region " Prix Mois "
     Public Function GetPrixAnnoncemoisBS() As Decimal
-        If Me.txtPrix_Mois_BS.Text <> "" Then
+        If Me.txtPrix_Mois_BS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_BS.Text.Replace(".", ",")) Then
             txtPrix_Mois_BS.Text = txtPrix_Mois_BS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_BS.Text)
         Else
@@ -605,7 +607,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnoncemoisMS() As Decimal
-        If Me.txtPrix_Mois_MS.Text <> "" Then
+        If Me.txtPrix_Mois_MS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_MS.Text.Replace(".", ",")) Then
             txtPrix_Mois_MS.Text = txtPrix_Mois_MS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_MS.Text)
         Else
@@ -614,7 +616,7 @@ Public Class CtrlPetiteAnnonceItem
 
     End Function
     Public Function GetPrixAnnoncemoisHS() As Decimal
-        If Me.txtPrix_Mois_HS.Text <> "" Then
+        If Me.txtPrix_Mois_HS.Text <> "" AndAlso IsNumeric(Me.txtPrix_Mois_HS.Text.Replace(".", ",")) Then
             txtPrix_Mois_HS.Text = txtPrix_Mois_HS.Text.Replace(".", ",")
             Return CustomFonctionHelper.GetDecimalValue_FromString(txtPrix_Mois_HS.Text)
         Else
@@ -700,10 +702,10 @@ Public Class CtrlPetiteAnnonceItem
 #Region " Check Prix "
     Public Function CheckPrixPrincipal() As Boolean
         Dim isChecked As Boolean = True
-        ' The main price is required. An empty or non-numeric text, or one whose CInt value is 0
+        ' The main price is required. An empty or non-numeric text, or one whose CDbl value is 0
         ' or less, fails with the "obligatoire" message. For example, the "0" set by performLoad
         ' is rejected, so a positive price must be typed before publishing.
-        If Me.txtPrixAnnonce.Text <> "" AndAlso IsNumeric(Me.txtPrixAnnonce.Text) AndAlso CInt(Me.txtPrixAnnonce.Text) > 0 Then
+        If Me.txtPrixAnnonce.Text <> "" AndAlso IsNumeric(Me.txtPrixAnnonce.Text) AndAlso CDbl(Me.txtPrixAnnonce.Text) > 0 Then
             ' The text is turned to comma form before the regex, which accepts only a comma
             ' separator. The box itself is rewritten, so the user sees the comma form.
             Me.txtPrixAnnonce.Text = txtPrixAnnonce.Text.Replace(".", ",")
