@@ -214,7 +214,7 @@ Public Class CtrlSuiviSofts
     Private Sub btnMail_Click(sender As Object, e As EventArgs) Handles btnMail.Click
         Dim LaPieceJointe As String = "C:\test.txt"
         Try
-            Dim aMessage As New MailMessage
+            Using aMessage As New MailMessage
 
             Dim sendeTo As New MailAddress("support@editeur-logiciel.example")
             aMessage.To.Add(sendeTo)
@@ -236,24 +236,29 @@ Public Class CtrlSuiviSofts
                 Dim sendFrom As New MailAddress(paramMail.SmtpLogin)
                 aMessage.From = sendFrom
 
-                Dim aClient As New SmtpClient(paramMail.SmtpHost, paramMail.SmtpPort)
+                Using aClient As New SmtpClient(paramMail.SmtpHost, paramMail.SmtpPort)
                 ' EnableSsl makes SmtpClient require TLS, so Send throws if the server does not
                 ' offer it.
                 aClient.EnableSsl = True
                 aClient.Credentials = New NetworkCredential(paramMail.SmtpLogin, paramMail.SmtpPassword)
 
                 aClient.Send(aMessage)
+                End Using
             ElseIf (Me.TestOuverturePort(paramMail.SmtpHost_2, paramMail.SmtpPort_2)) Then
 
                 Dim sendFrom As New MailAddress(paramMail.SmtpLogin_2)
                 aMessage.From = sendFrom
 
-                Dim aClient As New SmtpClient(paramMail.SmtpHost_2, paramMail.SmtpPort_2)
+                Using aClient As New SmtpClient(paramMail.SmtpHost_2, paramMail.SmtpPort_2)
                 aClient.EnableSsl = True
                 aClient.Credentials = New NetworkCredential(paramMail.SmtpLogin_2, paramMail.SmtpPassword_2)
 
                 aClient.Send(aMessage)
+                End Using
+            Else
+                Throw New Exception("Aucun serveur de messagerie n'est joignable")
             End If
+            End Using
 
             MsgBox("Message envoyé")
 
@@ -273,6 +278,8 @@ Public Class CtrlSuiviSofts
             Return True
         Catch e As Exception
             Return False
+        Finally
+            socket.Close()
         End Try
     End Function
 
