@@ -231,9 +231,9 @@ Public Class CtrlTarificationLocation
 
     Public Function CheckTarifBase() As Boolean
         Dim isOk As Boolean = True
-        ' A base rate is needed only for the computed and long-term lease totals; both fixed
-        ' totals skip it.
-        If Not RadioTotalFixe.Checked And Not RadioTotalFixeJournalier.Checked Then
+        ' A base rate is needed only for the computed total; both fixed totals and the
+        ' long-term lease skip it.
+        If Not RadioTotalFixe.Checked And Not RadioTotalFixeJournalier.Checked And Not RadioTotalLLD.Checked Then
             If RadioTarifBaseUnique.Checked Then
 
                 If txtMontantBase.Text = "" Then
