@@ -278,16 +278,20 @@ Public Class CtrlTarificationSpecifBienImmo
             ChkPersonneSupp.Checked = True
             CboAdultSupp.setValeurComboInteger(m_CurrentTarificationImmo.NombreAdultSupp)
         Else
+            CboAdultSupp.SelectFirst()
             ChkPersonneSupp.Checked = False
         End If
 
-        ' The ElseIf keeps the box checked when the adult block above has already checked it. For
+        ' The inner If keeps the box checked when the adult block above has already checked it. For
         ' example, 2 adults and 0 children leaves the box checked.
         If m_CurrentTarificationImmo.NombreEnfantSupp > 0 Then
             ChkPersonneSupp.Checked = True
             CboEnfantSupp.setValeurComboInteger(m_CurrentTarificationImmo.NombreEnfantSupp)
-        ElseIf m_CurrentTarificationImmo.NombreAdultSupp <= 0 Then
-            ChkPersonneSupp.Checked = False
+        Else
+            CboEnfantSupp.SelectFirst()
+            If m_CurrentTarificationImmo.NombreAdultSupp <= 0 Then
+                ChkPersonneSupp.Checked = False
+            End If
         End If
 
         If m_CurrentTarificationImmo.NombreAnimaux > 0 Then
@@ -297,18 +301,23 @@ Public Class CtrlTarificationSpecifBienImmo
             ChkAnimaux.Checked = False
         End If
 
-        ' A zero count leaves the meal combos unchanged, so they keep whatever was selected before
-        ' this call.
+        ' A zero count resets the meal combos to their first entry, 0.
         If m_CurrentTarificationImmo.NombreRepasMatin > 0 Then
             CboRepasMatin.setValeurComboInteger(m_CurrentTarificationImmo.NombreRepasMatin)
+        Else
+            CboRepasMatin.SelectFirst()
         End If
 
         If m_CurrentTarificationImmo.NombreRepasMidi > 0 Then
             CboRepasMidi.setValeurComboInteger(m_CurrentTarificationImmo.NombreRepasMidi)
+        Else
+            CboRepasMidi.SelectFirst()
         End If
 
         If m_CurrentTarificationImmo.NombreRepasSoir > 0 Then
             CboRepasSoir.setValeurComboInteger(m_CurrentTarificationImmo.NombreRepasSoir)
+        Else
+            CboRepasSoir.SelectFirst()
         End If
 
         ' Zero or negative amounts show as an empty box, which GetMontantVehicule reads back as 0.
