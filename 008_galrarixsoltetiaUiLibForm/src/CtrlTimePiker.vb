@@ -1,9 +1,9 @@
 Imports System.Resources
 
 ''' <summary>
-''' Same logic as CtrlDateTimePiker without GetNullableDateTime. The designer hides DTP_Date and
-''' Label1, and InitialiseFormat never sets Visible to True, so only the time shows whatever the
-''' mode flags say.
+''' Same logic as CtrlDateTimePiker without GetNullableDateTime, except that positive widths are
+''' applied to the pickers. The designer hides DTP_Date and Label1, and InitialiseFormat never
+''' sets Visible to True, so only the time shows whatever the mode flags say.
 ''' </summary>
 Public Class CtrlTimePiker
 
@@ -60,10 +60,12 @@ Public Class CtrlTimePiker
         ' Zero or negative widths keep the default.
         If DTP_DateWidth > 0 Then
             m_DefautLargeurDate = DTP_DateWidth
+            DTP_Date.Width = m_DefautLargeurDate
         End If
 
         If DTP_TimeWidth > 0 Then
             m_DefautLargeurTime = DTP_TimeWidth
+            DTP_Time.Width = m_DefautLargeurTime
         End If
 
 
