@@ -159,7 +159,13 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
             ctrl.updateVehiculeLivraison()
             tmpVehiculeLivraison = ctrl.CurrentVehiculeLivraison
             ' mettre a jour de l'element dans la base
-            svc.UpdateVehiculeLivraison(tmpVehiculeLivraison)
+            Try
+                svc.UpdateVehiculeLivraison(tmpVehiculeLivraison)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowVehiculeLivraisons()
+                Throw
+            End Try
             ' Only repaints the grid; the list is not reloaded from the service.
             DataGridView1.Refresh()
         End If
