@@ -11,7 +11,7 @@ Public Class EmailHelper
         If _email IsNot Nothing AndAlso _email.lstDestinataires IsNot Nothing AndAlso _email.lstDestinataires.Count > 0 Then
             Try
 
-                Dim mail As New MailMessage()
+                Using mail As New MailMessage()
                 Dim fromAddress As New MailAddress(_email.Expediteur)
                 mail.From = fromAddress
 
@@ -37,12 +37,14 @@ Public Class EmailHelper
 
                 End If
 
-                Dim smtpClient As New SmtpClient(_smtp.SmtpHost, CInt(_smtp.SmtpPort))
+                Using smtpClient As New SmtpClient(_smtp.SmtpHost, CInt(_smtp.SmtpPort))
                 smtpClient.EnableSsl = False
                 smtpClient.Credentials = New System.Net.NetworkCredential(_smtp.SmtpLogin, _smtp.SmtpPassword)
 
                 smtpClient.Send(mail)
                 result = True
+                End Using
+                End Using
 
             Catch ex As Exception
                 result = False
