@@ -44,7 +44,7 @@ Public Class MapsTools
 
             _url = _url & Replace(_params, " ", "+")
             Dim myHttpWebRequest As HttpWebRequest = CType(WebRequest.Create(_url), HttpWebRequest)
-            Dim myHttpWebResponse As HttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
+            Using myHttpWebResponse As HttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
 
             If myHttpWebResponse.StatusCode = HttpStatusCode.OK Then
 
@@ -64,6 +64,7 @@ Public Class MapsTools
                 _ItineraireInfos.ItineraireDistance = (_doc.SelectSingleNode("/DistanceMatrixResponse/row/element/distance/text")).InnerText
 
             End If
+            End Using
 
             Return _ItineraireInfos
 
@@ -185,11 +186,11 @@ Public Class MapsTools
         Dim _geocode As New CoordonneesGPS
 
         sUrl = "http://maps.googleapis.com/maps/api/geocode/xml?sensor=false&key=" + apiKeyMaps1 + "&address="
-        sUrl = sUrl & Replace(sAddr, " ", "+")
+        sUrl = sUrl & Uri.EscapeDataString(If(sAddr, ""))
 
         Try
             Dim myHttpWebRequest As HttpWebRequest = CType(WebRequest.Create(sUrl), HttpWebRequest)
-            Dim myHttpWebResponse As HttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
+            Using myHttpWebResponse As HttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
             If myHttpWebResponse.StatusCode = HttpStatusCode.OK Then
                 Dim myStream As Stream = myHttpWebResponse.GetResponseStream
                 If Not myStream Is Nothing Then
@@ -209,6 +210,7 @@ Public Class MapsTools
                     End If
                 End If
             End If
+            End Using
 
         Catch ex As Exception
 
