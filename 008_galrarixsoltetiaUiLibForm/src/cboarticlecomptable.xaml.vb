@@ -19,6 +19,7 @@ Partial Public Class CboArticleComptable
     Private m_Helperfact2018 As New Facture2018Helper
     Private txt2 As System.Windows.Controls.TextBox
     Private popup2 As System.Windows.Controls.Primitives.Popup
+    Private m_FilterTxt As System.Windows.Controls.TextBox
     Private m_AppContext As ParametrageGeneral
     Public Property AppContext As ParametrageGeneral
         Set(value As ParametrageGeneral)
@@ -162,7 +163,7 @@ Partial Public Class CboArticleComptable
 
     Public Sub ShowArticleComptable()
         'Charger les données
-        If m_ArticleComptables Is Nothing OrElse m_ArticleComptables.Count = 0 Then LoadArticleComptable()
+        LoadArticleComptable()
         'Le lst est forcement remplie
         ShowArticleComptables(m_ArticleComptables)
     End Sub
@@ -246,7 +247,8 @@ Partial Public Class CboArticleComptable
     Private Sub cbo_loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Cbo.Loaded
         Dim m_popup As System.Windows.Controls.Primitives.Popup = TryCast(Cbo.Template.FindName("PART_Popup", Cbo), System.Windows.Controls.Primitives.Popup)
         Dim m_Txt As System.Windows.Controls.TextBox = TryCast(Cbo.Template.FindName("PART_EditableTextBox", Cbo), System.Windows.Controls.TextBox)
-        If (m_Txt IsNot Nothing AndAlso m_popup IsNot Nothing) Then
+        If (m_Txt IsNot Nothing AndAlso m_popup IsNot Nothing AndAlso m_Txt IsNot m_FilterTxt) Then
+            m_FilterTxt = m_Txt
             AddHandler m_Txt.TextChanged, Sub(o, args)
                                               ' Opens the drop-down on every keystroke so the
                                               ' filtered items are visible.
