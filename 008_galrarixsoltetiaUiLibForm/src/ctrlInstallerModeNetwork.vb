@@ -362,6 +362,7 @@ Public Class ctrlInstallerModeNetworkVPS
             frmCredential.performLoad()
             Dim frm As New FrmContainer(frmCredential)
             Dim result As DialogResult = frm.ShowDialog
+            frm.Dispose()
             ' The list is reloaded only when the dialog returns Cancel. Any other result keeps the
             ' current list.
             If result = Windows.Forms.DialogResult.Cancel Then
