@@ -615,9 +615,9 @@ Partial Public Class CtrlMaterielTPTab4
 
     Public Function CheckPrixPrincipal() As Boolean
         Dim bAllCheckOK As Boolean = True
-        ' CInt rounds to a whole number, so an entry that rounds to 0 is handled like a missing
-        ' price. The default "0" set on load must be replaced before publishing.
-        If Me.txtPrixAnnonce.Text <> "" AndAlso IsNumeric(Me.txtPrixAnnonce.Text) AndAlso CInt(Me.txtPrixAnnonce.Text) > 0 Then
+        ' An entry whose CDbl value is 0 or less is handled like a missing price. The default
+        ' "0" set on load must be replaced before publishing.
+        If Me.txtPrixAnnonce.Text <> "" AndAlso IsNumeric(Me.txtPrixAnnonce.Text) AndAlso CDbl(Me.txtPrixAnnonce.Text) > 0 Then
             ' The dot is turned into a comma before the regex, because the pattern only accepts a
             ' comma. Example: "12.5" is rewritten in the box as "12,5" and passes.
             Me.txtPrixAnnonce.Text = Me.txtPrixAnnonce.Text.Replace(".", ",")
