@@ -156,6 +156,7 @@ Partial Public Class CtrlMaterielTPTab4
             Me.bloqueFiredEventCboVille = False
 
             If Me.m_CurrentMaterielTP.PetiteAnnonce.IdVille > 0 Then
+                Me.CboVille1.Enabled = True
                 Me.CboVille1.ShowVillesByCP(Me.m_CurrentMaterielTP.PetiteAnnonce.CodePostal)
                 Me.CboVille1.SelectVilleById(Me.m_CurrentMaterielTP.PetiteAnnonce.IdVille)
             Else
