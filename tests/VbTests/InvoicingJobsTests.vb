@@ -129,6 +129,25 @@ Public Class InvoicingJobsTests
     End Sub
 
     <Fact>
+    Public Sub RentalPricingModelWithALongTermLeaseIsSavedWithoutABaseRate()
+        ' The long-term lease disables the base rate box and stores no base rate. Empty tariff
+        ' labels keep the shared ones that ToolsJobsTests reads at the same time.
+        Dim contexte As New ParametrageGeneral() With {.LibelleTarif1 = "", .LibelleTarif2 = "", .LibelleTarif3 = ""}
+        Dim liste As New CtrlModeleTarifications(SourceModeleTarificationEnum.Location) With {.AppContext = contexte}
+        liste.ShowModeleTarificationsBySourceModele()
+        Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlModeleTarificationLocation)(
+            Sub(c)
+                Texte(c, "txtLibelle", "LLD")
+                Membre(Membre(c, "CtrlTarificationLocation1"), "RadioTarifBaseUnique").Checked = True
+                Membre(Membre(c, "CtrlTarificationLocation1"), "RadioTotalLLD").Checked = True
+            End Sub))
+        Dim svc = ServiceFactory.CreateServiceModeleTarification()
+        Dim lue = Assert.Single(svc.GetModeleTarificationListBySourceModele(SourceModeleTarificationEnum.Location))
+        svc.DeleteModeleTarification(lue)
+        Assert.Equal(4, CInt(lue.TypeTotal))
+    End Sub
+
+    <Fact>
     Public Sub AccountingEntryIsAddedEditedAndDeletedFromItsList()
         Dim ventes = Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Ventes", .CodeJournal = "VE"})
         Dim liste As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
