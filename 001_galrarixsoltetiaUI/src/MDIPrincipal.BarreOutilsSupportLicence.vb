@@ -532,16 +532,18 @@ Partial Public Class MDIPrincipal
 
             If TestOuverturePort(helper.SmtpHost, CInt(helper.SmtpPort)) Then
                 mailMsg.From = New MailAddress(helper.SmtpLogin)
-                Dim mysmtpClient As New SmtpClient(helper.SmtpHost, CInt(helper.SmtpPort))
-                mysmtpClient.EnableSsl = True
-                mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin, helper.SmtpPassword)
-                mysmtpClient.Send(mailMsg)
+                Using mysmtpClient As New SmtpClient(helper.SmtpHost, CInt(helper.SmtpPort))
+                    mysmtpClient.EnableSsl = True
+                    mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin, helper.SmtpPassword)
+                    mysmtpClient.Send(mailMsg)
+                End Using
             ElseIf TestOuverturePort(helper.SmtpHost_2, CInt(helper.SmtpPort_2)) Then
                 mailMsg.From = New MailAddress(helper.SmtpLogin_2)
-                Dim mysmtpClient As New SmtpClient(helper.SmtpHost_2, CInt(helper.SmtpPort_2))
-                mysmtpClient.EnableSsl = True
-                mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin_2, helper.SmtpPassword_2)
-                mysmtpClient.Send(mailMsg)
+                Using mysmtpClient As New SmtpClient(helper.SmtpHost_2, CInt(helper.SmtpPort_2))
+                    mysmtpClient.EnableSsl = True
+                    mysmtpClient.Credentials = New System.Net.NetworkCredential(helper.SmtpLogin_2, helper.SmtpPassword_2)
+                    mysmtpClient.Send(mailMsg)
+                End Using
             End If
         Catch ex As Exception
             strRapportErreurEnvoiBugTracking = ex.Message
