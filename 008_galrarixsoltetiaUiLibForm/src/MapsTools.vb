@@ -98,7 +98,7 @@ Public Class MapsTools
             sb.Append("saddr=")
 
             If _rueDepart <> "" Then
-                sRueDepart = (_rueDepart).Replace(" ", "+")
+                sRueDepart = Uri.EscapeDataString(_rueDepart).Replace("%20", "+")
                 sb.Append(sRueDepart + ",+")
             End If
 
@@ -108,19 +108,19 @@ Public Class MapsTools
             End If
 
             If _villeDepart <> "" Then
-                sVilleDepart = (_villeDepart).Replace(" ", "+")
+                sVilleDepart = Uri.EscapeDataString(_villeDepart).Replace("%20", "+")
                 sb.Append(sVilleDepart + ",+")
             End If
 
             If _paysDepart <> "" Then
-                sPaysDepart = (_paysDepart).Replace(" ", "+")
+                sPaysDepart = Uri.EscapeDataString(_paysDepart).Replace("%20", "+")
                 sb.Append(sPaysDepart)
             End If
 
             sb.Append("&daddr=")
 
             If _rueArrivee <> "" Then
-                sRueArrivee = (_rueArrivee).Replace(" ", "+")
+                sRueArrivee = Uri.EscapeDataString(_rueArrivee).Replace("%20", "+")
                 sb.Append(sRueArrivee + ",+")
             End If
 
@@ -130,12 +130,12 @@ Public Class MapsTools
             End If
 
             If _villeArrivee <> "" Then
-                sVilleArrivee = (_villeArrivee).Replace(" ", "+")
+                sVilleArrivee = Uri.EscapeDataString(_villeArrivee).Replace("%20", "+")
                 sb.Append(sVilleArrivee + ",+")
             End If
 
             If _paysArrivee <> "" Then
-                sPaysArrivee = (_paysArrivee).Replace(" ", "+")
+                sPaysArrivee = Uri.EscapeDataString(_paysArrivee).Replace("%20", "+")
                 sb.Append(sPaysArrivee)
             End If
 
@@ -273,17 +273,17 @@ Public Class MapsTools
             sb.Append("http://maps.google.com/maps?sensor=false&key=" + apiKeyMaps1 + "&q=")
 
             If _rue <> "" Then
-                sRue = (_rue).Replace(" ", "+")
+                sRue = Uri.EscapeDataString(_rue).Replace("%20", "+")
                 sb.Append(sRue + ",+")
             End If
 
             If _ville <> "" Then
-                sVille = (_ville).Replace(" ", "+")
+                sVille = Uri.EscapeDataString(_ville).Replace("%20", "+")
                 sb.Append(sVille + ",+")
             End If
 
             If _pays <> "" Then
-                sPays = (_pays).Replace(" ", "+")
+                sPays = Uri.EscapeDataString(_pays).Replace("%20", "+")
                 sb.Append(sPays + ",+")
             End If
 
