@@ -77,6 +77,15 @@ Public Class MainWindowTests
             Dim ouvert = Dialogues.Repond(Path.Combine(Path.GetTempPath(), "rien"), AddressOf DirectCast(fenetre("MapsToolStripMenuItem"), ToolStripItem).PerformClick)
             Assert.StartsWith("http://maps.google.com/maps?", ouvert)
             Assert.Contains("&q=48.85%2C2.35&", ouvert)
+
+            ' Without coordinates the address is looked up; its "&" stays in the street.
+            client.Adresse.GPS_Coordonnees.Latitude = ""
+            client.Adresse.Numero = "2"
+            client.Adresse.AdresseLigne1 = "rue des Arts & Métiers"
+            client.Adresse.CodePostal = "75003"
+            client.Adresse.Ville = "Paris"
+            ouvert = Dialogues.Repond(Path.Combine(Path.GetTempPath(), "rien"), AddressOf DirectCast(fenetre("MapsToolStripMenuItem"), ToolStripItem).PerformClick)
+            Assert.Contains("&q=2+rue+des+Arts+%26+M%C3%A9tiers,+Paris,+france,+75003&", ouvert)
         End Using
     End Sub
 
