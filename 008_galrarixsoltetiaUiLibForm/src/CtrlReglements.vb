@@ -277,8 +277,7 @@ Public Class CtrlReglements
                 End If
             End If
             If e.ColumnIndex = Me.colMontant.Index Then
-                If DataGridView1.Rows(e.RowIndex).DataBoundItem IsNot Nothing AndAlso TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is Reglement _
-                    AndAlso m_ModeReglements IsNot Nothing AndAlso m_ModeReglements.Count > 0 Then
+                If DataGridView1.Rows(e.RowIndex).DataBoundItem IsNot Nothing AndAlso TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is Reglement Then
                     Dim row As DataGridViewRow = DataGridView1.Rows(e.RowIndex)
                     Dim montant As Decimal = CType(row.DataBoundItem, Reglement).Montant
                     If montant <> 0 Then
