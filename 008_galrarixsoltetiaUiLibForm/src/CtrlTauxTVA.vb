@@ -114,6 +114,7 @@ Public Class CtrlTauxTVA
     Function CheckCodeComptable() As Boolean
 
         If Me.CboCompteComptable1.SelectedCompteComptable IsNot Nothing Then
+            ErrorProvider1.SetError(CboCompteComptable1, String.Empty)
             Return True
         Else
             ErrorProvider1.SetError(CboCompteComptable1, "Le code comptable est obligatoire")
