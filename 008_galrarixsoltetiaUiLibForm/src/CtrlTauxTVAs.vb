@@ -161,6 +161,7 @@ Public Class CtrlTauxTVAs
         colTaux = CreateColumn("colLibelleCourt", "Libelle court", NameOf(TauxTVA.Taux))
         colCompte = CreateColumn(NameOf(colCompte), "Compte", NameOf(TauxTVA.CodeComptable))
         colLibelle.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        colTaux.DefaultCellStyle.Format = "0.00"
         ' The order here is the left-to-right display order.
         DataGridView1.Columns.AddRange(
             colLibelle, colTaux, colCompte
@@ -189,8 +190,8 @@ Public Class CtrlTauxTVAs
 
     Private Sub DataGridView_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs) Handles DataGridView1.CellValueNeeded
         Try
-            ' In VirtualMode this supplies the text of the Taux column with two decimals in the
-            ' current culture, e.g. 5.5 gives "5.50", or "5,50" under a French culture.
+            ' The Taux column is bound, so the grid reads it from the item and does not raise
+            ' this for it; its two decimals come from the column's Format set in CreateColumns.
             If e.ColumnIndex = Me.colTaux.Index Then
                 If TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is TauxTVA Then
                     Dim r = DataGridView1.Rows(e.RowIndex)
