@@ -91,7 +91,7 @@ Public Class CtrlAgences
                 ctlProgressBar.Label1.Visible = False
                 ' The progress window offers only a close button.
                 ctlProgressBar.AfficheUniquementBoutonFermer = True
-                Dim frmProgressContainer As New FrmContainer(ctlProgressBar)
+                Using frmProgressContainer As New FrmContainer(ctlProgressBar)
                 frmProgressContainer.FormBorderStyle = FormBorderStyle.FixedDialog
                 frmProgressContainer.StartPosition = FormStartPosition.CenterScreen
 
@@ -140,6 +140,7 @@ Public Class CtrlAgences
                     frmProgressContainer.Dispose()
 
                 End If
+                End Using
                 End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
@@ -270,11 +271,10 @@ Public Class CtrlAgences
                     message += Environment.NewLine + Environment.NewLine + "Tous les chantiers liés à cette agence seront rattachés automatiquement à l'agence n°1 !"
                     ' No is the default button, so pressing Enter does not confirm the deletion.
                     If (MessageBox.Show(message, "Supprimer?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes) Then
-                        ' Each of the four service calls below takes the deleted agency's id, so
-                        ' IdAgence must still be set after DeleteAgence. If one call throws, the
+                        ' Each of the four service calls below takes the agency's id, and
+                        ' DeleteAgence runs last. If one call throws, the
                         ' later calls are skipped, the row stays in the list and the error appears
                         ' only as a message.
-                        svcAgence.DeleteAgence(tmpAgence)
                         svcChantier.TransfertAllChantierAgenceInAgence1(tmpAgence.IdAgence)
                         ' maj des evenements 
                         svcEvt.UpdateAgenceDepartRetourSuiteDeleteAgence(tmpAgence.IdAgence)
@@ -284,6 +284,7 @@ Public Class CtrlAgences
                         ' created once in the constructor.
                         svcItem = ServiceFactory.CreateServiceItem
                         svcItem.UpdateEmplacementItemSuiteSuppressionAgence(tmpAgence.IdAgence)
+                        svcAgence.DeleteAgence(tmpAgence)
                         ' maj de la collection
                         m_Agences.Remove(tmpAgence)
                     End If
@@ -350,11 +351,12 @@ Public Class CtrlAgences
             ctlAgence.ShowAgence()
 
             ' contient le control 
-            Dim frmAgenceContainer As New FrmContainer(ctlAgence)
+            Using frmAgenceContainer As New FrmContainer(ctlAgence)
             ' The dialog result is ignored because viewing never saves anything.
             If frmAgenceContainer.ShowDialog = DialogResult.OK Then
 
             End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
