@@ -190,7 +190,7 @@ Public Class CtrlAgences
                 ctlProgressBar.Label1.Text = ""
                 ctlProgressBar.Label1.Visible = False
                 ctlProgressBar.AfficheUniquementBoutonFermer = True
-                Dim frmProgressContainer As New FrmContainer(ctlProgressBar)
+                Using frmProgressContainer As New FrmContainer(ctlProgressBar)
                 frmProgressContainer.FormBorderStyle = FormBorderStyle.FixedDialog
                 frmProgressContainer.StartPosition = FormStartPosition.CenterScreen
 
@@ -223,6 +223,7 @@ Public Class CtrlAgences
                     Me.DataGridView1.Refresh()
 
                 End If
+                End Using
                 End Using
             Else
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
