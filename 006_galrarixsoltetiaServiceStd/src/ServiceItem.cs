@@ -152,8 +152,8 @@ namespace galrarix.soltetia.ServiceStd
         /// </summary>
         int IServiceItem.UpdateEmplacementItemSuiteSuppressionAgence(int _numAgencquiVientDetreSupprimee)
         {
-            // Call this after the agency itself has been removed, so that item locations stop
-            // pointing at it.
+            // Call this when an agency is deleted, before its own row goes, so that item
+            // locations stop pointing at it.
             return galrarix.soltetia.Data.ItemEmplacementData.UpdateEmplacementItemSuiteSuppressionAgence(_numAgencquiVientDetreSupprimee);
         }
 
