@@ -50,6 +50,8 @@ Public Class CtrlJourFeries
         DataGridView1.EnableHeadersVisualStyles = False
         DataGridView1.RowsDefaultCellStyle.BackColor = Color.Bisque
         DataGridView1.AlternatingRowsDefaultCellStyle.BackColor = Color.Beige
+        ' The date column is unbound so that CellValueNeeded can show " - " for an empty date.
+        DataGridView1.VirtualMode = True
 
         CreateColumns()
     End Sub
@@ -164,7 +166,7 @@ Public Class CtrlJourFeries
 
         colId = CreateColumn("colIdJourFerie", "Id", "id")
         colLibelle = CreateColumn("colIdLibelle", "Libellé", "Libelle")
-        colDateJourFerie = CreateColumn("colDateJourFerie", "Date", "DateJourFerie")
+        colDateJourFerie = CreateColumn("colDateJourFerie", "Date", "")
         colNumJourFerieDansAnnee = CreateColumn("colNumJourFerieDansAnnee", "NumJourFerieDansAnnee", "NumJourFerieDansAnnee")
 
         ' The label takes the remaining width, while the date column is sized to its content.
