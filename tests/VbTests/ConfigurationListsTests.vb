@@ -30,6 +30,26 @@ Public Class ConfigurationListsTests
     End Sub
 
     <Fact>
+    Public Sub VatRatesAreListedWithTwoDecimals()
+        Dim culture = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
+        Try
+            Dim liste As New CtrlTauxTVAs() With {.AppContext = Contexte()}
+            Using hote As New Form()
+                hote.Controls.Add(liste)
+                hote.Show()
+                liste.ShowTauxTVAs()
+                ' The rates the install stores, as decimal(18,4).
+                Dim taux = DirectCast(UiLibFormRulesTests.Membre(liste, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow)().
+                    Where(Function(r) DirectCast(r.DataBoundItem, TauxTVA).Id <= 3).Select(Function(r) CStr(r.Cells("colLibelleCourt").FormattedValue))
+                Assert.Equal({"20,00", "10,00", "5,50"}, taux)
+            End Using
+        Finally
+            Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AccountsAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlCompteComptable)(Function() New CtrlCompteComptables() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlCompteComptables).ShowCompteComptables(), "Libelle",
