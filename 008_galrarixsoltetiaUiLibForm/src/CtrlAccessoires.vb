@@ -118,7 +118,13 @@ Public Class CtrlAccessoires : Implements IContainable
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateAccessoire()
-            svc.UpdateAccessoire(ctrl.CurrentAccessoire)
+            Try
+                svc.UpdateAccessoire(ctrl.CurrentAccessoire)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowAccessoires()
+                Throw
+            End Try
             DataGridView1.Refresh()
         End If
         End Using
