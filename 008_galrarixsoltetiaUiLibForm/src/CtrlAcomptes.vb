@@ -109,7 +109,13 @@ Public Class CtrlAcomptes
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             pCtrlAcompte.updateAcompte()
             tmpAcompte = pCtrlAcompte.CurrentAcompte
-            svc.UpdateAcompte(tmpAcompte)
+            Try
+                svc.UpdateAcompte(tmpAcompte)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowAcomptes()
+                Throw
+            End Try
             ' Repaints the grid so the edited values appear. The list itself is not changed here.
             DataGridView1.Refresh()
         End If
