@@ -95,7 +95,13 @@ Public Class CtrlArrhess
         If (frmModifier.ShowDialog = DialogResult.OK) Then
             tmpCtrlArrhes.updateArrhes()
             tmpArrhes = tmpCtrlArrhes.CurrentArrhes
-            Me.svc.UpdateArrhes(tmpArrhes)
+            Try
+                Me.svc.UpdateArrhes(tmpArrhes)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowArrhess()
+                Throw
+            End Try
             ' The list entry is not replaced here, so this repaint is what brings the row's
             ' displayed values up to date.
             DataGridView1.Refresh()
