@@ -156,7 +156,13 @@ Public Class CtrlArticleComptables
             tmpCtrl.updateArticleComptable()
             tmpArticleComptable = tmpCtrl.CurrentArticleComptable
 
-            m_svcFact2018.UpdateArticleComptable(tmpArticleComptable)
+            Try
+                m_svcFact2018.UpdateArticleComptable(tmpArticleComptable)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ReloadGrid()
+                Throw
+            End Try
             ' The grid is rebuilt from the service rather than patched. This refreshes the
             ' looked-up columns and applies the hide filter to the edited article.
             ReloadGrid()
