@@ -100,7 +100,13 @@ Public Class CtrlCautions
         If containerForm.ShowDialog() = DialogResult.OK Then
             formCaution.updateCaution()
             tmpCaution = formCaution.CurrentCaution
-            svc.UpdateCaution(tmpCaution)
+            Try
+                svc.UpdateCaution(tmpCaution)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowCautions()
+                Throw
+            End Try
             ' The list is not touched, so the grid is redrawn to show the edited values.
             DataGridView1.Refresh()
         End If
