@@ -191,7 +191,13 @@ Public Class CtrlClients
                 ' The grid is redrawn and the list is left untouched, so the edited values only
                 ' show if they are on the same object that is bound to the row.
                 tmpClient = CtrlClientUI.CurrentClient
-                svc.UpdateClient(tmpClient)
+                Try
+                    svc.UpdateClient(tmpClient)
+                Catch
+                    ' The bound item already holds the dialog values; reload so the grid matches the store.
+                    ShowClients()
+                    Throw
+                End Try
                 DataGridView1.Refresh()
             End If
             End Using
