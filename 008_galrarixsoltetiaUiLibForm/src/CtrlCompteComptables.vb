@@ -139,7 +139,13 @@ Public Class CtrlCompteComptables
         If (result = Windows.Forms.DialogResult.OK) Then
             ctrl.updateCompteComptable()
             tmpCompteComptable = ctrl.CurrentCompteComptable
-            m_svcFact2018.UpdateCompteComptable(tmpCompteComptable)
+            Try
+                m_svcFact2018.UpdateCompteComptable(tmpCompteComptable)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowCompteComptables()
+                Throw
+            End Try
 
             ' The grid is repainted rather than rebound; the list itself is not changed here.
             Me.DataGridView1.Refresh()
