@@ -126,7 +126,13 @@ Public Class CtrlDepotGaranties
             depotGarantieCtrl.updateDepotGarantie()
             tmpDepotGarantie = depotGarantieCtrl.CurrentDepotGarantie
             ' Refresh only repaints the grid; the list is not reloaded from the service.
-            svc.UpdateDepotGarantie(tmpDepotGarantie)
+            Try
+                svc.UpdateDepotGarantie(tmpDepotGarantie)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowDepotGaranties()
+                Throw
+            End Try
             DataGridView1.Refresh()
         End If
         End Using
