@@ -254,7 +254,13 @@ Public Class CtrlExerciceComptables
         If frmCont.ShowDialog = Forms.DialogResult.OK Then
             ctrl.updateExerciceComptable()
             tmpExerciceComptable = ctrl.CurrentExercice
-            m_svcFact2018.UpdateExerciceComptable(tmpExerciceComptable)
+            Try
+                m_svcFact2018.UpdateExerciceComptable(tmpExerciceComptable)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowExerciceComptables()
+                Throw
+            End Try
             ' This re-reads the bound values of the existing rows; the collection itself is not
             ' rebuilt.
             DataGridView1.Items.Refresh()
