@@ -139,7 +139,13 @@ Public Class CtrlFamilleComptables
             If (rep = DialogResult.OK) Then
                 ctrl.updateFamilleComptable()
                 tmpFamilleComptable = ctrl.CurrentFamilleComptable
-                svcFact2018.UpdateFamilleComptable(tmpFamilleComptable)
+                Try
+                    svcFact2018.UpdateFamilleComptable(tmpFamilleComptable)
+                Catch
+                    ' The bound item already holds the dialog values; reload so the grid matches the store.
+                    ShowFamilleComptables()
+                    Throw
+                End Try
                 ' Repaints so the looked-up rate, code, journal and type are read again after the
                 ' edit.
                 DataGridView1.Refresh()
