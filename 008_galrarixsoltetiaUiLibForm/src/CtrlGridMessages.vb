@@ -165,7 +165,13 @@ Public Class CtrlGridMessages
                 If theFrm.ShowDialog = DialogResult.OK Then
                     theCtrl.updateMessage()
                     theMessage = theCtrl.CurrentMessage
-                    Me.svc.UpdateMessage(theMessage)
+                    Try
+                        Me.svc.UpdateMessage(theMessage)
+                    Catch
+                        ' The bound item already holds the dialog values; reload so the grid matches the store.
+                        ShowMessages()
+                        Throw
+                    End Try
                     ' This only repaints the grid and does not reload the list. A message edited
                     ' out of today's period stays listed until ShowMessages runs again.
                     Me.DataGridView1.Refresh()
