@@ -207,7 +207,13 @@ Public Class CtrlItemEmplacements
                     tmpItemEmplacement = tmpCtrlItemEmplacement.CurrentItemEmplacement
                     CType(pFrmProgressBar.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
                     'Update en base
-                    svcItem.UpdateEmplacement(tmpItemEmplacement)
+                    Try
+                        svcItem.UpdateEmplacement(tmpItemEmplacement)
+                    Catch
+                        ' The bound item already holds the dialog values; reload so the grid matches the store.
+                        ShowItemEmplacements()
+                        Throw
+                    End Try
 
                     tmpItemEmplacement.LibelleAgence = m_AppContext.LstAllAgence.GetById(tmpItemEmplacement.IdAgence).Libelle
                     tmpItemEmplacement.LibelleItem = m_AppContext.LstAllItem.getById(tmpItemEmplacement.IdItem).Libelle
