@@ -164,7 +164,13 @@ Public Class CtrlJournalComptables
 			'Enregistrer le journal modifié
 			tmpJournalComptable = ctrlEditJournalComptable.CurrentJournalComptable
 			' enregistrer dans la BDD
-			m_svcFact2018.UpdateJournalComptable(tmpJournalComptable)
+			Try
+				m_svcFact2018.UpdateJournalComptable(tmpJournalComptable)
+			Catch
+				' The bound item already holds the dialog values; reload so the grid matches the store.
+				ShowJournalComptables()
+				Throw
+			End Try
 
 			' refresh de la datagrid
 			DataGridView1.Refresh()
