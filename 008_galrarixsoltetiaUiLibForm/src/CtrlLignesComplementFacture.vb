@@ -140,7 +140,13 @@ Public Class CtrlLignesComplementFacture
             ctrl.updateLigneComplementFacture()
 
             tmpLigneComplementFacture = ctrl.CurrentLigneComplementFacture
-            svc.UpdateLigneComplementFacture(tmpLigneComplementFacture)
+            Try
+                svc.UpdateLigneComplementFacture(tmpLigneComplementFacture)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowLigneComplementFactures()
+                Throw
+            End Try
 
             Dim ligneContratFiltre As New LigneContratFiltre
             ligneContratFiltre.IdLigneManuelle = tmpLigneComplementFacture.NumLigne
