@@ -115,7 +115,13 @@ Public Class CtrlMessages
             myCtrlMessage.updateMessage()
             tmpMessage = myCtrlMessage.CurrentMessage
 
-            svc.UpdateMessage(tmpMessage)
+            Try
+                svc.UpdateMessage(tmpMessage)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowMessages()
+                Throw
+            End Try
             ' m_Messages is not changed here. Refresh only repaints the rows from the bound
             ' objects.
             Me.DataGridView1.Refresh()
