@@ -138,7 +138,13 @@ Public Class CtrlModeReglements
         If (result = Windows.Forms.DialogResult.OK) Then
             ctrlModeReglement.updateModeReglement()
             tmpModeReglement = ctrlModeReglement.CurrentModeReglement
-            m_svcFact2018.UpdateModeReglement(tmpModeReglement)
+            Try
+                m_svcFact2018.UpdateModeReglement(tmpModeReglement)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowModeReglements()
+                Throw
+            End Try
 
             ' Refresh only repaints the grid. New values appear only if the edit changed the
             ' object already held in the list.
