@@ -144,7 +144,13 @@ Public Class CtrlModeleTarifications : Implements IContainable
 
         If c.ShowDialog() = DialogResult.OK Then
             ctrl.updateModeleTarification()
-            svc.UpdateModeleTarification(ctrl.CurrentModeleTarification)
+            Try
+                svc.UpdateModeleTarification(ctrl.CurrentModeleTarification)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowModeleTarificationsBySourceModele()
+                Throw
+            End Try
             DataGridView1.Refresh()
         End If
         End Using
