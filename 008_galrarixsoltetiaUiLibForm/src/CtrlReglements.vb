@@ -143,7 +143,13 @@ Public Class CtrlReglements
         If tmpExitStatus = Windows.Forms.DialogResult.OK Then
             tmpCtrl.updateReglement()
             tmpReglement = tmpCtrl.CurrentReglement
-            m_svcFact2018.UpdateReglement(tmpReglement)
+            Try
+                m_svcFact2018.UpdateReglement(tmpReglement)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowReglements()
+                Throw
+            End Try
 
             Dim tmpMsgErreur As String = ""
             m_helperFact2018.IntegrerReglementEnCompta(tmpReglement, tmpMsgErreur)
