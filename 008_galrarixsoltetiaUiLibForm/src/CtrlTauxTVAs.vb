@@ -104,7 +104,13 @@ Public Class CtrlTauxTVAs
         If res = Windows.Forms.DialogResult.OK Then
             ctrlSaisie.updateTauxTVA()
             tmpTauxTVA = ctrlSaisie.CurrentTauxTVA
-            m_svcFact2018.UpdateTauxTva(tmpTauxTVA)
+            Try
+                m_svcFact2018.UpdateTauxTva(tmpTauxTVA)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowTauxTVAs()
+                Throw
+            End Try
             ' Only the grid is repainted; the list is not re-read from the service.
             DataGridView1.Refresh()
         End If
