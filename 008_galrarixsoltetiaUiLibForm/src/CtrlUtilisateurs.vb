@@ -114,7 +114,13 @@ Public Class CtrlUtilisateurs
         If frm.ShowDialog = DialogResult.OK Then
             ctrl.updateUtilisateur()
             tmpUtilisateur = ctrl.CurrentUtilisateur
-            svc.UpdateUtilisateur(tmpUtilisateur, False)
+            Try
+                svc.UpdateUtilisateur(tmpUtilisateur, False)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowUtilisateurs()
+                Throw
+            End Try
             ' No row is added or removed, so a repaint is enough to show the edited values.
             DataGridView1.Refresh()
         End If
