@@ -213,7 +213,13 @@ Public Class CtrlAgences
                     tmpAgence = ctlAgence.CurrentAgence
                     DirectCast(frmProgressContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
 
-                    svcAgence.UpdateAgence(tmpAgence)
+                    Try
+                        svcAgence.UpdateAgence(tmpAgence)
+                    Catch
+                        ' The bound item already holds the dialog values; reload so the grid matches the store.
+                        ShowAgences()
+                        Throw
+                    End Try
                     DirectCast(frmProgressContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
 
                     frmProgressContainer.Hide()
