@@ -131,7 +131,13 @@ Public Class CtrlJourFeries
             ctrlDetail.updateJourFerie()
 
             tmpJourFerie = ctrlDetail.CurrentJourFerie
-            svcJourFerie.UpdateJourFerie(tmpJourFerie)
+            Try
+                svcJourFerie.UpdateJourFerie(tmpJourFerie)
+            Catch
+                ' The bound item already holds the dialog values; reload so the grid matches the store.
+                ShowJourFeries()
+                Throw
+            End Try
             ' Refresh only repaints and does not rebind. The grid shows the edit only if the
             ' edited object is the one already held in m_JourFeries.
             DataGridView1.Refresh()
