@@ -417,7 +417,16 @@ namespace galrarix.soltetia.UiLib
                     // The dialog's CurrentClient is the one saved; the grid shows the row object
                     // passed in.
                     t = ctrl.CurrentClient;
-                    this.m_svcClient.UpdateClient(t);
+                    try
+                    {
+                        this.m_svcClient.UpdateClient(t);
+                    }
+                    catch
+                    {
+                        // The bound item already holds the dialog values; reload so the grid matches the store.
+                        ShowClients();
+                        throw;
+                    }
                 }
             }
 
