@@ -181,7 +181,16 @@ namespace galrarix.soltetia.UiLib
             // Reassigning g only changes the local variable; the grid keeps showing the item it
             // already holds.
             g = ctrGeopoint.CurrentGeopoint;
-            m_svcTravel.UpdateGeopoint(g, null);
+            try
+            {
+              m_svcTravel.UpdateGeopoint(g, null);
+            }
+            catch
+            {
+              // The bound item already holds the dialog values; reload so the grid matches the store.
+              ShowGeopoints();
+              throw;
+            }
           }
           // Refresh runs even when the dialog is cancelled, because the grid item may have been
           // touched while the dialog was open.
