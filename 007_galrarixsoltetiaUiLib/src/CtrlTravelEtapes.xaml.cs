@@ -311,7 +311,16 @@ namespace galrarix.soltetia.UiLib
                         // reference.
                         t = uc.CurrentTravelEtape;
 
-                        m_svcTravel.UpdateTravelEtape(t, null);
+                        try
+                        {
+                            m_svcTravel.UpdateTravelEtape(t, null);
+                        }
+                        catch
+                        {
+                            // The bound item already holds the dialog values; reload so the grid matches the store.
+                            ShowTravelEtapes();
+                            throw;
+                        }
                         
                         // Accessory links are replaced, not merged: every existing link of the
                         // trip is deleted, then the current list is inserted again. An empty list
