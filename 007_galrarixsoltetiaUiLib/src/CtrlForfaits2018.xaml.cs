@@ -355,7 +355,13 @@ namespace galrarix.soltetia.UiLib {
 
                     #region update
 
-                    m_helperForfait.UpdateForfait2018(_currentFt);
+                    try {
+                        m_helperForfait.UpdateForfait2018(_currentFt);
+                    } catch {
+                        // The bound item already holds the dialog values; reload so the grid matches the store.
+                        this.Showfofaits();
+                        throw;
+                    }
                     #endregion
 
                 }
