@@ -165,7 +165,16 @@ namespace galrarix.soltetia.UiLib
                                         //ok
                                         ctrl.UpdateObjetAttributGroupe();
                                         m_CurrentObjetAttributGroupe = ctrl.CurrentObjetAttributGroupe;
-                                        m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                        try
+                                        {
+                                            m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                        }
+                                        catch
+                                        {
+                                            // The bound item already holds the dialog values; reload so the grid matches the store.
+                                            ShowObjetAttributGroupe();
+                                            throw;
+                                        }
                                         // The group was changed in place on the object the grid
                                         // shows, so a refresh is enough to redraw it; the
                                         // collection itself is unchanged.
