@@ -259,7 +259,8 @@ Public Class CtrlLignesComplementFacture
         colMontantUnitaire = CreateColumn("colMontantUnitaire", "Montant Unitaire HT", "MontantUnitaireHT")
         colTotal = CreateColumn("colTotal", "Total HT", "TotalHT")
         colLibelle = CreateColumn("colLibelle", "Libellé", "Libelle")
-        colTypeLigne = CreateColumn("colTypeLigne", "Type ligne", "TypeLigne")
+        ' Unbound, so that with VirtualMode on, CellValueNeeded shows the type's label here.
+        colTypeLigne = CreateColumn("colTypeLigne", "Type ligne", "")
         ' The check box column takes whatever width the auto-sized columns leave free.
         colEstReduction.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         colEstReduction.ReadOnly = True
