@@ -91,6 +91,7 @@ Public Class InvoicingJobsTests
         Dim lue = Assert.Single(svc.GetLigneComplementFactureListByIdEvt(idEvt))
         Assert.Equal({"Nettoyage", 12.5D, 3D, 37.5D}, {CObj(lue.Libelle), lue.MontantUnitaireHT, lue.Qty, lue.TotalHT})
         liste.ShowLigneComplementFactures()
+        Assert.Equal("Saisie manuelle", DirectCast(Membre(liste, "DataGridView1"), DataGridView).Rows(0).Cells("colTypeLigne").FormattedValue)
         Fenetres.Suivre(Sub() liste.Modifier(Lignes(liste)(0)), Valider(Of CtrlLigneComplementFacture)(Sub(c) Texte(c, "txtQty", "4")))
         liste.ShowLigneComplementFactures()
         Assert.Equal(50D, CDec(Lignes(liste)(0).TotalHT))
