@@ -158,14 +158,12 @@ Public Class CtrlArticleComptables
 
             Try
                 m_svcFact2018.UpdateArticleComptable(tmpArticleComptable)
-            Catch
-                ' The bound item already holds the dialog values; reload so the grid matches the store.
+            Finally
+                ' The grid is rebuilt from the service rather than patched, also when the update
+                ' fails. This refreshes the looked-up columns and applies the hide filter to the
+                ' edited article.
                 ReloadGrid()
-                Throw
             End Try
-            ' The grid is rebuilt from the service rather than patched. This refreshes the
-            ' looked-up columns and applies the hide filter to the edited article.
-            ReloadGrid()
         End If
         End Using
 
