@@ -98,7 +98,7 @@ Public Class MapsTools
             sb.Append("saddr=")
 
             If _rueDepart <> "" Then
-                sRueDepart = Uri.EscapeDataString(_rueDepart).Replace("%20", "+")
+                sRueDepart = WebUtility.UrlEncode(_rueDepart)
                 sb.Append(sRueDepart + ",+")
             End If
 
@@ -108,19 +108,19 @@ Public Class MapsTools
             End If
 
             If _villeDepart <> "" Then
-                sVilleDepart = Uri.EscapeDataString(_villeDepart).Replace("%20", "+")
+                sVilleDepart = WebUtility.UrlEncode(_villeDepart)
                 sb.Append(sVilleDepart + ",+")
             End If
 
             If _paysDepart <> "" Then
-                sPaysDepart = Uri.EscapeDataString(_paysDepart).Replace("%20", "+")
+                sPaysDepart = WebUtility.UrlEncode(_paysDepart)
                 sb.Append(sPaysDepart)
             End If
 
             sb.Append("&daddr=")
 
             If _rueArrivee <> "" Then
-                sRueArrivee = Uri.EscapeDataString(_rueArrivee).Replace("%20", "+")
+                sRueArrivee = WebUtility.UrlEncode(_rueArrivee)
                 sb.Append(sRueArrivee + ",+")
             End If
 
@@ -130,12 +130,12 @@ Public Class MapsTools
             End If
 
             If _villeArrivee <> "" Then
-                sVilleArrivee = Uri.EscapeDataString(_villeArrivee).Replace("%20", "+")
+                sVilleArrivee = WebUtility.UrlEncode(_villeArrivee)
                 sb.Append(sVilleArrivee + ",+")
             End If
 
             If _paysArrivee <> "" Then
-                sPaysArrivee = Uri.EscapeDataString(_paysArrivee).Replace("%20", "+")
+                sPaysArrivee = WebUtility.UrlEncode(_paysArrivee)
                 sb.Append(sPaysArrivee)
             End If
 
@@ -186,7 +186,7 @@ Public Class MapsTools
         Dim _geocode As New CoordonneesGPS
 
         sUrl = "http://maps.googleapis.com/maps/api/geocode/xml?sensor=false&key=" + apiKeyMaps1 + "&address="
-        sUrl = sUrl & Uri.EscapeDataString(If(sAddr, ""))
+        sUrl = sUrl & WebUtility.UrlEncode(sAddr)
 
         Try
             Dim myHttpWebRequest As HttpWebRequest = CType(WebRequest.Create(sUrl), HttpWebRequest)
@@ -273,17 +273,17 @@ Public Class MapsTools
             sb.Append("http://maps.google.com/maps?sensor=false&key=" + apiKeyMaps1 + "&q=")
 
             If _rue <> "" Then
-                sRue = Uri.EscapeDataString(_rue).Replace("%20", "+")
+                sRue = WebUtility.UrlEncode(_rue)
                 sb.Append(sRue + ",+")
             End If
 
             If _ville <> "" Then
-                sVille = Uri.EscapeDataString(_ville).Replace("%20", "+")
+                sVille = WebUtility.UrlEncode(_ville)
                 sb.Append(sVille + ",+")
             End If
 
             If _pays <> "" Then
-                sPays = Uri.EscapeDataString(_pays).Replace("%20", "+")
+                sPays = WebUtility.UrlEncode(_pays)
                 sb.Append(sPays + ",+")
             End If
 
