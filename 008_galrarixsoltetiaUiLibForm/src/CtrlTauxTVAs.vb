@@ -167,6 +167,7 @@ Public Class CtrlTauxTVAs
         colTaux = CreateColumn("colLibelleCourt", "Libelle court", NameOf(TauxTVA.Taux))
         colCompte = CreateColumn(NameOf(colCompte), "Compte", NameOf(TauxTVA.CodeComptable))
         colLibelle.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        ' The rate column stays bound, so it sorts; its two decimals come from this format.
         colTaux.DefaultCellStyle.Format = "0.00"
         ' The order here is the left-to-right display order.
         DataGridView1.Columns.AddRange(
@@ -193,21 +194,6 @@ Public Class CtrlTauxTVAs
         End If
         Return Nothing
     End Function
-
-    Private Sub DataGridView_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs) Handles DataGridView1.CellValueNeeded
-        Try
-            ' The Taux column is bound, so the grid reads it from the item and does not raise
-            ' this for it; its two decimals come from the column's Format set in CreateColumns.
-            If e.ColumnIndex = Me.colTaux.Index Then
-                If TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is TauxTVA Then
-                    Dim r = DataGridView1.Rows(e.RowIndex)
-                    Dim Taux As Decimal = CType(r.DataBoundItem, TauxTVA).Taux
-                    e.Value = Taux.ToString("0.00")
-                End If
-            End If
-        Catch ex As Exception
-        End Try
-    End Sub
 
     Private Sub DataGridView_DoubleClick(sender As Object, e As EventArgs) Handles DataGridView1.DoubleClick
         Try
