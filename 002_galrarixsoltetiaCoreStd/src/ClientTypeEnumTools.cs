@@ -49,7 +49,7 @@ namespace galrarix.soltetia.CoreStd
         {
             ClientType clientTypeElt = new ClientType();
             clientTypeElt.IdClientType = (Int16)IdClientType;
-            clientTypeElt.Libelle = GetLibelle((ClientTypeEnum)IdClientType);
+            clientTypeElt.Libelle = GetLibelle(IdClientType);
             return clientTypeElt;
         }
 
