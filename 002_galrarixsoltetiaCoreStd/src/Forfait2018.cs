@@ -157,11 +157,11 @@ namespace galrarix.soltetia.CoreStd
         {
             get
             {
-                decimal inttTotalLigneXX;
-                inttTotalLigneXX = 0.0m;
+                decimal totalLigne;
+                totalLigne = 0.0m;
                 // Unit price times quantity gives the gross amount before any discount. With a
                 // price of 40 and a quantity of 3, the gross is 120.
-                inttTotalLigneXX = m_MontantUnitaire * m_Quantite;
+                totalLigne = m_MontantUnitaire * m_Quantite;
                 // The discount applies only when it lies strictly between 0 and 100. At 0, 100 or
                 // more, or below 0, the gross amount is kept unchanged, so a 100 % discount never
                 // brings the line to zero. The single & evaluates both comparisons, and for these
@@ -169,13 +169,13 @@ namespace galrarix.soltetia.CoreStd
                 if (m_PourcentageReduction > 0.0m & m_PourcentageReduction < 100.0m)
                 {
                     // With a gross of 120 and a discount of 25, the line comes to 120 * 0.75 = 90.
-                    inttTotalLigneXX = inttTotalLigneXX * (1.0m - m_PourcentageReduction / 100.0m);
+                    totalLigne = totalLigne * (1.0m - m_PourcentageReduction / 100.0m);
                 }
 
                 // The getter writes the result to the backing field each time it is read. The
                 // field only holds the last value that was read and does not track later changes
                 // to price, quantity or discount.
-                m_TotalLigneHT = inttTotalLigneXX;
+                m_TotalLigneHT = totalLigne;
                 return m_TotalLigneHT;
             }
         }
