@@ -191,18 +191,18 @@ namespace galrarix.soltetia.CoreStd
         {
             get
             {
-                decimal inttSousTotal;
-                inttSousTotal = 0.0m;
-                inttSousTotal = m_MontantUnitaire * m_Quantite;
+                decimal sousTotal;
+                sousTotal = 0.0m;
+                sousTotal = m_MontantUnitaire * m_Quantite;
                 if (m_PourcentageReduction > 0.0m & m_PourcentageReduction < 100.0m)
                 {
-                    inttSousTotal = inttSousTotal * (1.0m - m_PourcentageReduction / 100.0m);
+                    sousTotal = sousTotal * (1.0m - m_PourcentageReduction / 100.0m);
                 }
 
                 // TauxTva is a percentage, not a fraction. With a discounted subtotal of 90 and a
                 // rate of 20, the result is 90 + 90 / 100 * 20 = 108. The value is not rounded, so
                 // it can carry more decimals than a currency amount.
-                m_TotalTTC = inttSousTotal + inttSousTotal / 100.0m * m_TauxTva;
+                m_TotalTTC = sousTotal + sousTotal / 100.0m * m_TauxTva;
                 return m_TotalTTC;
             }
         }
