@@ -553,8 +553,7 @@ namespace galrarix.soltetia.CoreStd
         public Tarification2018Ligne GetById(int id)
         {
             // Returns null when nothing matches, and the first match when ids are duplicated.
-            var ligneTarif = this.Find(delegate (Tarification2018Ligne it) { return it.IdLigne == id; });
-            return ligneTarif;
+            return this.Find(delegate (Tarification2018Ligne it) { return it.IdLigne == id; });
         }
     }
 
@@ -577,8 +576,7 @@ namespace galrarix.soltetia.CoreStd
         /// <returns>Tarif.</returns>
         public Tarification2018 GetById(int id)
         {
-            var tarification = this.Find(delegate (Tarification2018 it) { return it.IdTarification2018 == id; });
-            return tarification;
+            return this.Find(delegate (Tarification2018 it) { return it.IdTarification2018 == id; });
         }
 
         /// <summary>
@@ -590,8 +588,7 @@ namespace galrarix.soltetia.CoreStd
         {
             // Only the first pricing for an item is returned, even when several share the same
             // IdEvt.
-            var tarification = this.Find(delegate (Tarification2018 it) { return it.IdEvt == idEvt; });
-            return tarification;
+            return this.Find(delegate (Tarification2018 it) { return it.IdEvt == idEvt; });
         }
     }
 }
