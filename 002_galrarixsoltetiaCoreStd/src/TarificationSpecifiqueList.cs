@@ -20,8 +20,7 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public TarificationSpecifique GetById(Int16 id)
         {
-            TarificationSpecifique tarificationSpecif = this.Find(delegate(TarificationSpecifique it) { return it.IdTarificationSpecifique == id; });
-            return tarificationSpecif;
+            return this.Find(delegate(TarificationSpecifique it) { return it.IdTarificationSpecifique == id; });
         }
     }
 }
