@@ -333,8 +333,7 @@ namespace galrarix.soltetia.CoreStd
 
                 // June and July share the label "Jui", so the label alone cannot tell those two
                 // months apart.
-                string[] resul = new string[] { "Jan", "Fev", "Mar", "Avr", "Mai", "Jui", "Jui", "Aou", "Sep", "Oct", "Nov", "Dec" };
-                return resul;
+                return new string[] { "Jan", "Fev", "Mar", "Avr", "Mai", "Jui", "Jui", "Aou", "Sep", "Oct", "Nov", "Dec" };
             }
         }
         #endregion
