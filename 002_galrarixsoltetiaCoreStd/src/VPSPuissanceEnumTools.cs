@@ -15,7 +15,7 @@ public class VPSPuissanceEnumTools
 	/// Cached list of power levels, built on first call to GetVPSPuissances and shared by every
 	/// caller.
 	/// </summary>
-	private static VPSPuissanceList m_VPSUserConfigTypes = null;
+	private static VPSPuissanceList m_VPSPuissances = null;
 
 	#endregion déclarations
 
@@ -87,18 +87,18 @@ public class VPSPuissanceEnumTools
 	public static VPSPuissanceList GetVPSPuissances()
 	    {
 		// Filled once and returned as the same instance on every call.
-		if (m_VPSUserConfigTypes == null)
+		if (m_VPSPuissances == null)
 		    {
-		    m_VPSUserConfigTypes = new VPSPuissanceList();
+		    m_VPSPuissances = new VPSPuissanceList();
 
 		    // The cached list holds only the entries added here; other enum members are not in it.
-		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance1U));
-		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance2U));
-		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance3U));
-		    m_VPSUserConfigTypes.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance4U));
+		    m_VPSPuissances.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance1U));
+		    m_VPSPuissances.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance2U));
+		    m_VPSPuissances.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance3U));
+		    m_VPSPuissances.Add(CreateVPSPuissance(VPSPuissanceEnum.Puissance4U));
 		    }
 
-		return m_VPSUserConfigTypes;
+		return m_VPSPuissances;
 	    }
 
 	#endregion Méthodes "factory" de l'Enum VPSPuissanceEnum
