@@ -75,20 +75,20 @@ namespace galrarix.soltetia.CoreStd
         /// <summary>
         /// Built once, shared and unlocked; it holds Classique followed by Acompte.
         /// </summary>
-        private static TypeReglementList m_TypeOperationComptes = null;
+        private static TypeReglementList m_TypeReglements = null;
         /// <summary>
         /// retourne la liste des TypeReglement associé à l'enumération
         /// </summary>
         /// <returns></returns>
         public static TypeReglementList GetTypeReglements()
         {
-            if (m_TypeOperationComptes == null)
+            if (m_TypeReglements == null)
             {
-                m_TypeOperationComptes = new TypeReglementList();
-                m_TypeOperationComptes.Add(CreateTypeReglement(TypeReglementEnum.Classique));
-                m_TypeOperationComptes.Add(CreateTypeReglement(TypeReglementEnum.Acompte));
+                m_TypeReglements = new TypeReglementList();
+                m_TypeReglements.Add(CreateTypeReglement(TypeReglementEnum.Classique));
+                m_TypeReglements.Add(CreateTypeReglement(TypeReglementEnum.Acompte));
             }
-            return m_TypeOperationComptes;
+            return m_TypeReglements;
         }
         #endregion
         #endregion
