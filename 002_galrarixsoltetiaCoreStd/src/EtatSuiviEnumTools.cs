@@ -39,9 +39,9 @@ namespace galrarix.soltetia.CoreStd
 
         private static EtatSuivi CreateEtatSuivi(EtatSuiviEnum IdEtatSuivi)
         {
-            EtatSuivi oCS = new EtatSuivi()
+            EtatSuivi oES = new EtatSuivi()
                                 {Id = (short) IdEtatSuivi, Libelle = GetLibelle(IdEtatSuivi),};
-            return oCS;
+            return oES;
         }
 
         /// <summary>
