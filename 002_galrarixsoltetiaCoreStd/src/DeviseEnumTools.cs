@@ -152,7 +152,7 @@ namespace galrarix.soltetia.CoreStd
                     return (DeviseEnum)Enum.ToObject(typeof(DeviseEnum), value.Value);
                 }
             }
-            return (DeviseEnum)Enum.ToObject(typeof(DeviseEnum), 1);
+            return DeviseEnum.Euro;
         }
 
         #endregion
