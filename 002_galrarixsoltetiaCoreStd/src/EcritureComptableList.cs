@@ -39,16 +39,16 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public EcritureComptableList GetEcritureByIdJournal(int _idJournal)
         {
-            EcritureComptableList f=new EcritureComptableList();
+            EcritureComptableList retour=new EcritureComptableList();
             foreach (var x in this)
             {
                 if (x.IdJournal==_idJournal)
                 {
-                    f.Add(x);
+                    retour.Add(x);
                 }
             }
 
-            return f;
+            return retour;
         }
         #endregion
 
