@@ -29,16 +29,16 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public FactDetailTVAList GetListLigneByTaux(decimal _taux)
         {
-            FactDetailTVAList f= new FactDetailTVAList();
+            FactDetailTVAList retour= new FactDetailTVAList();
             foreach (var it in this)
             {
                 if (it.Taux==_taux)
                 {
-                    f.Add(it);
+                    retour.Add(it);
                 }
             }
 
-            return f;
+            return retour;
         }
         #endregion
 
