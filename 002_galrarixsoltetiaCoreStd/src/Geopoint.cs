@@ -329,15 +329,15 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public GeopointList GetGeopointListByIdType(Int16 _Idtype)
         {
-            GeopointList l = new GeopointList();
+            GeopointList retour = new GeopointList();
             foreach (Geopoint r in this)
             {
                 if (r.IdTypeGeoPoint == _Idtype)
                 {
-                    l.Add(r);
+                    retour.Add(r);
                 }
             }
-            return l;
+            return retour;
         }
     }
 
