@@ -30,11 +30,11 @@ namespace galrarix.soltetia.CoreStd {
         /// in their original order.
         /// </summary>
         public ItemEmplacementList GetByIdItem(int _idItem) {
-            ItemEmplacementList f = new ItemEmplacementList();
+            ItemEmplacementList retour = new ItemEmplacementList();
             foreach (ItemEmplacement x in this) {
-                if (x.IdItem == _idItem) f.Add(x);
+                if (x.IdItem == _idItem) retour.Add(x);
             }
-            return f;
+            return retour;
         }
         #endregion
     }
