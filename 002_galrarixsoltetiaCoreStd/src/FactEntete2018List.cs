@@ -26,7 +26,7 @@ namespace galrarix.soltetia.CoreStd
         /// </summary>
         public FactEntete2018List GetByFiltre(FactEntete2018Filtre f)
         {
-            FactEntete2018List v = new FactEntete2018List();
+            FactEntete2018List retour = new FactEntete2018List();
             if (f != null)
             {
 #pragma warning disable CC0021 // Use nameof
@@ -103,7 +103,7 @@ namespace galrarix.soltetia.CoreStd
                                     continue;
                                 }
                             }
-                            v.Add(by);
+                            retour.Add(by);
                         }
                     }
                     else
@@ -116,7 +116,7 @@ namespace galrarix.soltetia.CoreStd
                 }
 #pragma warning restore CC0021 // Use nameof
             }
-            return v;
+            return retour;
         }
         #endregion
     }
