@@ -43,46 +43,46 @@ namespace galrarix.soltetia.CoreStd
                     {
                         // A header is added once, and only when it matches every criterion
                         // that is set.
-                        foreach (var by in this)
+                        foreach (var entete in this)
                         {
                             if (f.HasRestrictionByIdEntete())
                             {
-                                if (!(by.Id == f.IdEntete))
+                                if (!(entete.Id == f.IdEntete))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByIdClientFacturer())
                             {
-                                if (!(by.IdClientFacturer == f.IdClientFacturer))
+                                if (!(entete.IdClientFacturer == f.IdClientFacturer))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByIdAgenceVendeur())
                             {
-                                if (!(by.IdAgenceVendeur == f.IdAgenceVendeur))
+                                if (!(entete.IdAgenceVendeur == f.IdAgenceVendeur))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByIdMasterEvt())
                             {
-                                if (!(by.IdMasterEvt == f.IdMasterEvt))
+                                if (!(entete.IdMasterEvt == f.IdMasterEvt))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByNumFacture())
                             {
-                                if (!(by.NumFacture == f.NumFacture))
+                                if (!(entete.NumFacture == f.NumFacture))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByStatut())
                             {
-                                if (!(by.Statut == f.Statut))
+                                if (!(entete.Statut == f.Statut))
                                 {
                                     continue;
                                 }
@@ -91,19 +91,19 @@ namespace galrarix.soltetia.CoreStd
                             {
                                 // Lifted comparison with nullable bounds: both bounds are
                                 // inclusive, so a date equal to either bound matches.
-                                if (!((by.DateCreation >= f.DateDebutPeriode) && (by.DateCreation <= f.DateFinPeriode)))
+                                if (!((entete.DateCreation >= f.DateDebutPeriode) && (entete.DateCreation <= f.DateFinPeriode)))
                                 {
                                     continue;
                                 }
                             }
                             if (f.HasRestrictionByPeriodeEcheance())
                             {
-                                if (!((by.DateEcheance >= f.DateDebutPeriode) && (by.DateEcheance <= f.DateFinPeriode)))
+                                if (!((entete.DateEcheance >= f.DateDebutPeriode) && (entete.DateEcheance <= f.DateFinPeriode)))
                                 {
                                     continue;
                                 }
                             }
-                            retour.Add(by);
+                            retour.Add(entete);
                         }
                     }
                     else
