@@ -55,11 +55,11 @@ namespace galrarix.soltetia.CoreStd
         
         private static ModeleDocPrinting CreateModeleDocPrinting(ModeleDocPrintingEnum IdModeleDocPrinting)
         {
-            ModeleDocPrinting f = new ModeleDocPrinting();
+            ModeleDocPrinting modele = new ModeleDocPrinting();
             // Narrows through short, so an enum value outside the short range would wrap.
-            f.id = (short)IdModeleDocPrinting;
-            f.Libelle = GetLibelle(IdModeleDocPrinting);
-            return f;
+            modele.id = (short)IdModeleDocPrinting;
+            modele.Libelle = GetLibelle(IdModeleDocPrinting);
+            return modele;
         }
         
         /// <summary>
