@@ -386,7 +386,7 @@ namespace galrarix.soltetia.CoreStd
 		/// <returns>Retourne un bool si le couple a déjà été trouvé ou non</returns>
 		public bool IsCoupleDejaPresent(int _idEvt, int _idItem)
 		{
-			bool f = false;
+			bool trouve = false;
 			// The loop does not stop at the first match, so the whole list is always scanned; the
 			// result is the same as stopping early. An empty list returns false.
 			foreach (CoupleEvtItemEnDoubleInPlanning x in this)
@@ -395,11 +395,11 @@ namespace galrarix.soltetia.CoreStd
 				// unlike GetPresenceDoublonInList which takes (item, event).
 				if (x.IdEvt == _idEvt && x.IdItem == _idItem)
 				{
-					f = true;
+					trouve = true;
 				}
 			}
 
-			return f;
+			return trouve;
 		}
 		
 		#endregion
