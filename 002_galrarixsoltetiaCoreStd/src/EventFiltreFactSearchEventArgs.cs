@@ -9,9 +9,9 @@ namespace galrarix.soltetia.CoreStd
     public class EventFiltreFactSearchEventArgs : EventArgs
     {
         private FactEntete2018Filtre m_FiltreFactureRecherchee;
-        public EventFiltreFactSearchEventArgs(FactEntete2018Filtre _f)
+        public EventFiltreFactSearchEventArgs(FactEntete2018Filtre _filtre)
         {
-            m_FiltreFactureRecherchee = _f;
+            m_FiltreFactureRecherchee = _filtre;
         }
         public FactEntete2018Filtre FiltreFactureRecherchee
         {
