@@ -89,49 +89,49 @@ namespace galrarix.soltetia.CoreStd
         {
             switch (value)
             {
-                case 1:
+                case (short)StatutFactureEnum.FactureBrouillon:
                     return "Brouillon";
-                case 30:
+                case (short)StatutFactureEnum.FactureBrouillonAvecNumeroManuel:
                     return "Brouillon";
-                case 2:
+                case (short)StatutFactureEnum.FactureEditee:
                     return "Editée";
-                case 3:
+                case (short)StatutFactureEnum.FactureIntegrerEnCompta:
                     return "Intégrée";
-                case 4:
+                case (short)StatutFactureEnum.FactureDesactivee:
                     return "Désactivée";
-                case 10:
+                case (short)StatutFactureEnum.FactureAutoForDesactiveAvoir:
                     return "Facture auto";
-                case 7:
+                case (short)StatutFactureEnum.FactureAcompteBrouillon:
                     return "Brouillon";
-                case 31:
+                case (short)StatutFactureEnum.FactureAcompteBrouillonAvecNumeroManuel:
                     return "Brouillon";
-                case 8:
+                case (short)StatutFactureEnum.FactureAcompteEditee:
                     return "Editée";
-                case 5:
+                case (short)StatutFactureEnum.FactureAcompteIntegree:
                     return "Intégrée";
-                case 9:
+                case (short)StatutFactureEnum.FactureAcompteDesactivee:
                     return "Désactivée";
-                case 6:
+                case (short)StatutFactureEnum.FactureAcompteIntegreeEtDeduite:
                     return "Intégrée";
-                case 17:
+                case (short)StatutFactureEnum.FactureAcompteIntegreeAvantCbo:
                     return "Intégrée";
-                case 16:
+                case (short)StatutFactureEnum.FactureAcompteEditeeEtUtilisee:
                     return "Utilisée";
-                case 11:
+                case (short)StatutFactureEnum.AvoirBrouillon:
                     return "Brouillon";
-                case 32:
+                case (short)StatutFactureEnum.AvoirBrouillonAvecNumeroManuel:
                     return "Brouillon";
-                case 12:
+                case (short)StatutFactureEnum.AvoirEditer:
                     return "Edité";
-                case 13:
+                case (short)StatutFactureEnum.AvoirIntegrerEnCompta:
                     return "Intégré";
-                case 14:
+                case (short)StatutFactureEnum.Avoir_desactiver:
                     return "Désactivée";
-                case 15:
+                case (short)StatutFactureEnum.AvoirAutoForDesactiveFacture:
                     return "Avoir auto";
-                case 20:
+                case (short)StatutFactureEnum.Devis:
                     return "Devis";
-                case 33:
+                case (short)StatutFactureEnum.DevisAvecNumeroManuel:
                     return "Devis";
                 default:
                     return string.Empty;
