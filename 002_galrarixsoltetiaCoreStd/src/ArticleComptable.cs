@@ -308,7 +308,7 @@ namespace galrarix.soltetia.CoreStd
 			foreach (ArticleComptable articleCpta in this)
 			{
 				//normalement on s'attend à 1
-				if (articleCpta.Id == 1)
+				if (articleCpta.Id == (int)ArticleComptableEnum.FacturationDiversLoc)
 				{
 					return articleCpta;
 				}
