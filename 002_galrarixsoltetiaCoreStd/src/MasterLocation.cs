@@ -110,7 +110,7 @@ namespace galrarix.soltetia.CoreStd
         /// Starts at 1. Only the Int16 value is stored; nothing here checks its range.
         /// </summary>
         [DebuggerBrowsable(DebuggerBrowsableState.Never)]
-        private Int16 m_ContratLoc_ModeNumerotation = 1;
+        private Int16 m_ContratLoc_ModeNumerotation = (Int16)ModeNumerotationContratEnum.Auto;
         public Int16 ContratLoc_ModeNumerotation
         {
             get { return m_ContratLoc_ModeNumerotation; }
@@ -132,7 +132,7 @@ namespace galrarix.soltetia.CoreStd
         /// Starts at 5. Like ContratLoc_ModeNumerotation, it is a plain Int16 with no range check.
         /// </summary>
         [DebuggerBrowsable(DebuggerBrowsableState.Never)]
-        private Int16 m_ContratLoc_TypeLoyerLLD = 5;
+        private Int16 m_ContratLoc_TypeLoyerLLD = (Int16)EnumTypeTotalTarification.LLD_1erLoyer;
         public Int16 ContratLoc_TypeLoyerLLD
         {
             get { return m_ContratLoc_TypeLoyerLLD; }
