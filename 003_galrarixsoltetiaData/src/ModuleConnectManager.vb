@@ -219,16 +219,16 @@ Public Class ModuleConnectManager
     End Function
 
     Public Shared Function Get_MySQL_Version(_conn As MySqlConnection) As String
-        Dim vrsnMysNumStr As String = ""
-        Dim requv As String = "SELECT VERSION() as VERSION;"
+        Dim versionMysql As String = ""
+        Dim requete As String = "SELECT VERSION() as VERSION;"
         Try
-            Dim drVersion As MySqlDataReader = ModuleConnectManager.ExecuteSelectRequete(ModuleConnectManager.CreateCommande(_conn, requv))
+            Dim drVersion As MySqlDataReader = ModuleConnectManager.ExecuteSelectRequete(ModuleConnectManager.CreateCommande(_conn, requete))
             ' If several rows come back, the last one wins. If there are no rows, the result is an
             ' empty string.
             While drVersion.Read()
-                vrsnMysNumStr = drVersion.GetString("VERSION")
+                versionMysql = drVersion.GetString("VERSION")
             End While
-            Return vrsnMysNumStr
+            Return versionMysql
         Catch exSQL As MySqlException
             Throw New Exception("Error request getmaxid to Database: " + exSQL.ToString)
         End Try
