@@ -75,7 +75,6 @@ Public Class ModuleConnectManager
         Catch ex As MySqlException
             Return Nothing
         Catch ex As Exception
-            Dim exse As Exception = ex
         End Try
         Return Nothing
     End Function
@@ -175,7 +174,6 @@ Public Class ModuleConnectManager
         Catch ex As MySqlException
             Return Nothing
         Catch ex As Exception
-            Dim exse As Exception = ex
         End Try
         Return Nothing
     End Function
@@ -313,7 +311,6 @@ Public Class ModuleConnectManager
                 Return -1
             End If
         Catch ex As Exception
-            Dim exest As Exception = ex
             Return -1
         End Try
     End Function
@@ -333,7 +330,6 @@ Public Class ModuleConnectManager
                 Return Nothing
             End If
         Catch ex As Exception
-            Dim exe As Exception = ex
             Return Nothing
         End Try
     End Function
