@@ -321,11 +321,9 @@ Public Class ModuleConnectManager
     ''' connection, and the connection stays busy until CloseDataReader is called.
     ''' </summary>
     Public Shared Function ExecuteSelectRequete(_cmd As MySqlCommand) As MySqlDataReader
-        Dim datard As MySqlDataReader
         Try
             If Not IsNothing(_cmd) AndAlso Not IsNothing(_cmd.Connection) Then
-                datard = _cmd.ExecuteReader()
-                Return datard
+                Return _cmd.ExecuteReader()
             Else
                 Return Nothing
             End If
