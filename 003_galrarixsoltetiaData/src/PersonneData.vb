@@ -59,10 +59,10 @@ Public Class PersonneData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            Dim ala As PersonneList = CreateListObjPersonne(dr)
+            Dim liste As PersonneList = CreateListObjPersonne(dr)
             ' The reader is closed before returning; the Finally closes the connection itself.
             CloseDataReader(dr)
-            Return ala
+            Return liste
         Catch ex As MySqlException
             ' Only MySqlException is rewrapped, into a plain Exception carrying its message;
             ' other exceptions reach the caller unchanged.
@@ -84,9 +84,9 @@ Public Class PersonneData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            Dim ala As PersonneList = CreateListObjPersonne(dr)
+            Dim liste As PersonneList = CreateListObjPersonne(dr)
             CloseDataReader(dr)
-            Return ala
+            Return liste
         Catch ex As MySqlException
             Throw New Exception("Error getClientList to Database: " & ex.Message)
         Finally
@@ -113,9 +113,9 @@ Public Class PersonneData
             dr = ExecuteSelectRequete(cmd)
             ' With no matching row this returns a default Personne, not Nothing; see
             ' CreateSingleObjPersonne.
-            Dim ala As Personne = CreateSingleObjPersonne(dr)
+            Dim unePersonne As Personne = CreateSingleObjPersonne(dr)
             CloseDataReader(dr)
-            Return ala
+            Return unePersonne
         Catch ex As MySqlException
             Throw New Exception("Error getClientList to Database: " & ex.Message)
         Finally
