@@ -417,10 +417,10 @@ Public Class PersonneData
             Dim lastIdInserted As Integer = 0
             If Not value Is Nothing Then
                 If TypeOf value Is CoreStd.Item Then
-                    Dim ag As CoreStd.Item = value
+                    Dim item As CoreStd.Item = value
                     ' The item row goes first because its new IdItem is the key every other
                     ' row of the person points to.
-                    value.IdItem = ItemData.Insert(ag)
+                    value.IdItem = ItemData.Insert(item)
                     ' When the item insert yields no positive id, nothing else is written and
                     ' that id (0 or less) is returned as it is.
                     If value.IdItem > 0 Then
@@ -667,9 +667,9 @@ Public Class PersonneData
             Dim nbrUpdatedAg As Integer = 0
             If Not value Is Nothing Then
                 If TypeOf value Is CoreStd.Item Then
-                    Dim ag As CoreStd.Item = value
-                    If ag.IdItem > 0 Then
-                        Dim nbrUpdatedItem As Integer = ItemData.Update(ag)
+                    Dim item As CoreStd.Item = value
+                    If item.IdItem > 0 Then
+                        Dim nbrUpdatedItem As Integer = ItemData.Update(item)
                         Dim nbrUpdatedAdresse As Integer = UpdateAdresse(value)
                         Dim nbrUpdatedTarifBase As Integer = UpdateTarifBase(value)
                         Dim nbrUpdatedDetail As Integer = UpdateDetail(value)
@@ -905,9 +905,9 @@ Public Class PersonneData
             Dim nbrUpdatedAg As Integer = 0
             If Not value Is Nothing Then
                 If TypeOf value Is CoreStd.Item Then
-                    Dim ag As CoreStd.Item = value
-                    If ag.IdItem > 0 Then
-                        Dim nbrUpdatedItem As Integer = ItemData.Delete(ag)
+                    Dim item As CoreStd.Item = value
+                    If item.IdItem > 0 Then
+                        Dim nbrUpdatedItem As Integer = ItemData.Delete(item)
                         Dim nbrUpdatedAdresse As Integer = DeleteAdresse(value)
                         Dim nbrUpdatedTarifBase As Integer = DeleteTarifBase(value)
                         Dim nbrUpdatedDetail As Integer = DeleteDetail(value)
