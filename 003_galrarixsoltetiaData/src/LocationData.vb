@@ -38,8 +38,6 @@ Public Class LocationData
 
         Sql &= " ORDER BY `DATE_DEBUT` DESC"
 
-        Dim lables As New LocationList
-
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -81,8 +79,6 @@ Public Class LocationData
         Else
             Sql &= " ORDER BY `DATE_DEBUT` ASC"
         End If
-
-        Dim lables As New LocationList
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -132,8 +128,6 @@ Public Class LocationData
         ' are compared against both bounds.
         Sql &= " `DATE_FIN` >= @DATE_LAST_PROLONGATION AND `DATE_FIN` <= @DATE_HIER  "
         Sql &= " )"
-
-        Dim lables As New LocationList
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
