@@ -43,11 +43,11 @@ Public Class LocationData
             cmd = CreateCommande(conn, Sql)
 
             dr = ExecuteSelectRequete(cmd)
-            Dim lables1 As LocationList = CreateListObjLocation(dr)
+            Dim liste As LocationList = CreateListObjLocation(dr)
 
             ' The reader is closed before the Finally block closes the connection.
             CloseDataReader(dr)
-            Return lables1
+            Return liste
 
         Catch myerror As MySqlException
             ' Only MySqlException is rewrapped here. Mapping errors from CreateListObjLocation
@@ -91,10 +91,10 @@ Public Class LocationData
             cmd.Parameters("@DATE_FIN").Direction = ParameterDirection.Input
 
             dr = ExecuteSelectRequete(cmd)
-            Dim lables1 As LocationList = CreateListObjLocation(dr)
+            Dim liste As LocationList = CreateListObjLocation(dr)
 
             CloseDataReader(dr)
-            Return lables1
+            Return liste
 
         Catch myerror As MySqlException
             Throw New Exception("Error getLocationList to Database: " & myerror.Message)
@@ -138,10 +138,10 @@ Public Class LocationData
             cmd.Parameters("@DATE_HIER").Direction = ParameterDirection.Input
 
             dr = ExecuteSelectRequete(cmd)
-            Dim lables1 As LocationList = CreateListObjLocation(dr)
+            Dim liste As LocationList = CreateListObjLocation(dr)
 
             CloseDataReader(dr)
-            Return lables1
+            Return liste
 
         Catch myerror As MySqlException
             Throw New Exception("Error getLocationNonCloturee to Database: " & myerror.Message)
