@@ -326,7 +326,7 @@ Public Class ChantierData
             ' and closes the same shared conn field. Example: with a highest ORDRE_AFFICHAGE
             ' of 7 the new site gets 8; on an empty table the maximum reads as 0, so the first
             ' site gets 1.
-            Dim om As Integer = GetMaxOrdreAffichage() + 1
+            Dim ordreAffichage As Integer = GetMaxOrdreAffichage() + 1
 
             ' Initialisation de la connexion en fonction du fichier xml
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -372,7 +372,7 @@ Public Class ChantierData
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
             ' ordre affichage
-            cmd.Parameters.AddWithValue("@ORDRE_AFFICHAGE", om)
+            cmd.Parameters.AddWithValue("@ORDRE_AFFICHAGE", ordreAffichage)
             cmd.Parameters("@ORDRE_AFFICHAGE").Direction = ParameterDirection.Input
 
             cmd.ExecuteNonQuery()
