@@ -258,10 +258,10 @@ Public Class PersonneFonctionData
 
 
             'execute la commande
-            Dim nump As Integer = cmd.ExecuteNonQuery
+            Dim nbLignes As Integer = cmd.ExecuteNonQuery
 
             ' This is 0 when no row has that id.
-            Return nump
+            Return nbLignes
 
         Catch ex As MySqlException
             Throw New Exception("Error request update to Database: " + ex.ToString)

@@ -251,10 +251,10 @@ Public Class PersonneTypeData
 
 
             'execute la commande
-            Dim nump As Integer = cmd.ExecuteNonQuery
+            Dim nbLignes As Integer = cmd.ExecuteNonQuery
 
             ' This is 0 if no row matched the id.
-            Return nump
+            Return nbLignes
 
         Catch ex As MySqlException
             Throw New Exception("Error request update to Database: " + ex.ToString)
