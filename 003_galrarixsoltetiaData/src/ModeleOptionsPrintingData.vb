@@ -52,7 +52,6 @@ Public Class ModeleOptionsPrintingData
         Sql = Sql & " "
 
 
-        Dim co As New ModeleOptionsPrintingList
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
@@ -98,7 +97,6 @@ Public Class ModeleOptionsPrintingData
         ' sign.
         Sql = Sql & _id
 
-        Dim co As New ModeleOptionsPrinting
         Dim u As ModeleOptionsPrinting
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -139,7 +137,6 @@ Public Class ModeleOptionsPrintingData
         ' real label.
         Sql = Sql & " LIKE @LIBELLE"
 
-        Dim co As New ModeleOptionsPrinting
         Dim u As ModeleOptionsPrinting
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
