@@ -59,9 +59,9 @@ Public Class ModeleOptionsPrintingData
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             ' A mapping error does not throw. The list comes back as Nothing and is returned as
             ' is.
-            Dim u As ModeleOptionsPrintingList = CreateListObjModeleOptionsPrinting(dr)
+            Dim liste As ModeleOptionsPrintingList = CreateListObjModeleOptionsPrinting(dr)
             ModuleConnectManager.CloseDataReader(dr)
-            Return u
+            Return liste
 
         Catch myerror As MySqlException
             ' Only MySqlException is wrapped. Its type is lost and only its Message is kept.
@@ -97,16 +97,16 @@ Public Class ModeleOptionsPrintingData
         ' sign.
         Sql = Sql & _id
 
-        Dim u As ModeleOptionsPrinting
+        Dim modele As ModeleOptionsPrinting
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
             ' May be a default object when nothing matched, or Nothing when mapping failed.
-            u = CreateSingleObjModeleOptionsPrinting(dr)
+            modele = CreateSingleObjModeleOptionsPrinting(dr)
             ModuleConnectManager.CloseDataReader(dr)
-            Return u
+            Return modele
         Catch myerror As MySqlException
             Throw New Exception("Error getModeleOptionsPrintingByIdModele to Database: " & myerror.Message)
         Finally
@@ -137,7 +137,7 @@ Public Class ModeleOptionsPrintingData
         ' real label.
         Sql = Sql & " LIKE @LIBELLE"
 
-        Dim u As ModeleOptionsPrinting
+        Dim modele As ModeleOptionsPrinting
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
@@ -146,9 +146,9 @@ Public Class ModeleOptionsPrintingData
             cmd.Parameters.AddWithValue("@LIBELLE", If(_libelle, String.Empty))
 
             dr = ModuleConnectManager.ExecuteSelectRequete(cmd)
-            u = CreateSingleObjModeleOptionsPrinting(dr)
+            modele = CreateSingleObjModeleOptionsPrinting(dr)
             ModuleConnectManager.CloseDataReader(dr)
-            Return u
+            Return modele
         Catch myerror As MySqlException
             Throw New Exception("Error getModeleOptionsPrintingByIdModele to Database: " & myerror.Message)
         Finally
@@ -1389,14 +1389,14 @@ Public Class ModeleOptionsPrintingData
             cmd.Parameters.AddWithValue("@REMARQUE_LIBRE", value.OptionsPrintingConfig.RemarqueLibre)
             cmd.Parameters("@REMARQUE_LIBRE").Direction = ParameterDirection.Input
 
-            Dim u As Integer = cmd.ExecuteNonQuery()
+            Dim nbLignesOptions As Integer = cmd.ExecuteNonQuery()
             ModuleConnectManager.FermeConnection(conn)
             ' The label is updated after the options row, on its own connection and outside any
             ' transaction. If this step fails, the options changes are already stored.
-            Dim m As Integer = UpdateModele(value)
+            Dim nbLignesModele As Integer = UpdateModele(value)
             ' The result is the sum of both row counts, for example 1 + 1 = 2 when both keys
             ' match. The caller cannot tell from the total which statement found its row.
-            Return u + m
+            Return nbLignesOptions + nbLignesModele
 
         Catch myerror As MySqlException
             ' ToString keeps the full exception text, including the stack trace, whereas the
@@ -1448,17 +1448,17 @@ Public Class ModeleOptionsPrintingData
             cmd = ModuleConnectManager.CreateCommande(conn, Sql)
             cmd.Parameters.AddWithValue("@ID_MODELE", value.IdModele)
             cmd.Parameters("@ID_MODELE").Direction = ParameterDirection.Input
-            Dim u As Integer = cmd.ExecuteNonQuery
+            Dim nbLignesModele As Integer = cmd.ExecuteNonQuery
             ModuleConnectManager.FermeConnection(conn)
             ' DeleteDetail runs whether or not a template row was deleted, so the options row is
             ' removed even when ID_MODELE matched nothing. The template row is deleted first
             ' because it holds the ID_OPTIONS link; once it is gone, nothing in these two tables
             ' points at the options row. The two deletes are not atomic: if this second one fails,
             ' the template is already gone.
-            Dim m As Integer = DeleteDetail(value.OptionsPrintingConfig.IdOption)
+            Dim nbLignesOptions As Integer = DeleteDetail(value.OptionsPrintingConfig.IdOption)
             ' For example, when both rows are found the result is 1 + 1 = 2. When the template is
             ' already gone but its options row remains, the result is 0 + 1 = 1.
-            Return u + m
+            Return nbLignesModele + nbLignesOptions
         Catch myerror As MySqlException
             Throw New Exception("Error request delete Options Printing to Database: " & myerror.ToString)
         Finally
