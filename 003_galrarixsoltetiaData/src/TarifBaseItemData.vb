@@ -102,7 +102,7 @@ Public Class TarifBaseItemData
     ''' </summary>
     Private Shared Function CreateSingleObj(_dr As MySqlDataReader) As TarifsBaseItem
         Try
-            Dim x As New TarifsBaseItem
+            Dim tarifBase As New TarifsBaseItem
             ' When the reader is Nothing the loop is skipped and the new object is returned as is.
             ' This case is handled apart from a reader that simply has no rows.
             If _dr Is Nothing Then
@@ -114,237 +114,237 @@ Public Class TarifBaseItemData
                     ' The two key columns are read without a DBNull check, so a NULL in
                     ' ID_TARIF_BASE or ID_ITEM throws. The Catch below passes that on for the whole
                     ' read.
-                    x.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
-                    x.IdItem = _dr.GetInt32("ID_ITEM")
+                    tarifBase.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
+                    tarifBase.IdItem = _dr.GetInt32("ID_ITEM")
                     ' A NULL column is read as 0, and the insert and update write that 0 back.
                     ' Loading a sheet and saving it unchanged therefore turns every NULL rate into
                     ' a stored 0, and after reading, "no price set" and "price 0" look the same.
                     If _dr.Item("TARIF_DEMI_H_A") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_A = _dr.GetDecimal("TARIF_DEMI_H_A")
+                        tarifBase.Tarif_DemiH_A = _dr.GetDecimal("TARIF_DEMI_H_A")
                     Else
-                        x.Tarif_DemiH_A = 0
+                        tarifBase.Tarif_DemiH_A = 0
                     End If
                     If _dr.Item("TARIF_1H_A") IsNot DBNull.Value Then
-                        x.Tarif_1H_A = _dr.GetDecimal("TARIF_1H_A")
+                        tarifBase.Tarif_1H_A = _dr.GetDecimal("TARIF_1H_A")
                     Else
-                        x.Tarif_1H_A = 0
+                        tarifBase.Tarif_1H_A = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_A") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_A = _dr.GetDecimal("TARIF_DEMI_J_A")
+                        tarifBase.Tarif_DemiJ_A = _dr.GetDecimal("TARIF_DEMI_J_A")
                     Else
-                        x.Tarif_DemiJ_A = 0
+                        tarifBase.Tarif_DemiJ_A = 0
                     End If
                     If _dr.Item("TARIF_1J_A") IsNot DBNull.Value Then
-                        x.Tarif_1J_A = _dr.GetDecimal("TARIF_1J_A")
+                        tarifBase.Tarif_1J_A = _dr.GetDecimal("TARIF_1J_A")
                     Else
-                        x.Tarif_1J_A = 0
+                        tarifBase.Tarif_1J_A = 0
                     End If
                     ' The tax-inclusive daily rate is a column of its own and is read as stored.
                     ' Nothing in this class derives it from TARIF_1J_A or keeps the two
                     ' consistent, so callers that change one must set the other.
                     If _dr.Item("TARIF_TTC_1J_A") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_A = _dr.GetDecimal("TARIF_TTC_1J_A")
+                        tarifBase.Tarif_TTC_1J_A = _dr.GetDecimal("TARIF_TTC_1J_A")
                     Else
-                        x.Tarif_TTC_1J_A = 0
+                        tarifBase.Tarif_TTC_1J_A = 0
                     End If
                     If _dr.Item("TARIF_2J_A") IsNot DBNull.Value Then
-                        x.Tarif_2J_A = _dr.GetDecimal("TARIF_2J_A")
+                        tarifBase.Tarif_2J_A = _dr.GetDecimal("TARIF_2J_A")
                     Else
-                        x.Tarif_2J_A = 0
+                        tarifBase.Tarif_2J_A = 0
                     End If
                     If _dr.Item("TARIF_3J_A") IsNot DBNull.Value Then
-                        x.Tarif_3J_A = _dr.GetDecimal("TARIF_3J_A")
+                        tarifBase.Tarif_3J_A = _dr.GetDecimal("TARIF_3J_A")
                     Else
-                        x.Tarif_3J_A = 0
+                        tarifBase.Tarif_3J_A = 0
                     End If
                     If _dr.Item("TARIF_4J_A") IsNot DBNull.Value Then
-                        x.Tarif_4J_A = _dr.GetDecimal("TARIF_4J_A")
+                        tarifBase.Tarif_4J_A = _dr.GetDecimal("TARIF_4J_A")
                     Else
-                        x.Tarif_4J_A = 0
+                        tarifBase.Tarif_4J_A = 0
                     End If
                     If _dr.Item("TARIF_5J_A") IsNot DBNull.Value Then
-                        x.Tarif_5J_A = _dr.GetDecimal("TARIF_5J_A")
+                        tarifBase.Tarif_5J_A = _dr.GetDecimal("TARIF_5J_A")
                     Else
-                        x.Tarif_5J_A = 0
+                        tarifBase.Tarif_5J_A = 0
                     End If
                     If _dr.Item("TARIF_WE_A") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_A = _dr.GetDecimal("TARIF_WE_A")
+                        tarifBase.Tarif_Weekend_A = _dr.GetDecimal("TARIF_WE_A")
                     Else
-                        x.Tarif_Weekend_A = 0
+                        tarifBase.Tarif_Weekend_A = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_A") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_A = _dr.GetDecimal("TARIF_SEMAINE_A")
+                        tarifBase.Tarif_Semaine_A = _dr.GetDecimal("TARIF_SEMAINE_A")
                     Else
-                        x.Tarif_Semaine_A = 0
+                        tarifBase.Tarif_Semaine_A = 0
                     End If
                     If _dr.Item("TARIF_MOIS_A") IsNot DBNull.Value Then
-                        x.Tarif_Mois_A = _dr.GetDecimal("TARIF_MOIS_A")
+                        tarifBase.Tarif_Mois_A = _dr.GetDecimal("TARIF_MOIS_A")
                     Else
-                        x.Tarif_Mois_A = 0
+                        tarifBase.Tarif_Mois_A = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_A") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_A = _dr.GetDecimal("TARIF_TRIMESTRE_A")
+                        tarifBase.Tarif_Trimestre_A = _dr.GetDecimal("TARIF_TRIMESTRE_A")
                     Else
-                        x.Tarif_Trimestre_A = 0
+                        tarifBase.Tarif_Trimestre_A = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_A") IsNot DBNull.Value Then
-                        x.Tarif_Annee_A = _dr.GetDecimal("TARIF_ANNEE_A")
+                        tarifBase.Tarif_Annee_A = _dr.GetDecimal("TARIF_ANNEE_A")
                     Else
-                        x.Tarif_Annee_A = 0
+                        tarifBase.Tarif_Annee_A = 0
                     End If
                     If _dr.Item("TARIF_DEMI_H_B") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_B = _dr.GetDecimal("TARIF_DEMI_H_B")
+                        tarifBase.Tarif_DemiH_B = _dr.GetDecimal("TARIF_DEMI_H_B")
                     Else
-                        x.Tarif_DemiH_B = 0
+                        tarifBase.Tarif_DemiH_B = 0
                     End If
                     If _dr.Item("TARIF_1H_B") IsNot DBNull.Value Then
-                        x.Tarif_1H_B = _dr.GetDecimal("TARIF_1H_B")
+                        tarifBase.Tarif_1H_B = _dr.GetDecimal("TARIF_1H_B")
                     Else
-                        x.Tarif_1H_B = 0
+                        tarifBase.Tarif_1H_B = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_B") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_B = _dr.GetDecimal("TARIF_DEMI_J_B")
+                        tarifBase.Tarif_DemiJ_B = _dr.GetDecimal("TARIF_DEMI_J_B")
                     Else
-                        x.Tarif_DemiJ_B = 0
+                        tarifBase.Tarif_DemiJ_B = 0
                     End If
                     If _dr.Item("TARIF_1J_B") IsNot DBNull.Value Then
-                        x.Tarif_1J_B = _dr.GetDecimal("TARIF_1J_B")
+                        tarifBase.Tarif_1J_B = _dr.GetDecimal("TARIF_1J_B")
                     Else
-                        x.Tarif_1J_B = 0
+                        tarifBase.Tarif_1J_B = 0
                     End If
                     If _dr.Item("TARIF_TTC_1J_B") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_B = _dr.GetDecimal("TARIF_TTC_1J_B")
+                        tarifBase.Tarif_TTC_1J_B = _dr.GetDecimal("TARIF_TTC_1J_B")
                     Else
-                        x.Tarif_TTC_1J_B = 0
+                        tarifBase.Tarif_TTC_1J_B = 0
                     End If
                     If _dr.Item("TARIF_2J_B") IsNot DBNull.Value Then
-                        x.Tarif_2J_B = _dr.GetDecimal("TARIF_2J_B")
+                        tarifBase.Tarif_2J_B = _dr.GetDecimal("TARIF_2J_B")
                     Else
-                        x.Tarif_2J_B = 0
+                        tarifBase.Tarif_2J_B = 0
                     End If
                     If _dr.Item("TARIF_3J_B") IsNot DBNull.Value Then
-                        x.Tarif_3J_B = _dr.GetDecimal("TARIF_3J_B")
+                        tarifBase.Tarif_3J_B = _dr.GetDecimal("TARIF_3J_B")
                     Else
-                        x.Tarif_3J_B = 0
+                        tarifBase.Tarif_3J_B = 0
                     End If
                     If _dr.Item("TARIF_4J_B") IsNot DBNull.Value Then
-                        x.Tarif_4J_B = _dr.GetDecimal("TARIF_4J_B")
+                        tarifBase.Tarif_4J_B = _dr.GetDecimal("TARIF_4J_B")
                     Else
-                        x.Tarif_4J_B = 0
+                        tarifBase.Tarif_4J_B = 0
                     End If
                     If _dr.Item("TARIF_5J_B") IsNot DBNull.Value Then
-                        x.Tarif_5J_B = _dr.GetDecimal("TARIF_5J_B")
+                        tarifBase.Tarif_5J_B = _dr.GetDecimal("TARIF_5J_B")
                     Else
-                        x.Tarif_5J_B = 0
+                        tarifBase.Tarif_5J_B = 0
                     End If
                     If _dr.Item("TARIF_WE_B") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_B = _dr.GetDecimal("TARIF_WE_B")
+                        tarifBase.Tarif_Weekend_B = _dr.GetDecimal("TARIF_WE_B")
                     Else
-                        x.Tarif_Weekend_B = 0
+                        tarifBase.Tarif_Weekend_B = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_B") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_B = _dr.GetDecimal("TARIF_SEMAINE_B")
+                        tarifBase.Tarif_Semaine_B = _dr.GetDecimal("TARIF_SEMAINE_B")
                     Else
-                        x.Tarif_Semaine_B = 0
+                        tarifBase.Tarif_Semaine_B = 0
                     End If
                     If _dr.Item("TARIF_MOIS_B") IsNot DBNull.Value Then
-                        x.Tarif_Mois_B = _dr.GetDecimal("TARIF_MOIS_B")
+                        tarifBase.Tarif_Mois_B = _dr.GetDecimal("TARIF_MOIS_B")
                     Else
-                        x.Tarif_Mois_B = 0
+                        tarifBase.Tarif_Mois_B = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_B") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_B = _dr.GetDecimal("TARIF_TRIMESTRE_B")
+                        tarifBase.Tarif_Trimestre_B = _dr.GetDecimal("TARIF_TRIMESTRE_B")
                     Else
-                        x.Tarif_Trimestre_B = 0
+                        tarifBase.Tarif_Trimestre_B = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_B") IsNot DBNull.Value Then
-                        x.Tarif_Annee_B = _dr.GetDecimal("TARIF_ANNEE_B")
+                        tarifBase.Tarif_Annee_B = _dr.GetDecimal("TARIF_ANNEE_B")
                     Else
-                        x.Tarif_Annee_B = 0
+                        tarifBase.Tarif_Annee_B = 0
                     End If
                     If _dr.Item("TARIF_DEMI_H_C") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_C = _dr.GetDecimal("TARIF_DEMI_H_C")
+                        tarifBase.Tarif_DemiH_C = _dr.GetDecimal("TARIF_DEMI_H_C")
                     Else
-                        x.Tarif_DemiH_C = 0
+                        tarifBase.Tarif_DemiH_C = 0
                     End If
                     If _dr.Item("TARIF_1H_C") IsNot DBNull.Value Then
-                        x.Tarif_1H_C = _dr.GetDecimal("TARIF_1H_C")
+                        tarifBase.Tarif_1H_C = _dr.GetDecimal("TARIF_1H_C")
                     Else
-                        x.Tarif_1H_C = 0
+                        tarifBase.Tarif_1H_C = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_C") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_C = _dr.GetDecimal("TARIF_DEMI_J_C")
+                        tarifBase.Tarif_DemiJ_C = _dr.GetDecimal("TARIF_DEMI_J_C")
                     Else
-                        x.Tarif_DemiJ_C = 0
+                        tarifBase.Tarif_DemiJ_C = 0
                     End If
                     If _dr.Item("TARIF_1J_C") IsNot DBNull.Value Then
-                        x.Tarif_1J_C = _dr.GetDecimal("TARIF_1J_C")
+                        tarifBase.Tarif_1J_C = _dr.GetDecimal("TARIF_1J_C")
                     Else
-                        x.Tarif_1J_C = 0
+                        tarifBase.Tarif_1J_C = 0
                     End If
                     If _dr.Item("TARIF_TTC_1J_C") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_C = _dr.GetDecimal("TARIF_TTC_1J_C")
+                        tarifBase.Tarif_TTC_1J_C = _dr.GetDecimal("TARIF_TTC_1J_C")
                     Else
-                        x.Tarif_TTC_1J_C = 0
+                        tarifBase.Tarif_TTC_1J_C = 0
                     End If
                     If _dr.Item("TARIF_2J_C") IsNot DBNull.Value Then
-                        x.Tarif_2J_C = _dr.GetDecimal("TARIF_2J_C")
+                        tarifBase.Tarif_2J_C = _dr.GetDecimal("TARIF_2J_C")
                     Else
-                        x.Tarif_2J_C = 0
+                        tarifBase.Tarif_2J_C = 0
                     End If
                     If _dr.Item("TARIF_3J_C") IsNot DBNull.Value Then
-                        x.Tarif_3J_C = _dr.GetDecimal("TARIF_3J_C")
+                        tarifBase.Tarif_3J_C = _dr.GetDecimal("TARIF_3J_C")
                     Else
-                        x.Tarif_3J_C = 0
+                        tarifBase.Tarif_3J_C = 0
                     End If
                     If _dr.Item("TARIF_4J_C") IsNot DBNull.Value Then
-                        x.Tarif_4J_C = _dr.GetDecimal("TARIF_4J_C")
+                        tarifBase.Tarif_4J_C = _dr.GetDecimal("TARIF_4J_C")
                     Else
-                        x.Tarif_4J_C = 0
+                        tarifBase.Tarif_4J_C = 0
                     End If
                     If _dr.Item("TARIF_5J_C") IsNot DBNull.Value Then
-                        x.Tarif_5J_C = _dr.GetDecimal("TARIF_5J_C")
+                        tarifBase.Tarif_5J_C = _dr.GetDecimal("TARIF_5J_C")
                     Else
-                        x.Tarif_5J_C = 0
+                        tarifBase.Tarif_5J_C = 0
                     End If
                     If _dr.Item("TARIF_WE_C") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_C = _dr.GetDecimal("TARIF_WE_C")
+                        tarifBase.Tarif_Weekend_C = _dr.GetDecimal("TARIF_WE_C")
                     Else
-                        x.Tarif_Weekend_C = 0
+                        tarifBase.Tarif_Weekend_C = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_C") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_C = _dr.GetDecimal("TARIF_SEMAINE_C")
+                        tarifBase.Tarif_Semaine_C = _dr.GetDecimal("TARIF_SEMAINE_C")
                     Else
-                        x.Tarif_Semaine_C = 0
+                        tarifBase.Tarif_Semaine_C = 0
                     End If
                     If _dr.Item("TARIF_MOIS_C") IsNot DBNull.Value Then
-                        x.Tarif_Mois_C = _dr.GetDecimal("TARIF_MOIS_C")
+                        tarifBase.Tarif_Mois_C = _dr.GetDecimal("TARIF_MOIS_C")
                     Else
-                        x.Tarif_Mois_C = 0
+                        tarifBase.Tarif_Mois_C = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_C") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_C = _dr.GetDecimal("TARIF_TRIMESTRE_C")
+                        tarifBase.Tarif_Trimestre_C = _dr.GetDecimal("TARIF_TRIMESTRE_C")
                     Else
-                        x.Tarif_Trimestre_C = 0
+                        tarifBase.Tarif_Trimestre_C = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_C") IsNot DBNull.Value Then
-                        x.Tarif_Annee_C = _dr.GetDecimal("TARIF_ANNEE_C")
+                        tarifBase.Tarif_Annee_C = _dr.GetDecimal("TARIF_ANNEE_C")
                     Else
-                        x.Tarif_Annee_C = 0
+                        tarifBase.Tarif_Annee_C = 0
                     End If
                     ' The four lease terms are the first rent, each following rent, the number of
                     ' rents and the purchase option. They are stored as separate columns and not
                     ' checked against each other here. A count of 0 can mean either NULL or a
                     ' stored zero.
                     If _dr.Item("LLD_LOYER_1") IsNot DBNull.Value Then
-                        x.LLD_1erLoyer = _dr.GetDecimal("LLD_LOYER_1")
+                        tarifBase.LLD_1erLoyer = _dr.GetDecimal("LLD_LOYER_1")
                     Else
-                        x.LLD_1erLoyer = 0
+                        tarifBase.LLD_1erLoyer = 0
                     End If
                     If _dr.Item("LLD_LOYER_SUIVANT") IsNot DBNull.Value Then
-                        x.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT")
+                        tarifBase.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT")
                     Else
-                        x.LLD_LoyerSuivant = 0
+                        tarifBase.LLD_LoyerSuivant = 0
                     End If
                     If _dr.Item("LLD_NB_LOYER") IsNot DBNull.Value Then
                         ' The lease count is read through GetDecimal and narrowed with
@@ -352,62 +352,62 @@ Public Class TarifBaseItemData
                         ' 3.5 gives 4) and throws OverflowException above 32767 or below -32768.
                         ' That exception is passed on by this method's Catch, so one out-of-range
                         ' count fails the whole read.
-                        x.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
+                        tarifBase.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                     Else
-                        x.LLD_NbLoyer = 0
+                        tarifBase.LLD_NbLoyer = 0
                     End If
                     If _dr.Item("LLD_OPTION_ACHAT") IsNot DBNull.Value Then
-                        x.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT")
+                        tarifBase.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT")
                     Else
-                        x.LLD_OptionAchat = 0
+                        tarifBase.LLD_OptionAchat = 0
                     End If
                     ' The insurance rates come in pairs, a first-day amount and a following-day
                     ' amount, with and without tax. As with the daily rates, the tax-inclusive
                     ' values are stored, not computed.
                     If _dr.Item("TARIF_ASSUR_J1") IsNot DBNull.Value Then
-                        x.Assurance_1erJour = _dr.GetDecimal("TARIF_ASSUR_J1")
+                        tarifBase.Assurance_1erJour = _dr.GetDecimal("TARIF_ASSUR_J1")
                     Else
-                        x.Assurance_1erJour = 0
+                        tarifBase.Assurance_1erJour = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_JSUIVANT") IsNot DBNull.Value Then
-                        x.Assurance_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_JSUIVANT")
+                        tarifBase.Assurance_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_JSUIVANT")
                     Else
-                        x.Assurance_JourSuivant = 0
+                        tarifBase.Assurance_JourSuivant = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_TTC_J1") IsNot DBNull.Value Then
-                        x.AssuranceTTC_1erJour = _dr.GetDecimal("TARIF_ASSUR_TTC_J1")
+                        tarifBase.AssuranceTTC_1erJour = _dr.GetDecimal("TARIF_ASSUR_TTC_J1")
                     Else
-                        x.AssuranceTTC_1erJour = 0
+                        tarifBase.AssuranceTTC_1erJour = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_TTC_JSUIVANT") IsNot DBNull.Value Then
-                        x.AssuranceTTC_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_TTC_JSUIVANT")
+                        tarifBase.AssuranceTTC_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_TTC_JSUIVANT")
                     Else
-                        x.AssuranceTTC_JourSuivant = 0
+                        tarifBase.AssuranceTTC_JourSuivant = 0
                     End If
                     If _dr.Item("TARIF_REPAS_MATIN") IsNot DBNull.Value Then
-                        x.TarifRepasMatin = _dr.GetDecimal("TARIF_REPAS_MATIN")
+                        tarifBase.TarifRepasMatin = _dr.GetDecimal("TARIF_REPAS_MATIN")
                     Else
-                        x.TarifRepasMatin = 0
+                        tarifBase.TarifRepasMatin = 0
                     End If
                     If _dr.Item("TARIF_REPAS_MIDI") IsNot DBNull.Value Then
-                        x.TarifRepasMidi = _dr.GetDecimal("TARIF_REPAS_MIDI")
+                        tarifBase.TarifRepasMidi = _dr.GetDecimal("TARIF_REPAS_MIDI")
                     Else
-                        x.TarifRepasMidi = 0
+                        tarifBase.TarifRepasMidi = 0
                     End If
                     If _dr.Item("TARIF_REPAS_SOIR") IsNot DBNull.Value Then
-                        x.TarifRepasSoir = _dr.GetDecimal("TARIF_REPAS_SOIR")
+                        tarifBase.TarifRepasSoir = _dr.GetDecimal("TARIF_REPAS_SOIR")
                     Else
-                        x.TarifRepasSoir = 0
+                        tarifBase.TarifRepasSoir = 0
                     End If
                     If _dr.Item("TARIF_HONORAIRE_AGENCE") IsNot DBNull.Value Then
-                        x.TarifHonoraireAgence = _dr.GetDecimal("TARIF_HONORAIRE_AGENCE")
+                        tarifBase.TarifHonoraireAgence = _dr.GetDecimal("TARIF_HONORAIRE_AGENCE")
                     Else
-                        x.TarifHonoraireAgence = 0
+                        tarifBase.TarifHonoraireAgence = 0
                     End If
                     If _dr.Item("TARIF_NETTOYAGE") IsNot DBNull.Value Then
-                        x.TarifNettoyageFinSejour = _dr.GetDecimal("TARIF_NETTOYAGE")
+                        tarifBase.TarifNettoyageFinSejour = _dr.GetDecimal("TARIF_NETTOYAGE")
                     Else
-                        x.TarifNettoyageFinSejour = 0
+                        tarifBase.TarifNettoyageFinSejour = 0
                     End If
                     If _dr.Item("TARIF_ASSURANCE") IsNot DBNull.Value Then
                         ' The column TARIF_ASSURANCE maps to the property PourcentageAssurance,
@@ -415,90 +415,90 @@ Public Class TarifBaseItemData
                         ' column names also differ from their property names. Renaming one means
                         ' editing both mapping methods, the INSERT placeholders, the UPDATE SET
                         ' list and both parameter blocks.
-                        x.PourcentageAssurance = _dr.GetDecimal("TARIF_ASSURANCE")
+                        tarifBase.PourcentageAssurance = _dr.GetDecimal("TARIF_ASSURANCE")
                     Else
-                        x.PourcentageAssurance = 0
+                        tarifBase.PourcentageAssurance = 0
                     End If
                     If _dr.Item("TARIF_TAXE_SEJOUR") IsNot DBNull.Value Then
-                        x.TarifTaxeSejour = _dr.GetDecimal("TARIF_TAXE_SEJOUR")
+                        tarifBase.TarifTaxeSejour = _dr.GetDecimal("TARIF_TAXE_SEJOUR")
                     Else
-                        x.TarifTaxeSejour = 0
+                        tarifBase.TarifTaxeSejour = 0
                     End If
                     If _dr.Item("TARIF_ADULT_SUPP") IsNot DBNull.Value Then
-                        x.TarifAdultSupp = _dr.GetDecimal("TARIF_ADULT_SUPP")
+                        tarifBase.TarifAdultSupp = _dr.GetDecimal("TARIF_ADULT_SUPP")
                     Else
-                        x.TarifAdultSupp = 0
+                        tarifBase.TarifAdultSupp = 0
                     End If
                     If _dr.Item("TARIF_ENFANT_SUPP") IsNot DBNull.Value Then
-                        x.TarifEnfantSupp = _dr.GetDecimal("TARIF_ENFANT_SUPP")
+                        tarifBase.TarifEnfantSupp = _dr.GetDecimal("TARIF_ENFANT_SUPP")
                     Else
-                        x.TarifEnfantSupp = 0
+                        tarifBase.TarifEnfantSupp = 0
                     End If
                     If _dr.Item("TARIF_DRAP") IsNot DBNull.Value Then
-                        x.TarifFournitureDrap = _dr.GetDecimal("TARIF_DRAP")
+                        tarifBase.TarifFournitureDrap = _dr.GetDecimal("TARIF_DRAP")
                     Else
-                        x.TarifFournitureDrap = 0
+                        tarifBase.TarifFournitureDrap = 0
                     End If
                     If _dr.Item("TARIF_LINGE") IsNot DBNull.Value Then
-                        x.TarifFournitureLinge = _dr.GetDecimal("TARIF_LINGE")
+                        tarifBase.TarifFournitureLinge = _dr.GetDecimal("TARIF_LINGE")
                     Else
-                        x.TarifFournitureLinge = 0
+                        tarifBase.TarifFournitureLinge = 0
                     End If
                     If _dr.Item("TARIF_VAISSELLE") IsNot DBNull.Value Then
-                        x.TarifFournitureVaisselle = _dr.GetDecimal("TARIF_VAISSELLE")
+                        tarifBase.TarifFournitureVaisselle = _dr.GetDecimal("TARIF_VAISSELLE")
                     Else
-                        x.TarifFournitureVaisselle = 0
+                        tarifBase.TarifFournitureVaisselle = 0
                     End If
                     If _dr.Item("TARIF_ANIMAL") IsNot DBNull.Value Then
-                        x.TarifAnimal = _dr.GetDecimal("TARIF_ANIMAL")
+                        tarifBase.TarifAnimal = _dr.GetDecimal("TARIF_ANIMAL")
                     Else
-                        x.TarifAnimal = 0
+                        tarifBase.TarifAnimal = 0
                     End If
                     If _dr.Item("TARIF_FEMME_MENAGE") IsNot DBNull.Value Then
-                        x.TarifFemmeMenage = _dr.GetDecimal("TARIF_FEMME_MENAGE")
+                        tarifBase.TarifFemmeMenage = _dr.GetDecimal("TARIF_FEMME_MENAGE")
                     Else
-                        x.TarifFemmeMenage = 0
+                        tarifBase.TarifFemmeMenage = 0
                     End If
                     If _dr.Item("TARIF_INTERNET") IsNot DBNull.Value Then
-                        x.TarifInternet = _dr.GetDecimal("TARIF_INTERNET")
+                        tarifBase.TarifInternet = _dr.GetDecimal("TARIF_INTERNET")
                     Else
-                        x.TarifInternet = 0
+                        tarifBase.TarifInternet = 0
                     End If
                     If _dr.Item("TARIF_CHAUFFAGE") IsNot DBNull.Value Then
-                        x.TarifChauffage = _dr.GetDecimal("TARIF_CHAUFFAGE")
+                        tarifBase.TarifChauffage = _dr.GetDecimal("TARIF_CHAUFFAGE")
                     Else
-                        x.TarifChauffage = 0
+                        tarifBase.TarifChauffage = 0
                     End If
                     If _dr.Item("TARIF_ELEC") IsNot DBNull.Value Then
-                        x.TarifElec = _dr.GetDecimal("TARIF_ELEC")
+                        tarifBase.TarifElec = _dr.GetDecimal("TARIF_ELEC")
                     Else
-                        x.TarifElec = 0
+                        tarifBase.TarifElec = 0
                     End If
                     If _dr.Item("TARIF_ORDI") IsNot DBNull.Value Then
-                        x.TarifOrdinateur = _dr.GetDecimal("TARIF_ORDI")
+                        tarifBase.TarifOrdinateur = _dr.GetDecimal("TARIF_ORDI")
                     Else
-                        x.TarifOrdinateur = 0
+                        tarifBase.TarifOrdinateur = 0
                     End If
                     If _dr.Item("TARIF_GAZ") IsNot DBNull.Value Then
-                        x.TarifGaz = _dr.GetDecimal("TARIF_GAZ")
+                        tarifBase.TarifGaz = _dr.GetDecimal("TARIF_GAZ")
                     Else
-                        x.TarifGaz = 0
+                        tarifBase.TarifGaz = 0
                     End If
                     If _dr.Item("TARIF_EAU") IsNot DBNull.Value Then
-                        x.TarifEau = _dr.GetDecimal("TARIF_EAU")
+                        tarifBase.TarifEau = _dr.GetDecimal("TARIF_EAU")
                     Else
-                        x.TarifEau = 0
+                        tarifBase.TarifEau = 0
                     End If
                     If _dr.Item("TARIF_WIFI") IsNot DBNull.Value Then
-                        x.TarifWifi = _dr.GetDecimal("TARIF_WIFI")
+                        tarifBase.TarifWifi = _dr.GetDecimal("TARIF_WIFI")
                     Else
-                        x.TarifWifi = 0
+                        tarifBase.TarifWifi = 0
                     End If
 
                 End While
             End If
 
-            Return x
+            Return tarifBase
         Catch ex As Exception
             ' Any exception raised while mapping ends up here, not only database errors: a missing
             ' column, a NULL key or an overflowing count. It is passed on to the caller instead of
@@ -525,367 +525,367 @@ Public Class TarifBaseItemData
                     ' A new object is created for each row. Reusing one instance would leave the
                     ' list holding the same reference many times, every entry showing the last
                     ' row's values.
-                    Dim x As New TarifsBaseItem
-                    x.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
-                    x.IdItem = _dr.GetInt32("ID_ITEM")
+                    Dim tarifBase As New TarifsBaseItem
+                    tarifBase.IdTarifsBaseItem = _dr.GetInt32("ID_TARIF_BASE")
+                    tarifBase.IdItem = _dr.GetInt32("ID_ITEM")
                     If _dr.Item("TARIF_DEMI_H_A") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_A = _dr.GetDecimal("TARIF_DEMI_H_A")
+                        tarifBase.Tarif_DemiH_A = _dr.GetDecimal("TARIF_DEMI_H_A")
                     Else
-                        x.Tarif_DemiH_A = 0
+                        tarifBase.Tarif_DemiH_A = 0
                     End If
                     If _dr.Item("TARIF_1H_A") IsNot DBNull.Value Then
-                        x.Tarif_1H_A = _dr.GetDecimal("TARIF_1H_A")
+                        tarifBase.Tarif_1H_A = _dr.GetDecimal("TARIF_1H_A")
                     Else
-                        x.Tarif_1H_A = 0
+                        tarifBase.Tarif_1H_A = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_A") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_A = _dr.GetDecimal("TARIF_DEMI_J_A")
+                        tarifBase.Tarif_DemiJ_A = _dr.GetDecimal("TARIF_DEMI_J_A")
                     Else
-                        x.Tarif_DemiJ_A = 0
+                        tarifBase.Tarif_DemiJ_A = 0
                     End If
                     If _dr.Item("TARIF_1J_A") IsNot DBNull.Value Then
-                        x.Tarif_1J_A = _dr.GetDecimal("TARIF_1J_A")
+                        tarifBase.Tarif_1J_A = _dr.GetDecimal("TARIF_1J_A")
                     Else
-                        x.Tarif_1J_A = 0
+                        tarifBase.Tarif_1J_A = 0
                     End If
                     If _dr.Item("TARIF_TTC_1J_A") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_A = _dr.GetDecimal("TARIF_TTC_1J_A")
+                        tarifBase.Tarif_TTC_1J_A = _dr.GetDecimal("TARIF_TTC_1J_A")
                     Else
-                        x.Tarif_TTC_1J_A = 0
+                        tarifBase.Tarif_TTC_1J_A = 0
                     End If
                     If _dr.Item("TARIF_2J_A") IsNot DBNull.Value Then
-                        x.Tarif_2J_A = _dr.GetDecimal("TARIF_2J_A")
+                        tarifBase.Tarif_2J_A = _dr.GetDecimal("TARIF_2J_A")
                     Else
-                        x.Tarif_2J_A = 0
+                        tarifBase.Tarif_2J_A = 0
                     End If
                     If _dr.Item("TARIF_3J_A") IsNot DBNull.Value Then
-                        x.Tarif_3J_A = _dr.GetDecimal("TARIF_3J_A")
+                        tarifBase.Tarif_3J_A = _dr.GetDecimal("TARIF_3J_A")
                     Else
-                        x.Tarif_3J_A = 0
+                        tarifBase.Tarif_3J_A = 0
                     End If
                     If _dr.Item("TARIF_4J_A") IsNot DBNull.Value Then
-                        x.Tarif_4J_A = _dr.GetDecimal("TARIF_4J_A")
+                        tarifBase.Tarif_4J_A = _dr.GetDecimal("TARIF_4J_A")
                     Else
-                        x.Tarif_4J_A = 0
+                        tarifBase.Tarif_4J_A = 0
                     End If
                     If _dr.Item("TARIF_5J_A") IsNot DBNull.Value Then
-                        x.Tarif_5J_A = _dr.GetDecimal("TARIF_5J_A")
+                        tarifBase.Tarif_5J_A = _dr.GetDecimal("TARIF_5J_A")
                     Else
-                        x.Tarif_5J_A = 0
+                        tarifBase.Tarif_5J_A = 0
                     End If
                     If _dr.Item("TARIF_WE_A") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_A = _dr.GetDecimal("TARIF_WE_A")
+                        tarifBase.Tarif_Weekend_A = _dr.GetDecimal("TARIF_WE_A")
                     Else
-                        x.Tarif_Weekend_A = 0
+                        tarifBase.Tarif_Weekend_A = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_A") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_A = _dr.GetDecimal("TARIF_SEMAINE_A")
+                        tarifBase.Tarif_Semaine_A = _dr.GetDecimal("TARIF_SEMAINE_A")
                     Else
-                        x.Tarif_Semaine_A = 0
+                        tarifBase.Tarif_Semaine_A = 0
                     End If
                     If _dr.Item("TARIF_MOIS_A") IsNot DBNull.Value Then
-                        x.Tarif_Mois_A = _dr.GetDecimal("TARIF_MOIS_A")
+                        tarifBase.Tarif_Mois_A = _dr.GetDecimal("TARIF_MOIS_A")
                     Else
-                        x.Tarif_Mois_A = 0
+                        tarifBase.Tarif_Mois_A = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_A") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_A = _dr.GetDecimal("TARIF_TRIMESTRE_A")
+                        tarifBase.Tarif_Trimestre_A = _dr.GetDecimal("TARIF_TRIMESTRE_A")
                     Else
-                        x.Tarif_Trimestre_A = 0
+                        tarifBase.Tarif_Trimestre_A = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_A") IsNot DBNull.Value Then
-                        x.Tarif_Annee_A = _dr.GetDecimal("TARIF_ANNEE_A")
+                        tarifBase.Tarif_Annee_A = _dr.GetDecimal("TARIF_ANNEE_A")
                     Else
-                        x.Tarif_Annee_A = 0
+                        tarifBase.Tarif_Annee_A = 0
                     End If
                     If _dr.Item("TARIF_DEMI_H_B") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_B = _dr.GetDecimal("TARIF_DEMI_H_B")
+                        tarifBase.Tarif_DemiH_B = _dr.GetDecimal("TARIF_DEMI_H_B")
                     Else
-                        x.Tarif_DemiH_B = 0
+                        tarifBase.Tarif_DemiH_B = 0
                     End If
                     If _dr.Item("TARIF_1H_B") IsNot DBNull.Value Then
-                        x.Tarif_1H_B = _dr.GetDecimal("TARIF_1H_B")
+                        tarifBase.Tarif_1H_B = _dr.GetDecimal("TARIF_1H_B")
                     Else
-                        x.Tarif_1H_B = 0
+                        tarifBase.Tarif_1H_B = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_B") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_B = _dr.GetDecimal("TARIF_DEMI_J_B")
+                        tarifBase.Tarif_DemiJ_B = _dr.GetDecimal("TARIF_DEMI_J_B")
                     Else
-                        x.Tarif_DemiJ_B = 0
+                        tarifBase.Tarif_DemiJ_B = 0
                     End If
                     If _dr.Item("TARIF_1J_B") IsNot DBNull.Value Then
-                        x.Tarif_1J_B = _dr.GetDecimal("TARIF_1J_B")
+                        tarifBase.Tarif_1J_B = _dr.GetDecimal("TARIF_1J_B")
                     Else
-                        x.Tarif_1J_B = 0
+                        tarifBase.Tarif_1J_B = 0
                     End If
                     If _dr.Item("TARIF_TTC_1J_B") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_B = _dr.GetDecimal("TARIF_TTC_1J_B")
+                        tarifBase.Tarif_TTC_1J_B = _dr.GetDecimal("TARIF_TTC_1J_B")
                     Else
-                        x.Tarif_TTC_1J_B = 0
+                        tarifBase.Tarif_TTC_1J_B = 0
                     End If
                     If _dr.Item("TARIF_2J_B") IsNot DBNull.Value Then
-                        x.Tarif_2J_B = _dr.GetDecimal("TARIF_2J_B")
+                        tarifBase.Tarif_2J_B = _dr.GetDecimal("TARIF_2J_B")
                     Else
-                        x.Tarif_2J_B = 0
+                        tarifBase.Tarif_2J_B = 0
                     End If
                     If _dr.Item("TARIF_3J_B") IsNot DBNull.Value Then
-                        x.Tarif_3J_B = _dr.GetDecimal("TARIF_3J_B")
+                        tarifBase.Tarif_3J_B = _dr.GetDecimal("TARIF_3J_B")
                     Else
-                        x.Tarif_3J_B = 0
+                        tarifBase.Tarif_3J_B = 0
                     End If
                     If _dr.Item("TARIF_4J_B") IsNot DBNull.Value Then
-                        x.Tarif_4J_B = _dr.GetDecimal("TARIF_4J_B")
+                        tarifBase.Tarif_4J_B = _dr.GetDecimal("TARIF_4J_B")
                     Else
-                        x.Tarif_4J_B = 0
+                        tarifBase.Tarif_4J_B = 0
                     End If
                     If _dr.Item("TARIF_5J_B") IsNot DBNull.Value Then
-                        x.Tarif_5J_B = _dr.GetDecimal("TARIF_5J_B")
+                        tarifBase.Tarif_5J_B = _dr.GetDecimal("TARIF_5J_B")
                     Else
-                        x.Tarif_5J_B = 0
+                        tarifBase.Tarif_5J_B = 0
                     End If
                     If _dr.Item("TARIF_WE_B") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_B = _dr.GetDecimal("TARIF_WE_B")
+                        tarifBase.Tarif_Weekend_B = _dr.GetDecimal("TARIF_WE_B")
                     Else
-                        x.Tarif_Weekend_B = 0
+                        tarifBase.Tarif_Weekend_B = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_B") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_B = _dr.GetDecimal("TARIF_SEMAINE_B")
+                        tarifBase.Tarif_Semaine_B = _dr.GetDecimal("TARIF_SEMAINE_B")
                     Else
-                        x.Tarif_Semaine_B = 0
+                        tarifBase.Tarif_Semaine_B = 0
                     End If
                     If _dr.Item("TARIF_MOIS_B") IsNot DBNull.Value Then
-                        x.Tarif_Mois_B = _dr.GetDecimal("TARIF_MOIS_B")
+                        tarifBase.Tarif_Mois_B = _dr.GetDecimal("TARIF_MOIS_B")
                     Else
-                        x.Tarif_Mois_B = 0
+                        tarifBase.Tarif_Mois_B = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_B") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_B = _dr.GetDecimal("TARIF_TRIMESTRE_B")
+                        tarifBase.Tarif_Trimestre_B = _dr.GetDecimal("TARIF_TRIMESTRE_B")
                     Else
-                        x.Tarif_Trimestre_B = 0
+                        tarifBase.Tarif_Trimestre_B = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_B") IsNot DBNull.Value Then
-                        x.Tarif_Annee_B = _dr.GetDecimal("TARIF_ANNEE_B")
+                        tarifBase.Tarif_Annee_B = _dr.GetDecimal("TARIF_ANNEE_B")
                     Else
-                        x.Tarif_Annee_B = 0
+                        tarifBase.Tarif_Annee_B = 0
                     End If
                     If _dr.Item("TARIF_DEMI_H_C") IsNot DBNull.Value Then
-                        x.Tarif_DemiH_C = _dr.GetDecimal("TARIF_DEMI_H_C")
+                        tarifBase.Tarif_DemiH_C = _dr.GetDecimal("TARIF_DEMI_H_C")
                     Else
-                        x.Tarif_DemiH_C = 0
+                        tarifBase.Tarif_DemiH_C = 0
                     End If
                     If _dr.Item("TARIF_1H_C") IsNot DBNull.Value Then
-                        x.Tarif_1H_C = _dr.GetDecimal("TARIF_1H_C")
+                        tarifBase.Tarif_1H_C = _dr.GetDecimal("TARIF_1H_C")
                     Else
-                        x.Tarif_1H_C = 0
+                        tarifBase.Tarif_1H_C = 0
                     End If
                     If _dr.Item("TARIF_DEMI_J_C") IsNot DBNull.Value Then
-                        x.Tarif_DemiJ_C = _dr.GetDecimal("TARIF_DEMI_J_C")
+                        tarifBase.Tarif_DemiJ_C = _dr.GetDecimal("TARIF_DEMI_J_C")
                     Else
-                        x.Tarif_DemiJ_C = 0
+                        tarifBase.Tarif_DemiJ_C = 0
                     End If
                     If _dr.Item("TARIF_1J_C") IsNot DBNull.Value Then
-                        x.Tarif_1J_C = _dr.GetDecimal("TARIF_1J_C")
+                        tarifBase.Tarif_1J_C = _dr.GetDecimal("TARIF_1J_C")
                     Else
-                        x.Tarif_1J_C = 0
+                        tarifBase.Tarif_1J_C = 0
                     End If
                     If _dr.Item("TARIF_TTC_1J_C") IsNot DBNull.Value Then
-                        x.Tarif_TTC_1J_C = _dr.GetDecimal("TARIF_TTC_1J_C")
+                        tarifBase.Tarif_TTC_1J_C = _dr.GetDecimal("TARIF_TTC_1J_C")
                     Else
-                        x.Tarif_TTC_1J_C = 0
+                        tarifBase.Tarif_TTC_1J_C = 0
                     End If
                     If _dr.Item("TARIF_2J_C") IsNot DBNull.Value Then
-                        x.Tarif_2J_C = _dr.GetDecimal("TARIF_2J_C")
+                        tarifBase.Tarif_2J_C = _dr.GetDecimal("TARIF_2J_C")
                     Else
-                        x.Tarif_2J_C = 0
+                        tarifBase.Tarif_2J_C = 0
                     End If
                     If _dr.Item("TARIF_3J_C") IsNot DBNull.Value Then
-                        x.Tarif_3J_C = _dr.GetDecimal("TARIF_3J_C")
+                        tarifBase.Tarif_3J_C = _dr.GetDecimal("TARIF_3J_C")
                     Else
-                        x.Tarif_3J_C = 0
+                        tarifBase.Tarif_3J_C = 0
                     End If
                     If _dr.Item("TARIF_4J_C") IsNot DBNull.Value Then
-                        x.Tarif_4J_C = _dr.GetDecimal("TARIF_4J_C")
+                        tarifBase.Tarif_4J_C = _dr.GetDecimal("TARIF_4J_C")
                     Else
-                        x.Tarif_4J_C = 0
+                        tarifBase.Tarif_4J_C = 0
                     End If
                     If _dr.Item("TARIF_5J_C") IsNot DBNull.Value Then
-                        x.Tarif_5J_C = _dr.GetDecimal("TARIF_5J_C")
+                        tarifBase.Tarif_5J_C = _dr.GetDecimal("TARIF_5J_C")
                     Else
-                        x.Tarif_5J_C = 0
+                        tarifBase.Tarif_5J_C = 0
                     End If
                     If _dr.Item("TARIF_WE_C") IsNot DBNull.Value Then
-                        x.Tarif_Weekend_C = _dr.GetDecimal("TARIF_WE_C")
+                        tarifBase.Tarif_Weekend_C = _dr.GetDecimal("TARIF_WE_C")
                     Else
-                        x.Tarif_Weekend_C = 0
+                        tarifBase.Tarif_Weekend_C = 0
                     End If
                     If _dr.Item("TARIF_SEMAINE_C") IsNot DBNull.Value Then
-                        x.Tarif_Semaine_C = _dr.GetDecimal("TARIF_SEMAINE_C")
+                        tarifBase.Tarif_Semaine_C = _dr.GetDecimal("TARIF_SEMAINE_C")
                     Else
-                        x.Tarif_Semaine_C = 0
+                        tarifBase.Tarif_Semaine_C = 0
                     End If
                     If _dr.Item("TARIF_MOIS_C") IsNot DBNull.Value Then
-                        x.Tarif_Mois_C = _dr.GetDecimal("TARIF_MOIS_C")
+                        tarifBase.Tarif_Mois_C = _dr.GetDecimal("TARIF_MOIS_C")
                     Else
-                        x.Tarif_Mois_C = 0
+                        tarifBase.Tarif_Mois_C = 0
                     End If
                     If _dr.Item("TARIF_TRIMESTRE_C") IsNot DBNull.Value Then
-                        x.Tarif_Trimestre_C = _dr.GetDecimal("TARIF_TRIMESTRE_C")
+                        tarifBase.Tarif_Trimestre_C = _dr.GetDecimal("TARIF_TRIMESTRE_C")
                     Else
-                        x.Tarif_Trimestre_C = 0
+                        tarifBase.Tarif_Trimestre_C = 0
                     End If
                     If _dr.Item("TARIF_ANNEE_C") IsNot DBNull.Value Then
-                        x.Tarif_Annee_C = _dr.GetDecimal("TARIF_ANNEE_C")
+                        tarifBase.Tarif_Annee_C = _dr.GetDecimal("TARIF_ANNEE_C")
                     Else
-                        x.Tarif_Annee_C = 0
+                        tarifBase.Tarif_Annee_C = 0
                     End If
                     If _dr.Item("LLD_LOYER_1") IsNot DBNull.Value Then
-                        x.LLD_1erLoyer = _dr.GetDecimal("LLD_LOYER_1")
+                        tarifBase.LLD_1erLoyer = _dr.GetDecimal("LLD_LOYER_1")
                     Else
-                        x.LLD_1erLoyer = 0
+                        tarifBase.LLD_1erLoyer = 0
                     End If
                     If _dr.Item("LLD_LOYER_SUIVANT") IsNot DBNull.Value Then
-                        x.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT")
+                        tarifBase.LLD_LoyerSuivant = _dr.GetDecimal("LLD_LOYER_SUIVANT")
                     Else
-                        x.LLD_LoyerSuivant = 0
+                        tarifBase.LLD_LoyerSuivant = 0
                     End If
                     If _dr.Item("LLD_NB_LOYER") IsNot DBNull.Value Then
-                        x.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
+                        tarifBase.LLD_NbLoyer = Convert.ToInt16(_dr.GetDecimal("LLD_NB_LOYER"))
                     Else
-                        x.LLD_NbLoyer = 0
+                        tarifBase.LLD_NbLoyer = 0
                     End If
                     If _dr.Item("LLD_OPTION_ACHAT") IsNot DBNull.Value Then
-                        x.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT")
+                        tarifBase.LLD_OptionAchat = _dr.GetDecimal("LLD_OPTION_ACHAT")
                     Else
-                        x.LLD_OptionAchat = 0
+                        tarifBase.LLD_OptionAchat = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_J1") IsNot DBNull.Value Then
-                        x.Assurance_1erJour = _dr.GetDecimal("TARIF_ASSUR_J1")
+                        tarifBase.Assurance_1erJour = _dr.GetDecimal("TARIF_ASSUR_J1")
                     Else
-                        x.Assurance_1erJour = 0
+                        tarifBase.Assurance_1erJour = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_JSUIVANT") IsNot DBNull.Value Then
-                        x.Assurance_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_JSUIVANT")
+                        tarifBase.Assurance_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_JSUIVANT")
                     Else
-                        x.Assurance_JourSuivant = 0
+                        tarifBase.Assurance_JourSuivant = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_TTC_J1") IsNot DBNull.Value Then
-                        x.AssuranceTTC_1erJour = _dr.GetDecimal("TARIF_ASSUR_TTC_J1")
+                        tarifBase.AssuranceTTC_1erJour = _dr.GetDecimal("TARIF_ASSUR_TTC_J1")
                     Else
-                        x.AssuranceTTC_1erJour = 0
+                        tarifBase.AssuranceTTC_1erJour = 0
                     End If
                     If _dr.Item("TARIF_ASSUR_TTC_JSUIVANT") IsNot DBNull.Value Then
-                        x.AssuranceTTC_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_TTC_JSUIVANT")
+                        tarifBase.AssuranceTTC_JourSuivant = _dr.GetDecimal("TARIF_ASSUR_TTC_JSUIVANT")
                     Else
-                        x.AssuranceTTC_JourSuivant = 0
+                        tarifBase.AssuranceTTC_JourSuivant = 0
                     End If
                     If _dr.Item("TARIF_REPAS_MATIN") IsNot DBNull.Value Then
-                        x.TarifRepasMatin = _dr.GetDecimal("TARIF_REPAS_MATIN")
+                        tarifBase.TarifRepasMatin = _dr.GetDecimal("TARIF_REPAS_MATIN")
                     Else
-                        x.TarifRepasMatin = 0
+                        tarifBase.TarifRepasMatin = 0
                     End If
                     If _dr.Item("TARIF_REPAS_MIDI") IsNot DBNull.Value Then
-                        x.TarifRepasMidi = _dr.GetDecimal("TARIF_REPAS_MIDI")
+                        tarifBase.TarifRepasMidi = _dr.GetDecimal("TARIF_REPAS_MIDI")
                     Else
-                        x.TarifRepasMidi = 0
+                        tarifBase.TarifRepasMidi = 0
                     End If
                     If _dr.Item("TARIF_REPAS_SOIR") IsNot DBNull.Value Then
-                        x.TarifRepasSoir = _dr.GetDecimal("TARIF_REPAS_SOIR")
+                        tarifBase.TarifRepasSoir = _dr.GetDecimal("TARIF_REPAS_SOIR")
                     Else
-                        x.TarifRepasSoir = 0
+                        tarifBase.TarifRepasSoir = 0
                     End If
                     If _dr.Item("TARIF_HONORAIRE_AGENCE") IsNot DBNull.Value Then
-                        x.TarifHonoraireAgence = _dr.GetDecimal("TARIF_HONORAIRE_AGENCE")
+                        tarifBase.TarifHonoraireAgence = _dr.GetDecimal("TARIF_HONORAIRE_AGENCE")
                     Else
-                        x.TarifHonoraireAgence = 0
+                        tarifBase.TarifHonoraireAgence = 0
                     End If
                     If _dr.Item("TARIF_NETTOYAGE") IsNot DBNull.Value Then
-                        x.TarifNettoyageFinSejour = _dr.GetDecimal("TARIF_NETTOYAGE")
+                        tarifBase.TarifNettoyageFinSejour = _dr.GetDecimal("TARIF_NETTOYAGE")
                     Else
-                        x.TarifNettoyageFinSejour = 0
+                        tarifBase.TarifNettoyageFinSejour = 0
                     End If
                     If _dr.Item("TARIF_ASSURANCE") IsNot DBNull.Value Then
-                        x.PourcentageAssurance = _dr.GetDecimal("TARIF_ASSURANCE")
+                        tarifBase.PourcentageAssurance = _dr.GetDecimal("TARIF_ASSURANCE")
                     Else
-                        x.PourcentageAssurance = 0
+                        tarifBase.PourcentageAssurance = 0
                     End If
                     If _dr.Item("TARIF_TAXE_SEJOUR") IsNot DBNull.Value Then
-                        x.TarifTaxeSejour = _dr.GetDecimal("TARIF_TAXE_SEJOUR")
+                        tarifBase.TarifTaxeSejour = _dr.GetDecimal("TARIF_TAXE_SEJOUR")
                     Else
-                        x.TarifTaxeSejour = 0
+                        tarifBase.TarifTaxeSejour = 0
                     End If
                     If _dr.Item("TARIF_ADULT_SUPP") IsNot DBNull.Value Then
-                        x.TarifAdultSupp = _dr.GetDecimal("TARIF_ADULT_SUPP")
+                        tarifBase.TarifAdultSupp = _dr.GetDecimal("TARIF_ADULT_SUPP")
                     Else
-                        x.TarifAdultSupp = 0
+                        tarifBase.TarifAdultSupp = 0
                     End If
                     If _dr.Item("TARIF_ENFANT_SUPP") IsNot DBNull.Value Then
-                        x.TarifEnfantSupp = _dr.GetDecimal("TARIF_ENFANT_SUPP")
+                        tarifBase.TarifEnfantSupp = _dr.GetDecimal("TARIF_ENFANT_SUPP")
                     Else
-                        x.TarifEnfantSupp = 0
+                        tarifBase.TarifEnfantSupp = 0
                     End If
                     If _dr.Item("TARIF_DRAP") IsNot DBNull.Value Then
-                        x.TarifFournitureDrap = _dr.GetDecimal("TARIF_DRAP")
+                        tarifBase.TarifFournitureDrap = _dr.GetDecimal("TARIF_DRAP")
                     Else
-                        x.TarifFournitureDrap = 0
+                        tarifBase.TarifFournitureDrap = 0
                     End If
                     If _dr.Item("TARIF_LINGE") IsNot DBNull.Value Then
-                        x.TarifFournitureLinge = _dr.GetDecimal("TARIF_LINGE")
+                        tarifBase.TarifFournitureLinge = _dr.GetDecimal("TARIF_LINGE")
                     Else
-                        x.TarifFournitureLinge = 0
+                        tarifBase.TarifFournitureLinge = 0
                     End If
                     If _dr.Item("TARIF_VAISSELLE") IsNot DBNull.Value Then
-                        x.TarifFournitureVaisselle = _dr.GetDecimal("TARIF_VAISSELLE")
+                        tarifBase.TarifFournitureVaisselle = _dr.GetDecimal("TARIF_VAISSELLE")
                     Else
-                        x.TarifFournitureVaisselle = 0
+                        tarifBase.TarifFournitureVaisselle = 0
                     End If
                     If _dr.Item("TARIF_ANIMAL") IsNot DBNull.Value Then
-                        x.TarifAnimal = _dr.GetDecimal("TARIF_ANIMAL")
+                        tarifBase.TarifAnimal = _dr.GetDecimal("TARIF_ANIMAL")
                     Else
-                        x.TarifAnimal = 0
+                        tarifBase.TarifAnimal = 0
                     End If
                     If _dr.Item("TARIF_FEMME_MENAGE") IsNot DBNull.Value Then
-                        x.TarifFemmeMenage = _dr.GetDecimal("TARIF_FEMME_MENAGE")
+                        tarifBase.TarifFemmeMenage = _dr.GetDecimal("TARIF_FEMME_MENAGE")
                     Else
-                        x.TarifFemmeMenage = 0
+                        tarifBase.TarifFemmeMenage = 0
                     End If
                     If _dr.Item("TARIF_INTERNET") IsNot DBNull.Value Then
-                        x.TarifInternet = _dr.GetDecimal("TARIF_INTERNET")
+                        tarifBase.TarifInternet = _dr.GetDecimal("TARIF_INTERNET")
                     Else
-                        x.TarifInternet = 0
+                        tarifBase.TarifInternet = 0
                     End If
                     If _dr.Item("TARIF_CHAUFFAGE") IsNot DBNull.Value Then
-                        x.TarifChauffage = _dr.GetDecimal("TARIF_CHAUFFAGE")
+                        tarifBase.TarifChauffage = _dr.GetDecimal("TARIF_CHAUFFAGE")
                     Else
-                        x.TarifChauffage = 0
+                        tarifBase.TarifChauffage = 0
                     End If
                     If _dr.Item("TARIF_ELEC") IsNot DBNull.Value Then
-                        x.TarifElec = _dr.GetDecimal("TARIF_ELEC")
+                        tarifBase.TarifElec = _dr.GetDecimal("TARIF_ELEC")
                     Else
-                        x.TarifElec = 0
+                        tarifBase.TarifElec = 0
                     End If
                     If _dr.Item("TARIF_ORDI") IsNot DBNull.Value Then
-                        x.TarifOrdinateur = _dr.GetDecimal("TARIF_ORDI")
+                        tarifBase.TarifOrdinateur = _dr.GetDecimal("TARIF_ORDI")
                     Else
-                        x.TarifOrdinateur = 0
+                        tarifBase.TarifOrdinateur = 0
                     End If
                     If _dr.Item("TARIF_GAZ") IsNot DBNull.Value Then
-                        x.TarifGaz = _dr.GetDecimal("TARIF_GAZ")
+                        tarifBase.TarifGaz = _dr.GetDecimal("TARIF_GAZ")
                     Else
-                        x.TarifGaz = 0
+                        tarifBase.TarifGaz = 0
                     End If
                     If _dr.Item("TARIF_EAU") IsNot DBNull.Value Then
-                        x.TarifEau = _dr.GetDecimal("TARIF_EAU")
+                        tarifBase.TarifEau = _dr.GetDecimal("TARIF_EAU")
                     Else
-                        x.TarifEau = 0
+                        tarifBase.TarifEau = 0
                     End If
                     If _dr.Item("TARIF_WIFI") IsNot DBNull.Value Then
-                        x.TarifWifi = _dr.GetDecimal("TARIF_WIFI")
+                        tarifBase.TarifWifi = _dr.GetDecimal("TARIF_WIFI")
                     Else
-                        x.TarifWifi = 0
+                        tarifBase.TarifWifi = 0
                     End If
                     ' Rows are added in the order the reader returns them. Without ORDER BY that
                     ' order is not guaranteed by SQL, so callers must not rely on it.
-                    List.Add(x)
+                    List.Add(tarifBase)
                 End While
             End If
             Return List
