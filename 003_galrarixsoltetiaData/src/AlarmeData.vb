@@ -54,17 +54,17 @@ Public Class AlarmeData
         ' With an inner join, putting the filter in the ON clause keeps the same rows as a WHERE
         ' clause.
         Sql += " AND `evenement`.`ID_EVT` = @ID_EVT"
-        Dim entic As New Alarme
+        Dim uneAlarme As New Alarme
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             cmd.Parameters.AddWithValue("@ID_EVT", _idEvt)
             cmd.Parameters("@ID_EVT").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            entic = CreateSingleObjAlarme(dr)
+            uneAlarme = CreateSingleObjAlarme(dr)
 
             CloseDataReader(dr)
-            Return entic
+            Return uneAlarme
         Catch ex As MySqlException
             Throw New Exception("Error getAlarmeList to Database: " & ex.Message)
         Finally
