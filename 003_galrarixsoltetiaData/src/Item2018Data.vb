@@ -293,7 +293,7 @@ Public Class Item2018Data
                     End If
 
                     If l_lstObjAttr IsNot Nothing AndAlso l_lstObjAttr.Count > 0 AndAlso l_item.IdItem > 0 Then
-                        l_item.LstObjetAttributs = l_lstObjAttr.GetByIdItem(CType(l_item.IdItem, Integer))
+                        l_item.LstObjetAttributs = l_lstObjAttr.GetByIdItem(l_item.IdItem)
                     End If
 
 
@@ -1506,7 +1506,7 @@ Public Class Item2018Data
         If value IsNot Nothing AndAlso value.IdItem > 0 Then
 
             '' On s'assure que l'on a supprimer les attributs pour l'item pour eviter que le Demandeur n'ait pas changer un attribut.
-            ObjetAttributData.DeleteAttributItemByIdItem(CType(value.IdItem, Integer))
+            ObjetAttributData.DeleteAttributItemByIdItem(value.IdItem)
 
             ' The delete above has already run, so an empty or Nothing list leaves the item with
             ' no attributes at all.
@@ -1655,7 +1655,7 @@ Public Class Item2018Data
         If value IsNot Nothing AndAlso value.IdItem > 0 Then
 
             '' On s'assure que l'on a supprimer les attributs pour l'item pour eviter que le Demandeur n'ait pas changer un attribut.
-            ObjetAttributData.DeleteAttributItemByIdItem(CType(value.IdItem, Integer))
+            ObjetAttributData.DeleteAttributItemByIdItem(value.IdItem)
 
             If value.LstObjetAttributs IsNot Nothing AndAlso value.LstObjetAttributs.Count > 0 Then
 
@@ -1779,7 +1779,7 @@ Public Class Item2018Data
 
             ' The result is the count reported by DeleteAttributItemByIdItem, or 0 when there is
             ' no positive id.
-            Return ObjetAttributData.DeleteAttributItemByIdItem(CType(value.IdItem, Integer))
+            Return ObjetAttributData.DeleteAttributItemByIdItem(value.IdItem)
 
         End If
 
