@@ -74,7 +74,7 @@ Partial Public Class MaterielTPData
             conn = InitialiseConnectionInXmlFile(True)
             ' initialisation de cmd
             cmd = CreateCommande(conn, Sql)
-            cmd.Parameters.AddWithValue("@ID_ITEM", CType(value, Item).IdItem)
+            cmd.Parameters.AddWithValue("@ID_ITEM", value.IdItem)
             cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
 
             Dim nb As Integer
