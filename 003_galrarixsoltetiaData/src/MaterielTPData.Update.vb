@@ -57,8 +57,7 @@ Partial Public Class MaterielTPData
         ' ----------------------------------------------
 
         If Not value.TarifBaseItem Is Nothing AndAlso value.TarifBaseItem.IdTarifsBaseItem > 0 Then
-            Dim UpdateBase As Integer = TarifBaseItemData.UpdateTarifBase(value.TarifBaseItem)
-            Return UpdateBase
+            Return TarifBaseItemData.UpdateTarifBase(value.TarifBaseItem)
         Else
             Return 0 'Aucun updaté
         End If

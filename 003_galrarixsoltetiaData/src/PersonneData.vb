@@ -455,8 +455,7 @@ Public Class PersonneData
         If Not value.TarifBaseItem Is Nothing Then
             If value.IdItem > 0 Then
                 value.TarifBaseItem.IdItem = value.IdItem
-                Dim nbr As Integer = TarifBaseItemData.InsertTarifBase(value.TarifBaseItem)
-                Return nbr
+                Return TarifBaseItemData.InsertTarifBase(value.TarifBaseItem)
             End If
         End If
         Return 0
@@ -694,8 +693,7 @@ Public Class PersonneData
     Public Shared Function UpdateTarifBase(value As CoreStd.Personne) As Integer
         If Not value.TarifBaseItem Is Nothing Then
             If value.TarifBaseItem.IdTarifsBaseItem > 0 Then
-                Dim nbrInserted As Integer = TarifBaseItemData.UpdateTarifBase(value.TarifBaseItem)
-                Return nbrInserted
+                Return TarifBaseItemData.UpdateTarifBase(value.TarifBaseItem)
             End If
         End If
         Return 0
@@ -946,8 +944,7 @@ Public Class PersonneData
     Public Shared Function DeleteTarifBase(value As CoreStd.Personne) As Integer
         If Not value.TarifBaseItem Is Nothing Then
             If value.TarifBaseItem.IdTarifsBaseItem > 0 Then
-                Dim nbr As Integer = TarifBaseItemData.DeleteTarifBase(value.TarifBaseItem)
-                Return nbr
+                Return TarifBaseItemData.DeleteTarifBase(value.TarifBaseItem)
             End If
         End If
         Return 0
