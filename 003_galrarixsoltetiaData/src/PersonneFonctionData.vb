@@ -212,11 +212,11 @@ Public Class PersonneFonctionData
             cmd.Parameters("@LIBELLE").Direction = ParameterDirection.Input
 
             'execute la commande
-            Dim id As Integer = cmd.ExecuteNonQuery
+            Dim nbLignes As Integer = cmd.ExecuteNonQuery
 
             ' ExecuteNonQuery returns the number of affected rows, so this is 1 for a single
             ' inserted row, not the new id.
-            Return id
+            Return nbLignes
 
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " + ex.Message)

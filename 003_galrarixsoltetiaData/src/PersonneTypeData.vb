@@ -205,11 +205,11 @@ Public Class PersonneTypeData
             cmd.Parameters("@LIBELLE").Direction = ParameterDirection.Input
 
             'execute la commande
-            Dim id As Integer = cmd.ExecuteNonQuery
+            Dim nbLignes As Integer = cmd.ExecuteNonQuery
 
             ' This is the affected row count from ExecuteNonQuery, 1 for one inserted row, not the
             ' id.
-            Return id
+            Return nbLignes
 
         Catch ex As MySqlException
             Throw New Exception("Error request inserting to Database: " + ex.Message)
