@@ -624,14 +624,14 @@ Public Class AgenceData
             cmd.Parameters.AddWithValue("@COULEUR", value.CouleurAgence)
             cmd.Parameters("@COULEUR").Direction = ParameterDirection.Input
 
-            Dim listUpdate As Integer = cmd.ExecuteNonQuery()
+            Dim nbLignesAgence As Integer = cmd.ExecuteNonQuery()
 
             'modification de l'adresse de l'agence
-            Dim Item2 As Integer = UpdateAdresse(value)
+            Dim nbLignesAdresse As Integer = UpdateAdresse(value)
 
             ' The result is branch rows plus address rows. For example, 1 + 1 = 2 when both are
             ' updated, and 1 when IdAdresse is 0 and the address is skipped.
-            Return listUpdate + Item2
+            Return nbLignesAgence + nbLignesAdresse
         Catch myerror As MySqlException
             Throw New Exception("Error request update to Database: " & myerror.ToString)
         Finally
@@ -643,12 +643,12 @@ Public Class AgenceData
 
         Try
 
-            Dim listUpdate As Integer = 0
+            Dim nbLignes As Integer = 0
             'on fait la modification de l'adresse courante de l'agence
             If value.Adresse.IdAdresse > 0 Then
-                listUpdate = AdresseData.Update(value.Adresse)
+                nbLignes = AdresseData.Update(value.Adresse)
             End If
-            Return listUpdate
+            Return nbLignes
 
         Catch myerror As MySqlException
             Throw New Exception("Error request update to Database: " & myerror.ToString)
@@ -663,7 +663,7 @@ Public Class AgenceData
     ''' </summary>
     Public Shared Function Delete(value As CoreStd.Agence) As Int32
 
-        Dim listUpdate As Integer
+        Dim nbLignesAgence As Integer
 
         ' This local Sql hides the shared field, so this query text cannot be overwritten by
         ' another method while the command is being built.
@@ -678,14 +678,14 @@ Public Class AgenceData
 
             ' The branch row is deleted before its address. If DeleteAdresse then fails, the
             ' branch is already gone.
-            listUpdate = cmd.ExecuteNonQuery()
+            nbLignesAgence = cmd.ExecuteNonQuery()
             'suppression de l'adresse de l'agence
 
-            Dim Item2 As Integer = DeleteAdresse(value)
+            Dim nbLignesAdresse As Integer = DeleteAdresse(value)
 
             ' Returns the count of branch rows deleted plus address rows deleted, for example 1 +
             ' 1 = 2, or 1 when no address number is set.
-            Return listUpdate + Item2
+            Return nbLignesAgence + nbLignesAdresse
 
         Catch myerror As MySqlException
             Throw New Exception("Error request delete to Database: " & myerror.ToString)
@@ -699,12 +699,12 @@ Public Class AgenceData
 
         Try
 
-            Dim listUpdate As Integer = 0
+            Dim nbLignes As Integer = 0
             'on fait la suppression de l'adresse courante de l'agence
             If value.Adresse.IdAdresse > 0 Then
-                listUpdate = AdresseData.Delete(value.Adresse)
+                nbLignes = AdresseData.Delete(value.Adresse)
             End If
-            Return listUpdate
+            Return nbLignes
 
         Catch myerror As MySqlException
             Throw New Exception("Error request delete adresse bien immo to Database: " & myerror.ToString)
