@@ -98,12 +98,12 @@ Public Class PersonneFonctionData
             dr = ExecuteSelectRequete(cmd)
 
             'Create the object
-            Dim TmpList As PersonneFonction = CreateSingleObjPersonneFonction(dr)
+            Dim TmpPersonneFonction As PersonneFonction = CreateSingleObjPersonneFonction(dr)
             CloseDataReader(dr)
 
             ' When no row has this id, the result is a PersonneFonction with default fields, not
             ' Nothing.
-            Return TmpList
+            Return TmpPersonneFonction
 
         Catch ex As MySqlException
             Throw New Exception("Error getPersonneFonctionList to Database: " + ex.Message)

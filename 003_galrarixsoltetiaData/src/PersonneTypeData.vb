@@ -95,11 +95,11 @@ Public Class PersonneTypeData
             dr = ExecuteSelectRequete(cmd)
 
             'Create the object
-            Dim TmpList As PersonneType = CreateSingleObjPersonneType(dr)
+            Dim TmpPersonneType As PersonneType = CreateSingleObjPersonneType(dr)
             CloseDataReader(dr)
 
             ' An unknown id gives a PersonneType with default fields rather than Nothing.
-            Return TmpList
+            Return TmpPersonneType
 
         Catch ex As MySqlException
             Throw New Exception("Error getPersonneTypeList to Database: " + ex.Message)
