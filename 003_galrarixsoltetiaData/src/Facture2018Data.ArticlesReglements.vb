@@ -284,11 +284,11 @@ Partial Public Class Facture2018Data
             ' execution de la requete SQL:
             dr = ExecuteSelectRequete(cmd)
             '
-            Dim ListeObjets As Reglement = CreateSingleObjReglement(dr)
+            Dim unReglement As Reglement = CreateSingleObjReglement(dr)
             '
             CloseDataReader(dr)
             '
-            Return ListeObjets
+            Return unReglement
 
         Catch ex As MySqlException
             Throw New Exception("Error GetReglementById() to Database: " & ex.Message)

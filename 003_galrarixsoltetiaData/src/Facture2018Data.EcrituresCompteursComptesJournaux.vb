@@ -320,7 +320,7 @@ Partial Public Class Facture2018Data
     ''' <returns>Objet CompteurFacture</returns>
     Public Shared Function GetCompteurFactureById(ByVal _id As Integer) As CompteurFacture
         Sql = "SELECT * FROM `fact2018_compteur` WHERE `ID` = @ID "
-        Dim _List As New CompteurFacture
+        Dim unCompteur As New CompteurFacture
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -332,10 +332,10 @@ Partial Public Class Facture2018Data
 
             ' A mapping exception is passed on. Gives a CompteurFacture with default
             ' values when no row has this ID.
-            _List = CreateSingleObjCompteurFacture(dr)
+            unCompteur = CreateSingleObjCompteurFacture(dr)
             CloseDataReader(dr)
 
-            Return _List
+            Return unCompteur
 
         Catch ex As MySqlException
             ' Only the exception Message is kept here, not the full ToString text used by the
