@@ -48,9 +48,9 @@ Public Class RichTextBoxContentData
             cmd.Parameters.AddWithValue("@id", _idRichTextBoxContent)
             cmd.Parameters("@id").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            Dim myList As CoreStd.RichTextBoxContent = CreateSingleObjRichTextBoxContent(dr)
+            Dim myRichTextBoxContent As CoreStd.RichTextBoxContent = CreateSingleObjRichTextBoxContent(dr)
             CloseDataReader(dr)
-            Return myList
+            Return myRichTextBoxContent
         Catch ex As MySqlException
             Throw New Exception("Error GetRichTextBoxContentList to Database: " & ex.Message)
         Finally
@@ -81,18 +81,18 @@ Public Class RichTextBoxContentData
     End Function
     Private Shared Function CreateSingleObjRichTextBoxContent(_dr As MySqlDataReader) As CoreStd.RichTextBoxContent
         Try
-            Dim m_List As New CoreStd.RichTextBoxContent
+            Dim m_RichTextBoxContent As New CoreStd.RichTextBoxContent
             If _dr IsNot Nothing Then
                 ' Only the last row read is kept. If there are no rows, the object keeps its
                 ' defaults, such as Id 0, and is not Nothing.
                 While _dr.Read
-                    m_List.Id = _dr.GetInt32("id")
-                    If _dr("content") IsNot DBNull.Value Then m_List.ContentRTF = _dr.GetString("content") Else m_List.ContentRTF = String.Empty
-                    m_List.IdEvt = _dr.GetInt32("id_evt")
-                    m_List.IdItem = _dr.GetInt32("id_item")
+                    m_RichTextBoxContent.Id = _dr.GetInt32("id")
+                    If _dr("content") IsNot DBNull.Value Then m_RichTextBoxContent.ContentRTF = _dr.GetString("content") Else m_RichTextBoxContent.ContentRTF = String.Empty
+                    m_RichTextBoxContent.IdEvt = _dr.GetInt32("id_evt")
+                    m_RichTextBoxContent.IdItem = _dr.GetInt32("id_item")
                 End While
             End If
-            Return m_List
+            Return m_RichTextBoxContent
         Catch ex As Exception
             Throw
         End Try
