@@ -28,7 +28,6 @@ Public Class AdresseData
 
         Sql = "SELECT * FROM `adresse`"
 
-        Dim adresses As New AdresseList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
