@@ -62,7 +62,6 @@ Public Class BienImmobilierData
         Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
         ' Rows with equal ORDRE_AFFICHAGE come back in no guaranteed order relative to each other.
         Sql &= " ORDER BY " & m_NomTable2 & ".`ORDRE_AFFICHAGE` ASC "
-        Dim objBienImmobilierList As BienImmobilierList = New BienImmobilierList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -91,7 +90,6 @@ Public Class BienImmobilierData
         Sql &= " INNER JOIN " & m_NomTable4 & " ON " & m_NomTable4 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
         Sql &= " ORDER BY " & m_NomTable2 & ".`ORDRE_AFFICHAGE` ASC "
-        Dim objBienImmobilierList As BienImmobilierList = New BienImmobilierList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -123,7 +121,6 @@ Public Class BienImmobilierData
         ' The group condition sits in the adresse ON clause, as in the list query. A property
         ' whose item is not in group 3 yields no row and so the empty object.
         Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
-        Dim objBienImmobilier As BienImmobilier = New BienImmobilier
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
