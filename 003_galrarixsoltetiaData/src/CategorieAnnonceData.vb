@@ -79,7 +79,6 @@ Public Class CategorieAnnonceData
         ' Categories come back by display order, smallest first. Rows with the same order value
         ' have no fixed order.
         Sql += " ORDER BY `ordre_affichage` ASC "
-        Dim oListCategorieAnnonce As New CategorieAnnonceList
 
         Try
             ' Create Instance of Connection and Command Object
@@ -108,7 +107,6 @@ Public Class CategorieAnnonceData
         Dim cmd As MySqlCommand
         Dim dr As MySqlDataReader
         Dim Sql As String = "SELECT * FROM " & m_NomTable & "WHERE `id_cat` = @id_cat "
-        Dim oCategorieAnnonce As New CategorieAnnonce
 
         Try
             ' Create Instance of Connection and Command Object
