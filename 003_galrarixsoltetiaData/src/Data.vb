@@ -328,7 +328,6 @@ Public Class JourFerieData
     ''' </summary>
     Public Shared Function GetJourFerieByPlageDate(_date1 As Date, _date2 As Date) As JourFerieList
         Sql = "SELECT * FROM `jour_ferie`WHERE `DATE_JOUR` >= @DATE1 AND `DATE_JOUR` <= @DATE2 ORDER BY `DATE_JOUR` "
-        Dim List As New JourFerieList
 
         Try
 
