@@ -244,8 +244,6 @@ Partial Public Class Facture2018Data
         Sql += " INNER JOIN `fact2018_mode_reglement` ON `fact2018_reglement`.`ID_MODE_REGLEMENT` = `fact2018_mode_reglement`.`ID`"
         Sql += " ORDER BY `DATE_REGLEMENT` DESC"
 
-        Dim litReglement As New ReglementList
-
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -271,8 +269,6 @@ Partial Public Class Facture2018Data
 
         ' Creation chaine de caractere d'execution de la requete SQL : 
         Sql = "SELECT * FROM `fact2018_reglement` WHERE `ID_REGLEMENT` = @ID "
-
-        Dim myObj As New Reglement
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -308,8 +304,6 @@ Partial Public Class Facture2018Data
         ' or not the condition refers to them.
         Sql += GetSqlConditionReglement(_filtre)
         Sql += " ORDER BY `DATE_REGLEMENT` DESC"
-
-        Dim litReglement As New ReglementList
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
