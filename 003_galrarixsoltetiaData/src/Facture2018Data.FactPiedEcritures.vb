@@ -381,7 +381,6 @@ Partial Public Class Facture2018Data
         ' within the same number.
         Sql = "SELECT * FROM `fact2018_ecriture`"
         Sql &= "ORDER BY `NUM_ECRITURE`,`DATE_ECRITURE` DESC "
-        Dim _myList As New EcritureComptableList
 
         Try
 
@@ -410,7 +409,6 @@ Partial Public Class Facture2018Data
         Sql = "SELECT * FROM `fact2018_ecriture`"
         Sql &= GetSqlConditionsEcriture(_filtre)
         Sql &= " ORDER BY `NUM_ECRITURE`,`DATE_ECRITURE` DESC "
-        Dim _myList As New EcritureComptableList
 
         Try
 
