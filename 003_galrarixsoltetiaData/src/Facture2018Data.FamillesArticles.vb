@@ -17,7 +17,6 @@ Partial Public Class Facture2018Data
     ''' </summary>
     Public Shared Function GetFamilleComptableById(_id As Integer) As FamilleComptable
         Sql = "SELECT * FROM `fact2018_famille` WHERE `ID` = @ID "
-        Dim fam As New FamilleComptable
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -248,7 +247,6 @@ Partial Public Class Facture2018Data
         ' MySQL reads as the literal FALSE, i.e. 0.
         If _uniquementArticleNonMasquer = True Then Sql += " WHERE `EST_MASQUER` = " & False
         Sql += " ORDER BY `ID_FAMILLE`"
-        Dim Liste As New ArticleComptableList
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -273,7 +271,6 @@ Partial Public Class Facture2018Data
     ''' </summary>
     Public Shared Function GetArticleComptableById(_id As Integer) As ArticleComptable
         Sql = "SELECT * FROM `fact2018_article` WHERE `ID_ARTICLE` = @ID_ARTICLE "
-        Dim obj As New ArticleComptable
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -299,7 +296,6 @@ Partial Public Class Facture2018Data
     ''' </summary>
     Public Shared Function GetArticleComptableByCodeArticle(_codearticle As String) As ArticleComptable
         Sql = "SELECT * FROM `fact2018_article` WHERE `CODE_ARTICLE` = @CODE_ARTICLE "
-        Dim obj As New ArticleComptable
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -327,7 +323,6 @@ Partial Public Class Facture2018Data
         Sql = "SELECT * FROM `fact2018_article`"
         Sql += GetSqlConditionsArticle(_filtre)
         Sql += " ORDER BY `ID_FAMILLE`"
-        Dim Liste As New ArticleComptableList
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
