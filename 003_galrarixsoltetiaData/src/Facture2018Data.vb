@@ -61,7 +61,6 @@ Partial Public Class Facture2018Data
         Sql &= " INNER JOIN `fact2018_article` ON `fact2018_ligne`.`ID_ARTICLE_COMPTABLE` = `fact2018_article`.`ID_ARTICLE`"
         Sql &= " ORDER BY `ORDRE` ASC"
 
-        Dim result As New FactLigne2018List
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -97,7 +96,6 @@ Partial Public Class Facture2018Data
         Sql &= GetSqlConditionsFactLigne(_filtre)
         Sql &= " ORDER BY `ORDRE` ASC"
 
-        Dim result As New FactLigne2018List
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -458,7 +456,6 @@ Partial Public Class Facture2018Data
 
         Sql = "SELECT * FROM `fact2018_pied`"
 
-        Dim result As New FactPied2018List
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -485,7 +482,6 @@ Partial Public Class Facture2018Data
         Sql = "SELECT * FROM `fact2018_pied`"
         Sql &= GetSqlConditionsFactPied(_filtre)
 
-        Dim result As New FactPied2018List
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
