@@ -25,8 +25,6 @@ Public Class LienItemAccessoireData
 
         Sql = "SELECT * FROM `lien_item_accessoire`"
 
-        Dim lstLienItemAccessoire As New LienItemAccessoireList
-
         Try
             ' Ouverture de la connection à la base de données
             conn = InitialiseConnectionInXmlFile(True)
@@ -53,8 +51,6 @@ Public Class LienItemAccessoireData
 
         Sql = "SELECT * FROM `lien_item_accessoire` " & _
               "WHERE `ID_ITEM` = @ID_ITEM "
-
-        Dim lstLienItemAccessoire As New LienItemAccessoireList
 
         Try
             ' Ouverture de la connection à la base de données
@@ -88,8 +84,6 @@ Public Class LienItemAccessoireData
 
         Sql = "SELECT * FROM `lien_item_accessoire` " & _
               "WHERE `ID_ACCESSOIRE` = @ID_ACCESSOIRE "
-
-        Dim lstLienItemAccessoire As New LienItemAccessoireList
 
         Try
             ' Ouverture de la connection à la base de données
