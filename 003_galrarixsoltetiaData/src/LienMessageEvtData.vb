@@ -39,8 +39,6 @@ Public Class LienMessageEvtData
     Public Shared Function GetLienMessageEvtList() As LienMessageEvtList
         Sql = "SELECT * FROM `lien_message_evt`"
 
-        Dim m_LienMessageEvtList As New LienMessageEvtList
-
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -74,7 +72,6 @@ Public Class LienMessageEvtData
         Sql += " WHERE `ID_MESSAGE` = @ID_MESSAGE"
 
 
-        Dim objLien As New LienMessageEvt
         Try
 
 
@@ -107,7 +104,6 @@ Public Class LienMessageEvtData
         Sql += " WHERE `ID_EVT` = @ID_EVT "
 
 
-        Dim objListLien As New LienMessageEvtList
         Try
 
 
