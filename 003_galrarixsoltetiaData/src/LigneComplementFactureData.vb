@@ -24,7 +24,6 @@ Public Class LigneComplementFactureData
     Public Shared Function GetLigneComplementFactureList() As LigneComplementFactureList
 
         Sql = "SELECT * FROM `ligne_complement_facture`"
-        Dim listDistributeurPG As New LigneComplementFactureList
         Try
             'etablie la connection
             conn = InitialiseConnectionInXmlFile(True)
@@ -57,7 +56,6 @@ Public Class LigneComplementFactureData
         ' backticks are removed, a space must be added.
         Sql = "SELECT * FROM `ligne_complement_facture`" & _
          "WHERE `NUM_EVT_LIER` = @NUM_EVT_LIER "
-        Dim listDistributeurPG As New LigneComplementFactureList
         Try
             'etablie la connection
             conn = InitialiseConnectionInXmlFile(True)
@@ -84,7 +82,6 @@ Public Class LigneComplementFactureData
 
         Sql = "SELECT * FROM `ligne_complement_facture`" & _
          "WHERE `NUM_LIGNE` = @NUM_LIGNE "
-        Dim listDistributeurPG As New LigneComplementFacture
         Try
             'etablie la connection
             conn = InitialiseConnectionInXmlFile(True)
