@@ -41,7 +41,6 @@ Public Class LivraisonData
 		Sql &= "INNER JOIN `evenement` ON `evenement`.`ID_EVT` = `livraison`.`ID_EVT` "
 		Sql &= " ORDER BY `DATE_DEBUT` DESC"
 	
-		Dim MyList As New LivraisonList
 		Try
 			conn = InitialiseConnectionInXmlFile(True)
 			cmd = CreateCommande(conn, Sql)
@@ -101,7 +100,6 @@ Public Class LivraisonData
 		Sql &= " )"
 		Sql &= " ORDER BY `DATE_DEBUT` DESC"
 		
-		Dim MyList As New LivraisonList
 		Try
 			conn = InitialiseConnectionInXmlFile(True)
 			cmd = CreateCommande(conn, Sql)
