@@ -45,7 +45,6 @@ Public Class MailingLienSuscriberToListeData
         End If
 
 
-        Dim list As New MailingLienSuscriberToListeList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -73,7 +72,6 @@ Public Class MailingLienSuscriberToListeData
         If _NePrendreQueUnscriber Then
             Sql = Sql + " AND `EST_DESINSCRI` =  " + CStr(True)
         End If
-        Dim entities As New MailingLienSuscriberToListe
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -104,7 +102,6 @@ Public Class MailingLienSuscriberToListeData
             Sql = Sql + " AND `EST_DESINSCRI` =  " + CStr(True)
         End If
 
-        Dim entities As New MailingLienSuscriberToListeList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -131,7 +128,6 @@ Public Class MailingLienSuscriberToListeData
             Sql = Sql + " AND `EST_DESINSCRI` =  " + CStr(True)
         End If
 
-        Dim entities As New MailingLienSuscriberToListeList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
