@@ -28,7 +28,6 @@ Public Class MailingListeData
     Public Shared Function GetMailingListeList() As MailingListeList
 
         Sql = "SELECT * FROM " & m_NomTable
-        Dim list As New MailingListeList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -48,7 +47,6 @@ Public Class MailingListeData
     ''' </summary>
     Public Shared Function GetMailingListeById(ByVal _idMailingList As Integer) As MailingListe
         Sql = "SELECT * FROM " & m_NomTable & " WHERE `ID_LIST` = @ID_LIST"
-        Dim entities As New MailingListe
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
