@@ -41,8 +41,6 @@ Partial Public Class MaterielTPData
         ' The list is built in the items' display order.
         Sql += " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
 
-        Dim MyMaterielTPList As New MaterielTPList
-
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -77,8 +75,6 @@ Partial Public Class MaterielTPData
         Sql += " AND `item`.`ID_GROUP` = " & CoreStd.ItemGroupTypeEnum.MaterielTP
         ' An item with this ID that is not in the MaterielTP group matches no row either.
         Sql += " AND `item`.`ID_ITEM` = " & _idItem
-
-        Dim MyMaterielTP As New MaterielTP
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
