@@ -47,9 +47,7 @@ Public Class ModeleTarificationData
         ' is first. Rows with the same flag have no set order.
         Sql += " ORDER BY `modele_tarification`.`EST_DEFAUT` DESC"
 
-        ' _listTarifModele is not used. The returned list comes from
-        ' CreateListObjModeleTarification.
-        Dim _listTarifModele As New ModeleTarificationList
+        ' The returned list comes from CreateListObjModeleTarification.
 
 
         Try
@@ -83,8 +81,6 @@ Public Class ModeleTarificationData
         Sql += " WHERE `SOURCE_MODELE` = @SOURCE_MODELE "
         Sql += " ORDER BY `modele_tarification`.`EST_DEFAUT` DESC"
 
-        Dim _listTarifModele As New ModeleTarificationList
-
 
         Try
 
@@ -116,9 +112,7 @@ Public Class ModeleTarificationData
         Sql += " WHERE `ID_MODELE` = @ID_MODELE"
 
 
-        ' _tarifModele is not returned. A missing id gives the default object built by
-        ' CreateSingleObjModeleTarification.
-        Dim _tarifModele As New ModeleTarification
+        ' A missing id gives the default object built by CreateSingleObjModeleTarification.
 
         Try
 
