@@ -52,7 +52,6 @@ Public Class PersonneData
         Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
         ' ORDRE_AFFICHAGE sets the order in which the list is returned.
         Sql = Sql & " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
-        Dim nvx_PersonneList As New PersonneList
         Try
             ' Each method opens its own connection here and closes it in Finally, whether it
             ' returns or throws.
@@ -79,7 +78,6 @@ Public Class PersonneData
         Sql = Sql & " INNER JOIN `adresse` ON `adresse`.`ID_ITEM` = `personne`.`ID_ITEM` "
         Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
         Sql = Sql & " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
-        Dim nvx_PersonneList As New PersonneList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -106,7 +104,6 @@ Public Class PersonneData
         Sql = Sql & " AND `adresse`.`ID_ITEM` = " & _idItem
         ' ID_GROUP 4 is required here too, so an item of any other group returns no row.
         Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
-        Dim nvx_Personne As New Personne
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
