@@ -82,8 +82,6 @@ Public Class PersonneFonctionData
         ' here.
         Sql = "SELECT * FROM `personne_fonction` WHERE `ID_FONCTION` = @ID_FONCTION "
 
-        Dim MyPersonneFonction As New PersonneFonction
-
         Try
             'Ouvre la connection
             conn = InitialiseConnectionInXmlFile(True)
