@@ -79,8 +79,6 @@ Public Class PersonneTypeData
         ' here.
         Sql = "SELECT * FROM `personne_type` WHERE `ID_TYPE` = @ID_TYPE "
 
-        Dim MyPersonneType As New PersonneType
-
         Try
             'Ouvre la connection
             conn = InitialiseConnectionInXmlFile(True)
