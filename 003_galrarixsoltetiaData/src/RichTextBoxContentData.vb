@@ -20,7 +20,6 @@ Public Class RichTextBoxContentData
 
     Public Shared Function GetRichTextBoxContentList() As RichTextBoxContentList
         Sql = "SELECT * FROM " & m_NomTable
-        Dim m_ListResult = New RichTextBoxContentList()
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
@@ -41,7 +40,6 @@ Public Class RichTextBoxContentData
     End Function
     Public Shared Function GetRichTextBoxContentById(_idRichTextBoxContent As Integer) As CoreStd.RichTextBoxContent
         Sql = "SELECT * FROM " & m_NomTable & "WHERE `id` = @id "
-        Dim m_ListResult = New CoreStd.RichTextBoxContent()
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
