@@ -77,7 +77,6 @@ Public Class SousCategorieAnnonceData
         End If
         Sql = Sql & " ORDER BY `ordre_affichage` ASC "
         Sql = Sql & ";"
-        Dim SousCategorieAnnonceList1 As New SousCategorieAnnonceList
         Try
             ' Every method here connects only through the principal connection string.
             conn = InitialiseConnection(New List(Of String) From {m_ConnectionStringWWWAnnonce_Principal}, False)
@@ -99,7 +98,6 @@ Public Class SousCategorieAnnonceData
     Public Shared Function GetSousCategorieAnnonceById(_idSousCategorieAnnonce As Integer) As SousCategorieAnnonce
         Sql = "SELECT * FROM `www_souscat_annonce`" & "WHERE `id_souscat` = @id_souscat "
 
-        Dim InfosSousCategorieAnnonce As New SousCategorieAnnonce
         Try
             conn = InitialiseConnection(New List(Of String) From {m_ConnectionStringWWWAnnonce_Principal}, False)
             cmd = CreateCommande(conn, Sql)
