@@ -27,7 +27,6 @@ Public Class SuiviSoftData
     Public Shared Function GetSuiviSoftList() As SuiviSoftList
 
         Sql = "SELECT * FROM `suivi_soft`"
-        Dim listsuivi_soft As New SuiviSoftList
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
