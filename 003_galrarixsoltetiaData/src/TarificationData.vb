@@ -43,7 +43,6 @@ Public Class TarificationData
         ' listed, and one with two such rows appears twice.
         Sql = "SELECT * FROM `tarification`"
         Sql += " INNER JOIN `tarification_specifique` ON `tarification_specifique`.`ID_TARIFICATION` = `tarification`.`ID_TARIFICATION` "
-        Dim value As New TarificationList()
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -70,7 +69,6 @@ Public Class TarificationData
         Sql = "SELECT * FROM `tarification`"
         Sql += " INNER JOIN `tarification_specifique` ON `tarification_specifique`.`ID_TARIFICATION` = `tarification`.`ID_TARIFICATION` "
         Sql += " WHERE `tarification`.`ID_TARIFICATION` = @ID_TARIFICATION "
-        Dim value As New Tarification()
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
@@ -103,8 +101,6 @@ Public Class TarificationData
         Sql += " INNER JOIN `modele_tarification` ON `modele_tarification`.`ID_TARIFICATION` = `tarification`.`ID_TARIFICATION` "
         Sql += " INNER JOIN `tarification_specifique` ON `tarification_specifique`.`ID_TARIFICATION` = `tarification`.`ID_TARIFICATION` "
         Sql += " WHERE `ID_MODELE` = @ID_MODELE"
-
-        Dim value As New Tarification()
 
         Try
             conn = ModuleConnectManager.InitialiseConnectionInXmlFile(True)
