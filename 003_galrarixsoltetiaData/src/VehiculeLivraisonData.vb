@@ -33,7 +33,6 @@ Public Class VehiculeLivraisonData
 #Region "get VehiculeLivraison"
     Public Shared Function GetVehiculeLivraisonList() As VehiculeLivraisonList
         Sql = "SELECT * FROM `vehicule_livraison`"
-        Dim localList As New VehiculeLivraisonList()
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -55,7 +54,6 @@ Public Class VehiculeLivraisonData
     End Function
     Public Shared Function GetVehiculeLivraisonById(ByVal _idVehiculeLivraison As Integer) As VehiculeLivraison
         Sql = "SELECT * FROM `vehicule_livraison` WHERE `ID` = @ID "
-        Dim localList As New VehiculeLivraison()
 
         Try
             conn = InitialiseConnectionInXmlFile(True)
