@@ -223,16 +223,16 @@ Public Class LienChantierItemData
             conn = InitialiseConnectionInXmlFile(True)
             If Not _Lstlien Is Nothing Then
                 If _Lstlien.Count > 0 Then
-                    For Each cls In _Lstlien
+                    For Each lien In _Lstlien
                         ' Rows go in one by one on one connection with no transaction. If a later
                         ' row fails, the earlier rows stay inserted and the MySqlException is
                         ' rethrown.
                         cmd = CreateCommande(conn, Sql)
                         cmd.Parameters.AddWithValue("@ID_LIEN", Nothing)
                         cmd.Parameters("@ID_LIEN").Direction = ParameterDirection.Input
-                        cmd.Parameters.AddWithValue("@ID_CHANTIER", cls.IdChantier)
+                        cmd.Parameters.AddWithValue("@ID_CHANTIER", lien.IdChantier)
                         cmd.Parameters("@ID_CHANTIER").Direction = ParameterDirection.Input
-                        cmd.Parameters.AddWithValue("@ID_ITEM", cls.IdItem)
+                        cmd.Parameters.AddWithValue("@ID_ITEM", lien.IdItem)
                         cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
                         ' retour keeps only the last row's count. A three-item list returns 1, not
                         ' 3.
