@@ -202,8 +202,8 @@ Public Class ModuleConnectManager
             Throw New Exception("Error close connection 'MySqlException' : " & MySqlex.Message)
         Catch ioex As IOException
             Throw New Exception("Error close connection 'IOException' : " & ioex.Message)
-        Catch NotexProgex As NotSupportedException
-            Throw New Exception("Error close connection 'NotSupportedException' : " & NotexProgex.Message)
+        Catch notSupportedEx As NotSupportedException
+            Throw New Exception("Error close connection 'NotSupportedException' : " & notSupportedEx.Message)
         Catch odisposeex As ObjectDisposedException
             Throw New Exception("Error close connection 'ObjectDisposedException' : " & odisposeex.Message)
         Finally
