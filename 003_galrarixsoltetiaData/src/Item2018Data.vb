@@ -61,7 +61,7 @@ Public Class Item2018Data
         Sql += " AND `item`.`ID_GROUP` = " & 5
 
         ' Only 2 sorts by label. Any other value, including 0, sorts by display order.
-        If _modeClassement = 2 Then
+        If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Sql += " ORDER BY `item`.`LIBELLE` ASC "
         Else
             Sql += " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "

@@ -33,7 +33,7 @@ Public Class ItemData
     ''' <remarks></remarks>
     Public Overloads Shared Function GetItemList(ByVal _modeClassement As Short) As CoreStd.ItemList
         ' A value of 2 sorts by LIBELLE; any other value sorts by ORDRE_AFFICHAGE.
-        If _modeClassement = 2 Then
+        If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Sql = "SELECT * FROM " & m_NomTable & " ORDER BY `LIBELLE` ASC "
         Else
             Sql = "SELECT * FROM " & m_NomTable & " ORDER BY `ORDRE_AFFICHAGE` ASC "
@@ -71,7 +71,7 @@ Public Class ItemData
                                                          ByVal _modeClassement As Short, _connectionString As String) As CoreStd.ItemList
         Sql = "SELECT * FROM " & m_NomTable
         Sql &= GetSqlConditions(_filtre)
-        If _modeClassement = 2 Then
+        If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Sql &= " ORDER BY `LIBELLE` ASC "
         Else
             Sql &= " ORDER BY `ORDRE_AFFICHAGE` ASC "
@@ -121,7 +121,7 @@ Public Class ItemData
                                                          ByVal _modeClassement As Short, _connectionString As String) As CoreStd.ItemLightList
         Sql = "SELECT * FROM " & m_NomTable
         Sql &= GetSqlConditions(_filtre)
-        If _modeClassement = 2 Then
+        If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Sql &= " ORDER BY `LIBELLE` ASC "
         Else
             Sql &= " ORDER BY `ORDRE_AFFICHAGE` ASC "
@@ -170,10 +170,10 @@ Public Class ItemData
     ''' <remarks></remarks>
     Public Overloads Shared Function GetItemListByGroupItem(ByVal _idGoupeItem As Short) As CoreStd.ItemList
         ' This is fixed to 2, so items of a group always come back sorted by LIBELLE.
-        Dim _modeClassement As Integer = 2
+        Dim _modeClassement As Integer = ModeClassementItemEnum.ParOrdreAlphabetique
 
         Sql = "SELECT * FROM " & m_NomTable & " WHERE `ID_GROUP` = @ID_GROUP "
-        If _modeClassement = 2 Then
+        If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Sql &= " ORDER BY `LIBELLE` ASC "
         Else
             Sql &= " ORDER BY `ORDRE_AFFICHAGE` ASC "
@@ -276,7 +276,7 @@ Public Class ItemData
     ''' <remarks></remarks>
     Public Overloads Shared Function GetItemListByListInteger(ByVal _lst As List(Of Integer)) As CoreStd.ItemList
         ' This is fixed to 2, so this method always sorts by LIBELLE.
-        Dim _modeClassement As Short = 2
+        Dim _modeClassement As Short = ModeClassementItemEnum.ParOrdreAlphabetique
         Sql = "SELECT * FROM " & m_NomTable
         ' With an empty list neither WHERE nor ORDER BY is added, so every item comes back in no
         ' defined order.
@@ -292,7 +292,7 @@ Public Class ItemData
                 i += 1
             Next
             Sql &= ")"
-            If _modeClassement = 2 Then
+            If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
                 Sql &= " ORDER BY `LIBELLE` ASC "
             Else
                 Sql &= " ORDER BY `ORDRE_AFFICHAGE` ASC "
