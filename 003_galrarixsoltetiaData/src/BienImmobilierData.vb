@@ -59,7 +59,7 @@ Public Class BienImmobilierData
         ' The group filter is attached to the last ON clause rather than to a WHERE. With INNER
         ' JOINs this filters the same rows as a WHERE would. Turning any of these joins into a
         ' LEFT JOIN would change which rows are kept.
-        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
+        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.BienImmobilier
         ' Rows with equal ORDRE_AFFICHAGE come back in no guaranteed order relative to each other.
         Sql &= " ORDER BY " & m_NomTable2 & ".`ORDRE_AFFICHAGE` ASC "
         Try
@@ -88,7 +88,7 @@ Public Class BienImmobilierData
         Sql &= " INNER JOIN " & m_NomTable2 & " ON " & m_NomTable2 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql &= " INNER JOIN " & m_NomTable3 & " ON " & m_NomTable3 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql &= " INNER JOIN " & m_NomTable4 & " ON " & m_NomTable4 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
-        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
+        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.BienImmobilier
         Sql &= " ORDER BY " & m_NomTable2 & ".`ORDRE_AFFICHAGE` ASC "
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -120,7 +120,7 @@ Public Class BienImmobilierData
         Sql &= " AND " & m_NomTable4 & ".`ID_ITEM` = " & _idItem
         ' The group condition sits in the adresse ON clause, as in the list query. A property
         ' whose item is not in group 3 yields no row and so the empty object.
-        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & 3
+        Sql &= " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.BienImmobilier
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)

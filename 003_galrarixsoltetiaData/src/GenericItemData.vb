@@ -51,7 +51,7 @@ Public Class GenericItemData
         Sql = Sql & " INNER JOIN " & m_NomTable3 & " ON " & m_NomTable3 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         ' ID_GROUP = 1 sits in the ON clause of the last inner join. For an inner join this
         ' filters exactly as a WHERE clause would, so only group 1 items are returned.
-        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & 1
+        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.Generic
         ' Items are sorted by ascending ORDRE_AFFICHAGE. Items with equal values come back in no
         ' fixed order.
         Sql = Sql & " ORDER BY " & m_NomTable2 & ".`ORDRE_AFFICHAGE` ASC "
@@ -88,7 +88,7 @@ Public Class GenericItemData
         Sql = Sql & " INNER JOIN " & m_NomTable2 & " ON " & m_NomTable2 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql = Sql & " INNER JOIN " & m_NomTable3 & " ON " & m_NomTable3 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql = Sql & " AND " & m_NomTable2 & ".`ID_CONFIG` = " & _idConfig
-        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & 1
+        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.Generic
 
         Dim ItemObj As New GenericItem
 
@@ -121,7 +121,7 @@ Public Class GenericItemData
         Sql = Sql & " INNER JOIN " & m_NomTable2 & " ON " & m_NomTable2 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql = Sql & " INNER JOIN " & m_NomTable3 & " ON " & m_NomTable3 & ".`ID_ITEM` = " & m_NomTable1 & ".`ID_ITEM` "
         Sql = Sql & " AND " & m_NomTable2 & ".`ID_ITEM` = " & _idItem
-        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & 1
+        Sql = Sql & " AND " & m_NomTable2 & ".`ID_GROUP` = " & ItemGroupTypeEnum.Generic
 
         Dim ItemObj As New GenericItem
 

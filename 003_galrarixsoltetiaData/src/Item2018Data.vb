@@ -58,7 +58,7 @@ Public Class Item2018Data
         Sql += " INNER JOIN " & m_NomTableTarif & " ON " & m_NomTableTarif & ".`ID_ITEM` = " & m_NomTableItem2018 & ".`ID_ITEM` "
         ' The group test sits in the join condition. With INNER JOIN this filters exactly as a
         ' WHERE clause would.
-        Sql += " AND `item`.`ID_GROUP` = " & 5
+        Sql += " AND `item`.`ID_GROUP` = " & ItemGroupTypeEnum.Item2018
 
         ' Only 2 sorts by label. Any other value, including 0, sorts by display order.
         If _modeClassement = ModeClassementItemEnum.ParOrdreAlphabetique Then
@@ -115,7 +115,7 @@ Public Class Item2018Data
 
         ' The item must also belong to group 5. Otherwise no row matches and the caller gets an
         ' empty Item2018, not Nothing.
-        Sql += " AND `item`.`ID_GROUP` = " & 5
+        Sql += " AND `item`.`ID_GROUP` = " & ItemGroupTypeEnum.Item2018
 
         Dim l_Item2018 As New Item2018
 

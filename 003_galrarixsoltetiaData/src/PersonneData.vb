@@ -49,7 +49,7 @@ Public Class PersonneData
         Sql = Sql & " INNER JOIN `adresse` ON `adresse`.`ID_ITEM` = `personne`.`ID_ITEM` "
         ' The group condition sits in the ON clause of the last inner join, which filters the
         ' same as a WHERE. Only items with ID_GROUP 4 are listed.
-        Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
+        Sql = Sql & " AND `item`.`ID_GROUP` = " & ItemGroupTypeEnum.Personne
         ' ORDRE_AFFICHAGE sets the order in which the list is returned.
         Sql = Sql & " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
         Try
@@ -76,7 +76,7 @@ Public Class PersonneData
         Sql = Sql & " INNER JOIN `item` ON `item`.`ID_ITEM` = `personne`.`ID_ITEM` "
         Sql = Sql & " INNER JOIN `tarif_base_item` ON `tarif_base_item`.`ID_ITEM` = `personne`.`ID_ITEM` "
         Sql = Sql & " INNER JOIN `adresse` ON `adresse`.`ID_ITEM` = `personne`.`ID_ITEM` "
-        Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
+        Sql = Sql & " AND `item`.`ID_GROUP` = " & ItemGroupTypeEnum.Personne
         Sql = Sql & " ORDER BY `item`.`ORDRE_AFFICHAGE` ASC "
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -103,7 +103,7 @@ Public Class PersonneData
         Sql = Sql & " INNER JOIN `adresse` ON `adresse`.`ID_ITEM` = `personne`.`ID_ITEM` "
         Sql = Sql & " AND `adresse`.`ID_ITEM` = " & _idItem
         ' ID_GROUP 4 is required here too, so an item of any other group returns no row.
-        Sql = Sql & " AND `item`.`ID_GROUP` = " & 4
+        Sql = Sql & " AND `item`.`ID_GROUP` = " & ItemGroupTypeEnum.Personne
         Try
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
