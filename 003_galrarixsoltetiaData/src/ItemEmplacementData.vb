@@ -33,7 +33,7 @@ Public Class ItemEmplacementData
         If _uniquementRetourCreerManuellement Then
             ' With the default True, only rows with TYPE 2 are returned; pass False to get every
             ' placement.
-            Sql &= " WHERE `TYPE` = " & 2
+            Sql &= " WHERE `TYPE` = " & ItemEmplacementTypeEnum.Retour_manuel
         End If
         ' Newest placement first, so index 0 is the most recent.
         Sql &= " ORDER BY `DATE_AFFECTATION` DESC "
@@ -95,7 +95,7 @@ Public Class ItemEmplacementData
 
         Sql = "SELECT * FROM " & m_NomTable1
         Sql &= " WHERE `ID_AGENCE` = @ID_AGENCE"
-        If _uniquementRetourCreerManuellement Then Sql &= " AND `TYPE` = " & 2
+        If _uniquementRetourCreerManuellement Then Sql &= " AND `TYPE` = " & ItemEmplacementTypeEnum.Retour_manuel
         Sql &= " ORDER BY `DATE_AFFECTATION` DESC "
 
         Dim lstEmplacement As New ItemEmplacementList
