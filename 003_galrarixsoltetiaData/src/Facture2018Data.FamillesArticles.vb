@@ -45,25 +45,25 @@ Partial Public Class Facture2018Data
     Private Shared Function CreateListObjFamilleComptable(_dr As MySqlDataReader) As FamilleComptableList
 
         Try
-            Dim factures As New FamilleComptableList
+            Dim familles As New FamilleComptableList
             If (_dr IsNot Nothing) Then
                 While _dr.Read()
-                    Dim fact As New FamilleComptable
+                    Dim famille As New FamilleComptable
 
 
-                    fact.Id = _dr.GetInt16("ID")
-                    If _dr("LIBELLE") IsNot DBNull.Value Then fact.Libelle = _dr.GetString("LIBELLE") Else fact.Libelle = Nothing
-                    fact.IdTypeOperationComptable = _dr.GetInt16("ID_TYPE_OP_COMPTABLE")
-                    fact.IdCompteComptable = _dr.GetInt16("ID_COMPTE_COMPTABLE")
-                    fact.SensOperationComptable = _dr.GetInt16("SENS_OP_COMPTABLE")
-                    fact.IdTauxTva = _dr.GetInt16("ID_TAUX_TVA")
-                    fact.IdJournal = _dr.GetInt16("ID_JOURNAL")
+                    famille.Id = _dr.GetInt16("ID")
+                    If _dr("LIBELLE") IsNot DBNull.Value Then famille.Libelle = _dr.GetString("LIBELLE") Else famille.Libelle = Nothing
+                    famille.IdTypeOperationComptable = _dr.GetInt16("ID_TYPE_OP_COMPTABLE")
+                    famille.IdCompteComptable = _dr.GetInt16("ID_COMPTE_COMPTABLE")
+                    famille.SensOperationComptable = _dr.GetInt16("SENS_OP_COMPTABLE")
+                    famille.IdTauxTva = _dr.GetInt16("ID_TAUX_TVA")
+                    famille.IdJournal = _dr.GetInt16("ID_JOURNAL")
 
 
-                    factures.Add(fact)
+                    familles.Add(famille)
                 End While
             End If
-            Return factures
+            Return familles
         Catch ex As Exception
             Throw
         End Try
@@ -72,22 +72,22 @@ Partial Public Class Facture2018Data
     Private Shared Function CreateSingleObjFamilleComptable(_dr As MySqlDataReader) As FamilleComptable
 
         Try
-            Dim fact As New FamilleComptable
+            Dim famille As New FamilleComptable
             If (_dr IsNot Nothing) Then
                 ' Every row is read and each overwrites the fields, so with several matches the
                 ' last row wins. With no row, the new unfilled object is returned rather than
                 ' Nothing; an error reading a row is rethrown.
                 While _dr.Read()
-                    fact.Id = _dr.GetInt16("ID")
-                    If _dr("LIBELLE") IsNot DBNull.Value Then fact.Libelle = _dr.GetString("LIBELLE") Else fact.Libelle = Nothing
-                    fact.IdTypeOperationComptable = _dr.GetInt16("ID_TYPE_OP_COMPTABLE")
-                    fact.IdCompteComptable = _dr.GetInt16("ID_COMPTE_COMPTABLE")
-                    fact.SensOperationComptable = _dr.GetInt16("SENS_OP_COMPTABLE")
-                    fact.IdTauxTva = _dr.GetInt16("ID_TAUX_TVA")
-                    fact.IdJournal = _dr.GetInt16("ID_JOURNAL")
+                    famille.Id = _dr.GetInt16("ID")
+                    If _dr("LIBELLE") IsNot DBNull.Value Then famille.Libelle = _dr.GetString("LIBELLE") Else famille.Libelle = Nothing
+                    famille.IdTypeOperationComptable = _dr.GetInt16("ID_TYPE_OP_COMPTABLE")
+                    famille.IdCompteComptable = _dr.GetInt16("ID_COMPTE_COMPTABLE")
+                    famille.SensOperationComptable = _dr.GetInt16("SENS_OP_COMPTABLE")
+                    famille.IdTauxTva = _dr.GetInt16("ID_TAUX_TVA")
+                    famille.IdJournal = _dr.GetInt16("ID_JOURNAL")
                 End While
             End If
-            Return fact
+            Return famille
         Catch ex As Exception
             Throw
         End Try
@@ -405,34 +405,34 @@ Partial Public Class Facture2018Data
             Dim Liste As New ArticleComptableList
             If (_dr IsNot Nothing) Then
                 While _dr.Read()
-                    Dim fact As New ArticleComptable
+                    Dim article As New ArticleComptable
 
-                    fact.Id = _dr.GetInt32("ID_ARTICLE")
+                    article.Id = _dr.GetInt32("ID_ARTICLE")
                     ' Only CODE_ARTICLE, LIBELLE and DESCRIPTION are checked for NULL. The other
                     ' columns are read directly, so a NULL in one of them makes the mapping fail
                     ' and the error is rethrown.
-                    If _dr("CODE_ARTICLE") IsNot DBNull.Value Then fact.CodeArticle = _dr.GetString("CODE_ARTICLE") Else fact.CodeArticle = Nothing
-                    If _dr("LIBELLE") IsNot DBNull.Value Then fact.Libelle = _dr.GetString("LIBELLE") Else fact.Libelle = Nothing
-                    If _dr("DESCRIPTION") IsNot DBNull.Value Then fact.Description = _dr.GetString("DESCRIPTION") Else fact.Description = Nothing
+                    If _dr("CODE_ARTICLE") IsNot DBNull.Value Then article.CodeArticle = _dr.GetString("CODE_ARTICLE") Else article.CodeArticle = Nothing
+                    If _dr("LIBELLE") IsNot DBNull.Value Then article.Libelle = _dr.GetString("LIBELLE") Else article.Libelle = Nothing
+                    If _dr("DESCRIPTION") IsNot DBNull.Value Then article.Description = _dr.GetString("DESCRIPTION") Else article.Description = Nothing
                     ' Derived, not read from a column: code "LOC" with label "Location" gives "LOC
                     ' - Location". A part that is Nothing adds no text.
-                    fact.LibelleCbo = fact.CodeArticle & " - " & fact.Libelle
+                    article.LibelleCbo = article.CodeArticle & " - " & article.Libelle
 
-                    fact.IdItemLier = _dr.GetInt32("ID_ITEM_LIER")
-                    fact.IdFamille = _dr.GetInt16("ID_FAMILLE")
+                    article.IdItemLier = _dr.GetInt32("ID_ITEM_LIER")
+                    article.IdFamille = _dr.GetInt16("ID_FAMILLE")
 
-                    fact.EstDefaut = _dr.GetBoolean("EST_DEFAUT")
-                    fact.PrixParDefaut = _dr.GetDecimal("PRIX_DEFAUT")
-                    fact.QtyParDefaut = _dr.GetDecimal("QTY_DEFAUT")
+                    article.EstDefaut = _dr.GetBoolean("EST_DEFAUT")
+                    article.PrixParDefaut = _dr.GetDecimal("PRIX_DEFAUT")
+                    article.QtyParDefaut = _dr.GetDecimal("QTY_DEFAUT")
 
-                    fact.EstMasquer = _dr.GetBoolean("EST_MASQUER")
+                    article.EstMasquer = _dr.GetBoolean("EST_MASQUER")
 
-                    fact.EstForLigneFactContrat_Location = _dr.GetBoolean("EST_FOR_LIGNE_LOC")
-                    fact.EstForLigneFactContrat_Livraison = _dr.GetBoolean("EST_FOR_LIGNE_LIVR")
-                    fact.EstForLigneFactContrat_Assurance = _dr.GetBoolean("EST_FOR_LIGNE_ASSUR")
+                    article.EstForLigneFactContrat_Location = _dr.GetBoolean("EST_FOR_LIGNE_LOC")
+                    article.EstForLigneFactContrat_Livraison = _dr.GetBoolean("EST_FOR_LIGNE_LIVR")
+                    article.EstForLigneFactContrat_Assurance = _dr.GetBoolean("EST_FOR_LIGNE_ASSUR")
 
 
-                    Liste.Add(fact)
+                    Liste.Add(article)
                 End While
             End If
             Return Liste
@@ -445,33 +445,33 @@ Partial Public Class Facture2018Data
     Private Shared Function CreateSingleObjArticle(_dr As MySqlDataReader) As ArticleComptable
 
         Try
-            Dim fact As New ArticleComptable
+            Dim article As New ArticleComptable
             If (_dr IsNot Nothing) Then
                 ' As for families: the last row read wins (e.g. duplicate CODE_ARTICLE values), no
                 ' row gives an unfilled object, and a read error is rethrown.
                 While _dr.Read()
-                    fact.Id = _dr.GetInt32("ID_ARTICLE")
-                    If _dr("CODE_ARTICLE") IsNot DBNull.Value Then fact.CodeArticle = _dr.GetString("CODE_ARTICLE") Else fact.CodeArticle = Nothing
-                    If _dr("LIBELLE") IsNot DBNull.Value Then fact.Libelle = _dr.GetString("LIBELLE") Else fact.Libelle = Nothing
-                    If _dr("DESCRIPTION") IsNot DBNull.Value Then fact.Description = _dr.GetString("DESCRIPTION") Else fact.Description = Nothing
+                    article.Id = _dr.GetInt32("ID_ARTICLE")
+                    If _dr("CODE_ARTICLE") IsNot DBNull.Value Then article.CodeArticle = _dr.GetString("CODE_ARTICLE") Else article.CodeArticle = Nothing
+                    If _dr("LIBELLE") IsNot DBNull.Value Then article.Libelle = _dr.GetString("LIBELLE") Else article.Libelle = Nothing
+                    If _dr("DESCRIPTION") IsNot DBNull.Value Then article.Description = _dr.GetString("DESCRIPTION") Else article.Description = Nothing
 
-                    fact.LibelleCbo = fact.CodeArticle & " - " & fact.Libelle
+                    article.LibelleCbo = article.CodeArticle & " - " & article.Libelle
 
-                    fact.IdItemLier = _dr.GetInt32("ID_ITEM_LIER")
-                    fact.IdFamille = _dr.GetInt16("ID_FAMILLE")
+                    article.IdItemLier = _dr.GetInt32("ID_ITEM_LIER")
+                    article.IdFamille = _dr.GetInt16("ID_FAMILLE")
 
-                    fact.EstDefaut = _dr.GetBoolean("EST_DEFAUT")
-                    fact.PrixParDefaut = _dr.GetDecimal("PRIX_DEFAUT")
-                    fact.QtyParDefaut = _dr.GetDecimal("QTY_DEFAUT")
+                    article.EstDefaut = _dr.GetBoolean("EST_DEFAUT")
+                    article.PrixParDefaut = _dr.GetDecimal("PRIX_DEFAUT")
+                    article.QtyParDefaut = _dr.GetDecimal("QTY_DEFAUT")
 
-                    fact.EstMasquer = _dr.GetBoolean("EST_MASQUER")
+                    article.EstMasquer = _dr.GetBoolean("EST_MASQUER")
 
-                    fact.EstForLigneFactContrat_Location = _dr.GetBoolean("EST_FOR_LIGNE_LOC")
-                    fact.EstForLigneFactContrat_Livraison = _dr.GetBoolean("EST_FOR_LIGNE_LIVR")
-                    fact.EstForLigneFactContrat_Assurance = _dr.GetBoolean("EST_FOR_LIGNE_ASSUR")
+                    article.EstForLigneFactContrat_Location = _dr.GetBoolean("EST_FOR_LIGNE_LOC")
+                    article.EstForLigneFactContrat_Livraison = _dr.GetBoolean("EST_FOR_LIGNE_LIVR")
+                    article.EstForLigneFactContrat_Assurance = _dr.GetBoolean("EST_FOR_LIGNE_ASSUR")
                 End While
             End If
-            Return fact
+            Return article
         Catch ex As Exception
             Throw
         End Try
