@@ -193,16 +193,16 @@ Partial Public Class Facture2018Data
             Dim value As New ModeReglementList
             If _dr IsNot Nothing Then
                 While _dr.Read()
-                    Dim itemFamille As New ModeReglement
+                    Dim itemModeReglement As New ModeReglement
                     ' Payment method IDs are read as Int32 here, while journal and VAT IDs are
                     ' read as Int16.
-                    itemFamille.Id = _dr.GetInt32("ID")
-                    If _dr("LIBELLE") IsNot DBNull.Value Then itemFamille.Libelle = _dr.GetString("LIBELLE") Else itemFamille.Libelle = Nothing
-                    If _dr("LIBELLE_COURT") IsNot DBNull.Value Then itemFamille.LibelleCourt = _dr.GetString("LIBELLE_COURT") Else itemFamille.LibelleCourt = Nothing
+                    itemModeReglement.Id = _dr.GetInt32("ID")
+                    If _dr("LIBELLE") IsNot DBNull.Value Then itemModeReglement.Libelle = _dr.GetString("LIBELLE") Else itemModeReglement.Libelle = Nothing
+                    If _dr("LIBELLE_COURT") IsNot DBNull.Value Then itemModeReglement.LibelleCourt = _dr.GetString("LIBELLE_COURT") Else itemModeReglement.LibelleCourt = Nothing
                     ' NULL account and journal ids become 0 rather than Nothing.
-                    If _dr("ID_COMPTE_COMPTABLE") IsNot DBNull.Value Then itemFamille.IdCompteComptable = _dr.GetString("ID_COMPTE_COMPTABLE") Else itemFamille.IdCompteComptable = 0
-                    If _dr("ID_JOURNAL_COMPTABLE") IsNot DBNull.Value Then itemFamille.IdJournalComptable = _dr.GetString("ID_JOURNAL_COMPTABLE") Else itemFamille.IdJournalComptable = 0
-                    value.Add(itemFamille)
+                    If _dr("ID_COMPTE_COMPTABLE") IsNot DBNull.Value Then itemModeReglement.IdCompteComptable = _dr.GetString("ID_COMPTE_COMPTABLE") Else itemModeReglement.IdCompteComptable = 0
+                    If _dr("ID_JOURNAL_COMPTABLE") IsNot DBNull.Value Then itemModeReglement.IdJournalComptable = _dr.GetString("ID_JOURNAL_COMPTABLE") Else itemModeReglement.IdJournalComptable = 0
+                    value.Add(itemModeReglement)
                 End While
             End If
             Return value
