@@ -49,9 +49,9 @@ Public Class MailingLienSuscriberToListeData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
+            Dim liens As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return liens
         Catch E As MySqlException
             Throw New Exception("Error getMailingLienSuscriberToListList to Database: " & E.Message)
         Finally
@@ -78,9 +78,9 @@ Public Class MailingLienSuscriberToListeData
             cmd.Parameters.AddWithValue("@ID_LIEN", _idLien)
             cmd.Parameters("@ID_LIEN").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingLienSuscriberToListe = CreateSingleObjMailingLienSuscriberToListe(dr)
+            Dim lien As MailingLienSuscriberToListe = CreateSingleObjMailingLienSuscriberToListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return lien
         Catch E As MySqlException
             Throw New Exception("Error getMailingLienSuscriberToListById to Database: " & E.Message)
         Finally
@@ -108,9 +108,9 @@ Public Class MailingLienSuscriberToListeData
             cmd.Parameters.AddWithValue("@ID_LIST", _idList)
             cmd.Parameters("@ID_LIST").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
+            Dim liens As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return liens
         Catch E As MySqlException
             Throw New Exception("Error getMailingLienSuscriberToListById to Database: " & E.Message)
         Finally
@@ -134,9 +134,9 @@ Public Class MailingLienSuscriberToListeData
             cmd.Parameters.AddWithValue("@ID_SUSCRIBER", _idSuscriber)
             cmd.Parameters("@ID_SUSCRIBER").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
+            Dim liens As MailingLienSuscriberToListeList = CreateListObjMailingLienSuscriberToListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return liens
         Catch E As MySqlException
             Throw New Exception("Error getMailingLienSuscriberToListById to Database: " & E.Message)
         Finally
