@@ -32,9 +32,9 @@ Public Class MailingListeData
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingListeList = CreateListObjMailingListe(dr)
+            Dim listes As MailingListeList = CreateListObjMailingListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return listes
         Catch E As MySqlException
             Throw New Exception("Error getMailingListList to Database: " & E.Message)
         Finally
@@ -53,9 +53,9 @@ Public Class MailingListeData
             cmd.Parameters.AddWithValue("@ID_LIST", _idMailingList)
             cmd.Parameters("@ID_LIST").Direction = ParameterDirection.Input
             dr = ExecuteSelectRequete(cmd)
-            Dim LArticle As MailingListe = CreateSingleObjMailingListe(dr)
+            Dim uneListe As MailingListe = CreateSingleObjMailingListe(dr)
             CloseDataReader(dr)
-            Return LArticle
+            Return uneListe
         Catch E As MySqlException
             Throw New Exception("Error getMailingListById to Database: " & E.Message)
         Finally
