@@ -77,9 +77,7 @@ Partial Public Class MaterielTPData
             cmd.Parameters.AddWithValue("@ID_ITEM", value.IdItem)
             cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
 
-            Dim nb As Integer
-            nb = cmd.ExecuteNonQuery
-            Return nb
+            Return cmd.ExecuteNonQuery
         Catch ex As MySqlException
             Throw New Exception("Error request delete detail to Database: " & ex.ToString)
         Finally
