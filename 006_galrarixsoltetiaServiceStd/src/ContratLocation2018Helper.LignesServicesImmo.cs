@@ -211,7 +211,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.TotalLigne = $"{_tarifBase.TarifHonoraireAgence * _nbJourLocation}";
             // TypeLigneGrille identifies the kind of extra. The report line copies it, so both
             // sides must use the same value for each extra.
-            _nLigne.TypeLigneGrille = 37;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_HonoraireAgence;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifHonoraireAgence;
             _nLigne.Duree = _nbJourLocation;
@@ -277,7 +277,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifNettoyageFinSejour.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifNettoyageFinSejour * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifNettoyageFinSejour * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 38;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_NettoyageFinSejour;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifNettoyageFinSejour;
             _nLigne.Duree = _nbJourLocation;
@@ -335,7 +335,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifFournitureDrap.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifFournitureDrap * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifFournitureDrap * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 39;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FournitureDrap;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifFournitureDrap;
             _nLigne.Duree = _nbJourLocation;
@@ -391,7 +391,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifFemmeMenage.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifFemmeMenage * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifFemmeMenage * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 43;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FemmeMenage;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifFemmeMenage;
             _nLigne.Duree = _nbJourLocation;
@@ -444,7 +444,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifFournitureLinge.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifFournitureLinge * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifFournitureLinge * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 40;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FournitureLinge;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifFournitureLinge;
             _nLigne.Duree = _nbJourLocation;
@@ -496,7 +496,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifFournitureVaisselle.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifFournitureVaisselle * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifFournitureVaisselle * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 41;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FournitureVaisselle;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifFournitureVaisselle;
             _nLigne.Duree = _nbJourLocation;
@@ -548,7 +548,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifOrdinateur.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifOrdinateur * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifOrdinateur * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 42;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FournitureOrdi;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifOrdinateur;
             _nLigne.Duree = _nbJourLocation;
@@ -606,7 +606,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifFemmeMenage.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifFemmeMenage * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifFemmeMenage * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 43;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_FemmeMenage;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifFemmeMenage;
             _nLigne.Duree = _nbJourLocation;
@@ -658,7 +658,7 @@ namespace galrarix.soltetia.ServiceStd
             _nLigne.ValeurCol11 = $"{_tarifBase.TarifInternet.ToString("0.00")}";
             _nLigne.ValeurCol12 = $"{(_tarifBase.TarifInternet * _nbJourLocation).ToString("0.00")}";
             _nLigne.TotalLigne = $"{_tarifBase.TarifInternet * _nbJourLocation}";
-            _nLigne.TypeLigneGrille = 44;
+            _nLigne.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Internet;
             _nLigne.Libelle = _nLigne.ValeurCol1;
             _nLigne.MontantUnitaire = _tarifBase.TarifInternet;
             _nLigne.Duree = _nbJourLocation;
