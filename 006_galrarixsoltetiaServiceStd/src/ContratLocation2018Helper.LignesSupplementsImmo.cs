@@ -34,7 +34,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifWifi * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 45;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Wifi;
             // The report line below copies its label from Libelle, not ValeurCol1, so a change
             // here shows on the returned line.
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
@@ -114,7 +114,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifElec * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 46;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Elec;
             // The report line reads this label, so keep it in step with ValeurCol1.
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _tarifBase.TarifElec;
@@ -185,7 +185,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifChauffage * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 47;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Chauffage;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _tarifBase.TarifChauffage;
             tmpLineGill.Duree = m_NbNuitee;
@@ -252,7 +252,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifEau * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 48;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Eau;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _tarifBase.TarifEau;
             tmpLineGill.Duree = m_NbNuitee;
@@ -318,7 +318,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifGaz * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 49;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Gaz;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _tarifBase.TarifGaz;
             tmpLineGill.Duree = m_NbNuitee;
@@ -387,7 +387,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifTaxeSejour * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 50;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_TaxeSejour;
             // Unlike ValeurCol1, this label also shows the day count, and it is the one copied to
             // the report line. With 3 persons and 4 days it reads "Taxe de séjour (3 pers. x 4 jrs
             // )".
@@ -458,7 +458,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifAnimal * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 51;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Animaux;
             // The pets label keeps the count only, with no days, and the report line copies it.
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _tarifBase.TarifAnimal;
@@ -526,7 +526,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifAdultSupp * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 52;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_AdulteSupp;
             // This label adds the day count to the one in ValeurCol1. It is the label the report
             // line shows.
             tmpLineGill.Libelle = "Adultes Supplémentaires (" + _t.NombreAdultSupp.ToString() + " pers. x " + m_NbJourLocationForTarificationBienImmo.ToString() + " jrs)";
@@ -595,7 +595,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_tarifBase.TarifEnfantSupp * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 53;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_EnfantSupp;
             // This label adds the day count to the one in ValeurCol1. It is the label the report
             // line shows.
             tmpLineGill.Libelle = "Enfants Supplémentaires (" + _t.NombreEnfantSupp.ToString() + " pers. x " + m_NbJourLocationForTarificationBienImmo.ToString() + " jrs)";
@@ -664,7 +664,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_t.MontantVehicule * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 54;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Vehicule;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _t.MontantVehicule;
             tmpLineGill.Duree = m_NbNuitee;
@@ -731,7 +731,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_t.MontantLoisir * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 55;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Loisir;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _t.MontantLoisir;
             tmpLineGill.Duree = m_NbNuitee;
@@ -799,7 +799,7 @@ namespace galrarix.soltetia.ServiceStd
             tmpLineGill.TotalLigne = Convert.ToString(_t.MontantTel * m_NbNuitee);
 
             // On instancie la ligne de grille
-            tmpLineGill.TypeLigneGrille = 56;
+            tmpLineGill.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleComplement_TarifSpecifique_Tel;
             tmpLineGill.Libelle = tmpLineGill.ValeurCol1;
             tmpLineGill.MontantUnitaire = _t.MontantTel;
             tmpLineGill.Duree = m_NbNuitee;
