@@ -84,7 +84,7 @@ namespace galrarix.soltetia.ServiceStd
                 {
                     // Only the first line of type 101 is carried over ahead of the grouped line;
                     // any further ones are dropped.
-                    if (ligne.TypeLigneRapport == 101)
+                    if (ligne.TypeLigneRapport == (short)LigneGrilleTypeEnum.TitreBlocElementALivrer)
                     { 
                         lstRelour.Add(ligne) ; 
                         break ; 
@@ -93,7 +93,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 // On créer une ligne 
                 LigneRapport ligneRegroupee = new LigneRapport() ; 
-                ligneRegroupee.TypeLigneRapport = 10 ; 
+                ligneRegroupee.TypeLigneRapport = (short)LigneGrilleTypeEnum.GrilleLivr_ElementLivrer ; 
                 ligneRegroupee.libelleLigne = this.CreateLibelleLivraison(_MasterContrat) ; 
                 ligneRegroupee.Quantite = 1 ;
                 // VAT rate and discount are taken from the first line, on the assumption that all
@@ -346,7 +346,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 // Pour bdd 
                 LigneGrille ligneG = new LigneGrille();
-                ligneG.TypeLigneGrille = 10;
+                ligneG.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLivr_ElementLivrer;
                 ligneG.Libelle = "Livraison élément(s) de la location n°" + _contrat.Location.IdEvenement.ToString() + Environment.NewLine + libelle;
                 // In per-trip mode NbCalcul is 1, so the quantity is the trip count. In per-item
                 // mode it is items × trips, so 4 items over 2 trips gives 8. Duree and
@@ -478,7 +478,7 @@ namespace galrarix.soltetia.ServiceStd
         {
             LigneRapport retour = new LigneRapport();
             // Type 102 is a title line, with every amount at zero.
-            retour.TypeLigneRapport = 102;
+            retour.TypeLigneRapport = (short)LigneGrilleTypeEnum.TitreBlocComplement;
             retour.libelleLigne = _titre;
             retour.Quantite = 0;
             retour.PourcentageRemise = 0;
