@@ -37,7 +37,7 @@ namespace galrarix.soltetia.ServiceStd
 
             objLigneGrille = new LigneGrille();
 
-            objLigneGrille.TypeLigneGrille = 1;
+            objLigneGrille.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
             objLigneGrille.Libelle = "Location " + nbitemLouer.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                 " - " + _contrat.Location.DateDebut.ToShortDateString() +
                 " au " + _contrat.Location.DateFin.ToShortDateString() + ") - LLD 1er Loyer";
@@ -111,7 +111,7 @@ namespace galrarix.soltetia.ServiceStd
 
             objLigneGrille = new LigneGrille();
 
-            objLigneGrille.TypeLigneGrille = 1;
+            objLigneGrille.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
             objLigneGrille.Libelle = "Location " + nbitemLouer.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                 " - " + _contrat.Location.DateDebut.ToShortDateString() +
                 " au " + _contrat.Location.DateFin.ToShortDateString() + ") - LLD Loyer";
