@@ -83,7 +83,7 @@ namespace galrarix.soltetia.ServiceStd
             }
 
             LigneGrille lge = new LigneGrille();
-            lge.TypeLigneGrille = (short)2;
+            lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.Tarification_Libre2018;
             lge.Libelle = _lt.LibelleLigne;
             lge.MontantUnitaire = _lt.MontantUnitaireHT;
             lge.Duree = _lt.Quantite;
