@@ -146,7 +146,7 @@ namespace galrarix.soltetia.ServiceStd
 			{
 				FactEntete2018 facEnt = new FactEntete2018();
 				facEnt.Id = 0;
-				facEnt.TypeFacture = 1;
+				facEnt.TypeFacture = (short)FactureTypeEnum.Facture;
 				if (_MasterContrat.Societe != null && _MasterContrat.Societe.idClient > 0)
 				{
 					facEnt.IdAgenceVendeur = _MasterContrat.Societe.idClient;
@@ -1072,41 +1072,41 @@ namespace galrarix.soltetia.ServiceStd
 				// duplicated, counts as deletable.
 				return true;
 			}
-			if (fact.FactEntete.Statut == 1 || fact.FactEntete.Statut == 11 || fact.FactEntete.Statut == 20 || fact.FactEntete.Statut == 7)
+			if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureBrouillon || fact.FactEntete.Statut == (short)StatutFactureEnum.AvoirBrouillon || fact.FactEntete.Statut == (short)StatutFactureEnum.Devis || fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteBrouillon)
 			{
 				return true;// les factures provisoire peuvent être modifiées sans restriction
 			}
-			else if (fact.FactEntete.Statut == 2 || fact.FactEntete.Statut == 12 || fact.FactEntete.Statut == 8)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureEditee || fact.FactEntete.Statut == (short)StatutFactureEnum.AvoirEditer || fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteEditee)
 			{
 				_rapp.AppendLine("La facture a déjà été éditée, vous pouvez encore la modifier mais pas la supprimer");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 4 || fact.FactEntete.Statut == 3 || fact.FactEntete.Statut == 9)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureDesactivee || fact.FactEntete.Statut == (short)StatutFactureEnum.FactureIntegrerEnCompta || fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteDesactivee)
 			{
 				_rapp.AppendLine("La facture a déjà été intégrée en comptabilité, suppression impossible");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 10)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAutoForDesactiveAvoir)
 			{
 				_rapp.AppendLine("La facture est utilisée pour annuler une facture d'avoir, suppression impossible");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 5)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteIntegree)
 			{
 				_rapp.AppendLine("La facture d'acompte a déjà été intégrée en comptabilité, suppression impossible");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 6 || fact.FactEntete.Statut == 17)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteIntegreeEtDeduite || fact.FactEntete.Statut == (short)StatutFactureEnum.FactureAcompteIntegreeAvantCbo)
 			{
 				_rapp.AppendLine("La facture d'acompte est utilisée dans une facture, suppression impossible");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 13 || fact.FactEntete.Statut == 14)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.AvoirIntegrerEnCompta || fact.FactEntete.Statut == (short)StatutFactureEnum.Avoir_desactiver)
 			{
 				_rapp.AppendLine("La facture d'avoir a déjà été intégrée en comptabilité, suppression impossible");
 				return false;
 			}
-			else if (fact.FactEntete.Statut == 15)
+			else if (fact.FactEntete.Statut == (short)StatutFactureEnum.AvoirAutoForDesactiveFacture)
 			{
 				_rapp.AppendLine("La facture d'avoir est utilisée pour annuler une facture, suppression impossible");
 				return false;
@@ -1147,8 +1147,8 @@ namespace galrarix.soltetia.ServiceStd
 				Facture2018 oF = GetFactureCompleteByIdEntete(_identete);
 				if (oF != null && oF.FactEntete != null)
 				{
-					oF.FactEntete.Statut = 4;
-					oF.FactEntete.TypeFacture = 1;
+					oF.FactEntete.Statut = (short)StatutFactureEnum.FactureDesactivee;
+					oF.FactEntete.TypeFacture = (short)FactureTypeEnum.Facture;
 					oF.FactEntete.RestantARegler = 0;
 					m_svcFact2018.UpdateFactEntete(oF.FactEntete);
 					GenereAvoirForDescativeFacture(oF);
@@ -1168,8 +1168,8 @@ namespace galrarix.soltetia.ServiceStd
 				Facture2018 oF = GetFactureCompleteByIdEntete(_identete);
 				if (oF != null && oF.FactEntete != null)
 				{
-					oF.FactEntete.Statut = 14;
-					oF.FactEntete.TypeFacture = 2;
+					oF.FactEntete.Statut = (short)StatutFactureEnum.Avoir_desactiver;
+					oF.FactEntete.TypeFacture = (short)FactureTypeEnum.Avoir;
 					oF.FactEntete.RestantARegler = 0;
 					m_svcFact2018.UpdateFactEntete(oF.FactEntete);
 					GenereFactureForDescativeFactureAvoir(oF);
@@ -1197,10 +1197,10 @@ namespace galrarix.soltetia.ServiceStd
 			{
 				FactEntete2018 father = (FactEntete2018)_Oldfact.FactEntete.CloneThisFactente();
 				father.Id = 0;
-				father.Statut = 15;// 15 => supprimé mais lié
+				father.Statut = (short)StatutFactureEnum.AvoirAutoForDesactiveFacture;// 15 => supprimé mais lié
 				// This uses up a production number even when the header insert below fails.
 				father.NumFacture = GetNextNumeroDeFactureProd();
-				father.TypeFacture = 2;
+				father.TypeFacture = (short)FactureTypeEnum.Avoir;
 				father.DateCreation = DateTime.Now;
 				father.DateEcheance = DateTime.Now;
 				father.DateEdition = DateTime.Now;
@@ -1270,9 +1270,9 @@ namespace galrarix.soltetia.ServiceStd
 			{
 				FactEntete2018 father = (FactEntete2018)_Oldfact.FactEntete.CloneThisFactente();
 				father.Id = 0;
-				father.Statut = 10;// 10 => supprimé mais lié
+				father.Statut = (short)StatutFactureEnum.FactureAutoForDesactiveAvoir;// 10 => supprimé mais lié
 				father.NumFacture = GetNextNumeroDeFactureProd();
-				father.TypeFacture = 1;
+				father.TypeFacture = (short)FactureTypeEnum.Facture;
 				father.RestantARegler = 0;
 				int IdFather = m_svcFact2018.InsertFactEntete(father);
 				if (IdFather > 0)
@@ -1492,7 +1492,7 @@ namespace galrarix.soltetia.ServiceStd
 					rapport.NumFacture = _f.FactEntete.NumFacture;
 				}
 
-				if (_f.FactEntete.TypeFacture == 1)
+				if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Facture)
 				{
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 6)
@@ -1516,7 +1516,7 @@ namespace galrarix.soltetia.ServiceStd
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 				}
-				else if (_f.FactEntete.TypeFacture == 4)
+				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.FactureAcompte)
 				{
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 6)
@@ -1540,7 +1540,7 @@ namespace galrarix.soltetia.ServiceStd
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
 				}
-				else if (_f.FactEntete.TypeFacture == 2)
+				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Avoir)
 				{
 					rapport.LibelleTotal = "Net à Déduire";
 					if (_idModeleEdition == 7)
@@ -1564,7 +1564,7 @@ namespace galrarix.soltetia.ServiceStd
 						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v1;
 					}
 				}
-				else if (_f.FactEntete.TypeFacture == 3)
+				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Devis)
 				{
 					rapport.LibelleTotal = "Net à Payer";
 					if (_idModeleEdition == 8)
@@ -1681,9 +1681,9 @@ namespace galrarix.soltetia.ServiceStd
 			{
 				FactEntete2018 father = (FactEntete2018)_newFact.FactEntete.CloneThisFactente();
 				father.Id = 0;
-				father.Statut = 8;// 8 => facture acompte
+				father.Statut = (short)StatutFactureEnum.FactureAcompteEditee;// 8 => facture acompte
 				father.NumFacture = GetNextNumeroDeFactureProd();
-				father.TypeFacture = 4;
+				father.TypeFacture = (short)FactureTypeEnum.FactureAcompte;
 				// DateTime is a value type, so this test is always true once a payment is given.
 				// The deposit date then follows the payment date.
 				if (_Reglement != null && _Reglement.DateReglement != null)
@@ -1764,9 +1764,9 @@ namespace galrarix.soltetia.ServiceStd
 							if (lstEnt != null && lstEnt.Count == 1)
 							{
 								tmp = lstEnt[0];
-								if (tmp.Statut == 6)
+								if (tmp.Statut == (short)StatutFactureEnum.FactureAcompteIntegreeEtDeduite)
 								{
-									tmp.Statut = 5;// 5 = facture définitive
+									tmp.Statut = (short)StatutFactureEnum.FactureAcompteIntegree;// 5 = facture définitive
 									m_svcFact2018.UpdateFactEntete(tmp);
 								}
 							}
@@ -1818,11 +1818,11 @@ namespace galrarix.soltetia.ServiceStd
 					ligne.NumFacture = f.NumFacture;
 					ligne.MontantFactureTTC = f.MontantFacture;
 					ligne.RestantAReglerFacture = f.RestantARegler;
-					if (f.Statut == 14
-					|| f.Statut == 15
-					|| f.Statut == 9
-					|| f.Statut == 10
-					|| f.Statut == 4)
+					if (f.Statut == (short)StatutFactureEnum.Avoir_desactiver
+					|| f.Statut == (short)StatutFactureEnum.AvoirAutoForDesactiveFacture
+					|| f.Statut == (short)StatutFactureEnum.FactureAcompteDesactivee
+					|| f.Statut == (short)StatutFactureEnum.FactureAutoForDesactiveAvoir
+					|| f.Statut == (short)StatutFactureEnum.FactureDesactivee)
 					{
 						ligne.RestantAReglerFacture = 0;
 					}
@@ -3133,30 +3133,30 @@ namespace galrarix.soltetia.ServiceStd
 			List<short> lstStatutAPrendreForFactureNormale = new List<short>();
 			// Only statuses 2 and 3 count as normal invoices. Provisional statuses such as 1, and
 			// invoices cancelled by a credit note (4, 10), never reach revenue.
-			lstStatutAPrendreForFactureNormale.Add(2);
-			lstStatutAPrendreForFactureNormale.Add(3);
+			lstStatutAPrendreForFactureNormale.Add((short)StatutFactureEnum.FactureEditee);
+			lstStatutAPrendreForFactureNormale.Add((short)StatutFactureEnum.FactureIntegrerEnCompta);
 			List<short> lstStatutAPrendreForFactureAcompte = new List<short>();
 			// Statuses 5, 6, 8 and 16 are all counted as deposit revenue. Statuses 6 and 16 are
 			// counted again as deducted and then subtracted, so a deposit used on a final invoice
 			// is not counted twice once that invoice is included.
-			lstStatutAPrendreForFactureAcompte.Add(8);
-			lstStatutAPrendreForFactureAcompte.Add(16);
-			lstStatutAPrendreForFactureAcompte.Add(5);
-			lstStatutAPrendreForFactureAcompte.Add(6);
+			lstStatutAPrendreForFactureAcompte.Add((short)StatutFactureEnum.FactureAcompteEditee);
+			lstStatutAPrendreForFactureAcompte.Add((short)StatutFactureEnum.FactureAcompteEditeeEtUtilisee);
+			lstStatutAPrendreForFactureAcompte.Add((short)StatutFactureEnum.FactureAcompteIntegree);
+			lstStatutAPrendreForFactureAcompte.Add((short)StatutFactureEnum.FactureAcompteIntegreeEtDeduite);
 			List<short> lstStatutAPrendreForFactureAvoir = new List<short>();
 			// Only credit notes in statuses 12 and 13 are subtracted. The linked credit notes made
 			// when an invoice is cancelled (15) and cancelled credit notes (14) are left out, so
 			// such a pair adds nothing to revenue.
-			lstStatutAPrendreForFactureAvoir.Add(12);
-			lstStatutAPrendreForFactureAvoir.Add(13);
+			lstStatutAPrendreForFactureAvoir.Add((short)StatutFactureEnum.AvoirEditer);
+			lstStatutAPrendreForFactureAvoir.Add((short)StatutFactureEnum.AvoirIntegrerEnCompta);
 			//Factures d'acompte associées à une facture normale
 			List<short> lstStatutAPrendreForFactureAcompteUtilisee = new List<short>();
-			lstStatutAPrendreForFactureAcompteUtilisee.Add(16);
-			lstStatutAPrendreForFactureAcompteUtilisee.Add(6);
+			lstStatutAPrendreForFactureAcompteUtilisee.Add((short)StatutFactureEnum.FactureAcompteEditeeEtUtilisee);
+			lstStatutAPrendreForFactureAcompteUtilisee.Add((short)StatutFactureEnum.FactureAcompteIntegreeEtDeduite);
 			//Facture d'acompte non associées à une facture normale
 			List<short> lstStatutAPrendreForFactureAcompteNonUtilisee = new List<short>();
-			lstStatutAPrendreForFactureAcompteNonUtilisee.Add(8);
-			lstStatutAPrendreForFactureAcompteNonUtilisee.Add(5);
+			lstStatutAPrendreForFactureAcompteNonUtilisee.Add((short)StatutFactureEnum.FactureAcompteEditee);
+			lstStatutAPrendreForFactureAcompteNonUtilisee.Add((short)StatutFactureEnum.FactureAcompteIntegree);
 
 			// A start year of 2010 or earlier is treated as unset, and January 1 of the current
 			// year is used instead. DateTime.MinValue falls here.
