@@ -236,7 +236,7 @@ namespace galrarix.soltetia.ServiceStd
                 foreach (LienEvenement _tmpLEvt in lstEvtLier)
                 {
                     Evenement _tmpEvt = svcEvt.GetEvenementByIdEvt(_tmpLEvt.EvtEnfant);
-                    if (_tmpEvt.IdTypeEvenement == 2)//Livraison
+                    if (_tmpEvt.IdTypeEvenement == (short)EvenementTypeEnum.Livraison)//Livraison
                     {
                         return svcLivr.GetLivraisonByIdEvt(_tmpLEvt.EvtEnfant);
                     }
