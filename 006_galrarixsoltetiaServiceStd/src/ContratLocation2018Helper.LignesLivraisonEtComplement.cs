@@ -34,7 +34,7 @@ namespace galrarix.soltetia.ServiceStd
                 {
                     if (cont.Tarification_2018 != null)
                     {
-                        if (cont.Tarification_2018.ModeTarification != 1) // En commande
+                        if (cont.Tarification_2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre) // En commande
                         {
                             if (cont != null && cont.Livraison != null && cont.Livraison.IdEvenement > 0)
                             {
@@ -388,7 +388,7 @@ namespace galrarix.soltetia.ServiceStd
                 retour = new LigneRapport();
                 
                 // si trajet non compté en mode tarification auto
-                if (_contrat.Tarification_2018 != null && _contrat.Tarification_2018.ModeTarification != 1)
+                if (_contrat.Tarification_2018 != null && _contrat.Tarification_2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre)
                 {
                     // The label is set only outside mode 1; otherwise the line holds only the
                     // address block.
@@ -509,7 +509,7 @@ namespace galrarix.soltetia.ServiceStd
                     m_NbJourLocationForTarificationBienImmo = 0;
                     m_NbJourLocationForTarificationBienImmo = this.CalculNombreJourLocation(contrat, _options, null);
 
-                    if (contrat.Tarification_2018 != null && contrat.Tarification_2018.ModeTarification != 1)  // En commande
+                    if (contrat.Tarification_2018 != null && contrat.Tarification_2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre)  // En commande
                     {
                         if(contrat.Tarification_2018.TarificationLocationAuto != null && contrat.Tarification_2018.TarificationLocationAuto.TarificationSpecifique != null)
                         {
