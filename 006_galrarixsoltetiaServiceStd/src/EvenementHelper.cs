@@ -515,7 +515,7 @@ namespace galrarix.soltetia.ServiceStd
 
        
             Tarification tarif = null;
-            if (_tarification != null && _tarification2018 != null && _tarification2018.ModeTarification != 1)
+            if (_tarification != null && _tarification2018 != null && _tarification2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre)
             {
                 tarif = _tarification;
                 tarif.IdTarification = svcTarification.InsertTarification(tarif);
@@ -554,7 +554,7 @@ namespace galrarix.soltetia.ServiceStd
                         _tarification2018.IdTarification2018 = m_helpTarif2018.CreateTarification2018(_tarification2018);
 
                         //check s'il faut mettre à jour le gloabal sur le masterloc
-                        if (tmpMaster != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
+                        if (tmpMaster != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                         {
                             tmpMaster.IdTarification2018Globale = _tarification2018.IdTarification2018;
                             svcMasterLocation.UpdateMasterLocation(tmpMaster);
@@ -742,7 +742,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 //TARIFICATION
                 Tarification tarif = _tarification;
-                if (_tarification != null && _tarification2018 != null && _tarification2018.ModeTarification != 1)
+                if (_tarification != null && _tarification2018 != null && _tarification2018.ModeTarification != (short)Tarification2018ModeEnum.TarificationLibre)
                 {
                     if (_IdTarificationBeforeUpdate > 0)
                     {
@@ -795,7 +795,7 @@ namespace galrarix.soltetia.ServiceStd
                             , _IdTarification2018BeforeUpdate, _IdTarificationBeforeUpdate);
 
                         //check s'il faut mettre à jour le gloabal sur le masterloc
-                        if (_masterLoc != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == 3)
+                        if (_masterLoc != null && _tarification2018.IdTarification2018 > 0 && _tarification2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                         {
                             _masterLoc.IdTarification2018Globale = _tarification2018.IdTarification2018;
                             svcMasterLocation.UpdateMasterLocation(_masterLoc);
