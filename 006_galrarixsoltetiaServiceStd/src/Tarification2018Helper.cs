@@ -460,7 +460,7 @@ namespace galrarix.soltetia.ServiceStd
                     if (_tarifiaction2018.IdTarification2018 > 0)
                     {
 
-                        if (_tarifiaction2018.ModeTarification == 1)
+                        if (_tarifiaction2018.ModeTarification == (short)Tarification2018ModeEnum.TarificationLibre)
                         {
                             if (_tarifiaction2018.TarificationLignes != null && _tarifiaction2018.TarificationLignes.Count > 0)
                             {
@@ -547,7 +547,7 @@ namespace galrarix.soltetia.ServiceStd
                         // A record with scope 3 that is not already driven by a parent becomes the
                         // shared price of the rental group. Its id is stored on the master rental,
                         // and every other linked price is flagged as driven by it.
-                        if (_newTarifiaction2018.EstGererParTarificationParent == false && _newTarifiaction2018.PorteeTarification == 3)
+                        if (_newTarifiaction2018.EstGererParTarificationParent == false && _newTarifiaction2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                         {
                             MasterLocation master = m_svcMasterLocation.GetMasterLocationByIdMaster(location.IdMasterLocation);
                             if (master != null)
@@ -598,7 +598,7 @@ namespace galrarix.soltetia.ServiceStd
                     {
                         // Only the group's own shared price, with scope 3 and not driven by a
                         // parent, releases the group when it goes away.
-                        if(_oldTarifiaction2018.EstGererParTarificationParent == false && _oldTarifiaction2018.PorteeTarification == 3)
+                        if(_oldTarifiaction2018.EstGererParTarificationParent == false && _oldTarifiaction2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                         {
                             MasterLocation master = m_svcMasterLocation.GetMasterLocationByIdMaster(location.IdMasterLocation);
                             // The master is cleared only if it still points to this record, so a
@@ -632,11 +632,11 @@ namespace galrarix.soltetia.ServiceStd
         {
             if(_oldTarifiaction2018 != null && _newTarifiaction2018 != null)
             {
-                if(_oldTarifiaction2018.PorteeTarification == 3)
+                if(_oldTarifiaction2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                 {
                     // Scope 3 kept on the same record means it stays the shared price. Only the
                     // in-memory flag is set here, and the group links are left as they are.
-                    if(_newTarifiaction2018.PorteeTarification == 3 && _newTarifiaction2018.IdTarification2018 == _oldTarifiaction2018.IdTarification2018)
+                    if(_newTarifiaction2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal && _newTarifiaction2018.IdTarification2018 == _oldTarifiaction2018.IdTarification2018)
                     {
                         _newTarifiaction2018.EstTarificationMaitre = true; 
                     }
@@ -649,7 +649,7 @@ namespace galrarix.soltetia.ServiceStd
                 }
                 else
                 {
-                    if (_newTarifiaction2018.PorteeTarification == 3)
+                    if (_newTarifiaction2018.PorteeTarification == (short)Tarificatrion2018PorteeEnum.ForfaitGlobal)
                     {
                         // Moving into scope 3 is handled like creating a new shared price.
                         GereTarificationMaitreForCreationTarification(_newTarifiaction2018); 
@@ -741,7 +741,7 @@ namespace galrarix.soltetia.ServiceStd
                         if (_tarification2018.IdTarification2018 > 0)
                         {
 
-                            if (_tarification2018.ModeTarification == 1)
+                            if (_tarification2018.ModeTarification == (short)Tarification2018ModeEnum.TarificationLibre)
                             {
                                 // Mode 1 prices with explicit lines, so any automatic rental
                                 // pricing from before is deleted and its link reset to 0.
