@@ -2200,7 +2200,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 TOTAL PRODUIT DE VENTE / FAMILLE COURANTE 1 / LIÉ À LA VENTE
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = 0;
 								tmpEcr.Debit = key.Value + tvaDetailLigne;
@@ -2268,7 +2268,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 PRODUIT DE VENTE / FAMILLE 4 COMPTE DE PASSAGE / LIÉ AUX EXPEDITION
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = 0;
 								tmpEcr.Debit = key.Value + tvaDetailLigne;
@@ -2319,12 +2319,12 @@ namespace galrarix.soltetia.ServiceStd
 							}
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 10;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Port_et_livraison;
 							tmpEcr.CodeComptable = "70850000";// ports et frais accessoires
 							tmpEcr.Credit = _fact.FactPied.FraisExpedition;
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = jAchat.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2335,12 +2335,12 @@ namespace galrarix.soltetia.ServiceStd
 
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 6;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 							tmpEcr.CodeComptable = "41100000";
 							tmpEcr.Credit = 0;
 							tmpEcr.Debit = _fact.FactPied.FraisExpedition;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = jAchat.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2355,12 +2355,12 @@ namespace galrarix.soltetia.ServiceStd
 						{
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 2;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Vente_Marchandises;
 							tmpEcr.CodeComptable = "70700000";// PRODUIT DU HT c'est normal, les réductions se calculent HT
 							tmpEcr.Credit = _fact.FactPied.ReductionSurTTC;
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = "VE";
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2371,12 +2371,12 @@ namespace galrarix.soltetia.ServiceStd
 
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 6;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 							tmpEcr.CodeComptable = "41100000";
 							tmpEcr.Credit = 0;
 							tmpEcr.Debit = _fact.FactPied.ReductionSurTTC;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = "VE";
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2509,7 +2509,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 TOTAL PRODUIT DE VENTE / FAMILLE COURANTE 1 / LIÉ À LA VENTE
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = key.Value + tvaDetailLigne;
 								tmpEcr.Debit = 0;
@@ -2577,7 +2577,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 PRODUIT DE VENTE / FAMILLE 4 COMPTE DE PASSAGE / LIÉ AUX EXPEDITION
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = key.Value + tvaDetailLigne;
 								tmpEcr.Debit = 0;
@@ -2625,13 +2625,13 @@ namespace galrarix.soltetia.ServiceStd
 							}
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 10;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Port_et_livraison;
 							tmpEcr.CodeComptable = "70850000";// ports et frais accessoires
 							// Shipping is reversed as well: debit on 70850000, credit on 411.
 							tmpEcr.Credit = 0;
 							tmpEcr.Debit = _fact.FactPied.FraisExpedition;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = jAchat.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2642,12 +2642,12 @@ namespace galrarix.soltetia.ServiceStd
 
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 6;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 							tmpEcr.CodeComptable = "41100000";
 							tmpEcr.Credit = _fact.FactPied.FraisExpedition;
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = jAchat.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2662,12 +2662,12 @@ namespace galrarix.soltetia.ServiceStd
 						{
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 2;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Vente_Marchandises;
 							tmpEcr.CodeComptable = "70700000";// PRODUIT DU HT c'est normal, les réductions se calculent HT
 							tmpEcr.Credit = 0;
 							tmpEcr.Debit = _fact.FactPied.ReductionSurTTC;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = "VE";
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2678,12 +2678,12 @@ namespace galrarix.soltetia.ServiceStd
 
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
-							tmpEcr.IdCompte = 6;
+							tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 							tmpEcr.CodeComptable = "41100000";
 							tmpEcr.Credit = _fact.FactPied.ReductionSurTTC;
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
-							tmpEcr.IdJournal = 1;
+							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
 							tmpEcr.CodeJournal = "VE";
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
@@ -2752,10 +2752,10 @@ namespace galrarix.soltetia.ServiceStd
 					// resolved: 51200000 / account 7 and journal "BQ" / 3. The entries are still
 					// written, and msgError says so.
 					string strCodeComptable = "51200000";
-					short strIdCompte = 7;
+					short strIdCompte = (short)CompteComptableEnum.Banques;
 
 					string strCodeJournalBanque = "BQ";
-					short strIdJournalBanque = 3;
+					short strIdJournalBanque = (short)JournalComptableEnum.journal_de_banques;
 
 					string strReferencePiech = "0";
 					string strLibelleOperation = "";
@@ -2865,7 +2865,7 @@ namespace galrarix.soltetia.ServiceStd
 					tmpEcr = new EcritureComptable();
 					tmpEcr.Id = 0;
 					tmpEcr.CodeComptable = "41100000"; // Ne change pas
-					tmpEcr.IdCompte = 6;
+					tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 					tmpEcr.Credit = _regl.Montant;
 					tmpEcr.Debit = 0;
 					tmpEcr.IdFactEntete = _regl.IdFactEntete;
@@ -2999,7 +2999,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 TOTAL PRODUIT DE VENTE / FAMILLE COURANTE 1 / LIÉ À LA VENTE
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = key.Value + tvaDetailLigne;
 								tmpEcr.Debit = 0;
@@ -3068,7 +3068,7 @@ namespace galrarix.soltetia.ServiceStd
 								// ECRITURE 411 PRODUIT DE VENTE / FAMILLE 4 COMPTE DE PASSAGE / LIÉ AUX EXPEDITION
 								tmpEcr = new EcritureComptable();
 								tmpEcr.Id = 0;
-								tmpEcr.IdCompte = 6;
+								tmpEcr.IdCompte = (int)CompteComptableEnum.Clients;
 								tmpEcr.CodeComptable = "41100000";
 								tmpEcr.Credit = key.Value + tvaDetailLigne;
 								tmpEcr.Debit = 0;
