@@ -100,16 +100,16 @@ namespace galrarix.soltetia.ServiceStd
 				switch ((ItemGroupTypeEnum)it.IdItemGroup)
 				{
 					case ItemGroupTypeEnum.Generic:
-						a.IdFamille = 1;
+						a.IdFamille = (short)FamilleComptableEnum.location_materiel_et_vehicule;
 						break;
 					case ItemGroupTypeEnum.MaterielTP:
-						a.IdFamille = 1;
+						a.IdFamille = (short)FamilleComptableEnum.location_materiel_et_vehicule;
 						break;
 					case ItemGroupTypeEnum.BienImmobilier:
-						a.IdFamille = 2;
+						a.IdFamille = (short)FamilleComptableEnum.location_bien_immo;
 						break;
 					default:
-						a.IdFamille = 1;
+						a.IdFamille = (short)FamilleComptableEnum.location_materiel_et_vehicule;
 						break;
 				}
 
@@ -220,7 +220,7 @@ namespace galrarix.soltetia.ServiceStd
 						tmpFL.Quantite = lc.Quantite;
 						tmpFL.PourcentageReduction = lc.PourcentageReduction;
 						tmpFL.TauxTva = lc.TauxTva;
-						tmpFL.SensOpderationComptable = 2; // Code inchangé
+						tmpFL.SensOpderationComptable = (short)SensOperationComptableEnum.Credit; // Code inchangé
 						tmpFL.OrdreLigneSurFacture = 0;
 						tmpFL.IdArticleComptable = 0;
 						tmpFL.Article = null;
@@ -444,7 +444,7 @@ namespace galrarix.soltetia.ServiceStd
 				{
 					sb.AppendLine(_Adresse.Ville.Trim());
 				}
-				if (_Adresse.IdPays > 0 && _Adresse.IdPays != 67)
+				if (_Adresse.IdPays > 0 && _Adresse.IdPays != (short)PaysEnum.France)
 				{
 					sb.AppendLine(m_PaysList.GetById(_Adresse.IdPays).LibelleFR);
 				}
@@ -1716,14 +1716,14 @@ namespace galrarix.soltetia.ServiceStd
 					tmpF.Id = 0;
 					tmpF.IdFactEntete = IdFather;
 					tmpF.LibelleLigne = "Versement d'acompte";
-					tmpF.IdArticleComptable = 4; // Versement d'acompte
+					tmpF.IdArticleComptable = (int)ArticleComptableEnum.AcompteFacture; // Versement d'acompte
 					tmpF.IdEvenement = 0;
 					tmpF.IdTarifBaseFrequence = 0;
 					tmpF.IdTarifBaseType = 0;
 					tmpF.MontantUnitaire = _newFact.FactPied.AcompteAhrresDejaVerser;
 					tmpF.Quantite = 1;
 					tmpF.PourcentageReduction = 0;
-					tmpF.SensOpderationComptable = 2;
+					tmpF.SensOpderationComptable = (short)SensOperationComptableEnum.Credit;
 					// The line's account code is "0" and its article is null. Revenue restricted
 					// to an account therefore never matches this line, and
 					// GetFactureCompleteByIdEntete has to look up article 4 to give it a family.
