@@ -243,7 +243,7 @@ namespace galrarix.soltetia.ServiceStd
                     #region case Total fixe
                     // Flat total: the amount is split across the items, one line each, in list
                     // order.
-                    case 1:
+                    case (short)EnumTypeTotalTarification.TotalFixe:
                         {
                             int numLigne = 0;
                             // création des lignes
@@ -272,7 +272,7 @@ namespace galrarix.soltetia.ServiceStd
                     #region case Total fixe journalier
                     // Daily flat total: the daily amount is split across the items and then
                     // multiplied by the number of days.
-                    case 3:
+                    case (short)EnumTypeTotalTarification.TotalFixeJournalier:
                         {
                             int numLigne = 0;
                             // création des lignes
@@ -299,13 +299,13 @@ namespace galrarix.soltetia.ServiceStd
                     #region case Total formule
                     // Formula total: the line builder adds its lines to the list and updates the
                     // contract totals itself.
-                    case 2:
+                    case (short)EnumTypeTotalTarification.TotalCalculerParFormule:
                         {
                             CreateFactLigneLocWithTotalFormule(_MasterContrat, _contrat, _options, _lstLigneRapport);
                         } break;
                     #endregion
                     #region case Loyer LLD
-                    case 4:
+                    case (short)EnumTypeTotalTarification.Total_LLD:
                         {
                             // Long-term rent lines differ only in whether the first rent or the
                             // following rents are billed.
@@ -664,7 +664,7 @@ namespace galrarix.soltetia.ServiceStd
             switch (_contrat.Tarification_2018.TarificationLocationAuto.TypeTarifBase)
             {
                 #region tarif de base fixe
-                case 1:
+                case (short)EnumTypeTarifBase.TarifUniqueFixeParItem:
                     {
                         foreach (Item it in _contrat.ListItemLouer)
                         {
@@ -687,7 +687,7 @@ namespace galrarix.soltetia.ServiceStd
                     } break;
                 #endregion 
                 #region tarif de base fiche item
-                case 2:
+                case (short)EnumTypeTarifBase.TarifRenseignerDansFicheItem:
                     {
                         foreach (Item it in _contrat.ListItemLouer)
                         {
