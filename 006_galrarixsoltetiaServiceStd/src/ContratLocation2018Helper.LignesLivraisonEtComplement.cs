@@ -282,7 +282,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 // TypeTotal 1 takes the fixed HT amount as the unit price and ignores base, km
                 // price and distance.
-                if (_contrat.Tarification_2018.TarificationLivraisonAuto.TypeTotal == 1)
+                if (_contrat.Tarification_2018.TarificationLivraisonAuto.TypeTotal == (short)EnumTypeTotalTarification.TotalFixe)
                 {
                     total = _contrat.Tarification_2018.TarificationLivraisonAuto.TotalFixeHT;
                 }
