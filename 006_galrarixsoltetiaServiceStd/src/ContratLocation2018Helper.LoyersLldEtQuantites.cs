@@ -333,7 +333,7 @@ namespace galrarix.soltetia.ServiceStd
             {
                 switch (_contrat.Tarification_2018.TarificationLocationAuto.FrequenceTarifBase)
                 {
-                    case 1:
+                    case (short)FrequenceTarificationEnum.Demi_Heure:
 
                         // With ArrondirQtyUnitaire set, every started unit is billed in full. For
                         // example, 2.1 days becomes 3. Without it, the fractional quantity is
@@ -347,7 +347,7 @@ namespace galrarix.soltetia.ServiceStd
                             retVal = this.CalculQtyDemiHeure(_contrat, _options, _it);
                         }
                         break;
-                    case 2:
+                    case (short)FrequenceTarificationEnum.Heure:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -358,7 +358,7 @@ namespace galrarix.soltetia.ServiceStd
                             retVal = this.CalculQtyHeure(_contrat, _options, _it);
                         }
                         break;
-                    case 3:
+                    case (short)FrequenceTarificationEnum.Demi_Journee:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -371,7 +371,7 @@ namespace galrarix.soltetia.ServiceStd
                         break;
 
                     #region tarif à la journée
-                    case 4:
+                    case (short)FrequenceTarificationEnum.Jour:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -383,7 +383,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
                     // Code 14 gives the same day quantity as code 4.
-                    case 14:
+                    case (short)FrequenceTarificationEnum.Jour_TTC:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -398,7 +398,7 @@ namespace galrarix.soltetia.ServiceStd
                     // Codes 11, 5, 12 and 6 give 2-, 3-, 4- and 5-day blocks. Code 13 is billable
                     // weekend days in pairs, and 7 is weeks. Codes 8, 9 and 10 are months,
                     // quarters and years.
-                    case 11:
+                    case (short)FrequenceTarificationEnum.Deux_Jour:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -411,7 +411,7 @@ namespace galrarix.soltetia.ServiceStd
                         break;
 
 
-                    case 5:
+                    case (short)FrequenceTarificationEnum.Trois_Jour:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -423,7 +423,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
 
-                    case 12:
+                    case (short)FrequenceTarificationEnum.Quatre_Jour:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -434,7 +434,7 @@ namespace galrarix.soltetia.ServiceStd
                             retVal = this.CalculQty4Jour(_contrat, _options, _it);
                         }
                         break;
-                    case 6:
+                    case (short)FrequenceTarificationEnum.Cinq_Jour:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -446,7 +446,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
 
-                    case 13:
+                    case (short)FrequenceTarificationEnum.Weekend:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -458,7 +458,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
 
-                    case 7:
+                    case (short)FrequenceTarificationEnum.Semaine:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -471,7 +471,7 @@ namespace galrarix.soltetia.ServiceStd
                         break;
                     #endregion tarif à la journée
                     #region autre
-                    case 8:
+                    case (short)FrequenceTarificationEnum.Mois:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -483,7 +483,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
 
-                    case 9:
+                    case (short)FrequenceTarificationEnum.Trimestre:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
@@ -495,7 +495,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
                         break;
 
-                    case 10:
+                    case (short)FrequenceTarificationEnum.Annee:
 
                         if (_contrat.AppContext.ArrondirQtyUnitaire)
                         {
