@@ -617,22 +617,22 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Demi_Heure:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_DemiH_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_DemiH_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_DemiH_C;
                     }
                     break;
                 case (byte)FrequenceTarificationEnum.Heure:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_1H_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_1H_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_1H_C;
                     }
                     break;
@@ -640,11 +640,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Demi_Journee:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_DemiJ_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_DemiJ_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_DemiJ_C;
                     }
                     break;
@@ -652,11 +652,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_1J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_1J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_1J_C;
                     }
                     break;
@@ -664,11 +664,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Jour_TTC:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_TTC_1J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_TTC_1J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_TTC_1J_C;
                     }
                     break;
@@ -676,11 +676,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Deux_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_2J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_2J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_2J_C;
                     }
                     break;
@@ -688,11 +688,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Trois_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_3J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_3J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_3J_C;
                     }
                     break;
@@ -700,11 +700,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Quatre_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_4J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_4J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_4J_C;
                     }
                     break;
@@ -712,11 +712,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Cinq_Jour:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_5J_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_5J_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_5J_C;
                     }
                     break;
@@ -724,11 +724,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Weekend:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_Weekend_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_Weekend_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_Weekend_C;
                     }
                     break;
@@ -736,11 +736,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Semaine:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_Semaine_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_Semaine_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_Semaine_C;
                     }
                     break;
@@ -748,11 +748,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Mois:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_Mois_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_Mois_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_Mois_C;
                     }
                     break;
@@ -761,11 +761,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Trimestre:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_Trimestre_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_Trimestre_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_Trimestre_C;
                     }
                     break;
@@ -776,11 +776,11 @@ namespace galrarix.soltetia.ServiceStd
                 case (byte)FrequenceTarificationEnum.Annee:
                     switch (_contrat.Tarification_2018.TarificationLocationAuto.NumTarifABC)
                     {
-                        case 1:
+                        case (short)TypeTarifEnum.TarifA:
                             return _Item.TarifBaseItem.Tarif_Annee_A;
-                        case 2:
+                        case (short)TypeTarifEnum.TarifB:
                             return _Item.TarifBaseItem.Tarif_Annee_B;
-                        case 3:
+                        case (short)TypeTarifEnum.TarifC:
                             return _Item.TarifBaseItem.Tarif_Annee_C;
                     }
                     break;
