@@ -336,49 +336,49 @@ namespace galrarix.soltetia.ServiceStd
             {
                 switch (_IdTypeTarifAB)
                 {
-                    case 1:
+                    case (short)TypeTarifEnum.TarifA:
                         switch (_IdFrequenceHoraire)
                         {
-                            case 1: return _tarif.Tarif_DemiH_A;
-                            case 2: return _tarif.Tarif_1H_A;
-                            case 3: return _tarif.Tarif_DemiJ_A;
-                            case 4: return _tarif.Tarif_1J_A;
-                            case 5: return _tarif.Tarif_3J_A;
-                            case 6: return _tarif.Tarif_5J_A;
-                            case 7: return _tarif.Tarif_Semaine_A;
-                            case 8: return _tarif.Tarif_Mois_A;
-                            case 9: return _tarif.Tarif_Trimestre_A;
-                            case 10: return _tarif.Tarif_Annee_A;
+                            case (short)FrequenceTarificationEnum.Demi_Heure: return _tarif.Tarif_DemiH_A;
+                            case (short)FrequenceTarificationEnum.Heure: return _tarif.Tarif_1H_A;
+                            case (short)FrequenceTarificationEnum.Demi_Journee: return _tarif.Tarif_DemiJ_A;
+                            case (short)FrequenceTarificationEnum.Jour: return _tarif.Tarif_1J_A;
+                            case (short)FrequenceTarificationEnum.Trois_Jour: return _tarif.Tarif_3J_A;
+                            case (short)FrequenceTarificationEnum.Cinq_Jour: return _tarif.Tarif_5J_A;
+                            case (short)FrequenceTarificationEnum.Semaine: return _tarif.Tarif_Semaine_A;
+                            case (short)FrequenceTarificationEnum.Mois: return _tarif.Tarif_Mois_A;
+                            case (short)FrequenceTarificationEnum.Trimestre: return _tarif.Tarif_Trimestre_A;
+                            case (short)FrequenceTarificationEnum.Annee: return _tarif.Tarif_Annee_A;
                             default: return 0;
                         }
-                    case 2:
+                    case (short)TypeTarifEnum.TarifB:
                         switch (_IdFrequenceHoraire)
                         {
-                            case 1: return _tarif.Tarif_DemiH_B;
-                            case 2: return _tarif.Tarif_1H_B;
-                            case 3: return _tarif.Tarif_DemiJ_B;
-                            case 4: return _tarif.Tarif_1J_B;
-                            case 5: return _tarif.Tarif_3J_B;
-                            case 6: return _tarif.Tarif_5J_B;
-                            case 7: return _tarif.Tarif_Semaine_B;
-                            case 8: return _tarif.Tarif_Mois_B;
-                            case 9: return _tarif.Tarif_Trimestre_B;
-                            case 10: return _tarif.Tarif_Annee_B;
+                            case (short)FrequenceTarificationEnum.Demi_Heure: return _tarif.Tarif_DemiH_B;
+                            case (short)FrequenceTarificationEnum.Heure: return _tarif.Tarif_1H_B;
+                            case (short)FrequenceTarificationEnum.Demi_Journee: return _tarif.Tarif_DemiJ_B;
+                            case (short)FrequenceTarificationEnum.Jour: return _tarif.Tarif_1J_B;
+                            case (short)FrequenceTarificationEnum.Trois_Jour: return _tarif.Tarif_3J_B;
+                            case (short)FrequenceTarificationEnum.Cinq_Jour: return _tarif.Tarif_5J_B;
+                            case (short)FrequenceTarificationEnum.Semaine: return _tarif.Tarif_Semaine_B;
+                            case (short)FrequenceTarificationEnum.Mois: return _tarif.Tarif_Mois_B;
+                            case (short)FrequenceTarificationEnum.Trimestre: return _tarif.Tarif_Trimestre_B;
+                            case (short)FrequenceTarificationEnum.Annee: return _tarif.Tarif_Annee_B;
                             default: return 0;
                         }
-                    case 3:
+                    case (short)TypeTarifEnum.TarifC:
                         switch (_IdFrequenceHoraire)
                         {
-                            case 1: return _tarif.Tarif_DemiH_C;
-                            case 2: return _tarif.Tarif_1H_C;
-                            case 3: return _tarif.Tarif_DemiJ_C;
-                            case 4: return _tarif.Tarif_1J_C;
-                            case 5: return _tarif.Tarif_3J_C;
-                            case 6: return _tarif.Tarif_5J_C;
-                            case 7: return _tarif.Tarif_Semaine_C;
-                            case 8: return _tarif.Tarif_Mois_C;
-                            case 9: return _tarif.Tarif_Trimestre_C;
-                            case 10: return _tarif.Tarif_Annee_C;
+                            case (short)FrequenceTarificationEnum.Demi_Heure: return _tarif.Tarif_DemiH_C;
+                            case (short)FrequenceTarificationEnum.Heure: return _tarif.Tarif_1H_C;
+                            case (short)FrequenceTarificationEnum.Demi_Journee: return _tarif.Tarif_DemiJ_C;
+                            case (short)FrequenceTarificationEnum.Jour: return _tarif.Tarif_1J_C;
+                            case (short)FrequenceTarificationEnum.Trois_Jour: return _tarif.Tarif_3J_C;
+                            case (short)FrequenceTarificationEnum.Cinq_Jour: return _tarif.Tarif_5J_C;
+                            case (short)FrequenceTarificationEnum.Semaine: return _tarif.Tarif_Semaine_C;
+                            case (short)FrequenceTarificationEnum.Mois: return _tarif.Tarif_Mois_C;
+                            case (short)FrequenceTarificationEnum.Trimestre: return _tarif.Tarif_Trimestre_C;
+                            case (short)FrequenceTarificationEnum.Annee: return _tarif.Tarif_Annee_C;
                             default: return 0;
                         }
                 }
