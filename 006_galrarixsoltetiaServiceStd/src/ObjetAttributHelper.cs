@@ -24,7 +24,7 @@ namespace galrarix.soltetia.ServiceStd {
                 if (_it.Champ1Libelle != null && _it.Champ1Libelle != "") {
                     attrTrouve = new ObjetAttribut();
                     // Every entry built in this class uses attribute group 1.
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ1Libelle;
                     attrTrouve.Valeur = _it.Champ1Value;
@@ -36,7 +36,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 2
                 if (_it.Champ2Libelle != null && _it.Champ2Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ2Libelle;
                     attrTrouve.Valeur = _it.Champ2Value;
@@ -47,7 +47,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 3
                 if (_it.Champ3Libelle != null && _it.Champ3Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ3Libelle;
                     attrTrouve.Valeur = _it.Champ3Value;
@@ -58,7 +58,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 4
                 if (_it.Champ4Libelle != null && _it.Champ4Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ4Libelle;
                     attrTrouve.Valeur = _it.Champ4Value;
@@ -69,7 +69,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 5
                 if (_it.Champ5Libelle != null && _it.Champ5Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ5Libelle;
                     attrTrouve.Valeur = _it.Champ5Value;
@@ -80,7 +80,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 6
                 if (_it.Champ6Libelle != null && _it.Champ6Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ6Libelle;
                     attrTrouve.Valeur = _it.Champ6Value;
@@ -91,7 +91,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 7
                 if (_it.Champ7Libelle != null && _it.Champ7Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ7Libelle;
                     attrTrouve.Valeur = _it.Champ7Value;
@@ -102,7 +102,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // champs generic 8
                 if (_it.Champ8Libelle != null && _it.Champ8Libelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = _it.Champ8Libelle;
                     attrTrouve.Valeur = _it.Champ8Value;
@@ -118,7 +118,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // fixed ones.
                 if (attrTrouve == null) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Marque";
                     attrTrouve.Valeur = "Peugeot";
@@ -129,7 +129,7 @@ namespace galrarix.soltetia.ServiceStd {
                     // first object after it is added would also change the entry already in the
                     // list.
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Année";
                     attrTrouve.Valeur = "1996";
@@ -160,7 +160,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Marque
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Marque";
                 // The value is replaced by "" only when it is null. An empty string is kept as it
@@ -173,7 +173,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Modele
                 if (_it.Modele != null && _it.Modele != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Modèle";
                     attrTrouve.Valeur = _it.Modele;
@@ -185,7 +185,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Annee
                 if (_it.Annee != null && _it.Annee != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Année";
                     attrTrouve.Valeur = _it.Annee;
@@ -196,7 +196,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Longueur
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Longueur";
                 attrTrouve.Valeur = _it.Longueur != null ? _it.Longueur : "";
@@ -206,7 +206,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Largeur
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Largeur";
                 attrTrouve.Valeur = _it.Largeur != null ? _it.Largeur : "";
@@ -216,7 +216,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Hauteur
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Hauteur";
                 attrTrouve.Valeur = _it.Hauteur != null ? _it.Hauteur : "";
@@ -227,7 +227,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Empattement
                 if (_it.Empattement != null && _it.Empattement != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Empattement";
                     attrTrouve.Valeur = _it.Empattement;
@@ -239,7 +239,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // GardeAuSol
                 if (_it.GardeAuSol != null && _it.GardeAuSol != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Garde au sol";
                     attrTrouve.Valeur = _it.GardeAuSol;
@@ -250,7 +250,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Diametre
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Diamètre";
                 attrTrouve.Valeur = _it.Diametre != null ? _it.Diametre : "";
@@ -261,7 +261,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // LargeurTravail
                 if (_it.LargeurTravail != null && _it.LargeurTravail != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Largeur de travail";
                     attrTrouve.Valeur = _it.LargeurTravail;
@@ -273,7 +273,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // HauteurTravail
                 if (_it.HauteurTravail != null && _it.HauteurTravail != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Hauteur de travail";
                     attrTrouve.Valeur = _it.HauteurTravail;
@@ -286,7 +286,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // DiametreTravail
                 if (_it.DiametreTravail != null && _it.DiametreTravail != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Diamètre de travail";
                     attrTrouve.Valeur = _it.DiametreTravail;
@@ -298,7 +298,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Autonomie
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Autonomie";
                 attrTrouve.Valeur = _it.Autonomie != null ? _it.Autonomie : "";
@@ -310,7 +310,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Dimension repliee
                 if (_it.DimensionReplier != null && _it.DimensionReplier != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Dimension repliée";
                     attrTrouve.Valeur = _it.DimensionReplier;
@@ -322,7 +322,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // CapaciteBenne
                 if (_it.CapaciteBenne != null && _it.CapaciteBenne != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Capacité benne";
                     attrTrouve.Valeur = _it.CapaciteBenne;
@@ -335,7 +335,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // DimensionBenne
                 if (_it.DimensionBenne != null && _it.DimensionBenne != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Dimension benne";
                     attrTrouve.Valeur = _it.DimensionBenne;
@@ -348,7 +348,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // DimensionPlateau
                 if (_it.DimensionPlateau != null && _it.DimensionPlateau != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Dimension plateau";
                     attrTrouve.Valeur = _it.DimensionPlateau;
@@ -360,7 +360,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Fourche
                 if (_it.Fourche != null && _it.Fourche != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Fourches";
                     attrTrouve.Valeur = _it.Fourche;
@@ -371,7 +371,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // CapaciteLevage1
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Capacité levage 1";
                 attrTrouve.Valeur = _it.CapaciteLevage1 != null ? _it.CapaciteLevage1 : "";
@@ -381,7 +381,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // CapaciteLevage2
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Capacité levage 2";
                 attrTrouve.Valeur = _it.CapaciteLevage2 != null ? _it.CapaciteLevage2 : "";
@@ -391,7 +391,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // HauteurLevage
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Hauteur levage";
                 attrTrouve.Valeur = _it.HauteurLevage != null ? _it.HauteurLevage : "";
@@ -402,7 +402,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // HauteurDeversement
                 if (_it.HauteurDeversement != null && _it.HauteurDeversement != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Hauteur déversement";
                     attrTrouve.Valeur = _it.HauteurDeversement;
@@ -414,7 +414,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // EffortRelevage
                 if (_it.EffortRelevage != null && _it.EffortRelevage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Effort relevage";
                     attrTrouve.Valeur = _it.EffortRelevage;
@@ -426,7 +426,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Bennage
                 if (_it.Bennage != null && _it.Bennage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Bennage";
                     attrTrouve.Valeur = _it.Bennage;
@@ -438,7 +438,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Portee
                 if (_it.Portee != null && _it.Portee != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Portée";
                     attrTrouve.Valeur = _it.Portee;
@@ -451,7 +451,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // PorteeAPlat
                 if (_it.PorteeAPlat != null && _it.PorteeAPlat != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Portée à plat";
                     attrTrouve.Valeur = _it.PorteeAPlat;
@@ -464,7 +464,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Profondeur
                 if (_it.Profondeur != null && _it.Profondeur != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Profondeur";
                     attrTrouve.Valeur = _it.Profondeur;
@@ -476,7 +476,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ProfondeurFouille
                 if (_it.Prof_Fouille != null && _it.Prof_Fouille != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Profondeur fouille";
                     attrTrouve.Valeur = _it.Prof_Fouille;
@@ -489,7 +489,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ProfondeurCoupe
                 if (_it.ProfondeurCoupe != null && _it.ProfondeurCoupe != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Profondeur coupe";
                     attrTrouve.Valeur = _it.ProfondeurCoupe;
@@ -501,7 +501,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // SortieTelescopique
                 if (_it.SortieTelescopique != null && _it.SortieTelescopique != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Sortie téléscopique";
                     attrTrouve.Valeur = _it.SortieTelescopique;
@@ -513,7 +513,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // RayonAction
                 if (_it.RayonAction != null && _it.RayonAction != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Rayon d'action";
                     attrTrouve.Valeur = _it.RayonAction;
@@ -525,7 +525,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // RayonBraquage
                 if (_it.RayonBraquage != null && _it.RayonBraquage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Rayon de braquage";
                     attrTrouve.Valeur = _it.RayonBraquage;
@@ -536,7 +536,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Poids
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Poids";
                 attrTrouve.Valeur = _it.Poids != null ? _it.Poids : "";
@@ -547,7 +547,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // PoidsPTAC
                 if (_it.PoidsPTAC != null && _it.PoidsPTAC != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Poids PTAC";
                     attrTrouve.Valeur = _it.PoidsPTAC;
@@ -559,7 +559,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // PoidsPTRA
                 if (_it.PoidsPTRA != null && _it.PoidsPTRA != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Poids PTRA";
                     attrTrouve.Valeur = _it.PoidsPTRA;
@@ -573,7 +573,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // always with the value "oui". A false flag never produces a "non" entry.
                 if (_it.PriseForceAvant == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Prise force avant";
                     attrTrouve.Valeur = "oui";
@@ -584,7 +584,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.PriseForceArriere == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Prise force arrière";
                     attrTrouve.Valeur = "oui";
@@ -595,7 +595,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Cabine == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Cabine";
                     attrTrouve.Valeur = "oui";
@@ -606,7 +606,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Frigorifique == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Frigorifique";
                     attrTrouve.Valeur = "oui";
@@ -617,7 +617,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Climatisation == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Climatisation";
                     attrTrouve.Valeur = "oui";
@@ -628,7 +628,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Chauffage == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Chauffage";
                     attrTrouve.Valeur = "oui";
@@ -640,7 +640,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // The label is written as it appears and is shown as is.
                 if (_it.Homologuer == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Homologuation";
                     attrTrouve.Valeur = "oui";
@@ -651,7 +651,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.MarcheAvant == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Marche avant";
                     attrTrouve.Valeur = "oui";
@@ -662,7 +662,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.MarcheArriere == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Marche arrière";
                     attrTrouve.Valeur = "oui";
@@ -673,7 +673,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Telecommande == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Télécommande";
                     attrTrouve.Valeur = "oui";
@@ -684,7 +684,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Autoporter == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Autoporté";
                     attrTrouve.Valeur = "oui";
@@ -695,7 +695,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Tracter == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Tracté";
                     attrTrouve.Valeur = "oui";
@@ -706,7 +706,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Laser == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Laser";
                     attrTrouve.Valeur = "oui";
@@ -717,7 +717,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Etanche == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Etanche";
                     attrTrouve.Valeur = "oui";
@@ -728,7 +728,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Treuil == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Treuil";
                     attrTrouve.Valeur = "oui";
@@ -739,7 +739,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Isolation == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Isolation";
                     attrTrouve.Valeur = "oui";
@@ -750,7 +750,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.ArceauSecurite == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Arceau sécurité";
                     attrTrouve.Valeur = "oui";
@@ -761,7 +761,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Roue == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Roues";
                     attrTrouve.Valeur = "oui";
@@ -772,7 +772,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Chenille == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Chenilles";
                     attrTrouve.Valeur = "oui";
@@ -783,7 +783,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Lumiere == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Lumières";
                     attrTrouve.Valeur = "oui";
@@ -794,7 +794,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.Camera == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Caméra";
                     attrTrouve.Valeur = "oui";
@@ -805,7 +805,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.PuceRFID == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Puce RFID";
                     attrTrouve.Valeur = "oui";
@@ -816,7 +816,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 if (_it.AvertisseurSonor == true) {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Avertisseur sonor";
                     attrTrouve.Valeur = "oui";
@@ -831,7 +831,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Moteur
                 if (_it.Moteur != null && _it.Moteur != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Moteur";
                     attrTrouve.Valeur = _it.Moteur;
@@ -843,7 +843,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Cylindree
                 if (_it.Cylindree != null && _it.Cylindree != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Cylindrée";
                     attrTrouve.Valeur = _it.Cylindree;
@@ -855,7 +855,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // RoueMotrice
                 if (_it.RoueMotrice != null && _it.RoueMotrice != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Roues Motrices";
                     attrTrouve.Valeur = _it.RoueMotrice;
@@ -867,7 +867,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // RoueDirectrice
                 if (_it.RoueDirectrice != null && _it.RoueDirectrice != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Roues directrices";
                     attrTrouve.Valeur = _it.RoueDirectrice;
@@ -879,7 +879,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Essieu
                 if (_it.Essieu != null && _it.Essieu != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Essieu";
                     attrTrouve.Valeur = _it.Essieu;
@@ -890,7 +890,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Carburant
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Carburant";
                 attrTrouve.Valeur = _it.Carburant != null ? _it.Carburant : "";
@@ -900,7 +900,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // CapaciteReservoir
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Capacite Réservoir";
                 attrTrouve.Valeur = _it.CapaciteReservoir != null ? _it.CapaciteReservoir : "";
@@ -910,7 +910,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Consommation
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Consommation";
                 attrTrouve.Valeur = _it.Consommation != null ? _it.Consommation : "";
@@ -920,7 +920,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // NombreVitesse
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Nombre vitesse";
                 attrTrouve.Valeur = _it.NombreVitesse != null ? _it.NombreVitesse : "";
@@ -931,7 +931,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Transmission
                 if (_it.Transmission != null && _it.Transmission != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Transmission";
                     attrTrouve.Valeur = _it.Transmission;
@@ -943,7 +943,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Deport
                 if (_it.Deport != null && _it.Deport != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Déport";
                     attrTrouve.Valeur = _it.Deport;
@@ -955,7 +955,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Attelage
                 if (_it.Attelage != null && _it.Attelage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Attelage";
                     attrTrouve.Valeur = _it.Attelage;
@@ -967,7 +967,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // DentCouteaux
                 if (_it.DentCouteaux != null && _it.DentCouteaux != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Dents / couteaux";
                     attrTrouve.Valeur = _it.DentCouteaux;
@@ -979,7 +979,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // FrequenceVibration
                 if (_it.FrequenceVibration != null && _it.FrequenceVibration != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Fréquence Vibration";
                     attrTrouve.Valeur = _it.FrequenceVibration;
@@ -991,7 +991,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // VitesseRotation
                 if (_it.VitesseRotation != null && _it.VitesseRotation != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Vitesse rotation";
                     attrTrouve.Valeur = _it.VitesseRotation;
@@ -1003,7 +1003,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ForceCentrifuge
                 if (_it.ForceCentrifuge != null && _it.ForceCentrifuge != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Force centrifuge";
                     attrTrouve.Valeur = _it.ForceCentrifuge;
@@ -1015,7 +1015,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ForceDeFrappe
                 if (_it.ForceDeFrappe != null && _it.ForceDeFrappe != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Force frappe";
                     attrTrouve.Valeur = _it.ForceDeFrappe;
@@ -1027,7 +1027,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Puissance
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Puissance";
                 attrTrouve.Valeur = _it.Puissance != null ? _it.Puissance : "";
@@ -1038,7 +1038,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // PuissanceRequise
                 if (_it.PuissanceRequise != null && _it.PuissanceRequise != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Puissance requise";
                     attrTrouve.Valeur = _it.PuissanceRequise;
@@ -1050,7 +1050,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // PuissanceFournie
                 if (_it.PuissanceFournie != null && _it.PuissanceFournie != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Puissance fournie";
                     attrTrouve.Valeur = _it.PuissanceFournie;
@@ -1062,7 +1062,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Inclinaison
                 if (_it.Inclinaison != null && _it.Inclinaison != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Inclinaison";
                     attrTrouve.Valeur = _it.Inclinaison;
@@ -1074,7 +1074,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Precision
                 if (_it.Precision != null && _it.Precision != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Précision";
                     attrTrouve.Valeur = _it.Precision;
@@ -1086,7 +1086,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Pression
                 if (_it.Pression != null && _it.Pression != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Pression";
                     attrTrouve.Valeur = _it.Pression;
@@ -1099,7 +1099,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Couple
                 if (_it.Couple != null && _it.Couple != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Couple";
                     attrTrouve.Valeur = _it.Couple;
@@ -1111,7 +1111,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Cadence
                 if (_it.Cadence != null && _it.Cadence != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Cadence";
                     attrTrouve.Valeur = _it.Cadence;
@@ -1123,7 +1123,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Debit
                 if (_it.Debit != null && _it.Debit != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Débit";
                     attrTrouve.Valeur = _it.Debit;
@@ -1135,7 +1135,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // VitesseMaxi
                 if (_it.VitesseMaxi != null && _it.VitesseMaxi != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Vitesse maxi";
                     attrTrouve.Valeur = _it.VitesseMaxi;
@@ -1147,7 +1147,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Position
                 if (_it.Position != null && _it.Position != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Position";
                     attrTrouve.Valeur = _it.Position;
@@ -1159,7 +1159,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Structure
                 if (_it.StructureItem != null && _it.StructureItem != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Structure";
                     attrTrouve.Valeur = _it.StructureItem;
@@ -1171,7 +1171,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // xxx
                 if (_it.Cadence != null && _it.Cadence != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "xxx";
                     attrTrouve.Valeur = _it.Cadence;
@@ -1183,7 +1183,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Voltage
                 if (_it.Voltage != null && _it.Voltage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Voltage";
                     attrTrouve.Valeur = _it.Voltage;
@@ -1195,7 +1195,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Amperage
                 if (_it.Amperage != null && _it.Amperage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Ampérage";
                     attrTrouve.Valeur = _it.Amperage;
@@ -1207,7 +1207,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Temperature
                 if (_it.Temperature != null && _it.Temperature != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Température";
                     attrTrouve.Valeur = _it.Temperature;
@@ -1219,7 +1219,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Palier
                 if (_it.Palier != null && _it.Palier != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Palier";
                     attrTrouve.Valeur = _it.Palier;
@@ -1231,7 +1231,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Matiere
                 if (_it.Matiere != null && _it.Matiere != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Matière";
                     attrTrouve.Valeur = _it.Matiere;
@@ -1243,7 +1243,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Bruit
                 if (_it.Bruit != null && _it.Bruit != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Bruit";
                     attrTrouve.Valeur = _it.Bruit;
@@ -1255,7 +1255,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Chassis
                 if (_it.Chassis != null && _it.Chassis != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Chassis";
                     attrTrouve.Valeur = _it.Chassis;
@@ -1267,7 +1267,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Freins
                 if (_it.Freins != null && _it.Freins != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Freins";
                     attrTrouve.Valeur = _it.Freins;
@@ -1279,7 +1279,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Porte
                 if (_it.Porte != null && _it.Porte != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Portes";
                     attrTrouve.Valeur = _it.Porte;
@@ -1291,7 +1291,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Contenance
                 if (_it.Contenance != null && _it.Contenance != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Contenance";
                     attrTrouve.Valeur = _it.Contenance;
@@ -1303,7 +1303,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Surface
                 if (_it.Surface != null && _it.Surface != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Surface";
                     attrTrouve.Valeur = _it.Surface;
@@ -1315,7 +1315,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Nacelle
                 if (_it.Nacelle != null && _it.Nacelle != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Nacelle";
                     attrTrouve.Valeur = _it.Nacelle;
@@ -1327,7 +1327,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Utilisation
                 if (_it.Utilisation != null && _it.Utilisation != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Type utilisation";
                     attrTrouve.Valeur = _it.Utilisation;
@@ -1341,7 +1341,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Catégorie
                 if (_it.Categorie != null && _it.Categorie != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Catégorie";
                     attrTrouve.Valeur = _it.Categorie;
@@ -1353,7 +1353,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Groupe
                 if (_it.Groupe != null && _it.Groupe != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Groupe";
                     attrTrouve.Valeur = _it.Groupe;
@@ -1365,7 +1365,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Discipline
                 if (_it.Discipline != null && _it.Discipline != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Discipline";
                     attrTrouve.Valeur = _it.Discipline;
@@ -1377,7 +1377,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // NbPlace
                 if (_it.NbPlace != null && _it.NbPlace != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Nb place";
                     attrTrouve.Valeur = _it.NbPlace;
@@ -1389,7 +1389,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // NbPlaceAssise
                 if (_it.NbPlaceAssise != null && _it.NbPlaceAssise != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Nb place assise";
                     attrTrouve.Valeur = _it.NbPlaceAssise;
@@ -1401,7 +1401,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // NbCouchage
                 if (_it.NbCouchage != null && _it.NbCouchage != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Nb couchage";
                     attrTrouve.Valeur = _it.NbCouchage;
@@ -1413,7 +1413,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Coffre
                 if (_it.Coffre != null && _it.Coffre != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Coffre";
                     attrTrouve.Valeur = _it.Coffre;
@@ -1425,7 +1425,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Dimension
                 if (_it.Dimension != null && _it.Dimension != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Dimension";
                     attrTrouve.Valeur = _it.Dimension;
@@ -1437,7 +1437,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Envergure
                 if (_it.Envergure != null && _it.Envergure != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Envergure";
                     attrTrouve.Valeur = _it.Envergure;
@@ -1450,7 +1450,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Taille
                 if (_it.Taille != null && _it.Taille != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Taille";
                     attrTrouve.Valeur = _it.Taille;
@@ -1462,7 +1462,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // TirantEau
                 if (_it.TirantEau != null && _it.TirantEau != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Tirant d'eau";
                     attrTrouve.Valeur = _it.TirantEau;
@@ -1475,7 +1475,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Volume
                 if (_it.Volume != null && _it.Volume != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Volume";
                     attrTrouve.Valeur = _it.Volume;
@@ -1487,7 +1487,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Amplification
                 if (_it.Amplification != null && _it.Amplification != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Amplification";
                     attrTrouve.Valeur = _it.Amplification;
@@ -1499,7 +1499,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Alimentation
                 if (_it.Alimentation != null && _it.Alimentation != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Alimentation";
                     attrTrouve.Valeur = _it.Alimentation;
@@ -1511,7 +1511,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Batterie
                 if (_it.Batterie != null && _it.Batterie != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Batterie";
                     attrTrouve.Valeur = _it.Batterie;
@@ -1525,7 +1525,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ChargeUtile
                 if (_it.ChargeUtile != null && _it.ChargeUtile != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Charge utile";
                     attrTrouve.Valeur = _it.ChargeUtile;
@@ -1539,7 +1539,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ChargeMaxi
                 if (_it.ChargeMaxi != null && _it.ChargeMaxi != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Charge maxi";
                     attrTrouve.Valeur = _it.ChargeMaxi;
@@ -1551,7 +1551,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ClassementFeu
                 if (_it.ClassementFeu != null && _it.ClassementFeu != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Classement feu";
                     attrTrouve.Valeur = _it.ClassementFeu;
@@ -1565,7 +1565,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Effets
                 if (_it.Effets != null && _it.Effets != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Effets";
                     attrTrouve.Valeur = _it.Effets;
@@ -1578,7 +1578,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // ForceArrachement
                 if (_it.ForceArrachement != null && _it.ForceArrachement != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Force arrachement";
                     attrTrouve.Valeur = _it.ForceArrachement;
@@ -1590,7 +1590,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Temps0a100kmh
                 if (_it.Temps0a100kmh != null && _it.Temps0a100kmh != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     // The label is a fixed display text, and the value is copied unchanged from
                     // the item.
@@ -1604,7 +1604,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Temps1000mDA
                 if (_it.Temps1000mDA != null && _it.Temps1000mDA != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "1000m DA";
                     attrTrouve.Valeur = _it.Temps1000mDA;
@@ -1616,7 +1616,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Rendement
                 if (_it.Rendement != null && _it.Rendement != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Rendement";
                     attrTrouve.Valeur = _it.Rendement;
@@ -1628,7 +1628,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // RegimeMoteur
                 if (_it.RegimeMoteur != null && _it.RegimeMoteur != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Régime moteur";
                     attrTrouve.Valeur = _it.RegimeMoteur;
@@ -1640,7 +1640,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Turbo
                 if (_it.Turbo != null && _it.Turbo != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Turbo";
                     attrTrouve.Valeur = _it.Turbo;
@@ -1652,7 +1652,7 @@ namespace galrarix.soltetia.ServiceStd {
                 // Palmares
                 if (_it.Palmares != null && _it.Palmares != "") {
                     attrTrouve = new ObjetAttribut();
-                    attrTrouve.IdGroupeAttribut = 1;
+                    attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                     attrTrouve.IdItem = _it.IdItem;
                     attrTrouve.Libelle = "Palmares";
                     attrTrouve.Valeur = _it.Palmares;
@@ -1683,7 +1683,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Emplacement
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Emplacement";
                 // A fixed value, the same for every property item.
@@ -1694,7 +1694,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Type
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Type";
                 attrTrouve.Valeur = "T3";
@@ -1704,7 +1704,7 @@ namespace galrarix.soltetia.ServiceStd {
 
                 // Meuble
                 attrTrouve = new ObjetAttribut();
-                attrTrouve.IdGroupeAttribut = 1;
+                attrTrouve.IdGroupeAttribut = (int)ObjetAttributGroupeEnum.Standard;
                 attrTrouve.IdItem = _it.IdItem;
                 attrTrouve.Libelle = "Meublé";
                 attrTrouve.Valeur = "oui";
