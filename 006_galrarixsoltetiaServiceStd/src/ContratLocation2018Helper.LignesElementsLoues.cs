@@ -383,7 +383,7 @@ namespace galrarix.soltetia.ServiceStd
                         }
 
                         ligneLoc = new LigneRapport();
-                        ligneLoc.libelleLigne = ((int)nbItem).ToString() + "x " + it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+                        ligneLoc.libelleLigne = nbItem.ToString() + "x " + it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                                         " - " + _contrat.Location.DateDebut.ToShortDateString() +
                                         " au " + _contrat.Location.DateFin.ToShortDateString() +
                                         ") ";
@@ -470,7 +470,7 @@ namespace galrarix.soltetia.ServiceStd
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
             lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
-            lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            lge.Libelle = "Location " + nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
                            ") - Forfait";
@@ -500,7 +500,7 @@ namespace galrarix.soltetia.ServiceStd
             LigneRapport ligne = new LigneRapport();
 
             ligne.TypeLigneRapport = lge.TypeLigneGrille;
-            ligne.libelleLigne = ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            ligne.libelleLigne = nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                                   " - " + _contrat.Location.DateDebut.ToShortDateString() +
                                   " au " + _contrat.Location.DateFin.ToShortDateString() +
                                   ") - Forfait";
@@ -598,7 +598,7 @@ namespace galrarix.soltetia.ServiceStd
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
             lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer; 
-            lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            lge.Libelle = "Location " + nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
                            ")" + "  - Forfait journalier";
@@ -624,7 +624,7 @@ namespace galrarix.soltetia.ServiceStd
             LigneRapport ligne = new LigneRapport();
 
             ligne.TypeLigneRapport = lge.TypeLigneGrille;
-            ligne.libelleLigne = ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            ligne.libelleLigne = nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                                                    " - " + _contrat.Location.DateDebut.ToShortDateString() +
                                                    " au " + _contrat.Location.DateFin.ToShortDateString() +
                                                    ")" + "  - Forfait journalier";
@@ -748,7 +748,7 @@ namespace galrarix.soltetia.ServiceStd
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
             lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
-            lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            lge.Libelle = "Location " + nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
                            ")";
@@ -772,7 +772,7 @@ namespace galrarix.soltetia.ServiceStd
             LigneRapport ligne = new LigneRapport();
 
             ligne.TypeLigneRapport = lge.TypeLigneGrille;
-            ligne.libelleLigne = ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            ligne.libelleLigne = nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                                  " - " + _contrat.Location.DateDebut.ToShortDateString() +
                                  " au " + _contrat.Location.DateFin.ToShortDateString() +
                                  ")";
@@ -856,7 +856,7 @@ namespace galrarix.soltetia.ServiceStd
             #region ajout du libellé avec la quantité d'item par catégorie
             LigneGrille lge = new LigneGrille();
             lge.TypeLigneGrille = (short)LigneGrilleTypeEnum.GrilleLoc_ElementLouer;
-            lge.Libelle = "Location " + ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            lge.Libelle = "Location " + nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                            " - " + _contrat.Location.DateDebut.ToShortDateString() +
                            " au " + _contrat.Location.DateFin.ToShortDateString() +
                            ")";
@@ -882,7 +882,7 @@ namespace galrarix.soltetia.ServiceStd
             LigneRapport ligne = new LigneRapport();
 
             ligne.TypeLigneRapport = lge.TypeLigneGrille;
-            ligne.libelleLigne = ((int)nbItemParCategorie).ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
+            ligne.libelleLigne = nbItemParCategorie.ToString() + "x " + _it.Libelle + " (n°" + _contrat.Location.IdEvenement.ToString() +
                                  " - " + _contrat.Location.DateDebut.ToShortDateString() +
                                  " au " + _contrat.Location.DateFin.ToShortDateString() +
                                  ")";
