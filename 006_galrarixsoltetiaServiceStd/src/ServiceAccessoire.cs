@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 namespace galrarix.soltetia.ServiceStd
 {
@@ -11,27 +11,27 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IServiceAccessoire.InsertAccessoire(Accessoire _Accessoire)
 		{
-			return mdDataStd.AccessoireData.Insert(_Accessoire);
+			return Data.AccessoireData.Insert(_Accessoire);
 		}
 		AccessoireList IServiceAccessoire.GetAccessoireList()
 		{
-			return mdDataStd.AccessoireData.GetAccessoireList();
+			return Data.AccessoireData.GetAccessoireList();
 		}
 		Accessoire IServiceAccessoire.GetAccessoireById(int _id)
 		{
-			return mdDataStd.AccessoireData.GetAccessoireById(_id);
+			return Data.AccessoireData.GetAccessoireById(_id);
 		}
 		int IServiceAccessoire.UpdateAccessoire(Accessoire _Accessoire)
 		{
-			return mdDataStd.AccessoireData.Update(_Accessoire);
+			return Data.AccessoireData.Update(_Accessoire);
 		}
 		int IServiceAccessoire.DeleteAccessoire(Accessoire _Accessoire)
 		{
-			return mdDataStd.AccessoireData.Delete(_Accessoire);
+			return Data.AccessoireData.Delete(_Accessoire);
 		}
 		int IServiceAccessoire.GetMaxId()
 		{
-			return mdDataStd.AccessoireData.GetMaxId();
+			return Data.AccessoireData.GetMaxId();
 		}
 	}
 }

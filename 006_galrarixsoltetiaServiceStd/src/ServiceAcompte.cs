@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 namespace galrarix.soltetia.ServiceStd
 {
@@ -11,27 +11,27 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IServiceAcompte.InsertAcompte(Acompte _Acompte)
 		{
-			return mdDataStd.AcompteData.Insert(_Acompte);
+			return Data.AcompteData.Insert(_Acompte);
 		}
 		AcompteList IServiceAcompte.GetAcompteList()
 		{
-			return mdDataStd.AcompteData.GetAcompteList();
+			return Data.AcompteData.GetAcompteList();
 		}
 		Acompte IServiceAcompte.GetAcompteByIdAcompte(int _idAcompte)
 		{
-			return mdDataStd.AcompteData.GetAcompteByIdAcompte(_idAcompte);
+			return Data.AcompteData.GetAcompteByIdAcompte(_idAcompte);
 		}
 		int IServiceAcompte.UpdateAcompte(Acompte _Acompte)
 		{
-			return mdDataStd.AcompteData.Update(_Acompte);
+			return Data.AcompteData.Update(_Acompte);
 		}
 		int IServiceAcompte.DeleteAcompte(Acompte _Acompte)
 		{
-			return mdDataStd.AcompteData.Delete(_Acompte);
+			return Data.AcompteData.Delete(_Acompte);
 		}
 		int IServiceAcompte.GetMaxId()
 		{
-			return mdDataStd.AcompteData.GetMaxId();
+			return Data.AcompteData.GetMaxId();
 		}
 	}
 }

@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 
 namespace galrarix.soltetia.ServiceStd
@@ -12,27 +12,27 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IServiceAgence.InsertAgence(Agence _Agence)
 		{
-			return mdDataStd.AgenceData.Insert(_Agence);
+			return Data.AgenceData.Insert(_Agence);
 		}
 		AgenceList IServiceAgence.GetAgenceList()
 		{
-			return mdDataStd.AgenceData.GetAgenceList();
+			return Data.AgenceData.GetAgenceList();
 		}
 		Agence IServiceAgence.GetAgenceByIdAgence(int _idAgence)
 		{
-			return mdDataStd.AgenceData.GetAgenceByIdAgence(_idAgence);
+			return Data.AgenceData.GetAgenceByIdAgence(_idAgence);
 		}
 		int IServiceAgence.UpdateAgence(Agence _Agence)
 		{
-			return mdDataStd.AgenceData.Update(_Agence);
+			return Data.AgenceData.Update(_Agence);
 		}
 		int IServiceAgence.DeleteAgence(Agence _Agence)
 		{
-			return mdDataStd.AgenceData.Delete(_Agence);
+			return Data.AgenceData.Delete(_Agence);
 		}
 		int IServiceAgence.GetMaxId()
 		{
-			return mdDataStd.AgenceData.GetMaxId();
+			return Data.AgenceData.GetMaxId();
 		}
 	}
 }

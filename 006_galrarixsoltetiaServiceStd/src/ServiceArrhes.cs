@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 namespace galrarix.soltetia.ServiceStd
 {
@@ -11,27 +11,27 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IServiceArrhes.InsertArrhes(Arrhes _Arrhes)
 		{
-			return mdDataStd.ArrhesData.Insert(_Arrhes);
+			return Data.ArrhesData.Insert(_Arrhes);
 		}
 		galrarix.soltetia.CoreStd.ArrhesList IServiceArrhes.GetArrhesList()
 		{
-			return mdDataStd.ArrhesData.GetArrhesList();
+			return Data.ArrhesData.GetArrhesList();
 		}
 		galrarix.soltetia.CoreStd.Arrhes IServiceArrhes.GetArrhesByIdArrhes(int _idArrhes)
 		{
-			return mdDataStd.ArrhesData.GetArrhesByIdArrhes(_idArrhes);
+			return Data.ArrhesData.GetArrhesByIdArrhes(_idArrhes);
 		}
 		int IServiceArrhes.UpdateArrhes(Arrhes _Arrhes)
 		{
-			return mdDataStd.ArrhesData.Update(_Arrhes);
+			return Data.ArrhesData.Update(_Arrhes);
 		}
 		int IServiceArrhes.DeleteArrhes(Arrhes _Arrhes)
 		{
-			return mdDataStd.ArrhesData.Delete(_Arrhes);
+			return Data.ArrhesData.Delete(_Arrhes);
 		}
 		int IServiceArrhes.GetMaxId()
 		{
-			return mdDataStd.ArrhesData.GetMaxId();
+			return Data.ArrhesData.GetMaxId();
 		}
 	}
 }

@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 namespace galrarix.soltetia.ServiceStd
 {
@@ -11,27 +11,27 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IserviceCaution.InsertCaution(Caution _Caution)
 		{
-			return mdDataStd.CautionData.Insert(_Caution);
+			return Data.CautionData.Insert(_Caution);
 		}
 		CautionList IserviceCaution.GetCautionList()
 		{
-			return mdDataStd.CautionData.GetCautionList();
+			return Data.CautionData.GetCautionList();
 		}
 		Caution IserviceCaution.GetCautionByIdCaution(int _idCaution)
 		{
-			return mdDataStd.CautionData.GetCautionByIdCaution(_idCaution);
+			return Data.CautionData.GetCautionByIdCaution(_idCaution);
 		}
 		int IserviceCaution.UpdateCaution(Caution _Caution)
 		{
-			return mdDataStd.CautionData.Update(_Caution);
+			return Data.CautionData.Update(_Caution);
 		}
 		int IserviceCaution.DeleteCaution(Caution _Caution)
 		{
-			return mdDataStd.CautionData.Delete(_Caution);
+			return Data.CautionData.Delete(_Caution);
 		}
 		int IserviceCaution.GetMaxId()
 		{
-			return mdDataStd.CautionData.GetMaxId();
+			return Data.CautionData.GetMaxId();
 		}
 	}
 }

@@ -1,5 +1,5 @@
 using galrarix.soltetia.CoreStd;
-using mdDataStd = galrarix.soltetia.Data;
+using Data = galrarix.soltetia.Data;
 
 
 namespace galrarix.soltetia.ServiceStd
@@ -12,31 +12,31 @@ namespace galrarix.soltetia.ServiceStd
 	{
 		int IServiceClient.InsertClient(Client _client)
 		{
-			return mdDataStd.ClientData.Insert(_client);
+			return Data.ClientData.Insert(_client);
 		}
 		ClientList IServiceClient.GetClientList()
 		{
-			return mdDataStd.ClientData.GetClientList();
+			return Data.ClientData.GetClientList();
 		}
 		Client IServiceClient.GetClientById(int _idClient)
 		{
-			return mdDataStd.ClientData.GetClientByIdClient(_idClient);
+			return Data.ClientData.GetClientByIdClient(_idClient);
 		}
 		Client IServiceClient.GetInfosUserLogiciel()
 		{
-			return mdDataStd.ClientData.getInfosUserLogiciel();
+			return Data.ClientData.getInfosUserLogiciel();
 		}
 		int IServiceClient.UpdateClient(Client _client)
 		{
-			return mdDataStd.ClientData.Update(_client);
+			return Data.ClientData.Update(_client);
 		}
 		int IServiceClient.DeleteClient(Client _client)
 		{
-			return mdDataStd.ClientData.Delete(_client);
+			return Data.ClientData.Delete(_client);
 		}
 		int IServiceClient.GetMaxId()
 		{
-			return mdDataStd.ClientData.GetMaxId();
+			return Data.ClientData.GetMaxId();
 		}
 	}
 }

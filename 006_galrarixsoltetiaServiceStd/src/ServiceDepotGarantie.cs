@@ -4,7 +4,7 @@ using Data = galrarix.soltetia.Data;
 namespace galrarix.soltetia.ServiceStd
 {
 	/// <summary>
-	/// Here the data namespace is aliased as Data rather than mdDataStd; each call goes straight to
+	/// Here the data namespace is aliased as Data; each call goes straight to
 	/// DepotGarantieData with no checks of its own.
 	/// </summary>
 	public class ServiceDepotGarantie : IServiceDepotGarantie
