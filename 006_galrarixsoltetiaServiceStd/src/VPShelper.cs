@@ -32,37 +32,37 @@ namespace galrarix.soltetia.ServiceStd
                 case VPSEmplacementServeurEnum.Strasbourg:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = 1; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = 2; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = 3; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = 4; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.Ovh_srvPuissance1Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.Ovh_srvPuissance2Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.Ovh_srvPuissance3Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.Ovh_srvPuissance4Strassbourg; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.Paris:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = 5; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = 6; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = 7; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = 8; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance1Paris; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance2Paris; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance3Paris; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance4Paris; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.Dreux:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = 9; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = 10; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = 11; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = 12; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.beHost_srvPuissance1Dreux; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.beHost_srvPuissance2Dreux; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.beHost_srvPuissance3Dreux; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.beHost_srvPuissance4Dreux; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.IliadParis:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = 13; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = 14; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = 15; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = 16; break;
+                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance1ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance2ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance3ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance4ParisIliad; break;
                     }
                     break;
 
