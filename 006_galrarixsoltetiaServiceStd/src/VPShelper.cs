@@ -26,48 +26,48 @@ namespace galrarix.soltetia.ServiceStd
         /// </summary>
         public short GetVPSConnectionStringHost(short _idEmplacementServeur, short _idPuissanceServeur)
         {
-            short nrets = 0;
+            short idVpsHost = 0;
             switch ((VPSEmplacementServeurEnum)_idEmplacementServeur)
             {
                 case VPSEmplacementServeurEnum.Strasbourg:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.Ovh_srvPuissance1Strassbourg; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.Ovh_srvPuissance2Strassbourg; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.Ovh_srvPuissance3Strassbourg; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.Ovh_srvPuissance4Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance1U: idVpsHost = (short)VPSHostEnum.Ovh_srvPuissance1Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance2U: idVpsHost = (short)VPSHostEnum.Ovh_srvPuissance2Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance3U: idVpsHost = (short)VPSHostEnum.Ovh_srvPuissance3Strassbourg; break;
+                        case VPSPuissanceEnum.Puissance4U: idVpsHost = (short)VPSHostEnum.Ovh_srvPuissance4Strassbourg; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.Paris:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance1Paris; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance2Paris; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance3Paris; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.FirsHeberg_srvPuissance4Paris; break;
+                        case VPSPuissanceEnum.Puissance1U: idVpsHost = (short)VPSHostEnum.FirsHeberg_srvPuissance1Paris; break;
+                        case VPSPuissanceEnum.Puissance2U: idVpsHost = (short)VPSHostEnum.FirsHeberg_srvPuissance2Paris; break;
+                        case VPSPuissanceEnum.Puissance3U: idVpsHost = (short)VPSHostEnum.FirsHeberg_srvPuissance3Paris; break;
+                        case VPSPuissanceEnum.Puissance4U: idVpsHost = (short)VPSHostEnum.FirsHeberg_srvPuissance4Paris; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.Dreux:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.beHost_srvPuissance1Dreux; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.beHost_srvPuissance2Dreux; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.beHost_srvPuissance3Dreux; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.beHost_srvPuissance4Dreux; break;
+                        case VPSPuissanceEnum.Puissance1U: idVpsHost = (short)VPSHostEnum.beHost_srvPuissance1Dreux; break;
+                        case VPSPuissanceEnum.Puissance2U: idVpsHost = (short)VPSHostEnum.beHost_srvPuissance2Dreux; break;
+                        case VPSPuissanceEnum.Puissance3U: idVpsHost = (short)VPSHostEnum.beHost_srvPuissance3Dreux; break;
+                        case VPSPuissanceEnum.Puissance4U: idVpsHost = (short)VPSHostEnum.beHost_srvPuissance4Dreux; break;
                     }
                     break;
                 case VPSEmplacementServeurEnum.IliadParis:
                     switch ((VPSPuissanceEnum)_idPuissanceServeur)
                     {
-                        case VPSPuissanceEnum.Puissance1U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance1ParisIliad; break;
-                        case VPSPuissanceEnum.Puissance2U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance2ParisIliad; break;
-                        case VPSPuissanceEnum.Puissance3U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance3ParisIliad; break;
-                        case VPSPuissanceEnum.Puissance4U: nrets = (short)VPSHostEnum.PulseHeberg_srvPuissance4ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance1U: idVpsHost = (short)VPSHostEnum.PulseHeberg_srvPuissance1ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance2U: idVpsHost = (short)VPSHostEnum.PulseHeberg_srvPuissance2ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance3U: idVpsHost = (short)VPSHostEnum.PulseHeberg_srvPuissance3ParisIliad; break;
+                        case VPSPuissanceEnum.Puissance4U: idVpsHost = (short)VPSHostEnum.PulseHeberg_srvPuissance4ParisIliad; break;
                     }
                     break;
 
             }
-            return nrets;
+            return idVpsHost;
         }
 
 
