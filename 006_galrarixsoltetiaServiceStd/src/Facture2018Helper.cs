@@ -3743,13 +3743,13 @@ namespace galrarix.soltetia.ServiceStd
 
 			for (int l = 0; l <= 11; l++)
 			{
-				var testt = new DateTime(tmpAnnee, tmpMois, 1);
+				var monthStart = new DateTime(tmpAnnee, tmpMois, 1);
 				var test = new DateTime(tmpAnnee, tmpMois, 1);
 				endDate = test.AddMonths(1);
 
 				// Each month runs from day 1 at 00:00 to the last second before the next month
 				// starts, so months do not overlap at midnight.
-				tmp = GetChiffreAffaire(testt, endDate.AddSeconds(-1), null);
+				tmp = GetChiffreAffaire(monthStart, endDate.AddSeconds(-1), null);
 				if (tmp != null)
 				{
 					ret[l] = tmp.MontantChiffreAffaireHT;
@@ -3782,11 +3782,11 @@ namespace galrarix.soltetia.ServiceStd
 
 			for (int l = 1; l <= 12; l++)
 			{
-				var testt = new DateTime(tmpAnnee, tmpMois, 1);
+				var monthStart = new DateTime(tmpAnnee, tmpMois, 1);
 				var test = new DateTime(tmpAnnee, tmpMois, 1);
 				DateTime monthEnd = test.AddMonths(1);
 
-				tmp = GetChiffreAffaire(testt, monthEnd.AddSeconds(-1), null);
+				tmp = GetChiffreAffaire(monthStart, monthEnd.AddSeconds(-1), null);
 				if (tmp != null)
 				{
 					ret[l - 1] = tmp.MontantChiffreAffaireHT;
