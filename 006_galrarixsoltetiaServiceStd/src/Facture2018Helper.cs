@@ -3744,8 +3744,7 @@ namespace galrarix.soltetia.ServiceStd
 			for (int l = 0; l <= 11; l++)
 			{
 				var monthStart = new DateTime(tmpAnnee, tmpMois, 1);
-				var test = new DateTime(tmpAnnee, tmpMois, 1);
-				endDate = test.AddMonths(1);
+				endDate = monthStart.AddMonths(1);
 
 				// Each month runs from day 1 at 00:00 to the last second before the next month
 				// starts, so months do not overlap at midnight.
@@ -3783,8 +3782,7 @@ namespace galrarix.soltetia.ServiceStd
 			for (int l = 1; l <= 12; l++)
 			{
 				var monthStart = new DateTime(tmpAnnee, tmpMois, 1);
-				var test = new DateTime(tmpAnnee, tmpMois, 1);
-				DateTime monthEnd = test.AddMonths(1);
+				DateTime monthEnd = monthStart.AddMonths(1);
 
 				tmp = GetChiffreAffaire(monthStart, monthEnd.AddSeconds(-1), null);
 				if (tmp != null)
