@@ -3772,7 +3772,6 @@ namespace galrarix.soltetia.ServiceStd
 		{
 			decimal[] ret = new decimal[12];
 			DateTime dat = new DateTime(_annee, 1, 1);
-			var ent = new DateTime(_annee, 12, 1);
 			DateTime returnDate = dat.Date;
 
 			int tmpMois = returnDate.Month;
