@@ -848,7 +848,6 @@ namespace galrarix.soltetia.ServiceStd
         private string FormateDateTravel(DateTime _date, bool _afficheHeure)
         {
             string dateTravel = string.Empty;
-            bool heureVide = true;
             if (_afficheHeure == false || (_date.Hour == 0 && _date.Minute == 0 && _date.Second == 0))
             {
                 dateTravel = _date.ToShortDateString();
