@@ -1641,12 +1641,10 @@ namespace galrarix.soltetia.ServiceStd
 				// adds one line naming its number.
 				if (_f.FactPied.LstIdFactAcompte.Count > 0)
 				{
-					int numFacAcompte = 0;
 					FactEntete2018Filtre f;
 					StringBuilder sb = new StringBuilder();
 					foreach (int idEnteteAcompte in _f.FactPied.LstIdFactAcompte)
 					{
-						numFacAcompte = 0;
 						f = new FactEntete2018Filtre();
 						f.IdEntete = idEnteteAcompte;
 						FactEntete2018List lstEnte = m_svcFact2018.GetFactEntete2018ListByFiltre(f);
