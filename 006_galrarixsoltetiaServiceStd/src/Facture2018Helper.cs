@@ -996,8 +996,7 @@ namespace galrarix.soltetia.ServiceStd
 			{
 				ReglementFiltre fReg = new ReglementFiltre();
 				fReg.IdFactEntete = _identete;
-				ReglementList lstReg = m_svcFact2018.GetReglementListByFiltre(fReg);
-				return lstReg;
+				return m_svcFact2018.GetReglementListByFiltre(fReg);
 			}
 			return null;
 		}
