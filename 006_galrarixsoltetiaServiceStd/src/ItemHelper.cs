@@ -79,8 +79,7 @@ namespace galrarix.soltetia.ServiceStd
                     filtre.IdItem = _idItem;
                     filtre.IdUserRegister = _idUserRegister;
 
-                    ImageStoredList l = m_svcImageStored.GetImageStoredList(filtre);
-                    return l;
+                    return m_svcImageStored.GetImageStoredList(filtre);
                 }
                 catch (Exception ex)
                 { return null; }
