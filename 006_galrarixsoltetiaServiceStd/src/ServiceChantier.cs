@@ -28,8 +28,7 @@ namespace galrarix.soltetia.ServiceStd
 		}
 		Chantier IServiceChantier.GetChantierByIdChantier(int _idChantier)
 		{
-			Chantier chantier = Data.ChantierData.GetChantierByIdChantier(_idChantier);
-			return chantier;
+			return Data.ChantierData.GetChantierByIdChantier(_idChantier);
 		}
 		int IServiceChantier.GetMaxId()
 		{
