@@ -16,9 +16,7 @@ namespace galrarix.soltetia.ServiceStd
         int IserviceAlarme.InsertAlarme(Alarme _Alarme)
         {
             // Returns whatever the data layer insert gives back; nothing is validated here.
-            int i;
-            i = AlarmeData.Insert(_Alarme);
-            return i;
+            return AlarmeData.Insert(_Alarme);
         }
 
         /// <summary>
