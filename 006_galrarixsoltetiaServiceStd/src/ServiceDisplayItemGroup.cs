@@ -16,9 +16,7 @@ namespace galrarix.soltetia.ServiceStd
         int IServiceDisplayItemGroup.InsertDisplayItemGroup(DisplayItemGroup _DisplayItemGroup)
         {
             // Returns whatever the data layer insert gives back.
-            int i;
-            i = DisplayItemGroupData.Insert(_DisplayItemGroup);
-            return i;
+            return DisplayItemGroupData.Insert(_DisplayItemGroup);
         }
 
         /// <summary>
