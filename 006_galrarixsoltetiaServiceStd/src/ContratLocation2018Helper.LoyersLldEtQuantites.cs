@@ -567,7 +567,7 @@ namespace galrarix.soltetia.ServiceStd
 
             // Non-billable hours are subtracted before doubling. Unlike the day-based methods,
             // there is no 0.1 floor here.
-            retVal = Convert.ToDecimal(retVal - this.CalculNbHeureNonFacturables(_contrat, _options, _it));
+            retVal = retVal - this.CalculNbHeureNonFacturables(_contrat, _options, _it);
 
             // Hours are converted to half-hours, for example 7.5 h gives 15.
             return retVal * 2;
@@ -621,7 +621,7 @@ namespace galrarix.soltetia.ServiceStd
             }
 
             // Non-billable hours are taken off with no lower bound on the result.
-            retVal = Convert.ToDecimal(retVal - this.CalculNbHeureNonFacturables(_contrat, _options, _it));
+            retVal = retVal - this.CalculNbHeureNonFacturables(_contrat, _options, _it);
 
             return retVal;
         }
