@@ -537,10 +537,10 @@ namespace galrarix.soltetia.ServiceStd
             foreach (Item _Item in _contrat.ListItemLouer)
             {
                 TarifTTCFound = false;
-                Tarif = this.GetTarifAssurance_1erJour_InFicheItem((Item)_Item, _contrat);
+                Tarif = this.GetTarifAssurance_1erJour_InFicheItem(_Item, _contrat);
                 Tarif_sup = this.GetTarifAssurance_JourSuivant_InFicheItem(_Item, _contrat);
-                Tarif_ttc = this.GetTarifAssurance_TTC_1erJour_InFicheItem((Item)_Item, _contrat);
-                Tarif_ttc_sup = this.GetTarifAssurance_TTC_JourSuivant_InFicheItem((Item)_Item, _contrat); ;
+                Tarif_ttc = this.GetTarifAssurance_TTC_1erJour_InFicheItem(_Item, _contrat);
+                Tarif_ttc_sup = this.GetTarifAssurance_TTC_JourSuivant_InFicheItem(_Item, _contrat); ;
 
                 // A positive TTC first-day rate takes precedence over the net rates. Both the
                 // first-day and following-day rates then come from the TTC pair, and the amount is
