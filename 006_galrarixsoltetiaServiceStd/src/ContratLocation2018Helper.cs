@@ -278,7 +278,7 @@ namespace galrarix.soltetia.ServiceStd
 
         private void GetListItemAccessoireLouer(ContratLocation _contrat)
         {
-            if (_contrat.Location != null && ((Evenement)_contrat.Location).IdEvenement > 0)
+            if (_contrat.Location != null && _contrat.Location.IdEvenement > 0)
             {
                
                 LienItemAccessoireChantierEventEtapeList tmpListLienEvtItemAcc = m_svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_contrat.Location.IdEvenement);
@@ -407,7 +407,7 @@ namespace galrarix.soltetia.ServiceStd
 
         private void GetListItemAccessoireALivrer(ContratLocation _contrat)
         {
-            if (_contrat.Livraison != null && ((Evenement)_contrat.Livraison).IdEvenement > 0)
+            if (_contrat.Livraison != null && _contrat.Livraison.IdEvenement > 0)
             {
               
                 LienItemAccessoireChantierEventEtapeList tmpListLienEvtItemAcc = m_svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_contrat.Livraison.IdEvenement);
