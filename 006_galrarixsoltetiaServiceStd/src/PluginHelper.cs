@@ -47,7 +47,7 @@ namespace galrarix.soltetia.ServiceStd
             List<PluginConfig> lstConfig = null;
             foreach (var item in Directory.GetDirectories(pluginsDirectory))
             {
-                if (File.Exists(Path.Combine(Path.Combine( pluginsDirectory,  item.ToString()), "Config.xml")))
+                if (File.Exists(Path.Combine(Path.Combine( pluginsDirectory,  item), "Config.xml")))
                 {
                     lst.Add(item);
                 }
