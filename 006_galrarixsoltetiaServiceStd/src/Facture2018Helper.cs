@@ -2301,18 +2301,18 @@ namespace galrarix.soltetia.ServiceStd
 						// ECRITURES EXPEDITION FACTURE
 						if (_fact.FactPied.FraisExpedition > 0)
 						{
-							JournalComptable jAchat = null;
+							JournalComptable jVente = null;
 							// m_JournalComptables is filled only by other methods, such as
 							// GetFamilleCompleteForArticle or payment posting. If it is empty at
 							// this point, the "VE" fallback is used.
 							if (m_JournalComptables != null && m_JournalComptables.Count > 0)
 							{
-								jAchat = m_JournalComptables.GetById(1);
+								jVente = m_JournalComptables.GetById(1);
 							}
-							if (jAchat == null)
+							if (jVente == null)
 							{
-								jAchat = new JournalComptable();
-								jAchat.CodeJournal = "VE";
+								jVente = new JournalComptable();
+								jVente.CodeJournal = "VE";
 							}
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
@@ -2322,7 +2322,7 @@ namespace galrarix.soltetia.ServiceStd
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
 							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
-							tmpEcr.CodeJournal = jAchat.CodeJournal;
+							tmpEcr.CodeJournal = jVente.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
 							tmpEcr.LibelleOperation = "Ports et frais accessoires - Client n° " + _fact.FactEntete.IdClientFacturer.ToString();
@@ -2338,7 +2338,7 @@ namespace galrarix.soltetia.ServiceStd
 							tmpEcr.Debit = _fact.FactPied.FraisExpedition;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
 							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
-							tmpEcr.CodeJournal = jAchat.CodeJournal;
+							tmpEcr.CodeJournal = jVente.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
 							tmpEcr.LibelleOperation = "Ports et frais accessoires - Client n° " + _fact.FactEntete.IdClientFacturer.ToString();
@@ -2610,15 +2610,15 @@ namespace galrarix.soltetia.ServiceStd
 						// ECRITURES EXPEDITION FACTURE
 						if (_fact.FactPied.FraisExpedition > 0)
 						{
-							JournalComptable jAchat = null;
+							JournalComptable jVente = null;
 							if (m_JournalComptables != null && m_JournalComptables.Count > 0)
 							{
-								jAchat = m_JournalComptables.GetById(1);
+								jVente = m_JournalComptables.GetById(1);
 							}
-							if (jAchat == null)
+							if (jVente == null)
 							{
-								jAchat = new JournalComptable();
-								jAchat.CodeJournal = "VE";
+								jVente = new JournalComptable();
+								jVente.CodeJournal = "VE";
 							}
 							tmpEcr = new EcritureComptable();
 							tmpEcr.Id = 0;
@@ -2629,7 +2629,7 @@ namespace galrarix.soltetia.ServiceStd
 							tmpEcr.Debit = _fact.FactPied.FraisExpedition;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
 							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
-							tmpEcr.CodeJournal = jAchat.CodeJournal;
+							tmpEcr.CodeJournal = jVente.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
 							tmpEcr.LibelleOperation = "Ports et frais accessoires - Client n° " + _fact.FactEntete.IdClientFacturer.ToString();
@@ -2645,7 +2645,7 @@ namespace galrarix.soltetia.ServiceStd
 							tmpEcr.Debit = 0;
 							tmpEcr.IdFactEntete = _fact.FactEntete.Id;
 							tmpEcr.IdJournal = (int)JournalComptableEnum.journal_des_ventes;
-							tmpEcr.CodeJournal = jAchat.CodeJournal;
+							tmpEcr.CodeJournal = jVente.CodeJournal;
 							tmpEcr.NumEcriture = _fact.FactEntete.Id.ToString();
 							tmpEcr.ReferencePiece = _fact.FactEntete.NumFacture;
 							tmpEcr.LibelleOperation = "Ports et frais accessoires - Client n° " + _fact.FactEntete.IdClientFacturer.ToString();
