@@ -2307,7 +2307,7 @@ namespace galrarix.soltetia.ServiceStd
 							// this point, the "VE" fallback is used.
 							if (m_JournalComptables != null && m_JournalComptables.Count > 0)
 							{
-								jVente = m_JournalComptables.GetById(1);
+								jVente = m_JournalComptables.GetById((int)JournalComptableEnum.journal_des_ventes);
 							}
 							if (jVente == null)
 							{
@@ -2613,7 +2613,7 @@ namespace galrarix.soltetia.ServiceStd
 							JournalComptable jVente = null;
 							if (m_JournalComptables != null && m_JournalComptables.Count > 0)
 							{
-								jVente = m_JournalComptables.GetById(1);
+								jVente = m_JournalComptables.GetById((int)JournalComptableEnum.journal_des_ventes);
 							}
 							if (jVente == null)
 							{
