@@ -626,7 +626,7 @@ namespace galrarix.soltetia.ServiceStd
             // the currency, logo and general-conditions image below read from it.
             if (m_AppContext == null)
             {
-                m_AppContext = m_svcParam.GetParametrageGeneralById(1);
+                m_AppContext = m_svcParam.GetParametrageGeneralById((short)EnumParametrageGeneral.AppContext);
             }
 
             if (_options == null)
