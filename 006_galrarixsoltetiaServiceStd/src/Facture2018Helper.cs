@@ -1466,7 +1466,7 @@ namespace galrarix.soltetia.ServiceStd
 				{
 					// The app context is loaded from parameter row 1 when none was given, and kept
 					// for later calls.
-					m_AppContext = m_svcParam.GetParametrageGeneralById(1);
+					m_AppContext = m_svcParam.GetParametrageGeneralById((short)EnumParametrageGeneral.AppContext);
 				}
 
 				FactLigne2018List lstLigne = _f.FactLignes;
