@@ -42,13 +42,13 @@ namespace galrarix.soltetia.ServiceStd
 		{
             // The settings row is always read with id 1. If it is null, nothing else is loaded and
             // null is returned.
-            ParametrageGeneral pg = svcParametrageGeneral.GetParametrageGeneralById(1);
+            ParametrageGeneral pg = svcParametrageGeneral.GetParametrageGeneralById((short)EnumParametrageGeneral.AppContext);
             if(pg != null)
             {
-                pg.GenericItemLibelleParam = svcGenericItemLibelle.GetGenericItemLibelleByIdConfig(1);
+                pg.GenericItemLibelleParam = svcGenericItemLibelle.GetGenericItemLibelleByIdConfig((short)GenericItemConfigEnum.ConfigBase);
                 pg.DisplayedIdtemGroupList = GetDisplayedItemId();
                 pg.ClientUserLogiciel = svcClient.GetInfosUserLogiciel();
-                pg.JeuCouleur = svcJeuCouleur.GetJeuCouleurByIdJeuCouleur(1);
+                pg.JeuCouleur = svcJeuCouleur.GetJeuCouleurByIdJeuCouleur((int)JeuCouleurEnum.jeuCouleurNumero1);
                 // The registered user is only looked up when the stored id is above 0, so an id of
                 // 0 or less leaves CurrentUserRegister unset.
                 int idUserReg = svcInstaller.GetXMLInfosRegisterUserId();
