@@ -157,16 +157,16 @@ namespace galrarix.soltetia.DataStd
         {
             try
             {
-                bool _etatInverval = false;
+                bool _etatConnexion = false;
 
                 // Returns the same result as RefreshConnexionState; its exceptions are already
                 // caught there.
                 if (RefreshConnexionState(_conn))
                 {
-                    _etatInverval = true;
+                    _etatConnexion = true;
                 }
 
-                return _etatInverval;
+                return _etatConnexion;
             }
             catch (MySqlException) { return false; }
             catch (Exception) { return false; }
