@@ -186,8 +186,6 @@ namespace galrarix.soltetia.ServiceStd
             int QtyItemOriginal = 0;
             Geopoint GpDepart = null;
             Geopoint GpArrivee = null;
-            string strDepart = string.Empty;
-            string strArrivee = string.Empty;
             string strDateDepart = string.Empty;
             string strDateArrivee = string.Empty;
             string strLibelleLigneForContrat = string.Empty;
