@@ -94,7 +94,6 @@ namespace galrarix.soltetia.ServiceStd
                 String fichierxmlCourant = Path.Combine(dircourant, "Config.xml");
 
                 PluginConfig pc;
-                string textelu = string.Empty;
                 if (Directory.Exists(dircourant) && File.Exists(fichierxmlCourant))
                 {
                     pc = new PluginConfig();
