@@ -1494,19 +1494,19 @@ namespace galrarix.soltetia.ServiceStd
 				if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Facture)
 				{
 					rapport.LibelleTotal = "Net à Payer";
-					if (_idModeleEdition == 6)
+					if (_idModeleEdition == (int)EditionTypeEnum.Facture2018_v1)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
-					else if(_idModeleEdition == 11)
+					else if(_idModeleEdition == (int)EditionTypeEnum.Facture2018_v2)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v2;
 					}
-					else if(_idModeleEdition == 14)
+					else if(_idModeleEdition == (int)EditionTypeEnum.Facture2018_v3)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v3;
 					}
-					else if(_idModeleEdition == 17)
+					else if(_idModeleEdition == (int)EditionTypeEnum.Facture2018_v4)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v4;
 					}
@@ -1518,19 +1518,19 @@ namespace galrarix.soltetia.ServiceStd
 				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.FactureAcompte)
 				{
 					rapport.LibelleTotal = "Net à Payer";
-					if (_idModeleEdition == 6)
+					if (_idModeleEdition == (int)EditionTypeEnum.Facture2018_v1)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v1;
 					}
-					else if (_idModeleEdition == 11)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Facture2018_v2)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v2;
 					}
-					else if (_idModeleEdition == 14)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Facture2018_v3)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v3;
 					}
-					else if (_idModeleEdition == 17)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Facture2018_v4)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Facture2018_v4;
 					}
@@ -1542,19 +1542,19 @@ namespace galrarix.soltetia.ServiceStd
 				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Avoir)
 				{
 					rapport.LibelleTotal = "Net à Déduire";
-					if (_idModeleEdition == 7)
+					if (_idModeleEdition == (int)EditionTypeEnum.Avoir2018_v1)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v1;
 					}
-					else if (_idModeleEdition == 12)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Avoir2018_v2)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v2;
 					}
-					else if (_idModeleEdition == 15)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Avoir2018_v3)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v3;
 					}
-					else if (_idModeleEdition == 18)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Avoir2018_v4)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Avoir2018_v4;
 					}
@@ -1566,22 +1566,22 @@ namespace galrarix.soltetia.ServiceStd
 				else if (_f.FactEntete.TypeFacture == (short)FactureTypeEnum.Devis)
 				{
 					rapport.LibelleTotal = "Net à Payer";
-					if (_idModeleEdition == 8)
+					if (_idModeleEdition == (int)EditionTypeEnum.Devis2018_v1)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Devis2018_v1;
 
 					}
-					else if (_idModeleEdition == 13)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Devis2018_v2)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Devis2018_v2;
 
 					}
-					else if (_idModeleEdition == 16)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Devis2018_v3)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Devis2018_v3;
 
 					}
-					else if (_idModeleEdition == 19)
+					else if (_idModeleEdition == (int)EditionTypeEnum.Devis2018_v4)
 					{
 						rapport.TypeRapport = EditionTypeEnum.Devis2018_v4;
 					}
