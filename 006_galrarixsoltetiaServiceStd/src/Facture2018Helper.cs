@@ -623,7 +623,7 @@ namespace galrarix.soltetia.ServiceStd
 			bool ret = true;
 			if (_a != null && _a.Id > 0)
 			{
-				if (_a.Id == 1 || _a.Id == 2 || _a.Id == 2 || _a.Id == 4)
+				if (_a.Id == (int)ArticleComptableEnum.FacturationDiversLoc || _a.Id == (int)ArticleComptableEnum.FacturationDiversVente || _a.Id == (int)ArticleComptableEnum.FacturationDiversVente || _a.Id == (int)ArticleComptableEnum.AcompteFacture)
 				{
 					_rapp.AppendLine("- Article créé automatiquement par le logiciel");
 					ret = false;
@@ -757,7 +757,7 @@ namespace galrarix.soltetia.ServiceStd
 			bool ret = true;
 			if (_j != null && _j.Id > 0)
 			{
-				if (_j.Id == 2 || _j.Id == 1 || _j.Id == 3 || _j.Id == 4)
+				if (_j.Id == (short)JournalComptableEnum.journal_des_achats || _j.Id == (short)JournalComptableEnum.journal_des_ventes || _j.Id == (short)JournalComptableEnum.journal_de_banques || _j.Id == (short)JournalComptableEnum.journal_op_diverses)
 				{
 					_rapp.AppendLine("- Journal créé automatiquement par le logiciel");
 					ret = false;
@@ -822,7 +822,7 @@ namespace galrarix.soltetia.ServiceStd
 			bool ret = true;
 			if (_tva != null && _tva.Id > 0)
 			{
-				if (_tva.Id == 1 || _tva.Id == 2 || _tva.Id == 3)
+				if (_tva.Id == (short)TauxTvaEnum.tva_10 || _tva.Id == (short)TauxTvaEnum.tva_5_5 || _tva.Id == (short)TauxTvaEnum.tva_20)
 				{
 					_rapp.AppendLine("- Taux Tva créé automatiquement par le système");
 					ret = false;
@@ -859,7 +859,7 @@ namespace galrarix.soltetia.ServiceStd
 			bool ret = false;
 			if (_r != null && _r.Id > 0)
 			{
-				if (_r.Id == 1 || _r.Id == 2)
+				if (_r.Id == (short)FamilleComptableEnum.location_materiel_et_vehicule || _r.Id == (short)FamilleComptableEnum.location_bien_immo)
 				{
 					_rapp.AppendLine("- Famille créée automatiquement par le logiciel");
 				}
