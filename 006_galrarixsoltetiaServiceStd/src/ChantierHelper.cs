@@ -270,8 +270,7 @@ namespace galrarix.soltetia.ServiceStd
 						switch (item.IdTypeEvenement)
 						{
 							case (int)EvenementTypeEnum.Location:
-								Location location = new Location();
-								location = svcLocation.GetLocationByIdEvt(item.IdEvenement);
+								Location location = svcLocation.GetLocationByIdEvt(item.IdEvenement);
 								m_helperEvt.DeleteLocation(location);
 								break;
 							case (int)EvenementTypeEnum.Livraison:
