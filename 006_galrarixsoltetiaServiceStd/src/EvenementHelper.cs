@@ -331,8 +331,7 @@ namespace galrarix.soltetia.ServiceStd
 
                     //get infos livraison
                     Livraison tmpLivraison = null;
-                    LienEvenementList lstLivrLink = new LienEvenementList();
-                    lstLivrLink = svcLienEvt.GetListLienEvenementByIdParent(_loc.IdEvenement);
+                    LienEvenementList lstLivrLink = svcLienEvt.GetListLienEvenementByIdParent(_loc.IdEvenement);
 
                     if (lstLivrLink.Count > 0)
                     {
@@ -960,8 +959,7 @@ namespace galrarix.soltetia.ServiceStd
                     svcLienItemAccessoireEvt.DeleteLienItemAccessoireEventByIdEvent(tmpLivr.IdEvenement);
 
 
-                    LienEvenementList lstLinkLivrEvt = new LienEvenementList();
-                    lstLinkLivrEvt = svcLienEvt.GetListLienEvenementByIdParent(tmpLivr.IdEvenement);
+                    LienEvenementList lstLinkLivrEvt = svcLienEvt.GetListLienEvenementByIdParent(tmpLivr.IdEvenement);
                     if (lstLinkLivrEvt.Count > 0)
                     {
                         // à ce niveau, on a donc pas de lien entre l'evt crée et les message il faudrait faire une class utilitaire pour delete alarme situé sur module outil                         
@@ -1364,8 +1362,7 @@ namespace galrarix.soltetia.ServiceStd
         {
             try
             {
-                LocationList lstLocNonCloturee = new LocationList();
-                lstLocNonCloturee = svcLocation.GetLocationNonClotureeList(_DateDerniereProlongationAuto);
+                LocationList lstLocNonCloturee = svcLocation.GetLocationNonClotureeList(_DateDerniereProlongationAuto);
 
                 if (lstLocNonCloturee != null && lstLocNonCloturee.Count > 0)
                 {
@@ -1650,8 +1647,7 @@ namespace galrarix.soltetia.ServiceStd
 
                 svcLienItemAccessoireEvt.DeleteLienItemAccessoireEventByIdEvent(tmpLivr.IdEvenement);
 
-                LienEvenementList lstLinkLivrEvt = new LienEvenementList();
-                lstLinkLivrEvt = svcLienEvt.GetListLienEvenementByIdParent(tmpLivr.IdEvenement);
+                LienEvenementList lstLinkLivrEvt = svcLienEvt.GetListLienEvenementByIdParent(tmpLivr.IdEvenement);
                 if (lstLinkLivrEvt != null && lstLinkLivrEvt.Count > 0)
                 {
                     //à ce niveau, on a donc pas de lien entre l'evt crée et les message il faudrait faire une class utilitaire pour delete alarme situé sur module outil 
