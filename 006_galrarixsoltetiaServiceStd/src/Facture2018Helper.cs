@@ -2749,7 +2749,7 @@ namespace galrarix.soltetia.ServiceStd
 					// resolved: 51200000 / account 7 and journal "BQ" / 3. The entries are still
 					// written, and msgError says so.
 					string strCodeComptable = "51200000";
-					short strIdCompte = (short)CompteComptableEnum.Banques;
+					short idCompte = (short)CompteComptableEnum.Banques;
 
 					string strCodeJournalBanque = "BQ";
 					short strIdJournalBanque = (short)JournalComptableEnum.journal_de_banques;
@@ -2771,7 +2771,7 @@ namespace galrarix.soltetia.ServiceStd
 								if (unCompta != null)
 								{
 									strCodeComptable = unCompta.CodeComptable;
-									strIdCompte = unCompta.Id;
+									idCompte = unCompta.Id;
 								}
 								else
 								{
@@ -2843,7 +2843,7 @@ namespace galrarix.soltetia.ServiceStd
 					tmpEcr = new EcritureComptable();
 					tmpEcr.Id = 0;
 					tmpEcr.CodeComptable = strCodeComptable;
-					tmpEcr.IdCompte = strIdCompte;
+					tmpEcr.IdCompte = idCompte;
 					tmpEcr.Credit = 0;
 					tmpEcr.Debit = _regl.Montant;
 					tmpEcr.IdFactEntete = _regl.IdFactEntete;
