@@ -2752,7 +2752,7 @@ namespace galrarix.soltetia.ServiceStd
 					short idCompte = (short)CompteComptableEnum.Banques;
 
 					string strCodeJournalBanque = "BQ";
-					short strIdJournalBanque = (short)JournalComptableEnum.journal_de_banques;
+					short idJournalBanque = (short)JournalComptableEnum.journal_de_banques;
 
 					string strReferencePiech = "0";
 					string strLibelleOperation = "";
@@ -2791,7 +2791,7 @@ namespace galrarix.soltetia.ServiceStd
 								if (unJournal != null)
 								{
 									strCodeJournalBanque = unJournal.CodeJournal;
-									strIdJournalBanque = unJournal.Id;
+									idJournalBanque = unJournal.Id;
 								}
 								else
 								{
@@ -2847,7 +2847,7 @@ namespace galrarix.soltetia.ServiceStd
 					tmpEcr.Credit = 0;
 					tmpEcr.Debit = _regl.Montant;
 					tmpEcr.IdFactEntete = _regl.IdFactEntete;
-					tmpEcr.IdJournal = strIdJournalBanque;
+					tmpEcr.IdJournal = idJournalBanque;
 					tmpEcr.CodeJournal = strCodeJournalBanque;
 					// A payment's entries use the invoice header Id as NumEcriture, so the export
 					// groups them with that invoice's sale entries.
@@ -2866,7 +2866,7 @@ namespace galrarix.soltetia.ServiceStd
 					tmpEcr.Credit = _regl.Montant;
 					tmpEcr.Debit = 0;
 					tmpEcr.IdFactEntete = _regl.IdFactEntete;
-					tmpEcr.IdJournal = strIdJournalBanque;
+					tmpEcr.IdJournal = idJournalBanque;
 					tmpEcr.CodeJournal = strCodeJournalBanque;
 					tmpEcr.NumEcriture = _regl.IdFactEntete.ToString();
 					tmpEcr.ReferencePiece = strReferencePiech;
