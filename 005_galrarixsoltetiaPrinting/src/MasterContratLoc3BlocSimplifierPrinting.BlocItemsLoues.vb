@@ -288,26 +288,26 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             _MasterContrat.lstLigneBlocLivr.Clear()
             _MasterContrat.lstLigneBlocComplement.Clear()
 
-            For Each drvOR As ContratLocation In _MasterContrat.lstContratLoc
+            For Each contrat As ContratLocation In _MasterContrat.lstContratLoc
                 ' Contract totals are reset before its lines are built, so rebuilding the
                 ' block does not add twice.
-                If drvOR IsNot Nothing Then
-                    drvOR.TotalHTBlocLoc = 0
-                    drvOR.TotalReducClientLoc = 0
+                If contrat IsNot Nothing Then
+                    contrat.TotalHTBlocLoc = 0
+                    contrat.TotalReducClientLoc = 0
                     ' Only contracts with a location numbered above zero and at least one item
                     ' add lines. This also guarantees that CreateLignesBlocItemLouer never
                     ' gets an empty item list.
-                    If drvOR.Location IsNot Nothing AndAlso _
-                        drvOR.Location.IdEvenement > 0 Then
+                    If contrat.Location IsNot Nothing AndAlso _
+                        contrat.Location.IdEvenement > 0 Then
 
                         'construction bloc articles
-                        If drvOR.ListItemLouer IsNot Nothing AndAlso _
-                            drvOR.ListItemLouer.Count > 0 Then
-                            CreateLignesBlocItemLouer(drvOR, b, _options, lstLigneGrille)
+                        If contrat.ListItemLouer IsNot Nothing AndAlso _
+                            contrat.ListItemLouer.Count > 0 Then
+                            CreateLignesBlocItemLouer(contrat, b, _options, lstLigneGrille)
                         End If
                     End If
                 End If
-            Next drvOR
+            Next contrat
             ' The same list instance is shared by the master contract and the block, so a
             ' change to one shows in the other.
             _MasterContrat.lstLigneBlocLoc = lstLigneGrille
