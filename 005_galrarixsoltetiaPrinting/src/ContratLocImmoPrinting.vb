@@ -284,7 +284,7 @@ Public Class ContratLocImmoPrinting
         Dim strTitreColQty As String = "Qty"
         ' TypeTotal 1 is the flat-fee rental, so the quantity header says so unless the
         ' options supply their own title.
-        If _contrat.TarificationLoc IsNot Nothing AndAlso _contrat.TarificationLoc.TypeTotal = 1 Then
+        If _contrat.TarificationLoc IsNot Nothing AndAlso _contrat.TarificationLoc.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
             strTitreColQty = "Qty (Forfait)"
         End If
         ' This sets the column 10 title again and replaces the one set in
@@ -387,7 +387,7 @@ Public Class ContratLocImmoPrinting
             'et incrémenation du total pour le sous total de la sous partie Loc
             Select Case _contrat.TarificationLoc.TypeTotal
 
-                Case 1
+                Case EnumTypeTotalTarification.TotalFixe
                     TotalLigneLoc = 0
                     For Each it As Item In _contrat.ListItemLouer
                         ' In flat-fee mode each item row carries only a label, and each item
@@ -406,7 +406,7 @@ Public Class ContratLocImmoPrinting
                     b.TotalGeneral += CDec(ligneGrille.TotalLigne)
                     _contrat.TotalHTBlocLoc = b.TotalGeneral
 
-                Case 3
+                Case EnumTypeTotalTarification.TotalFixeJournalier
                     TotalLigneLoc = 0
                     For Each it As Item In _contrat.ListItemLouer
                         ligneGrille = CreateFactLigneLocWithTotalFixeJournalier(_contrat, it, _contrat.ListItemLouer.Count, _options, TotalLigneLoc)
@@ -417,7 +417,7 @@ Public Class ContratLocImmoPrinting
                     b.TotalGeneral += CDec(ligneGrille.TotalLigne)
                     _contrat.TotalHTBlocLoc = b.TotalGeneral
 
-                Case 2
+                Case EnumTypeTotalTarification.TotalCalculerParFormule
                     CreateFactLigneLocWithTotalFormule(_contrat, b, _options)
                     strInfoTarification.Append("strInfoTarification : Nb élément")
                     CompleteLigneInfoTarificationAvecLibelleQty(_contrat, strInfoTarification)
@@ -677,7 +677,7 @@ Public Class ContratLocImmoPrinting
             If Not _contrat.TarificationLivr Is Nothing AndAlso _contrat.TarificationLivr.IdTarification > 0 Then
 
                 'Calcul du total des fixes si nécessaire 
-                If _contrat.TarificationLivr.TypeTotal = 1 Then
+                If _contrat.TarificationLivr.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
                     montantTotalLigneLivr = _contrat.TarificationLivr.TotalFixeHT
                 Else
                     ' Without a fixed total, the unit price is the base fee plus the price per

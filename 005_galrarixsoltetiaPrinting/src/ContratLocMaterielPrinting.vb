@@ -680,7 +680,7 @@ Public Class ContratLocMaterielPrinting
         ' "Qty (Forfait)" applies only to the flat-rate tariff. Every other case reads "Qty
         ' (jours)". This label is used only when the column 10 option title is empty.
         Dim LibelleQty = "Qty (jours)"
-        If _contrat.TarificationLoc IsNot Nothing AndAlso _contrat.TarificationLoc.TypeTotal = 1 Then
+        If _contrat.TarificationLoc IsNot Nothing AndAlso _contrat.TarificationLoc.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
             LibelleQty = "Qty (Forfait)"
         End If
         If _options.ElementLouerSurTitreCol3et4 <> "" Then
@@ -779,7 +779,7 @@ Public Class ContratLocMaterielPrinting
             ' subtotal line.
             Dim qtyTotal As Decimal = 0
             Select Case _contrat.TarificationLoc.TypeTotal
-                Case 1
+                Case EnumTypeTotalTarification.TotalFixe
                     qtyTotal = 0
                     For Each it As Item In _contrat.ListItemLouer
                         lg = CreateFactLigneLocWithTotalFixe(_contrat, it, _contrat.ListItemLouer.Count, _options, qtyTotal)
@@ -796,7 +796,7 @@ Public Class ContratLocMaterielPrinting
                     _contrat.TotalHTBlocLoc = b.TotalGeneral
                     b.LigneGrilleList = lstLg
                 ' TarificationTypeTotalEnumTools.ForfaitJournalier
-                Case 3
+                Case EnumTypeTotalTarification.TotalFixeJournalier
 
                     For Each it As Item In _contrat.ListItemLouer
                         lg = CreateFactLigneLocWithTotalFixeJournalier(_contrat, it, _contrat.ListItemLouer.Count, _options, qtyTotal)
@@ -809,7 +809,7 @@ Public Class ContratLocMaterielPrinting
                     b.LigneGrilleList = lstLg
 
                 ' TarificationTypeTotalEnumTools.Formule
-                Case 2
+                Case EnumTypeTotalTarification.TotalCalculerParFormule
                     CreateFactLigneLocWithTotalFormule(_contrat, b, _options)
                     b.TitreCol10 = AddLibelleUniteTemps(_contrat, b.TitreCol10)
             End Select
@@ -1500,7 +1500,7 @@ Public Class ContratLocMaterielPrinting
             End If
             ' A trip count of zero still bills one unit.
             If qty = 0 Then qty = 1
-            If _contrat.TarificationLivr.TypeTotal = 1 Then
+            If _contrat.TarificationLivr.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
                 prixUnitHT = _contrat.TarificationLivr.TotalFixeHT
             Else
                 prixUnitHT = _contrat.TarificationLivr.TarifBaseHT + (_contrat.TarificationLivr.PrixKM * _contrat.TarificationLivr.Distance)

@@ -489,7 +489,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
 
       Select Case _contrat.TarificationLoc.TypeTotal
-        Case 1 'Fixe
+        Case EnumTypeTotalTarification.TotalFixe 'Fixe
           _MontantTotalHT = 0
           For Each _it As Item In _contrat.ListItemLouer
             ' Item lines show no amount. The price is carried by the subtotal line below.
@@ -510,7 +510,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
           _contrat.TotalHTBlocLoc += CDec(ligneTmp.TotalLigne)
 
-        Case 3 'Fixe Jounalier
+        Case EnumTypeTotalTarification.TotalFixeJournalier 'Fixe Jounalier
           ' Here _MontantTotalHT sums each item's day count, not an amount.
           _MontantTotalHT = 0
 
@@ -530,7 +530,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           b.TotalGeneral += CDec(ligneTmp.TotalLigne)
           _contrat.TotalHTBlocLoc += CDec(ligneTmp.TotalLigne)
 
-        Case 2 ' Detail
+        Case EnumTypeTotalTarification.TotalCalculerParFormule ' Detail
 
           ' Tarification a la Formule 
           Me.CreateFactLigneLocWithTotalFormule(_contrat, b, _options)
@@ -539,7 +539,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           Me.CompleteLigneInfoTarificationAvecLibelleQty(_contrat, strb)
           strb.Append(strTypeLigne & " - par élément")
 
-        Case 4 ' Tarification LLD
+        Case EnumTypeTotalTarification.Total_LLD ' Tarification LLD
 
 
           ' 5 means the first rent. Any other value is written back to _options as 6 (following
@@ -1130,7 +1130,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
         End If
 
         ' Recuperation cout unitaire selon mode de calcul defini
-        If _contrat.TarificationLivr.TypeTotal = 1 Then
+        If _contrat.TarificationLivr.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
           PrixUnitaireNow = _contrat.TarificationLivr.TotalFixeHT
         Else
           PrixUnitaireNow = _contrat.TarificationLivr.TarifBaseHT + _contrat.TarificationLivr.PrixKM * _contrat.TarificationLivr.Distance

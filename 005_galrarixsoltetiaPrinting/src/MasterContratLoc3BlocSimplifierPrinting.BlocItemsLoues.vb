@@ -329,7 +329,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
             montantTTCFixe = 0
             Select Case _contrat.TarificationLoc.TypeTotal
-                Case 1 'forfait fixe
+                Case EnumTypeTotalTarification.TotalFixe 'forfait fixe
                     montantTTCFixe = 0
                     ' montantTTCFixe is handed to each item call and then to the subtotal
                     ' line. The subtotal line is added only when there are two or more items.
@@ -355,7 +355,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     _contrat.TotalHTBlocLoc += CDec(lgFactTempo.TotalLigne)
 
 
-                Case 3 'forfait fixe journalier
+                Case EnumTypeTotalTarification.TotalFixeJournalier 'forfait fixe journalier
                     For Each it As Item In _contrat.ListItemLouer
                         lgFactTempo = CreateFactLigneLocWithTotalFixeJournalier(_contrat,
                                                                       it,
@@ -375,12 +375,12 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     _contrat.TotalHTBlocLoc += CDec(lgFactTempo.TotalLigne)
 
 
-                Case 2 'forfait avec formule
+                Case EnumTypeTotalTarification.TotalCalculerParFormule 'forfait avec formule
                     CreateFactLigneLocWithTotalFormule(_contrat, b, _options, _lstLigneGrille)
 
                 ' Long-term lease lines add only to the contract total, not to b.TotalGeneral,
                 ' and no subtotal line is built.
-                Case 4
+                Case EnumTypeTotalTarification.Total_LLD
                     If _options.LLD_TypeLoyerFacturer = 5 Then
                         For Each _item As Item In _contrat.ListItemLouer
                             lgFactTempo = CreateFactLigneLocWithTotal_LLD1erLoyer(_contrat, _item,

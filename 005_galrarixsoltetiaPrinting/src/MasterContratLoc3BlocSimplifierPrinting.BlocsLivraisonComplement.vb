@@ -409,7 +409,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             If nombreTrajet = 0 Then nombreTrajet = 1
             ' With TypeTotal = 1 the fixed total is the unit price. Otherwise the price is
             ' base plus distance cost, for example 40 + 0.5 x 120 km = 100.
-            If _contrat.TarificationLivr.TypeTotal = 1 Then
+            If _contrat.TarificationLivr.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
                 montantBase = _contrat.TarificationLivr.TotalFixeHT
             Else
                 montantBase = _contrat.TarificationLivr.TarifBaseHT + (_contrat.TarificationLivr.PrixKM * _contrat.TarificationLivr.Distance)
