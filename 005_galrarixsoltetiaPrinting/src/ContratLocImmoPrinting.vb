@@ -472,25 +472,25 @@ Public Class ContratLocImmoPrinting
             ' after the separator.
             Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-                Case 1
+                Case FrequenceTarificationEnum.Demi_Heure
                     _str.Append("Facturation à la 1/2 heure")
-                Case 2
+                Case FrequenceTarificationEnum.Heure
                     _str.Append("Facturation à l'heure")
-                Case 3
+                Case FrequenceTarificationEnum.Demi_Journee
                     _str.Append("Facturation à la demi-journée")
-                Case 4
+                Case FrequenceTarificationEnum.Jour
                     _str.Append("Facturation à la journée")
-                Case 5
+                Case FrequenceTarificationEnum.Trois_Jour
                     _str.Append("Facturation par période de 3 jours")
-                Case 6
+                Case FrequenceTarificationEnum.Cinq_Jour
                     _str.Append("Facturation par période de 5 jours")
-                Case 7
+                Case FrequenceTarificationEnum.Semaine
                     _str.Append("Facturation à la semaine")
-                Case 8
+                Case FrequenceTarificationEnum.Mois
                     _str.Append("Facturation au mois")
-                Case 9
+                Case FrequenceTarificationEnum.Trimestre
                     _str.Append("Facturation par trimestre")
-                Case 10
+                Case FrequenceTarificationEnum.Annee
                     _str.Append("Facturation à l'année")
             End Select
 

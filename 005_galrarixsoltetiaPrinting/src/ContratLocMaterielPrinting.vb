@@ -966,61 +966,61 @@ Public Class ContratLocMaterielPrinting
         If _contrat.TarificationLoc IsNot Nothing Then
 
             Select Case _contrat.TarificationLoc.FrequenceTarifBase
-                Case 1
+                Case FrequenceTarificationEnum.Demi_Heure
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyDemiHeure(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyDemiHeure(_contrat, _options, _it)
                     End If
-                Case 2
+                Case FrequenceTarificationEnum.Heure
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyHeure(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyHeure(_contrat, _options, _it)
                     End If
-                Case 3
+                Case FrequenceTarificationEnum.Demi_Journee
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyDemiJour(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyDemiJour(_contrat, _options, _it)
                     End If
-                Case 4
+                Case FrequenceTarificationEnum.Jour
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyJours(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyJours(_contrat, _options, _it)
                     End If
-                Case 5
+                Case FrequenceTarificationEnum.Trois_Jour
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQty3Jour(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQty3Jour(_contrat, _options, _it)
                     End If
-                Case 6
+                Case FrequenceTarificationEnum.Cinq_Jour
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQty5Jour(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQty5Jour(_contrat, _options, _it)
                     End If
-                Case 7
+                Case FrequenceTarificationEnum.Semaine
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtySemaine(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtySemaine(_contrat, _options, _it)
                     End If
-                Case 8
+                Case FrequenceTarificationEnum.Mois
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyMois(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyMois(_contrat, _options, _it)
                     End If
-                Case 9
+                Case FrequenceTarificationEnum.Trimestre
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyTrimestre(_contrat, _options, _it))
                     Else
                         qtyTarifBase = CalculQtyTrimestre(_contrat, _options, _it)
                     End If
-                Case 10
+                Case FrequenceTarificationEnum.Annee
                     If _contrat.AppContext.ArrondirQtyUnitaire Then
                         qtyTarifBase = Math.Ceiling(CalculQtyAnnee(_contrat, _options, _it))
                     Else
@@ -1072,7 +1072,7 @@ Public Class ContratLocMaterielPrinting
     Private Function GetTarifBaseGenericItemInFiche(_Item As GenericItem, _contrat As ContratLocation) As Decimal
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1
+            Case FrequenceTarificationEnum.Demi_Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
@@ -1081,7 +1081,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
                 End Select
-            Case 2
+            Case FrequenceTarificationEnum.Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_1H_A
@@ -1090,7 +1090,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_1H_C
                 End Select
-            Case 3
+            Case FrequenceTarificationEnum.Demi_Journee
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
@@ -1099,7 +1099,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
                 End Select
-            Case 4
+            Case FrequenceTarificationEnum.Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_1J_A
@@ -1108,7 +1108,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_1J_C
                 End Select
-            Case 5
+            Case FrequenceTarificationEnum.Trois_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_3J_A
@@ -1117,7 +1117,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_3J_C
                 End Select
-            Case 6
+            Case FrequenceTarificationEnum.Cinq_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_5J_A
@@ -1126,7 +1126,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_5J_C
                 End Select
-            Case 7
+            Case FrequenceTarificationEnum.Semaine
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
@@ -1135,7 +1135,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
                 End Select
-            Case 8
+            Case FrequenceTarificationEnum.Mois
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Mois_A
@@ -1144,7 +1144,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Mois_C
                 End Select
-            Case 9
+            Case FrequenceTarificationEnum.Trimestre
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
@@ -1153,7 +1153,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
                 End Select
-            Case 10
+            Case FrequenceTarificationEnum.Annee
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Annee_A
@@ -1169,7 +1169,7 @@ Public Class ContratLocMaterielPrinting
     Private Function GetTarifBaseGrosMatTPInFiche(_Item As MaterielTP, _contrat As ContratLocation) As Decimal
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1
+            Case FrequenceTarificationEnum.Demi_Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
@@ -1178,7 +1178,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
                 End Select
-            Case 2
+            Case FrequenceTarificationEnum.Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_1H_A
@@ -1187,7 +1187,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_1H_C
                 End Select
-            Case 3
+            Case FrequenceTarificationEnum.Demi_Journee
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
@@ -1196,7 +1196,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
                 End Select
-            Case 4
+            Case FrequenceTarificationEnum.Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_1J_A
@@ -1205,7 +1205,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_1J_C
                 End Select
-            Case 5
+            Case FrequenceTarificationEnum.Trois_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_3J_A
@@ -1214,7 +1214,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_3J_C
                 End Select
-            Case 6
+            Case FrequenceTarificationEnum.Cinq_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_5J_A
@@ -1223,7 +1223,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_5J_C
                 End Select
-            Case 7
+            Case FrequenceTarificationEnum.Semaine
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
@@ -1232,7 +1232,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
                 End Select
-            Case 8
+            Case FrequenceTarificationEnum.Mois
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Mois_A
@@ -1241,7 +1241,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Mois_C
                 End Select
-            Case 9
+            Case FrequenceTarificationEnum.Trimestre
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
@@ -1250,7 +1250,7 @@ Public Class ContratLocMaterielPrinting
                     Case 3
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
                 End Select
-            Case 10
+            Case FrequenceTarificationEnum.Annee
                 Select Case _contrat.TarificationLoc.NumTarifABC
                     Case 1
                         Return _Item.TarifBaseItem.Tarif_Annee_A
@@ -1271,7 +1271,7 @@ Public Class ContratLocMaterielPrinting
         If _Item.TarifBaseItem IsNot Nothing Then
             Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-                Case 1
+                Case FrequenceTarificationEnum.Demi_Heure
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_DemiH_A
@@ -1280,7 +1280,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_DemiH_C
                     End Select
-                Case 2
+                Case FrequenceTarificationEnum.Heure
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_1H_A
@@ -1289,7 +1289,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_1H_C
                     End Select
-                Case 3
+                Case FrequenceTarificationEnum.Demi_Journee
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_DemiJ_A
@@ -1298,7 +1298,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_DemiJ_C
                     End Select
-                Case 4
+                Case FrequenceTarificationEnum.Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_1J_A
@@ -1307,7 +1307,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_1J_C
                     End Select
-                Case 5
+                Case FrequenceTarificationEnum.Trois_Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_3J_A
@@ -1316,7 +1316,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_3J_C
                     End Select
-                Case 6
+                Case FrequenceTarificationEnum.Cinq_Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_5J_A
@@ -1325,7 +1325,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_5J_C
                     End Select
-                Case 7
+                Case FrequenceTarificationEnum.Semaine
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_Semaine_A
@@ -1334,7 +1334,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_Semaine_C
                     End Select
-                Case 8
+                Case FrequenceTarificationEnum.Mois
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_Mois_A
@@ -1343,7 +1343,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_Mois_C
                     End Select
-                Case 9
+                Case FrequenceTarificationEnum.Trimestre
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_Trimestre_A
@@ -1352,7 +1352,7 @@ Public Class ContratLocMaterielPrinting
                         Case 3
                             Return _Item.TarifBaseItem.Tarif_Trimestre_C
                     End Select
-                Case 10
+                Case FrequenceTarificationEnum.Annee
                     Select Case _contrat.TarificationLoc.NumTarifABC
                         Case 1
                             Return _Item.TarifBaseItem.Tarif_Annee_A

@@ -614,31 +614,31 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
 
       Select Case _contrat.TarificationLoc.FrequenceTarifBase
-        Case 1
+        Case FrequenceTarificationEnum.Demi_Heure
           _str.Append("Tarification à la 1/2 heure")
-        Case 2
+        Case FrequenceTarificationEnum.Heure
           _str.Append("Tarification à l'heure")
-        Case 3
+        Case FrequenceTarificationEnum.Demi_Journee
           _str.Append("Tarification à la demi-journée")
-        Case 4
+        Case FrequenceTarificationEnum.Jour
           _str.Append("Tarification à la journée")
-        Case 13
+        Case FrequenceTarificationEnum.Weekend
           _str.Append("Tarification par week-end")
-        Case 11
+        Case FrequenceTarificationEnum.Deux_Jour
           _str.Append("Tarification par période de 2 jours")
-        Case 5
+        Case FrequenceTarificationEnum.Trois_Jour
           _str.Append("Tarification par période de 3 jours")
-        Case 12
+        Case FrequenceTarificationEnum.Quatre_Jour
           _str.Append("Tarification par période de 4 jours")
-        Case 6
+        Case FrequenceTarificationEnum.Cinq_Jour
           _str.Append("Tarification par période de 5 jours")
-        Case 7
+        Case FrequenceTarificationEnum.Semaine
           _str.Append("Tarification à la semaine")
-        Case 8
+        Case FrequenceTarificationEnum.Mois
           _str.Append("Tarification au mois")
-        Case 9
+        Case FrequenceTarificationEnum.Trimestre
           _str.Append("Tarification par trimestre")
-        Case 10
+        Case FrequenceTarificationEnum.Annee
           _str.Append("Tarification à l'année")
       End Select
     End If
@@ -738,7 +738,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     Dim tarifEnTTC As Boolean = False
 
     ' Frequency 14 marks an item-card tariff entered TTC.
-    If _contrat.TarificationLoc.FrequenceTarifBase = 14 Then
+    If _contrat.TarificationLoc.FrequenceTarifBase = FrequenceTarificationEnum.Jour_TTC Then
       tarifEnTTC = True
     End If
 

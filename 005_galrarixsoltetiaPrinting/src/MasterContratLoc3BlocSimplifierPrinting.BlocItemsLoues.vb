@@ -548,7 +548,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         Dim priceItemUnitaireTTC As Boolean = False
 
-        If _contrat.TarificationLoc.FrequenceTarifBase = 14 Then
+        If _contrat.TarificationLoc.FrequenceTarifBase = FrequenceTarificationEnum.Jour_TTC Then
             priceItemUnitaireTTC = True
         End If
 

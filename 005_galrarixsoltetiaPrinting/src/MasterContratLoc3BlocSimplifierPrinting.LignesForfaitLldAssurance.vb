@@ -314,21 +314,21 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         If (Not _contrat.TarificationLoc Is Nothing) Then
             Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-                Case 1
+                Case FrequenceTarificationEnum.Demi_Heure
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyDemiHeure(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQtyDemiHeure(_contrat, _options, _it)
                     End If
 
-                Case 2
+                Case FrequenceTarificationEnum.Heure
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyHeure(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQtyHeure(_contrat, _options, _it)
                     End If
 
-                Case 3
+                Case FrequenceTarificationEnum.Demi_Journee
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyDemiJour(_contrat, _options, _it))
                     Else
@@ -336,7 +336,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
 
-                Case 4
+                Case FrequenceTarificationEnum.Jour
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyJours(_contrat, _options, _it))
                     Else
@@ -344,21 +344,21 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
                 ' Code 14 counts days exactly like code 4.
-                Case 14
+                Case FrequenceTarificationEnum.Jour_TTC
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyJours(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQtyJours(_contrat, _options, _it)
                     End If
 
-                Case 11
+                Case FrequenceTarificationEnum.Deux_Jour
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQty2Jour(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQty2Jour(_contrat, _options, _it)
                     End If
 
-                Case 5
+                Case FrequenceTarificationEnum.Trois_Jour
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQty3Jour(_contrat, _options, _it))
                     Else
@@ -366,21 +366,21 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
 
-                Case 12
+                Case FrequenceTarificationEnum.Quatre_Jour
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQty4Jour(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQty4Jour(_contrat, _options, _it)
                     End If
 
-                Case 6
+                Case FrequenceTarificationEnum.Cinq_Jour
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQty5Jour(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQty5Jour(_contrat, _options, _it)
                     End If
 
-                Case 13
+                Case FrequenceTarificationEnum.Weekend
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyWeekendFacturable(_contrat, _options, _it))
                     Else
@@ -388,21 +388,21 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
 
-                Case 7
+                Case FrequenceTarificationEnum.Semaine
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtySemaine(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQtySemaine(_contrat, _options, _it)
                     End If
 
-                Case 8
+                Case FrequenceTarificationEnum.Mois
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyMois(_contrat, _options, _it))
                     Else
                         qtyTarif = CalculQtyMois(_contrat, _options, _it)
                     End If
 
-                Case 9
+                Case FrequenceTarificationEnum.Trimestre
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyTrimestre(_contrat, _options, _it))
                     Else
@@ -410,7 +410,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     End If
 
 
-                Case 10
+                Case FrequenceTarificationEnum.Annee
                     If (_contrat.AppContext.ArrondirQtyUnitaire) Then
                         qtyTarif = Math.Ceiling(CalculQtyAnnee(_contrat, _options, _it))
                     Else
