@@ -824,12 +824,12 @@ Public Class ContratLocImmoPrinting
                 ' equipment and 3 for property. Per-item rows come first, once for each rented
                 ' item of that group.
                 Select Case itemLoue.IdItemGroup
-                    Case 1
+                    Case ItemGroupTypeEnum.Generic
                         Dim materielGeneriq As GenericItem = serviceMateriel.GetGenericItemByIdItem(itemLoue.IdItem)
                         If Not materielGeneriq Is Nothing Then
 
                         End If
-                    Case 2
+                    Case ItemGroupTypeEnum.MaterielTP
                         If Not _contrat.TarificationLoc.TarificationSpecifique.TarificationMatTP Is Nothing Then
                             Dim materielTP As MaterielTP = serviceMaterielTP.GetMaterielTPByIdItem(itemLoue.IdItem)
                             If Not materielTP Is Nothing Then
@@ -837,7 +837,7 @@ Public Class ContratLocImmoPrinting
                             End If
                         End If
 
-                    Case 3
+                    Case ItemGroupTypeEnum.BienImmobilier
                         If Not _contrat.TarificationLoc.TarificationSpecifique.TarificationImmo Is Nothing Then
                             Dim bienImmo As BienImmobilier = serviceBienImmo.GetBienImmobilierByIdItem(itemLoue.IdItem)
                             If Not bienImmo Is Nothing Then

@@ -1039,20 +1039,20 @@ Public Class ContratLocMaterielPrinting
         Dim tarifBase As Decimal
         Select Case _Item.IdItemGroup
             ' TypeItemEnumTools.GenericItem
-            Case 1
+            Case ItemGroupTypeEnum.Generic
                 Dim srvItm As IServiceGenericItem = ServiceFactory.CreateServiceGenericItem()
                 Dim mat = srvItm.GetGenericItemByIdItem(_Item.IdItem)
                 If mat IsNot Nothing Then
                     tarifBase = GetTarifBaseGenericItemInFiche(mat, _contrat)
                 End If
             ' TypeItemEnumTools.MaterielTP
-            Case 2
+            Case ItemGroupTypeEnum.MaterielTP
                 Dim srvItm As IServiceMaterielTP = ServiceFactory.CreateServiceMaterielTP()
                 Dim mat = srvItm.GetMaterielTPByIdItem(_Item.IdItem)
                 If mat IsNot Nothing Then
                     tarifBase = GetTarifBaseGrosMatTPInFiche(mat, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Dim srvItm As IServiceBienImmobilier = ServiceFactory.CreateServiceBienImmobilier()
                 Dim mat = srvItm.GetBienImmobilierByIdItem(_Item.IdItem)
                 If mat IsNot Nothing Then
@@ -1660,13 +1660,13 @@ Public Class ContratLocMaterielPrinting
             For Each it As Item In _contrat.ListItemLouer
                 Select Case it.IdItemGroup
                     ' TypeItemEnumTools.GenericItem
-                    Case 1
+                    Case ItemGroupTypeEnum.Generic
                         Dim gnItem = srvItemGen.GetGenericItemByIdItem(it.IdItem)
                         If gnItem IsNot Nothing Then
                         End If
 
 
-                    Case 2 'TypeITemEnumTools.MaterielTP
+                    Case ItemGroupTypeEnum.MaterielTP 'TypeITemEnumTools.MaterielTP
                         If _contrat.TarificationLoc.TarificationSpecifique.TarificationMatTP IsNot Nothing Then
                             Dim matTpItem = srvItemMatTP.GetMaterielTPByIdItem(it.IdItem)
                             If matTpItem IsNot Nothing Then
@@ -1675,7 +1675,7 @@ Public Class ContratLocMaterielPrinting
 
                         End If
                     ' TypeITemEnumTools.Bx Immo
-                    Case 3
+                    Case ItemGroupTypeEnum.BienImmobilier
 
                 End Select
 

@@ -1386,13 +1386,13 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
         '    - Tarif Matériel Travaux Publics 
         '    - Tarif Bien Immobilier 
         Select Case tmpItemLouer.IdItemGroup
-          Case 1
+          Case ItemGroupTypeEnum.Generic
 
             Dim tmpGI As GenericItem = _svcGI.GetGenericItemByIdItem(tmpItemLouer.IdItem)
             If tmpGI IsNot Nothing Then
             End If
 
-          Case 2
+          Case ItemGroupTypeEnum.MaterielTP
             ' Per-item material lines need TarificationMatTP, and the item must be found by its
             ' IdItem.
             If _contrat.TarificationLoc.TarificationSpecifique.TarificationMatTP IsNot Nothing Then
@@ -1406,7 +1406,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
             End If
 
-          Case 3
+          Case ItemGroupTypeEnum.BienImmobilier
             If _contrat.TarificationLoc.TarificationSpecifique.TarificationImmo IsNot Nothing Then
               Dim tmpImmo As BienImmobilier = _svcImmo.GetBienImmobilierByIdItem(tmpItemLouer.IdItem)
 
@@ -1417,7 +1417,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
             End If
 
-          Case 5
+          Case ItemGroupTypeEnum.Item2018
             If _contrat.TarificationLoc.TarificationSpecifique.TarificationImmo IsNot Nothing Then
               Dim tmpItem2018 As Item2018 = _svcItem2018.GetItem2018ByIdItem(tmpItemLouer.IdItem)
 

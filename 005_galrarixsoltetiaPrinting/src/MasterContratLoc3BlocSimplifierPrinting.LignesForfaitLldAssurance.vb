@@ -429,9 +429,9 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' Insurance rates come only from Item2018 records, which are group 5. Groups 1, 2, 3, any
         ' other group, and a group 5 item with no record all return 0.
         Select Case _Item.IdItemGroup
-            Case 1, 2
+            Case ItemGroupTypeEnum.Generic, ItemGroupTypeEnum.MaterielTP
                 Return 0
-            Case 5
+            Case ItemGroupTypeEnum.Item2018
                 ' Each call creates a service and looks the record up again. Asking for both
                 ' insurance rates of one item therefore reads it twice.
                 Dim serviceItem As IItem2018Service = ServiceFactory.CreateServiceItem2018
@@ -439,7 +439,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 If (Not itfound Is Nothing) Then
                     Return GetTarifInFicheItem_Assurance_1erJour(itfound, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Return 0
         End Select
         Return 0
@@ -451,15 +451,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifAssurance_JourSuivant_InFicheItem(_Item As Item, _contrat As ContratLocation) As Decimal
 
         Select Case _Item.IdItemGroup
-            Case 1, 2
+            Case ItemGroupTypeEnum.Generic, ItemGroupTypeEnum.MaterielTP
                 Return 0
-            Case 5
+            Case ItemGroupTypeEnum.Item2018
                 Dim serviceItem As IItem2018Service = ServiceFactory.CreateServiceItem2018
                 Dim itfound As Item2018 = serviceItem.GetItem2018ByIdItem(_Item.IdItem)
                 If (Not itfound Is Nothing) Then
                     Return GetTarifInFicheItem_Assurance_JourSuivant(itfound, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Return 0
         End Select
         Return 0
@@ -471,15 +471,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifAssurance_TTC_1erJour_InFicheItem(_Item As Item, _contrat As ContratLocation) As Decimal
 
         Select Case _Item.IdItemGroup
-            Case 1, 2
+            Case ItemGroupTypeEnum.Generic, ItemGroupTypeEnum.MaterielTP
                 Return 0
-            Case 5
+            Case ItemGroupTypeEnum.Item2018
                 Dim serviceItem As IItem2018Service = ServiceFactory.CreateServiceItem2018
                 Dim itfound As Item2018 = serviceItem.GetItem2018ByIdItem(_Item.IdItem)
                 If (Not itfound Is Nothing) Then
                     Return GetTarifInFicheItem_Assurance_TTC_1erJour(itfound, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Return 0
         End Select
         Return 0
@@ -491,15 +491,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifAssurance_TTC_JourSuivant_InFicheItem(_Item As Item, _contrat As ContratLocation) As Decimal
 
         Select Case _Item.IdItemGroup
-            Case 1, 2
+            Case ItemGroupTypeEnum.Generic, ItemGroupTypeEnum.MaterielTP
                 Return 0
-            Case 5
+            Case ItemGroupTypeEnum.Item2018
                 Dim serviceItem As IItem2018Service = ServiceFactory.CreateServiceItem2018
                 Dim itfound As Item2018 = serviceItem.GetItem2018ByIdItem(_Item.IdItem)
                 If (Not itfound Is Nothing) Then
                     Return GetTarifInFicheItem_Assurance_TTC_JourSuivant(itfound, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Return 0
         End Select
         Return 0
@@ -548,25 +548,25 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifBaseInFicheItem(_Item As Item, _contrat As ContratLocation) As Decimal
 
         Select Case _Item.IdItemGroup
-            Case 1
+            Case ItemGroupTypeEnum.Generic
                 Dim serviceGenericItem As IServiceGenericItem = ServiceFactory.CreateServiceGenericItem()
                 Dim genericItem As GenericItem = serviceGenericItem.GetGenericItemByIdItem(_Item.IdItem)
                 If (Not genericItem Is Nothing) Then
                     Return GetTarifBaseGenericItemInFiche(genericItem, _contrat)
                 End If
-            Case 2
+            Case ItemGroupTypeEnum.MaterielTP
                 Dim serviceMaterielTP As IServiceMaterielTP = ServiceFactory.CreateServiceMaterielTP()
                 Dim materielTP As MaterielTP = serviceMaterielTP.GetMaterielTPByIdItem(_Item.IdItem)
                 If (Not materielTP Is Nothing) Then
                     Return GetTarifBaseGrosMatTPInFiche(materielTP, _contrat)
                 End If
-            Case 3
+            Case ItemGroupTypeEnum.BienImmobilier
                 Dim serviceBienImmo As IServiceBienImmobilier = ServiceFactory.CreateServiceBienImmobilier()
                 Dim bienImmo As BienImmobilier = serviceBienImmo.GetBienImmobilierByIdItem(_Item.IdItem)
                 If (Not bienImmo Is Nothing) Then
                     Return GetTarifBaseBienImmoInFiche(bienImmo, _contrat)
                 End If
-            Case 5
+            Case ItemGroupTypeEnum.Item2018
                 Dim serviceItem As IItem2018Service = ServiceFactory.CreateServiceItem2018()
                 Dim itfound As Item2018 = serviceItem.GetItem2018ByIdItem(_Item.IdItem)
                 If (Not itfound Is Nothing) Then

@@ -176,11 +176,11 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                         ' IdItemGroup 2 builds equipment lines and 3 builds property lines. 5
                         ' builds both, property lines first. Any other group adds no line.
                         Select Case itm.IdItemGroup
-                            Case 1 ' item simple categorie extended
+                            Case ItemGroupTypeEnum.Generic ' item simple categorie extended
                                 Dim tmp_item As GenericItem = servGenaricItem.GetGenericItemByIdItem(itm.IdItem)
                                 If tmp_item IsNot Nothing Then
                                 End If
-                            Case 2 'mat tp
+                            Case ItemGroupTypeEnum.MaterielTP 'mat tp
                                 If contrat.TarificationLoc.TarificationSpecifique.TarificationMatTP IsNot Nothing Then
                                     Dim tmp_item As MaterielTP = servMatTP.GetMaterielTPByIdItem(itm.IdItem)
                                     If tmp_item IsNot Nothing Then
@@ -188,7 +188,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                                         CreateLigneTarificationSpecifiqueMatTP_ParItem(tmp_item, tmp_item.TarifBaseItem, contrat, b, _lstLg)
                                     End If
                                 End If
-                            Case 3 'immo
+                            Case ItemGroupTypeEnum.BienImmobilier 'immo
                                 If contrat.TarificationLoc.TarificationSpecifique.TarificationImmo IsNot Nothing Then
                                     Dim tmp_item As BienImmobilier = servImmo.GetBienImmobilierByIdItem(itm.IdItem)
                                     If tmp_item IsNot Nothing Then
@@ -196,7 +196,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                                         CreateLigneTarificationSpecifiqueImmo_ParItem(tmp_item, tmp_item.TarifBaseItem, contrat, b, _lstLg)
                                     End If
                                 End If
-                            Case 5 'materiel tp et immo
+                            Case ItemGroupTypeEnum.Item2018 'materiel tp et immo
                                 ' For group 5 the check is on TarificationImmo only, even though
                                 ' the equipment builder is also called.
                                 If contrat.TarificationLoc.TarificationSpecifique.TarificationImmo IsNot Nothing Then

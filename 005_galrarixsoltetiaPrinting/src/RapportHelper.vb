@@ -1090,16 +1090,16 @@ Public Class RapportHelper
     'ITem
     Dim tmpItem = m_svcItem.GetItemById(_idItem)
     Select Case tmpItem.IdItemGroup
-      Case 2 ' MatériauxTP
+      Case ItemGroupTypeEnum.MaterielTP ' MatériauxTP
         Dim tmpMatTP = m_svcItemMatTP.GetMaterielTPByIdItem(tmpItem.IdItem)
         myRes = GetTarifForFrequenceAndTypeMatTP(tmpMatTP, _frequenceTarification, _typeTarif)
-      Case 1 'générique
+      Case ItemGroupTypeEnum.Generic 'générique
         Dim tmpGenericItem = m_svcGenericItem.GetGenericItemByIdItem(tmpItem.IdItem)
         myRes = GetTarifForFrequenceAndTypeGenericItem(tmpGenericItem, _frequenceTarification, _typeTarif)
-      Case 3 ' bien immobilier
+      Case ItemGroupTypeEnum.BienImmobilier ' bien immobilier
         Dim tmpBienImmo = m_svcBienImmobilier.GetBienImmobilierByIdItem(tmpItem.IdItem)
         myRes = GetTarifForFrequenceAndTypeBienImmo(tmpBienImmo, _frequenceTarification, _typeTarif)
-      Case 4 'Personne
+      Case ItemGroupTypeEnum.Personne 'Personne
         Dim tmppers = m_svcPersonne.GetPersonneByIdItem(tmpItem.IdItem)
         myRes = GetTarifForFrequenceAndTypePersonne(tmppers, _frequenceTarification, _typeTarif)
     End Select
