@@ -1581,7 +1581,7 @@ Public Class ContratLocImmoPrinting
                 Select Case ligneComplementFacture.TypeLigne
 
                     'Ligne de Complément 
-                    Case 1005
+                    Case EnumTypeLigneComplFacture.LigneManuelle
 
                         ligneGrille.ValeurCol1 = ligneComplementFacture.Libelle
                         ligneGrille.ValeurCol10 = String.Format("{0:0.00}", ligneComplementFacture.Qty)

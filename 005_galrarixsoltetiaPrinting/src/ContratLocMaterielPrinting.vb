@@ -1815,7 +1815,7 @@ Public Class ContratLocMaterielPrinting
                 lg = New LigneGrille
 
                 Select Case lcf.TypeLigne
-                    Case 1005
+                    Case EnumTypeLigneComplFacture.LigneManuelle
                         lg.ValeurCol1 = lcf.Libelle
                         lg.ValeurCol9 = String.Format("{0:0.00}", lcf.Qty)
                         lg.ValeurCol10 = String.Format("{0:0.00}", lcf.MontantUnitaireHT)

@@ -1780,7 +1780,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         ligneGrilleTmp = New LigneGrille
         Select Case _LigneSaiManuelle.TypeLigne
-          Case 1005
+          Case EnumTypeLigneComplFacture.LigneManuelle
             '1 Libelle
             ligneGrilleTmp.ValeurCol1 = _LigneSaiManuelle.Libelle
             ligneGrilleTmp.TypeLigneGrille = 24
