@@ -296,7 +296,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
         lg.TypeLigneGrille = 30
-        lg.ValeurCol1 = "Frais de mise en service (n° " & CType(_contrat.Location, Evenement).IdEvenement & ")"
+        lg.ValeurCol1 = "Frais de mise en service (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisMiseEnService)
         lg.ValeurCol12 = String.Format("{0:0.00}", _t.FraisMiseEnService * dureeLocation)
@@ -309,7 +309,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.TauxTvaLigne = _contrat.TarificationLoc.TauxTVA
         lg.PourcentageReduction = 0
         lg.IdItem = 0
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         ' The line is recorded for saving inside the builder itself, so every call adds one more
@@ -324,7 +324,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
         lg.TypeLigneGrille = 31
-        lg.ValeurCol1 = "Nettoyage (n° " & CType(_contrat.Location, Evenement).IdEvenement & ")"
+        lg.ValeurCol1 = "Nettoyage (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisNettoyage)
         lg.ValeurCol12 = String.Format("{0:0.00}", _t.FraisNettoyage * dureeLocation)
@@ -335,7 +335,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.TauxTvaLigne = _contrat.TarificationLoc.TauxTVA
         lg.PourcentageReduction = 0
         lg.IdItem = 0
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         m_LstLigneGrilleForBdd.Add(lg)
@@ -348,7 +348,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
         lg.TypeLigneGrille = 32
-        lg.ValeurCol1 = "Carburant (n° " & CType(_contrat.Location, Evenement).IdEvenement & ")"
+        lg.ValeurCol1 = "Carburant (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisCarburant)
         lg.ValeurCol12 = String.Format("{0:0.00}", _t.FraisCarburant * dureeLocation)
@@ -359,7 +359,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.TauxTvaLigne = _contrat.TarificationLoc.TauxTVA
         lg.PourcentageReduction = 0
         lg.IdItem = 0
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         m_LstLigneGrilleForBdd.Add(lg)
@@ -372,7 +372,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
         lg.TypeLigneGrille = 33
-        lg.ValeurCol1 = "Réparation (n° " & CType(_contrat.Location, Evenement).IdEvenement & ")"
+        lg.ValeurCol1 = "Réparation (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisReparation)
         lg.ValeurCol12 = String.Format("{0:0.00}", _t.FraisReparation * dureeLocation)
@@ -383,7 +383,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.TauxTvaLigne = _contrat.TarificationLoc.TauxTVA
         lg.PourcentageReduction = 0
         lg.IdItem = 0
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         m_LstLigneGrilleForBdd.Add(lg)
@@ -396,7 +396,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
         lg.TypeLigneGrille = 34
-        lg.ValeurCol1 = "Frais divers (n° " & CType(_contrat.Location, Evenement).IdEvenement & ")"
+        lg.ValeurCol1 = "Frais divers (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisDivers)
         lg.ValeurCol12 = String.Format("{0:0.00}", _t.FraisDivers * dureeLocation)
@@ -407,7 +407,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.TauxTvaLigne = _contrat.TarificationLoc.TauxTVA
         lg.PourcentageReduction = 0
         lg.IdItem = 0
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         m_LstLigneGrilleForBdd.Add(lg)
@@ -599,7 +599,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' Unlike the equipment fees, this line carries the item id, because it is charged per
         ' item.
         lg.IdItem = _tmpItem.IdItem
-        lg.IdEvt = CType(_contrat.Location, Evenement).IdEvenement
+        lg.IdEvt = _contrat.Location.IdEvenement
         lg.IdFactEntete = 0
         lg.IdMasterEvt = _contrat.Location.IdMasterLocation
         m_LstLigneGrilleForBdd.Add(lg)
