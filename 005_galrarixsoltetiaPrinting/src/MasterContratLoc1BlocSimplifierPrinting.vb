@@ -162,8 +162,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       ' The counter is reset so that the real render below starts again from the first row, not
       ' from where the trial pass stopped.
       Me.m_BlocGrilleOneCol.EnregistrementDejaEcrit = 0
-      Dim rectangleRetour = renderer.Render(_g, True)
-      Return rectangleRetour
+      Return renderer.Render(_g, True)
     End If
 
     ' The rows that fit are drawn on the current page. EnregistrementDejaEcrit is not reset, so
@@ -188,8 +187,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     Me.AddPage(_MasterContrat, _options, Me.m_numPageCourante + 1)
     _g = Me.gxPageDouble
 
-    Dim rectangleRetourFin = renderer.Render(_g, True)
-    Return rectangleRetourFin
+    Return renderer.Render(_g, True)
 
   End Function
 
