@@ -15,25 +15,25 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifLLD_1erLoyer_InFicheItem(_Item As CoreStd.Item, _contrat As ContratLocation) As Decimal
         Dim returnDecimal As Decimal
         Select Case _Item.IdItemGroup
-            Case CInt(ItemGroupTypeEnum.Generic)
+            Case ItemGroupTypeEnum.Generic
                 Dim servGenericItem As ServiceStd.IServiceGenericItem = ServiceStd.ServiceFactory.CreateServiceGenericItem
                 Dim currentItem As CoreStd.GenericItem = servGenericItem.GetGenericItemByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLD1erLoyer(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.MaterielTP)
+            Case ItemGroupTypeEnum.MaterielTP
                 Dim serviceItemTP As ServiceStd.IServiceMaterielTP = ServiceStd.ServiceFactory.CreateServiceMaterielTP
                 Dim currentItem As CoreStd.MaterielTP = serviceItemTP.GetMaterielTPByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLD1erLoyer(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.Item2018)
+            Case ItemGroupTypeEnum.Item2018
                 Dim servItem2018 As ServiceStd.IItem2018Service = ServiceStd.ServiceFactory.CreateServiceItem2018
                 Dim currentItem As CoreStd.Item2018 = servItem2018.GetItem2018ByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLD1erLoyer(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.BienImmobilier)
+            Case ItemGroupTypeEnum.BienImmobilier
                 Dim serviceLieux As ServiceStd.IServiceBienImmobilier = ServiceStd.ServiceFactory.CreateServiceBienImmobilier
                 Dim bienImmo As CoreStd.BienImmobilier = serviceLieux.GetBienImmobilierByIdItem(_Item.IdItem)
                 If Not bienImmo Is Nothing Then
@@ -50,25 +50,25 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function GetTarifLLD_LoyerSuivant_InFicheItem(_Item As CoreStd.Item, _contrat As ContratLocation) As Decimal
         Dim returnDecimal As Decimal
         Select Case _Item.IdItemGroup
-            Case CInt(ItemGroupTypeEnum.Generic)
+            Case ItemGroupTypeEnum.Generic
                 Dim servGenericItem As ServiceStd.IServiceGenericItem = ServiceStd.ServiceFactory.CreateServiceGenericItem
                 Dim currentItem As CoreStd.GenericItem = servGenericItem.GetGenericItemByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLDLoyerSuivant(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.MaterielTP)
+            Case ItemGroupTypeEnum.MaterielTP
                 Dim serviceItemTP As ServiceStd.IServiceMaterielTP = ServiceStd.ServiceFactory.CreateServiceMaterielTP
                 Dim currentItem As CoreStd.MaterielTP = serviceItemTP.GetMaterielTPByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLDLoyerSuivant(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.Item2018)
+            Case ItemGroupTypeEnum.Item2018
                 Dim servItem2018 As ServiceStd.IItem2018Service = ServiceStd.ServiceFactory.CreateServiceItem2018
                 Dim currentItem As CoreStd.Item2018 = servItem2018.GetItem2018ByIdItem(_Item.IdItem)
                 If Not currentItem Is Nothing Then
                     returnDecimal = GetTarifInFicheItem_LLDLoyerSuivant(currentItem, _contrat)
                 End If
-            Case CInt(ItemGroupTypeEnum.BienImmobilier)
+            Case ItemGroupTypeEnum.BienImmobilier
                 Dim serviceLieux As ServiceStd.IServiceBienImmobilier = ServiceStd.ServiceFactory.CreateServiceBienImmobilier
                 Dim bienImmo As CoreStd.BienImmobilier = serviceLieux.GetBienImmobilierByIdItem(_Item.IdItem)
                 If Not bienImmo Is Nothing Then
