@@ -1948,7 +1948,7 @@ Public Class PlanningPrintingMulti
 
 
             Dim lstGroupeItemInt As New List(Of Integer)
-            Dim frmgi As List(Of Integer) = m_AppContext.DisplayedIdtemGroupList
+            Dim lstIdGroupeItemAffiche As List(Of Integer) = m_AppContext.DisplayedIdtemGroupList
 
 
             ' With a group restriction, the list holds that id only if it is among
@@ -1956,8 +1956,8 @@ Public Class PlanningPrintingMulti
             ' no items.
             If m_RestrictionAffichageIdGroupItem > 0 Then
                 ''... Si on dois filtre sur un groupe particulié, on initialise la liste avec l'id recu
-                If frmgi IsNot Nothing AndAlso frmgi.Count > 0 Then
-                    For Each idGroupe As Integer In frmgi
+                If lstIdGroupeItemAffiche IsNot Nothing AndAlso lstIdGroupeItemAffiche.Count > 0 Then
+                    For Each idGroupe As Integer In lstIdGroupeItemAffiche
 
                         If idGroupe = m_RestrictionAffichageIdGroupItem Then
                             lstGroupeItemInt.Add(idGroupe)
@@ -1968,7 +1968,7 @@ Public Class PlanningPrintingMulti
             Else
                 ' Without a restriction, all displayed groups are used. This is the AppContext
                 ' list itself, not a copy.
-                lstGroupeItemInt = frmgi
+                lstGroupeItemInt = lstIdGroupeItemAffiche
             End If
 
 
