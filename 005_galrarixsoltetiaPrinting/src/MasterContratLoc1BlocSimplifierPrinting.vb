@@ -569,7 +569,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       End Select
 
       ligneTmp = New LigneGrille
-      ligneTmp.TypeLigneGrille = 1
+      ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
       ligneTmp.ValeurCol1 = strb.ToString
       b.LigneGrilleList.Add(ligneTmp)
     Else
@@ -578,7 +578,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
         ' With no tarification there is one unpriced line per item, then a 0.00 line. Nothing is
         ' queued for saving and the location HT stays 0.
         ligneTmp = New LigneGrille
-        ligneTmp.TypeLigneGrille = 1
+        ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
         ligneTmp.ValeurCol1 = "Location " & _it.Libelle
         b.LigneGrilleList.Add(ligneTmp)
       Next
@@ -587,7 +587,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       strb.Append("Tarification non définie")
 
       ligneTmp = New LigneGrille
-      ligneTmp.TypeLigneGrille = 1
+      ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
       ligneTmp.ValeurCol1 = strb.ToString
       ligneTmp.ValeurCol10 = "1.00"
       ligneTmp.ValeurCol11 = "0.00"
@@ -696,7 +696,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne affichee
     Dim ligneTmp As New LigneGrille
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ") - ( " & nbElement & "x )"
     ligneTmp.ValeurCol10 = String.Format("{0:0.00}", qtyTarifBase & " x " & nbElement & "el.")
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", prixUnitaire)
@@ -705,7 +705,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne pour la base de donnees
     Dim ligneBdd As New LigneGrille
-    ligneBdd.TypeLigneGrille = 1
+    ligneBdd.TypeLigneGrille = BlocItemType.LigneLocation
     ligneBdd.Libelle = "Location " & ligneTmp.ValeurCol1
     ligneBdd.NombreElement = nbElement
     ' Duree and QtyForLigneContrat fold the elements in: 3 × 2 = 6, and 6 × 12.50 gives the
@@ -760,7 +760,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ligneTmp = New LigneGrille
     ligneTmp.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ") - ( " & nbElement & "x )"
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol10 = String.Format("{0:0.00}", qtyTarifBase & " x " & nbElement & "el.")
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", prixUnitaireHT)
     ligneTmp.ValeurCol12 = String.Format("{0:0.00}", prixUnitaireHT * qtyTarifBase * nbElement)
@@ -798,7 +798,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne affichee
     Dim ligneTmp As New LigneGrille
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ") - ( " & nbElement & "x )"
 
     ' Each item counts as one unit in the caller's running total.
@@ -806,7 +806,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne pour la base de donnees : le forfait est reparti sur les items loues
     Dim ligneBdd As New LigneGrille
-    ligneBdd.TypeLigneGrille = 1
+    ligneBdd.TypeLigneGrille = BlocItemType.LigneLocation
     ligneBdd.Libelle = "Location (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ") - Forfait"
     ligneBdd.NombreElement = 1
     ligneBdd.Duree = 1D
@@ -834,7 +834,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     Dim qty As Decimal = 1D
 
     Dim ligneTmp As New LigneGrille
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol1 = "Tarification : Forfait global "
     ligneTmp.ValeurCol10 = String.Format("{0:0.00}", qty)
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", montantFixe)
@@ -864,7 +864,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne affichee
     Dim ligneTmp As New LigneGrille
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ") - ( " & nbElement & "x )"
 
     ' The day count is added to the caller's total, which the subtotal averages over the items.
@@ -872,7 +872,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     ' Ligne pour la base de donnees : le forfait journalier est reparti sur les items loues
     Dim ligneBdd As New LigneGrille
-    ligneBdd.TypeLigneGrille = 1
+    ligneBdd.TypeLigneGrille = BlocItemType.LigneLocation
     ligneBdd.Libelle = "Location  (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement & ")" & System.Environment.NewLine & "Forfait journalier"
     ligneBdd.NombreElement = 1
     ligneBdd.Duree = qtyJours
@@ -901,7 +901,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     Dim qtyJours As Decimal = _nbJourTotal / _nbItem
 
     Dim ligneTmp As New LigneGrille
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.ValeurCol1 = "Tarification : Forfait journalier "
     ligneTmp.ValeurCol10 = String.Format("{0:0.00}", qtyJours)
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", montantJournalier)
@@ -928,7 +928,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", loyer)
     ligneTmp.ValeurCol12 = String.Format("{0:0.00}", loyer * duree * nbElement)
     ligneTmp.TotalLigne = String.Format("{0:0.00}", loyer * duree * nbElement)
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.Libelle = ligneTmp.ValeurCol1
     ligneTmp.MontantUnitaire = loyer
     ligneTmp.Duree = duree
@@ -964,7 +964,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", loyer)
     ligneTmp.ValeurCol12 = String.Format("{0:0.00}", loyer * duree * nbElement)
     ligneTmp.TotalLigne = String.Format("{0:0.00}", loyer * duree * nbElement)
-    ligneTmp.TypeLigneGrille = 1
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneLocation
     ligneTmp.Libelle = ligneTmp.ValeurCol1
     ligneTmp.MontantUnitaire = loyer
     ligneTmp.Duree = duree
@@ -1155,7 +1155,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         ligneTmp.ValeurCol1 = strb.ToString
 
-        ligneTmp.TypeLigneGrille = 10
+        ligneTmp.TypeLigneGrille = BlocItemType.Livraison
 
 
         ' Info qty EL - qty Trajets
@@ -1180,7 +1180,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         ' Ligne pour la base de donnees
         Dim LigneInfoLivraison As New LigneGrille
-        LigneInfoLivraison.TypeLigneGrille = 10
+        LigneInfoLivraison.TypeLigneGrille = BlocItemType.Livraison
 
         LigneInfoLivraison.Libelle = "Livraison des éléments de la location " & " n° " & _contrat.Location.IdEvenement &
                                       System.Environment.NewLine & "Elément à livrer: " & nbItemEnLivraisonTotal & " | Nb Trajet: " & CInt(_contrat.TarificationLivr.NbTrajetLivr)
@@ -1230,7 +1230,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
         ' Without a delivery tarification the line shows 0.00 and nothing is queued for saving.
         ligneTmp.ValeurCol1 = strb.ToString
 
-        ligneTmp.TypeLigneGrille = 10
+        ligneTmp.TypeLigneGrille = BlocItemType.Livraison
 
         ligneTmp.ValeurCol10 = System.Environment.NewLine & System.Environment.NewLine & "1.00"
         ligneTmp.ValeurCol11 = System.Environment.NewLine & System.Environment.NewLine & "0.00"
@@ -1781,7 +1781,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           Case EnumTypeLigneComplFacture.LigneManuelle
             '1 Libelle
             ligneGrilleTmp.ValeurCol1 = _LigneSaiManuelle.Libelle
-            ligneGrilleTmp.TypeLigneGrille = 24
+            ligneGrilleTmp.TypeLigneGrille = BlocItemType.LigneSaisieManuelle
             '2 QTY
             ligneGrilleTmp.ValeurCol10 = String.Format("{0:0.00}", _LigneSaiManuelle.Qty)
             '3 Prix Unitaire
@@ -1913,7 +1913,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           End If
 
           Dim ligneReducLoc As New LigneGrille
-          ligneReducLoc.TypeLigneGrille = 20
+          ligneReducLoc.TypeLigneGrille = BlocItemType.ReductionLoc
           ligneReducLoc.ValeurCol1 = "Réduction sur location"
           ligneReducLoc.ValeurCol10 = ""
           ' Pourcentage de remise 
@@ -1948,7 +1948,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           End If
 
           Dim ligneReducLoc As New LigneGrille
-          ligneReducLoc.TypeLigneGrille = 21
+          ligneReducLoc.TypeLigneGrille = BlocItemType.ReductionLivr
           ligneReducLoc.ValeurCol1 = "Réduction sur livraison"
           ligneReducLoc.ValeurCol10 = ""
           ' Pourcentage de remise 
@@ -2110,7 +2110,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         'Construit lignes 
         ligneTmp = New LigneGrille
-        ligneTmp.TypeLigneGrille = 23
+        ligneTmp.TypeLigneGrille = BlocItemType.LigneAssurance
         ligneTmp.ValeurCol1 = "Assurance location " & "(n° " & _contrat.Location.IdEvenement & ")"
         ligneTmp.ValeurCol9 = String.Format("{0:0.00}", String.Format("{0:0}", 1))
 
@@ -2156,7 +2156,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     _contrat.TotalAssuranceLoc = (_contrat.TotalHTBlocLoc * _contrat.TarificationLoc.TauxAssurance) / CDec(100)
 
     ligneTmp = New LigneGrille
-    ligneTmp.TypeLigneGrille = 23
+    ligneTmp.TypeLigneGrille = BlocItemType.LigneAssurance
     ligneTmp.ValeurCol1 = "Assurance Location "
     ligneTmp.ValeurCol10 = ""
     ligneTmp.ValeurCol11 = String.Format("{0:0.00}", _contrat.TarificationLoc.TauxAssurance) & "%"
@@ -2214,7 +2214,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       ' NumMasterContrat.
       Dim ligneArrhes As New LigneGrille
 
-      ligneArrhes.TypeLigneGrille = 35
+      ligneArrhes.TypeLigneGrille = BlocItemType.Ahrres
       ligneArrhes.ValeurCol1 = "Déduction arrhes déjà versés (Montant TTC) "
       ligneArrhes.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
       ligneArrhes.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
@@ -2264,7 +2264,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       ' NumMasterContrat.
       Dim ligneAcompte As New LigneGrille
 
-      ligneAcompte.TypeLigneGrille = 36
+      ligneAcompte.TypeLigneGrille = BlocItemType.Acompte
       ligneAcompte.ValeurCol1 = "Déduction acompte déjà versé (Montant TTC) "
       ligneAcompte.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
       ligneAcompte.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
@@ -2438,75 +2438,75 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           zoneLstTitreLivr.Add(lg)
         Case 102 ' Constantes.TYPE_LIGNE_TITRE_COMPLEMENT
           zoneLstTitreComplement.Add(lg)
-        Case 1 ' Constantes.TYPE_LIGNE_INFO_TARIF
+        Case BlocItemType.LigneLocation ' Constantes.TYPE_LIGNE_INFO_TARIF
           'Construction du contenu Location
           zoneLstLignesItemLouer.Add(lg)
-        Case 10 'Constantes.TYPE_LIGNE_INFO_LIVR
+        Case BlocItemType.Livraison 'Constantes.TYPE_LIGNE_INFO_LIVR
           'Construction du contenu Livraison
           zoneLstLignesItemALivrer.Add(lg)
-        Case 24 ' Constantes.TYPE_LIGNE_SAISIE_MANUELLE
+        Case BlocItemType.LigneSaisieManuelle ' Constantes.TYPE_LIGNE_SAISIE_MANUELLE
           zoneLstFrasSaisieManuelle.Add(lg)
-        Case 23 ' Constantes.TYPE_LIGNE_ASSURANCE_LOC
+        Case BlocItemType.LigneAssurance ' Constantes.TYPE_LIGNE_ASSURANCE_LOC
           zoneLstFrasAssurance.Add(lg)
-        Case 25
+        Case BlocItemType.LigneTva
           zoneSstotalTva.Add(lg)
-        Case 21 ' Constantes.TYPE_LIGNE_REDUC_LIVR
+        Case BlocItemType.ReductionLivr ' Constantes.TYPE_LIGNE_REDUC_LIVR
           zoneLigneRedcutionLivr.Add(lg)
-        Case 20 ' Constantes.TYPE_LIGNE_REDUC_LOC
+        Case BlocItemType.ReductionLoc ' Constantes.TYPE_LIGNE_REDUC_LOC
           zoneLigneRedcutionLoc.Add(lg)
-        Case 36 ' Constantes.TYPE_LIGNE_ACOMPTE
+        Case BlocItemType.Acompte ' Constantes.TYPE_LIGNE_ACOMPTE
           zoneLstFraisAcompte.Add(lg)
-        Case 35 ' Constantes.TYPE_LIGNE_ARRHES
+        Case BlocItemType.Ahrres ' Constantes.TYPE_LIGNE_ARRHES
           zoneLstFraisArrhes.Add(lg)
-        Case 32 ' Constantes.TYPE_FRAIS_CARBURANT
+        Case BlocItemType.FraisCarburant ' Constantes.TYPE_FRAIS_CARBURANT
           zoneLigneFraisCarburant.Add(lg)
-        Case 30 ' Constantes.TYPE_FRAIS_MISE_ENROUTE
+        Case BlocItemType.FraisMiseEnRoute ' Constantes.TYPE_FRAIS_MISE_ENROUTE
           zoneLigneFraisMiseEnRoute.Add(lg)
-        Case 31 ' Constantes.TYPE_FRAIS_NETTOYAGE
+        Case BlocItemType.NettoyageRestitution ' Constantes.TYPE_FRAIS_NETTOYAGE
           zoneLigneFraisNettoyage.Add(lg)
-        Case 33 ' Constantes.TYPE_FRAIS_REPARATION
+        Case BlocItemType.FraisReparation ' Constantes.TYPE_FRAIS_REPARATION
           zoneLigneFraisReparation.Add(lg)
-        Case 34 ' Constantes.TYPE_FRAIS_DIVERS
+        Case BlocItemType.FraisDivers ' Constantes.TYPE_FRAIS_DIVERS
           zoneLigneFraisDivers.Add(lg)
-        Case 37 ' Constantes.TYPE_PRESTATION_HONORAIRE_AGENCE
+        Case BlocItemType.HonoraireAgence ' Constantes.TYPE_PRESTATION_HONORAIRE_AGENCE
           zoneLigneHonoraireAgence.Add(lg)
-        Case 38 ' Constantes.TYPE_PRESTATION_NETTOYAGE_FIN_SEJOUR
+        Case BlocItemType.NettoyageFinSejour ' Constantes.TYPE_PRESTATION_NETTOYAGE_FIN_SEJOUR
           zoneLigneNettoyageFinSejour.Add(lg)
-        Case 39 ' Constantes.TYPE_PRESTATION_FOURNITURE_DRAP
+        Case BlocItemType.FournitureDrap ' Constantes.TYPE_PRESTATION_FOURNITURE_DRAP
           zoneLigneFournitureDrap.Add(lg)
-        Case 40 ' Constantes.TYPE_PRESTATION_FOURNITURE_LINGE
+        Case BlocItemType.FournitureLinge ' Constantes.TYPE_PRESTATION_FOURNITURE_LINGE
           zoneLigneFournitureLinge.Add(lg)
-        Case 41 ' Constantes.TYPE_PRESTATION_FOURNITURE_VAISSELLE
+        Case BlocItemType.FournitureVaisselle ' Constantes.TYPE_PRESTATION_FOURNITURE_VAISSELLE
           zoneLigneFournitureVaisselle.Add(lg)
-        Case 42 ' Constantes.TYPE_PRESTATION_FOURNITURE_ORDI
+        Case BlocItemType.FournitureOrdi ' Constantes.TYPE_PRESTATION_FOURNITURE_ORDI
           zoneLigneFournitureOrdi.Add(lg)
-        Case 43 ' Constantes.TYPE_PRESTATION_FEMME_MENAGE
+        Case BlocItemType.FemmeMenage ' Constantes.TYPE_PRESTATION_FEMME_MENAGE
           zoneLigneFemmeMenage.Add(lg)
-        Case 44 ' Constantes.TYPE_PRESTATION_INTERNET
+        Case BlocItemType.Internet ' Constantes.TYPE_PRESTATION_INTERNET
           zoneLigneInternet.Add(lg)
-        Case 45 ' Constantes.TYPE_PRESTATION_WIFI
+        Case BlocItemType.Wifi ' Constantes.TYPE_PRESTATION_WIFI
           zoneLigneWifi.Add(lg)
-        Case 46 ' Constantes.TYPE_PRESTATION_ELEC
+        Case BlocItemType.Elec ' Constantes.TYPE_PRESTATION_ELEC
           zoneLigneElec.Add(lg)
-        Case 47 ' Constantes.TYPE_PRESTATION_CHAUFFAGE
+        Case BlocItemType.Chauffage ' Constantes.TYPE_PRESTATION_CHAUFFAGE
           zoneLigneChauffage.Add(lg)
-        Case 48 ' Constantes.TYPE_PRESTATION_EAU
+        Case BlocItemType.Eau ' Constantes.TYPE_PRESTATION_EAU
           zoneLigneEau.Add(lg)
-        Case 49 ' Constantes.TYPE_PRESTATION_GAZ
+        Case BlocItemType.Gaz ' Constantes.TYPE_PRESTATION_GAZ
           zoneLigneGaz.Add(lg)
-        Case 50 ' Constantes.TYPE_PRESTATION_TAXE_SEJOUR
+        Case BlocItemType.TaxeSejour ' Constantes.TYPE_PRESTATION_TAXE_SEJOUR
           zoneLigneTaxeSejour.Add(lg)
-        Case 51 ' Constantes.TYPE_PRESTATION_ANIMAUX
+        Case BlocItemType.Animaux ' Constantes.TYPE_PRESTATION_ANIMAUX
           zoneLigneAnimaux.Add(lg)
-        Case 52 ' Constantes.TYPE_PRESTATION_ADULT_SUP
+        Case BlocItemType.AdulteSupplementaire ' Constantes.TYPE_PRESTATION_ADULT_SUP
           zoneLigneAdult.Add(lg)
-        Case 53 ' Constantes.TYPE_PRESTATION_ENFANT_SUP
+        Case BlocItemType.EnfantSupplementaine ' Constantes.TYPE_PRESTATION_ENFANT_SUP
           zoneLigneEnfant.Add(lg)
-        Case 54 ' Constantes.TYPE_PRESTATION_VEHICULE
+        Case BlocItemType.Vehicule ' Constantes.TYPE_PRESTATION_VEHICULE
           zoneLigneVehicule.Add(lg)
-        Case 55 ' Constantes.TYPE_PRESTATION_LOISIR
+        Case BlocItemType.Loisir ' Constantes.TYPE_PRESTATION_LOISIR
           zoneLigneLoisir.Add(lg)
-        Case 56 ' Constantes.TYPE_PRESTATION_TEL
+        Case BlocItemType.Tel ' Constantes.TYPE_PRESTATION_TEL
           zoneLigneTel.Add(lg)
       End Select
     Next

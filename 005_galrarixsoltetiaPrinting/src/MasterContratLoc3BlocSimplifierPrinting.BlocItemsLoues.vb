@@ -483,7 +483,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' duration 4 and 3 elements give column 12 = 600. lgFacturer holds a unit amount of
         ' 200 per element for the whole duration, while lgBdd holds quantity 12 at 50.
         Dim lgFacturer As New LigneGrille
-        lgFacturer.TypeLigneGrille = 1
+        lgFacturer.TypeLigneGrille = BlocItemType.LigneLocation
         ' The label takes two lines: the item with its dates and location number, then the
         ' time unit of the tarification.
         lgFacturer.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString() & " au " & _contrat.Location.DateFin.ToShortDateString() & " - loc n° " & _contrat.Location.IdEvenement & ") " + System.Environment.NewLine + AddLibelleUniteTemps(_contrat, "Tarification ") + " - par élément"
@@ -506,7 +506,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lgFacturer.IdMasterEvt = _contrat.Location.IdMasterLocation
 
         Dim lgBdd As New LigneGrille
-        lgBdd.TypeLigneGrille = 1
+        lgBdd.TypeLigneGrille = BlocItemType.LigneLocation
         ' The saved label also carries the element count as "( X n )".
         lgBdd.Libelle = "Location " & _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString() & " au " & _contrat.Location.DateFin.ToShortDateString() & " - loc n°" & _contrat.Location.IdEvenement & ") - ( X" & nbElement & " )"
         lgBdd.NombreElement = nbElement
@@ -574,7 +574,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         Dim lgFacturer As New LigneGrille
         lgFacturer.ValeurCol1 = _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString() & " au " & _contrat.Location.DateFin.ToShortDateString() & " - loc n° " & _contrat.Location.IdEvenement & ") " + System.Environment.NewLine + AddLibelleUniteTemps(_contrat, "Tarification ") + " - par élément"
-        lgFacturer.TypeLigneGrille = 1
+        lgFacturer.TypeLigneGrille = BlocItemType.LigneLocation
         lgFacturer.ValeurCol9 = String.Format("{0:0}", nbElement)
         lgFacturer.ValeurCol10 = String.Format("{0:0.00}", qtyBase)
         lgFacturer.ValeurCol11 = String.Format("{0:0.00}", tarifBasePourUnElement)
@@ -591,7 +591,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lgFacturer.IdMasterEvt = _contrat.Location.IdMasterLocation
 
         Dim lgBdd As New LigneGrille
-        lgBdd.TypeLigneGrille = 1
+        lgBdd.TypeLigneGrille = BlocItemType.LigneLocation
         lgBdd.Libelle = "Location " & _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString() & " au " & _contrat.Location.DateFin.ToShortDateString() & " - loc n°" & _contrat.Location.IdEvenement & ") - ( X" & nbElement & " )"
         lgBdd.NombreElement = nbElement
         lgBdd.Duree = qtyBase

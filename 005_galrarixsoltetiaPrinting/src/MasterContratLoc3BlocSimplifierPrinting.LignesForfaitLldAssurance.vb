@@ -44,7 +44,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         _qtyTotal = _qtyTotal + QtyUnitaire
 
         Dim itemLigneLocation As New LigneGrille
-        itemLigneLocation.TypeLigneGrille = 1
+        itemLigneLocation.TypeLigneGrille = BlocItemType.LigneLocation
         ' nbItem appears in the saved label only. NombreElement stays 1 and the amount is not
         ' multiplied by the quantity.
         itemLigneLocation.Libelle = "Location " & nbItem & " " & _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement.ToString & ") " & System.Environment.NewLine & " - Forfait"
@@ -134,7 +134,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         End If
 
         Dim itemLigneLocation As New LigneGrille
-        itemLigneLocation.TypeLigneGrille = 1
+        itemLigneLocation.TypeLigneGrille = BlocItemType.LigneLocation
         itemLigneLocation.Libelle = "Location " & nbItem & " " & _it.Libelle & " (" & _contrat.Location.DateDebut.ToShortDateString & " au " & _contrat.Location.DateFin.ToShortDateString & " - loc n° " & _contrat.Location.IdEvenement.ToString & ") " & System.Environment.NewLine & "Forfait journalier"
         itemLigneLocation.NombreElement = 1
         itemLigneLocation.Duree = QtyUnitaire
@@ -199,7 +199,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lignelocation.ValeurCol12 = String.Format("{0:0.00}", Tarif * QtyUnitaire * nbItem)
         lignelocation.TotalLigne = String.Format("{0:0.00}", Tarif * QtyUnitaire * nbItem)
 
-        lignelocation.TypeLigneGrille = 1
+        lignelocation.TypeLigneGrille = BlocItemType.LigneLocation
         lignelocation.Libelle = lignelocation.ValeurCol1
         lignelocation.MontantUnitaire = Tarif
         lignelocation.Duree = QtyUnitaire
@@ -242,7 +242,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lignelocation.ValeurCol12 = String.Format("{0:0.00}", Tarif * QtyUnitaire * nbItem)
         lignelocation.TotalLigne = String.Format("{0:0.00}", Tarif * QtyUnitaire * nbItem)
 
-        lignelocation.TypeLigneGrille = 1
+        lignelocation.TypeLigneGrille = BlocItemType.LigneLocation
         lignelocation.Libelle = lignelocation.ValeurCol1
         lignelocation.MontantUnitaire = Tarif
         lignelocation.Duree = QtyUnitaire
@@ -276,7 +276,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lignelocation.ValeurCol12 = String.Format("{0:0.00}", montantAssurance)
         lignelocation.TotalLigne = String.Format("{0:0.00}", montantAssurance)
 
-        lignelocation.TypeLigneGrille = 23
+        lignelocation.TypeLigneGrille = BlocItemType.LigneAssurance
         lignelocation.Libelle = lignelocation.ValeurCol1
         lignelocation.MontantUnitaire = montantAssurance
         lignelocation.NombreElement = 1

@@ -20,7 +20,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ligne.ValeurCol11 = String.Format("{0:0.00}", _tarifBase.TarifEnfantSupp)
         ligne.ValeurCol12 = String.Format("{0:0.00}", _tarifBase.TarifEnfantSupp * qty)
         ligne.TotalLigne = _tarifBase.TarifEnfantSupp * qty
-        ligne.TypeLigneGrille = 53
+        ligne.TypeLigneGrille = BlocItemType.EnfantSupplementaine
         ligne.Libelle = "Enfants Supplémentaires (" & _t.NombreEnfantSupp & " pers. x " & m_NbJourLocationForTarificationBienImmo & " jrs)"
         ligne.MontantUnitaire = _tarifBase.TarifEnfantSupp
         ligne.Duree = qty  'uniquement pour affichage libelle dans LigneCorpsFacture (format multilocation)
@@ -50,7 +50,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ligne.ValeurCol11 = String.Format("{0:0.00}", _t.MontantVehicule)
         ligne.ValeurCol12 = String.Format("{0:0.00}", _t.MontantVehicule * qty)
         ligne.TotalLigne = _t.MontantVehicule * qty
-        ligne.TypeLigneGrille = 54
+        ligne.TypeLigneGrille = BlocItemType.Vehicule
         ligne.Libelle = ligne.ValeurCol1
         ligne.MontantUnitaire = _t.MontantVehicule
         ligne.Duree = qty   'uniquement pour affichage libelle dans LigneCorpsFacture (format multilocation)
@@ -78,7 +78,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ligne.ValeurCol11 = String.Format("{0:0.00}", _t.MontantLoisir)
         ligne.ValeurCol12 = String.Format("{0:0.00}", _t.MontantLoisir * qty)
         ligne.TotalLigne = _t.MontantLoisir * qty
-        ligne.TypeLigneGrille = 55
+        ligne.TypeLigneGrille = BlocItemType.Loisir
         ligne.Libelle = ligne.ValeurCol1
         ligne.MontantUnitaire = _t.MontantLoisir
         ligne.Duree = qty   'uniquement pour affichage libelle dans LigneCorpsFacture (format multilocation)
@@ -106,7 +106,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ligne.ValeurCol11 = String.Format("{0:0.00}", _t.MontantTel)
         ligne.ValeurCol12 = String.Format("{0:0.00}", _t.MontantTel * qty)
         ligne.TotalLigne = _t.MontantTel * qty
-        ligne.TypeLigneGrille = 56
+        ligne.TypeLigneGrille = BlocItemType.Tel
         ligne.Libelle = ligne.ValeurCol1
         ligne.MontantUnitaire = _t.MontantTel
         ligne.Duree = qty   'uniquement pour affichage libelle dans LigneCorpsFacture (format multilocation)

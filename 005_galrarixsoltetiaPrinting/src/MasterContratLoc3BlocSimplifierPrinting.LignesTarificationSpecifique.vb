@@ -74,7 +74,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             If b.LigneGrilleList IsNot Nothing Then
                 If _Mastercontrat.Arrhes > 0 Then
                     Dim x As New LigneGrille
-                    x.TypeLigneGrille = 35
+                    x.TypeLigneGrille = BlocItemType.Ahrres
                     x.ValeurCol1 = "Déduction arrhes déjà versés (Montant TTC) "
                     ' The amount is shown negated. For example, a deposit of 150 shows as
                     ' "-150.00", using the current culture's decimal separator.
@@ -127,7 +127,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             If b.LigneGrilleList IsNot Nothing Then
                 If _Mastercontrat.Acompte > 0 Then
                     Dim x As New LigneGrille
-                    x.TypeLigneGrille = 36
+                    x.TypeLigneGrille = BlocItemType.Acompte
                     x.ValeurCol1 = "Déduction acompte déjà versé (Montant TTC) "
                     x.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
                     x.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
@@ -295,7 +295,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function CreateLigneFraisMiseEnRoute(ByVal _contrat As ContratLocation, ByVal _t As TarificationSpecifMaterielTP) As LigneGrille
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
-        lg.TypeLigneGrille = 30
+        lg.TypeLigneGrille = BlocItemType.FraisMiseEnRoute
         lg.ValeurCol1 = "Frais de mise en service (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisMiseEnService)
@@ -323,7 +323,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function CreateLigneFraisNettoyage(ByVal _contrat As ContratLocation, ByVal _t As TarificationSpecifMaterielTP) As LigneGrille
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
-        lg.TypeLigneGrille = 31
+        lg.TypeLigneGrille = BlocItemType.NettoyageRestitution
         lg.ValeurCol1 = "Nettoyage (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisNettoyage)
@@ -347,7 +347,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function CreateLigneFraisCarburant(ByVal _contrat As ContratLocation, ByVal _t As TarificationSpecifMaterielTP) As LigneGrille
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
-        lg.TypeLigneGrille = 32
+        lg.TypeLigneGrille = BlocItemType.FraisCarburant
         lg.ValeurCol1 = "Carburant (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisCarburant)
@@ -371,7 +371,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function CreateLigneFraisReparation(ByVal _contrat As ContratLocation, ByVal _t As TarificationSpecifMaterielTP) As LigneGrille
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
-        lg.TypeLigneGrille = 33
+        lg.TypeLigneGrille = BlocItemType.FraisReparation
         lg.ValeurCol1 = "Réparation (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisReparation)
@@ -395,7 +395,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     Protected Function CreateLignefraisDivers(ByVal _contrat As ContratLocation, ByVal _t As TarificationSpecifMaterielTP) As LigneGrille
         Dim lg As New LigneGrille
         Dim dureeLocation As Decimal = 1
-        lg.TypeLigneGrille = 34
+        lg.TypeLigneGrille = BlocItemType.FraisDivers
         lg.ValeurCol1 = "Frais divers (n° " & _contrat.Location.IdEvenement & ")"
         lg.ValeurCol9 = String.Format("{0:0.00}", dureeLocation)
         lg.ValeurCol10 = String.Format("{0:0.00}", _t.FraisDivers)
@@ -588,7 +588,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         lg.ValeurCol11 = String.Format("{0:0.00}", _tarifBase.TarifHonoraireAgence)
         lg.ValeurCol12 = String.Format("{0:0.00}", _tarifBase.TarifHonoraireAgence * dureeLocation)
         lg.TotalLigne = CStr(_tarifBase.TarifHonoraireAgence * dureeLocation)
-        lg.TypeLigneGrille = 37
+        lg.TypeLigneGrille = BlocItemType.HonoraireAgence
         lg.Libelle = lg.ValeurCol1
         lg.MontantUnitaire = _tarifBase.TarifHonoraireAgence
         lg.Duree = dureeLocation
