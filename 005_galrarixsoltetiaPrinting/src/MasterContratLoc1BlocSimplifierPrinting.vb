@@ -542,7 +542,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
           ' 5 means the first rent. Any other value is written back to _options as 6 (following
           ' rent), so later readers of _options see 6.
-          If _options.LLD_TypeLoyerFacturer = 5 Then
+          If _options.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_1erLoyer Then
             'Type Loyer facture : Le 1er loyer
             For Each _it As Item In _contrat.ListItemLouer
               ligneTmp = Me.CreateFactLigneLocWithTotal_LLD1erLoyer(_contrat, _it, _contrat.ListItemLouer.Count, _options)
@@ -555,7 +555,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
           Else
             'Type Loyer facture : Loyer suivant 
-            _options.LLD_TypeLoyerFacturer = 6
+            _options.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_LoyerSuivant
             For Each _it As Item In _contrat.ListItemLouer
               ligneTmp = Me.CreateFactLigneLocWithTotal_LLDLoyerSuivant(_contrat, _it, _contrat.ListItemLouer.Count, _options)
               ' Ajout de la ligne chez le client

@@ -381,7 +381,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 ' Long-term lease lines add only to the contract total, not to b.TotalGeneral,
                 ' and no subtotal line is built.
                 Case EnumTypeTotalTarification.Total_LLD
-                    If _options.LLD_TypeLoyerFacturer = 5 Then
+                    If _options.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_1erLoyer Then
                         For Each _item As Item In _contrat.ListItemLouer
                             lgFactTempo = CreateFactLigneLocWithTotal_LLD1erLoyer(_contrat, _item,
                                                                               _contrat.ListItemLouer.Count, _options)
@@ -391,7 +391,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                     Else
                         ' Any value other than 5 is written back as 6 on the shared options,
                         ' so later contracts and the caller see 6.
-                        _options.LLD_TypeLoyerFacturer = 6
+                        _options.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_LoyerSuivant
                         For Each _item As Item In _contrat.ListItemLouer
                             lgFactTempo = CreateFactLigneLocWithTotal_LLDLoyerSuivant(_contrat, _item,
                                                                               _contrat.ListItemLouer.Count, _options)
