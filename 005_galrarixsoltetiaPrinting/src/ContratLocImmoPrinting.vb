@@ -505,14 +505,14 @@ Public Class ContratLocImmoPrinting
         ' TypeTarifBase 1 uses one fixed base rate and 2 uses the rate from each item's
         ' record. Any other value adds no rows and leaves the rental total at 0.
         Select Case _contrat.TarificationLoc.TypeTarifBase
-            Case 1
+            Case EnumTypeTarifBase.TarifUniqueFixeParItem
 
                 For Each it As Item In _contrat.ListItemLouer
                     ligneGrille = CreateFactLigneLocWithTotalFormuleAndTarifBaseFixe(_contrat, it, _contrat.ListItemLouer.Count, _options)
                     b.LigneGrilleList.Add(ligneGrille)
                     b.TotalGeneral += CDec(ligneGrille.TotalLigne)
                 Next
-            Case 2
+            Case EnumTypeTarifBase.TarifRenseignerDansFicheItem
 
                 For Each it As Item In _contrat.ListItemLouer
                     ligneGrille = CreateFactLigneLocWithTotalFormuleAndTarifBaseFicheItem(_contrat, it, _contrat.ListItemLouer.Count, _options)

@@ -833,7 +833,7 @@ Public Class ContratLocMaterielPrinting
         Dim lstLg As New List(Of LigneGrille)
         Dim lg As LigneGrille = Nothing
         Select Case _contrat.TarificationLoc.TypeTarifBase
-            Case 1
+            Case EnumTypeTarifBase.TarifUniqueFixeParItem
                 For Each it As Item In _contrat.ListItemLouer
                     lg = CreateFactLigneLocWithTotalFormuleAndTarifBaseFixe(_contrat, it, _contrat.ListItemLouer.Count, _options)
                     lstLg.Add(lg)
@@ -841,7 +841,7 @@ Public Class ContratLocMaterielPrinting
                 Next
                 b.LigneGrilleList = lstLg
 
-            Case 2
+            Case EnumTypeTarifBase.TarifRenseignerDansFicheItem
                 For Each it As Item In _contrat.ListItemLouer
                     lg = CreateFactLigneLocWithTotalFormuleAndTarifBaseFicheItem(_contrat, it, _contrat.ListItemLouer.Count, _options)
                     lstLg.Add(lg)

@@ -656,7 +656,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
 
     Select Case _contrat.TarificationLoc.TypeTarifBase
-      Case 1
+      Case EnumTypeTarifBase.TarifUniqueFixeParItem
         ' Construction des lignes 
         For Each _it As Item In _contrat.ListItemLouer
           ligneTmp = Me.CreateFactLigneLocWithTotalFormuleAndTarifBaseFixe(_contrat, _it, _contrat.ListItemLouer.Count, _options)
@@ -667,7 +667,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
           _contrat.TotalHTBlocLoc += CDec(ligneTmp.TotalLigne)
         Next
 
-      Case 2
+      Case EnumTypeTarifBase.TarifRenseignerDansFicheItem
         ' Construction des lignes
         For Each _it As Item In _contrat.ListItemLouer
           ligneTmp = Me.CreateFactLigneLocWithTotalFormuleAndTarifBaseFicheItem(_contrat, _it, _contrat.ListItemLouer.Count, _options)

@@ -439,7 +439,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' Only base price types 1 and 2 produce lines. Any other value leaves the formula
         ' contract with no line and no total.
         Select Case _contrat.TarificationLoc.TypeTarifBase
-            Case 1   'tarif de base est un tarif fixe.
+            Case EnumTypeTarifBase.TarifUniqueFixeParItem   'tarif de base est un tarif fixe.
 
                 For Each it As Item In _contrat.ListItemLouer
                     lgFactTempo = CreateFactLigneLocWithTotalFormuleAndTarifBaseFixe(_contrat, it, _contrat.ListItemLouer.Count, _options)
@@ -449,7 +449,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Next
 
-            Case 2   'tarif de base est un tarif sur la fiche item
+            Case EnumTypeTarifBase.TarifRenseignerDansFicheItem   'tarif de base est un tarif sur la fiche item
 
                 For Each it As Item In _contrat.ListItemLouer
                     lgFactTempo = CreateFactLigneLocWithTotalFormuleAndTarifBaseFicheItem(_contrat, it,
