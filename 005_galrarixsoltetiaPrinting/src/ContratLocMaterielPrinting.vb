@@ -1074,92 +1074,92 @@ Public Class ContratLocMaterielPrinting
 
             Case FrequenceTarificationEnum.Demi_Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
                 End Select
             Case FrequenceTarificationEnum.Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_1H_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_1H_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_1H_C
                 End Select
             Case FrequenceTarificationEnum.Demi_Journee
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
                 End Select
             Case FrequenceTarificationEnum.Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_1J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_1J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_1J_C
                 End Select
             Case FrequenceTarificationEnum.Trois_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_3J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_3J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_3J_C
                 End Select
             Case FrequenceTarificationEnum.Cinq_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_5J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_5J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_5J_C
                 End Select
             Case FrequenceTarificationEnum.Semaine
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
                 End Select
             Case FrequenceTarificationEnum.Mois
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Mois_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Mois_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Mois_C
                 End Select
             Case FrequenceTarificationEnum.Trimestre
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
                 End Select
             Case FrequenceTarificationEnum.Annee
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Annee_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Annee_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Annee_C
                 End Select
         End Select
@@ -1171,92 +1171,92 @@ Public Class ContratLocMaterielPrinting
 
             Case FrequenceTarificationEnum.Demi_Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
                 End Select
             Case FrequenceTarificationEnum.Heure
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_1H_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_1H_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_1H_C
                 End Select
             Case FrequenceTarificationEnum.Demi_Journee
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
                 End Select
             Case FrequenceTarificationEnum.Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_1J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_1J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_1J_C
                 End Select
             Case FrequenceTarificationEnum.Trois_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_3J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_3J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_3J_C
                 End Select
             Case FrequenceTarificationEnum.Cinq_Jour
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_5J_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_5J_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_5J_C
                 End Select
             Case FrequenceTarificationEnum.Semaine
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
                 End Select
             Case FrequenceTarificationEnum.Mois
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Mois_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Mois_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Mois_C
                 End Select
             Case FrequenceTarificationEnum.Trimestre
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
                 End Select
             Case FrequenceTarificationEnum.Annee
                 Select Case _contrat.TarificationLoc.NumTarifABC
-                    Case 1
+                    Case TypeTarifEnum.TarifA
                         Return _Item.TarifBaseItem.Tarif_Annee_A
-                    Case 2
+                    Case TypeTarifEnum.TarifB
                         Return _Item.TarifBaseItem.Tarif_Annee_B
-                    Case 3
+                    Case TypeTarifEnum.TarifC
                         Return _Item.TarifBaseItem.Tarif_Annee_C
                 End Select
         End Select
@@ -1273,92 +1273,92 @@ Public Class ContratLocMaterielPrinting
 
                 Case FrequenceTarificationEnum.Demi_Heure
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_DemiH_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_DemiH_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_DemiH_C
                     End Select
                 Case FrequenceTarificationEnum.Heure
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_1H_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_1H_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_1H_C
                     End Select
                 Case FrequenceTarificationEnum.Demi_Journee
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_DemiJ_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_DemiJ_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_DemiJ_C
                     End Select
                 Case FrequenceTarificationEnum.Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_1J_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_1J_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_1J_C
                     End Select
                 Case FrequenceTarificationEnum.Trois_Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_3J_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_3J_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_3J_C
                     End Select
                 Case FrequenceTarificationEnum.Cinq_Jour
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_5J_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_5J_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_5J_C
                     End Select
                 Case FrequenceTarificationEnum.Semaine
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_Semaine_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_Semaine_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_Semaine_C
                     End Select
                 Case FrequenceTarificationEnum.Mois
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_Mois_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_Mois_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_Mois_C
                     End Select
                 Case FrequenceTarificationEnum.Trimestre
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_Trimestre_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_Trimestre_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_Trimestre_C
                     End Select
                 Case FrequenceTarificationEnum.Annee
                     Select Case _contrat.TarificationLoc.NumTarifABC
-                        Case 1
+                        Case TypeTarifEnum.TarifA
                             Return _Item.TarifBaseItem.Tarif_Annee_A
-                        Case 2
+                        Case TypeTarifEnum.TarifB
                             Return _Item.TarifBaseItem.Tarif_Annee_B
-                        Case 3
+                        Case TypeTarifEnum.TarifC
                             Return _Item.TarifBaseItem.Tarif_Annee_C
                     End Select
             End Select
