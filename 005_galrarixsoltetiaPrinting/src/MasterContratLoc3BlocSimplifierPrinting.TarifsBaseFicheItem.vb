@@ -38,7 +38,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' table. A new code must be added to each one, or that item type will price it at 0.
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1 ''HALF HOUR
+            Case CoreStd.FrequenceTarificationEnum.Demi_Heure ''HALF HOUR
 
                 ' A tier other than 1, 2 or 3 matches no case here. Select Case in Visual
                 ' Basic does not fall through into the next period, so control leaves both
@@ -59,7 +59,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 2 ''1 HOUR
+            Case CoreStd.FrequenceTarificationEnum.Heure ''1 HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -77,7 +77,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 3 ''HALF DAY
+            Case CoreStd.FrequenceTarificationEnum.Demi_Journee ''HALF DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -95,7 +95,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 4 ''DAY
+            Case CoreStd.FrequenceTarificationEnum.Jour ''DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -114,7 +114,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 End Select
 
             ' Two days is code 11, not 5, because 5 is three days.
-            Case 11 ''DEUX JOUR
+            Case CoreStd.FrequenceTarificationEnum.Deux_Jour ''DEUX JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -133,7 +133,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 End Select
 
             ' Three days is code 5, even though it is listed after code 11.
-            Case 5 ''TROIS JOUR
+            Case CoreStd.FrequenceTarificationEnum.Trois_Jour ''TROIS JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -153,7 +153,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
             ' Four days is code 12, and five days just below is code 6, so neighbouring
             ' durations do not have neighbouring codes.
-            Case 12 ''QUATRE JOUR
+            Case CoreStd.FrequenceTarificationEnum.Quatre_Jour ''QUATRE JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -171,7 +171,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 6 ''FIVE DAY
+            Case CoreStd.FrequenceTarificationEnum.Cinq_Jour ''FIVE DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -191,7 +191,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
             ' Weekend, code 13, is a period of its own with separate A, B and C fields. It is
             ' not built from the day or week rates.
-            Case 13 ''WEEKEND
+            Case CoreStd.FrequenceTarificationEnum.Weekend ''WEEKEND
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -209,7 +209,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 7 ''WEEK
+            Case CoreStd.FrequenceTarificationEnum.Semaine ''WEEK
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -227,7 +227,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 8 ''MONTH
+            Case CoreStd.FrequenceTarificationEnum.Mois ''MONTH
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -245,7 +245,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 9 '' TRIMESTER
+            Case CoreStd.FrequenceTarificationEnum.Trimestre '' TRIMESTER
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -263,7 +263,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 10 ''YEAR
+            Case CoreStd.FrequenceTarificationEnum.Annee ''YEAR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -302,7 +302,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' read with no Nothing check, so both must be set.
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1 ''HALF HOUR
+            Case CoreStd.FrequenceTarificationEnum.Demi_Heure ''HALF HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -320,7 +320,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 2 ''1 HOUR
+            Case CoreStd.FrequenceTarificationEnum.Heure ''1 HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -338,7 +338,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 3 ''HALF DAY
+            Case CoreStd.FrequenceTarificationEnum.Demi_Journee ''HALF DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -356,7 +356,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 4 ''DAY
+            Case CoreStd.FrequenceTarificationEnum.Jour ''DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -374,7 +374,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 11 ''DEUX JOUR
+            Case CoreStd.FrequenceTarificationEnum.Deux_Jour ''DEUX JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -392,7 +392,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 5 ''TROIS JOUR
+            Case CoreStd.FrequenceTarificationEnum.Trois_Jour ''TROIS JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -410,7 +410,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 12 ''QUATRE JOUR
+            Case CoreStd.FrequenceTarificationEnum.Quatre_Jour ''QUATRE JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -428,7 +428,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 6 ''FIVE DAY
+            Case CoreStd.FrequenceTarificationEnum.Cinq_Jour ''FIVE DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -446,7 +446,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 13 ''WEEKEND
+            Case CoreStd.FrequenceTarificationEnum.Weekend ''WEEKEND
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -464,7 +464,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 7 ''WEEK
+            Case CoreStd.FrequenceTarificationEnum.Semaine ''WEEK
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -482,7 +482,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 8 ''MONTH
+            Case CoreStd.FrequenceTarificationEnum.Mois ''MONTH
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -500,7 +500,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 9 '' TRIMESTER
+            Case CoreStd.FrequenceTarificationEnum.Trimestre '' TRIMESTER
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -518,7 +518,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 10 ''YEAR
+            Case CoreStd.FrequenceTarificationEnum.Annee ''YEAR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -560,7 +560,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         ' the property has a grid.
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1 ''HALF HOUR
+            Case CoreStd.FrequenceTarificationEnum.Demi_Heure ''HALF HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -578,7 +578,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 2 ''1 HOUR
+            Case CoreStd.FrequenceTarificationEnum.Heure ''1 HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -596,7 +596,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 3 ''HALF DAY
+            Case CoreStd.FrequenceTarificationEnum.Demi_Journee ''HALF DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -614,7 +614,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 4 ''DAY
+            Case CoreStd.FrequenceTarificationEnum.Jour ''DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -632,7 +632,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 11 ''DEUX JOUR
+            Case CoreStd.FrequenceTarificationEnum.Deux_Jour ''DEUX JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -650,7 +650,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 5 ''TROIS JOUR
+            Case CoreStd.FrequenceTarificationEnum.Trois_Jour ''TROIS JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -668,7 +668,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 12 ''QUATRE JOUR
+            Case CoreStd.FrequenceTarificationEnum.Quatre_Jour ''QUATRE JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -686,7 +686,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 6 ''FIVE DAY
+            Case CoreStd.FrequenceTarificationEnum.Cinq_Jour ''FIVE DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -704,7 +704,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 13 ''WEEKEND
+            Case CoreStd.FrequenceTarificationEnum.Weekend ''WEEKEND
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -722,7 +722,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 7 ''WEEK
+            Case CoreStd.FrequenceTarificationEnum.Semaine ''WEEK
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -740,7 +740,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 8 ''MONTH
+            Case CoreStd.FrequenceTarificationEnum.Mois ''MONTH
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -758,7 +758,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 9 '' TRIMESTER
+            Case CoreStd.FrequenceTarificationEnum.Trimestre '' TRIMESTER
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -776,7 +776,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 10 ''YEAR
+            Case CoreStd.FrequenceTarificationEnum.Annee ''YEAR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -812,7 +812,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
-            Case 1 ''HALF HOUR
+            Case CoreStd.FrequenceTarificationEnum.Demi_Heure ''HALF HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -830,7 +830,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 2 ''1 HOUR
+            Case CoreStd.FrequenceTarificationEnum.Heure ''1 HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -848,7 +848,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 3 ''HALF DAY
+            Case CoreStd.FrequenceTarificationEnum.Demi_Journee ''HALF DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -868,7 +868,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
             ' Code 4 reads the Tarif_1J_ fields. The one-day set read by code 14 further down
             ' is separate, so the two can hold different amounts for the same item and tier.
-            Case 4 ''DAY
+            Case CoreStd.FrequenceTarificationEnum.Jour ''DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -889,7 +889,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             ' Code 14 exists only in this lookup. For a generic item, MaterielTP, property or
             ' Personne, the same contract code falls through to 0. A contract using code 14
             ' therefore prints a non-zero base rate only for Item2018 items.
-            Case 14 ''GIGA i devient GIAG => TARIF TTC 1 JOUR GigaI T
+            Case CoreStd.FrequenceTarificationEnum.Jour_TTC ''GIGA i devient GIAG => TARIF TTC 1 JOUR GigaI T
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -907,7 +907,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 11 ''DEUX JOUR
+            Case CoreStd.FrequenceTarificationEnum.Deux_Jour ''DEUX JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -925,7 +925,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 5 ''TROIS JOUR
+            Case CoreStd.FrequenceTarificationEnum.Trois_Jour ''TROIS JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -943,7 +943,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 12 ''QUATRE JOUR
+            Case CoreStd.FrequenceTarificationEnum.Quatre_Jour ''QUATRE JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -961,7 +961,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 6 ''FIVE DAY
+            Case CoreStd.FrequenceTarificationEnum.Cinq_Jour ''FIVE DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -979,7 +979,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 13 ''WEEKEND
+            Case CoreStd.FrequenceTarificationEnum.Weekend ''WEEKEND
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -997,7 +997,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 7 ''WEEK
+            Case CoreStd.FrequenceTarificationEnum.Semaine ''WEEK
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1015,7 +1015,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 8 ''MONTH
+            Case CoreStd.FrequenceTarificationEnum.Mois ''MONTH
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1033,7 +1033,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 9 '' TRIMESTER
+            Case CoreStd.FrequenceTarificationEnum.Trimestre '' TRIMESTER
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1051,7 +1051,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 10 ''YEAR
+            Case CoreStd.FrequenceTarificationEnum.Annee ''YEAR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1086,7 +1086,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Select Case _contrat.TarificationLoc.FrequenceTarifBase
 
 
-            Case 1 ''HALF HOUR
+            Case CoreStd.FrequenceTarificationEnum.Demi_Heure ''HALF HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1104,7 +1104,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 2 ''1 HOUR
+            Case CoreStd.FrequenceTarificationEnum.Heure ''1 HOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1122,7 +1122,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 3 ''HALF DAY
+            Case CoreStd.FrequenceTarificationEnum.Demi_Journee ''HALF DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1140,7 +1140,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 4 ''DAY
+            Case CoreStd.FrequenceTarificationEnum.Jour ''DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1158,7 +1158,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 11 ''DEUX JOUR
+            Case CoreStd.FrequenceTarificationEnum.Deux_Jour ''DEUX JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1176,7 +1176,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 5 ''TROIS JOUR
+            Case CoreStd.FrequenceTarificationEnum.Trois_Jour ''TROIS JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1194,7 +1194,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 12 ''QUATRE JOUR
+            Case CoreStd.FrequenceTarificationEnum.Quatre_Jour ''QUATRE JOUR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1212,7 +1212,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 6 ''FIVE DAY
+            Case CoreStd.FrequenceTarificationEnum.Cinq_Jour ''FIVE DAY
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1230,7 +1230,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 13 ''WEEKEND
+            Case CoreStd.FrequenceTarificationEnum.Weekend ''WEEKEND
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1248,7 +1248,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 7 ''WEEK
+            Case CoreStd.FrequenceTarificationEnum.Semaine ''WEEK
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1266,7 +1266,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 8 ''MONTH
+            Case CoreStd.FrequenceTarificationEnum.Mois ''MONTH
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1284,7 +1284,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 9 '' TRIMESTER
+            Case CoreStd.FrequenceTarificationEnum.Trimestre '' TRIMESTER
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
@@ -1302,7 +1302,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 End Select
 
-            Case 10 ''YEAR
+            Case CoreStd.FrequenceTarificationEnum.Annee ''YEAR
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
