@@ -45,15 +45,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
                 ' blocks and reaches the final Return 0.
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
 
@@ -63,15 +63,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1H_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1H_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1H_C
 
@@ -81,15 +81,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
 
@@ -99,15 +99,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1J_C
 
@@ -118,15 +118,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_2J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_2J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_2J_C
 
@@ -137,15 +137,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_3J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_3J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_3J_C
 
@@ -157,15 +157,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_4J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_4J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_4J_C
 
@@ -175,15 +175,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_5J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_5J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_5J_C
 
@@ -195,15 +195,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_C
 
@@ -213,15 +213,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
 
@@ -231,15 +231,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Mois_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Mois_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Mois_C
 
@@ -249,15 +249,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
 
@@ -267,15 +267,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Annee_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Annee_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Annee_C
 
@@ -306,15 +306,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
 
@@ -324,15 +324,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1H_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1H_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1H_C
 
@@ -342,15 +342,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
 
@@ -360,15 +360,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1J_C
 
@@ -378,15 +378,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_2J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_2J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_2J_C
 
@@ -396,15 +396,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_3J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_3J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_3J_C
 
@@ -414,15 +414,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_4J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_4J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_4J_C
 
@@ -432,15 +432,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_5J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_5J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_5J_C
 
@@ -450,15 +450,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_C
 
@@ -468,15 +468,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
 
@@ -486,15 +486,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Mois_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Mois_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Mois_C
 
@@ -504,15 +504,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
 
@@ -522,15 +522,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Annee_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Annee_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Annee_C
 
@@ -564,15 +564,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
 
@@ -582,15 +582,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1H_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1H_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1H_C
 
@@ -600,15 +600,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
 
@@ -618,15 +618,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1J_C
 
@@ -636,15 +636,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_2J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_2J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_2J_C
 
@@ -654,15 +654,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_3J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_3J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_3J_C
 
@@ -672,15 +672,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_4J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_4J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_4J_C
 
@@ -690,15 +690,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_5J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_5J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_5J_C
 
@@ -708,15 +708,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_C
 
@@ -726,15 +726,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
 
@@ -744,15 +744,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Mois_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Mois_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Mois_C
 
@@ -762,15 +762,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
 
@@ -780,15 +780,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Annee_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Annee_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Annee_C
 
@@ -816,15 +816,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
 
@@ -834,15 +834,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1H_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1H_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1H_C
 
@@ -852,15 +852,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
 
@@ -872,15 +872,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1J_C
 
@@ -893,15 +893,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_TTC_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_TTC_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_TTC_1J_C
 
@@ -911,15 +911,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_2J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_2J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_2J_C
 
@@ -929,15 +929,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_3J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_3J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_3J_C
 
@@ -947,15 +947,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_4J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_4J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_4J_C
 
@@ -965,15 +965,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_5J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_5J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_5J_C
 
@@ -983,15 +983,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_C
 
@@ -1001,15 +1001,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
 
@@ -1019,15 +1019,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Mois_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Mois_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Mois_C
 
@@ -1037,15 +1037,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
 
@@ -1055,15 +1055,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Annee_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Annee_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Annee_C
 
@@ -1090,15 +1090,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiH_C
 
@@ -1108,15 +1108,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1H_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1H_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1H_C
 
@@ -1126,15 +1126,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_DemiJ_C
 
@@ -1144,15 +1144,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_1J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_1J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_1J_C
 
@@ -1162,15 +1162,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_2J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_2J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_2J_C
 
@@ -1180,15 +1180,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_3J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_3J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_3J_C
 
@@ -1198,15 +1198,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_4J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_4J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_4J_C
 
@@ -1216,15 +1216,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_5J_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_5J_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_5J_C
 
@@ -1234,15 +1234,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Weekend_C
 
@@ -1252,15 +1252,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Semaine_C
 
@@ -1270,15 +1270,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Mois_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Mois_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Mois_C
 
@@ -1288,15 +1288,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Trimestre_C
 
@@ -1306,15 +1306,15 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
                 Select Case _contrat.TarificationLoc.NumTarifABC
 
-                    Case 1
+                    Case CoreStd.TypeTarifEnum.TarifA
 
                         Return _Item.TarifBaseItem.Tarif_Annee_A
 
-                    Case 2
+                    Case CoreStd.TypeTarifEnum.TarifB
 
                         Return _Item.TarifBaseItem.Tarif_Annee_B
 
-                    Case 3
+                    Case CoreStd.TypeTarifEnum.TarifC
 
                         Return _Item.TarifBaseItem.Tarif_Annee_C
 
