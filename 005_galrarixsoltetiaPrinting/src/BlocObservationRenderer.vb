@@ -122,13 +122,13 @@ Public Class BlocObservationRenderer
         Dim Locpos4 As New PointF(m_Bloc.Rectangle.Location.X + m_Bloc.Rectangle.Width / 2, m_Bloc.Rectangle.Location.Y + 40)
         Dim Locpos5 As New PointF(m_Bloc.Rectangle.Location.X, m_Bloc.Rectangle.Location.Y + 100)
 
-        Dim blocTitre As RectangleF = New RectangleF(Locpos1, New Size(CInt(m_Bloc.Rectangle.Width), CInt(20)))
-        Dim blocSousTitreAllerRetour As RectangleF = New RectangleF(Locpos2, New Size(CInt(m_Bloc.Rectangle.Width), CInt(20)))
+        Dim blocTitre As RectangleF = New RectangleF(Locpos1, New Size(CInt(m_Bloc.Rectangle.Width), 20))
+        Dim blocSousTitreAllerRetour As RectangleF = New RectangleF(Locpos2, New Size(CInt(m_Bloc.Rectangle.Width), 20))
         ' CInt rounds half to even. For a width of 301 each column is 150 wide, while the return
         ' column starts at X+150.5.
-        Dim blocContenuAller As RectangleF = New RectangleF(Locpos3, New Size(CInt(m_Bloc.Rectangle.Width / 2), CInt(60)))
-        Dim blocContenuRetour As RectangleF = New RectangleF(Locpos4, New Size(CInt(m_Bloc.Rectangle.Width / 2), CInt(60)))
-        Dim blocSignature As RectangleF = New RectangleF(Locpos5, New Size(CInt(m_Bloc.Rectangle.Width), CInt(50)))
+        Dim blocContenuAller As RectangleF = New RectangleF(Locpos3, New Size(CInt(m_Bloc.Rectangle.Width / 2), 60))
+        Dim blocContenuRetour As RectangleF = New RectangleF(Locpos4, New Size(CInt(m_Bloc.Rectangle.Width / 2), 60))
+        Dim blocSignature As RectangleF = New RectangleF(Locpos5, New Size(CInt(m_Bloc.Rectangle.Width), 50))
 
         DessineTitreBloc(g, rendering, blocTitre)
         DessineAllBlocSousTitreAllerRetour(g, rendering, blocSousTitreAllerRetour)
@@ -146,8 +146,8 @@ Public Class BlocObservationRenderer
     Private Sub DessineAllBlocSousTitreAllerRetour(g As XGraphics, rendering As Boolean, _rectSousTitreAllerRetour As RectangleF)
         Dim LocSousTitres1 As New PointF(m_Bloc.Rectangle.Location.X, m_Bloc.Rectangle.Location.Y + 20)
         Dim LocSousTitres2 As New PointF(m_Bloc.Rectangle.Location.X + m_Bloc.Rectangle.Width / 2, m_Bloc.Rectangle.Location.Y + 20)
-        Dim blocSousTitreAller As RectangleF = New RectangleF(LocSousTitres1, New Size(CInt(m_Bloc.Rectangle.Width / 2), CInt(20)))
-        Dim blocSousTitreRetour As RectangleF = New RectangleF(LocSousTitres2, New Size(CInt(m_Bloc.Rectangle.Width / 2), CInt(20)))
+        Dim blocSousTitreAller As RectangleF = New RectangleF(LocSousTitres1, New Size(CInt(m_Bloc.Rectangle.Width / 2), 20))
+        Dim blocSousTitreRetour As RectangleF = New RectangleF(LocSousTitres2, New Size(CInt(m_Bloc.Rectangle.Width / 2), 20))
 
         ' The khaki band is painted first and the two light-gray halves on top of it. Khaki stays
         ' visible only where the halves leave a gap after rounding.
@@ -201,10 +201,10 @@ Public Class BlocObservationRenderer
         Dim LocSignature3 As New PointF(m_Bloc.Rectangle.Location.X + 2 * (m_Bloc.Rectangle.Width / 4), m_Bloc.Rectangle.Location.Y + 100)
         Dim LocSignature4 As New PointF(m_Bloc.Rectangle.Location.X + 3 * (m_Bloc.Rectangle.Width / 4), m_Bloc.Rectangle.Location.Y + 100)
 
-        Dim blocSignature1 As RectangleF = New RectangleF(LocSignature1, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
-        Dim blocSignature2 As RectangleF = New RectangleF(LocSignature2, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
-        Dim blocSignature3 As RectangleF = New RectangleF(LocSignature3, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
-        Dim blocSignature4 As RectangleF = New RectangleF(LocSignature4, New Size(CInt(m_Bloc.Rectangle.Width / 4), CInt(50)))
+        Dim blocSignature1 As RectangleF = New RectangleF(LocSignature1, New Size(CInt(m_Bloc.Rectangle.Width / 4), 50))
+        Dim blocSignature2 As RectangleF = New RectangleF(LocSignature2, New Size(CInt(m_Bloc.Rectangle.Width / 4), 50))
+        Dim blocSignature3 As RectangleF = New RectangleF(LocSignature3, New Size(CInt(m_Bloc.Rectangle.Width / 4), 50))
+        Dim blocSignature4 As RectangleF = New RectangleF(LocSignature4, New Size(CInt(m_Bloc.Rectangle.Width / 4), 50))
 
         m_pdfTools.DessineRectangle(g, _rectAllSignature, XBrushes.Transparent, m_pdfTools.PenDefaut)
 
