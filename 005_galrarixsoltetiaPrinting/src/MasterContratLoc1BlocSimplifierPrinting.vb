@@ -2227,9 +2227,9 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       ligneArrhes.MontantBaseForLigneContrat = ligneArrhes.MontantUnitaire
       ligneArrhes.TauxTvaLigne = CDec(0)
       ligneArrhes.PourcentageReduction = CDec(0)
-      ligneArrhes.IdItem = CInt(0)
-      ligneArrhes.IdEvt = CInt(0)
-      ligneArrhes.IdFactEntete = CInt(0)
+      ligneArrhes.IdItem = 0
+      ligneArrhes.IdEvt = 0
+      ligneArrhes.IdFactEntete = 0
       ligneArrhes.IdMasterEvt = _Mastercontrat.NumMasterContrat
 
       m_LstLigneGrilleForBdd.Add(ligneArrhes)
@@ -2277,9 +2277,9 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
       ligneAcompte.MontantBaseForLigneContrat = ligneAcompte.MontantUnitaire
       ligneAcompte.TauxTvaLigne = CDec(0)
       ligneAcompte.PourcentageReduction = CDec(0)
-      ligneAcompte.IdItem = CInt(0)
-      ligneAcompte.IdEvt = CInt(0)
-      ligneAcompte.IdFactEntete = CInt(0)
+      ligneAcompte.IdItem = 0
+      ligneAcompte.IdEvt = 0
+      ligneAcompte.IdFactEntete = 0
       ligneAcompte.IdMasterEvt = _Mastercontrat.NumMasterContrat
 
       m_LstLigneGrilleForBdd.Add(ligneAcompte)
