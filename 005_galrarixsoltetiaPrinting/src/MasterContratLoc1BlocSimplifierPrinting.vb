@@ -2099,8 +2099,8 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         If LetarifEstEnTTC Then
           Dim Total_HT As Decimal = montantHTForQuantite * CDec(nbElement)
-          Dim CalculHT As Decimal = CDec(Total_HT / (CDec(1) + (_contrat.TarificationLoc.TauxTVA / CDec(100))))
-          MontantTotalHT = CDec(CalculHT)
+          Dim CalculHT As Decimal = Total_HT / (CDec(1) + (_contrat.TarificationLoc.TauxTVA / CDec(100)))
+          MontantTotalHT = CalculHT
         Else
           MontantTotalHT = montantHTForQuantite * CDec(nbElement)
         End If
