@@ -73,31 +73,31 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         If _Mastercontrat.lstContratLoc IsNot Nothing AndAlso _Mastercontrat.lstContratLoc.Count > 0 Then
             If b.LigneGrilleList IsNot Nothing Then
                 If _Mastercontrat.Arrhes > 0 Then
-                    Dim x As New LigneGrille
-                    x.TypeLigneGrille = BlocItemType.Ahrres
-                    x.ValeurCol1 = "Déduction arrhes déjà versés (Montant TTC) "
+                    Dim ligne As New LigneGrille
+                    ligne.TypeLigneGrille = BlocItemType.Ahrres
+                    ligne.ValeurCol1 = "Déduction arrhes déjà versés (Montant TTC) "
                     ' The amount is shown negated. For example, a deposit of 150 shows as
                     ' "-150.00", using the current culture's decimal separator.
-                    x.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
-                    x.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
-                    b.LigneGrilleList.Add(x)
-                    x.Libelle = x.ValeurCol1
+                    ligne.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
+                    ligne.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Arrhes)
+                    b.LigneGrilleList.Add(ligne)
+                    ligne.Libelle = ligne.ValeurCol1
                     ' The unit and base amounts are negative, so the saved line subtracts from the
                     ' contract total.
-                    x.MontantUnitaire = -_Mastercontrat.Arrhes
-                    x.Duree = 1
-                    x.QtyForLigneContrat = 1
-                    x.MontantBaseForLigneContrat = -_Mastercontrat.Arrhes
+                    ligne.MontantUnitaire = -_Mastercontrat.Arrhes
+                    ligne.Duree = 1
+                    ligne.QtyForLigneContrat = 1
+                    ligne.MontantBaseForLigneContrat = -_Mastercontrat.Arrhes
                     ' A rate of 0 matches the TTC label: the deducted amount already includes tax.
-                    x.TauxTvaLigne = 0
-                    x.PourcentageReduction = 0
-                    x.IdItem = 0
-                    x.IdEvt = 0
-                    x.IdFactEntete = 0
+                    ligne.TauxTvaLigne = 0
+                    ligne.PourcentageReduction = 0
+                    ligne.IdItem = 0
+                    ligne.IdEvt = 0
+                    ligne.IdFactEntete = 0
                     ' Only the master contract number is set. Item, event and invoice-header ids
                     ' stay 0, because the line belongs to no single contract.
-                    x.IdMasterEvt = _Mastercontrat.NumMasterContrat
-                    m_LstLigneGrilleForBdd.Add(x)
+                    ligne.IdMasterEvt = _Mastercontrat.NumMasterContrat
+                    m_LstLigneGrilleForBdd.Add(ligne)
                 End If
             End If
         End If
@@ -126,24 +126,24 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         If _Mastercontrat.lstContratLoc IsNot Nothing AndAlso _Mastercontrat.lstContratLoc.Count > 0 Then
             If b.LigneGrilleList IsNot Nothing Then
                 If _Mastercontrat.Acompte > 0 Then
-                    Dim x As New LigneGrille
-                    x.TypeLigneGrille = BlocItemType.Acompte
-                    x.ValeurCol1 = "Déduction acompte déjà versé (Montant TTC) "
-                    x.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
-                    x.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
-                    b.LigneGrilleList.Add(x)
-                    x.Libelle = x.ValeurCol1
-                    x.MontantUnitaire = -_Mastercontrat.Acompte
-                    x.Duree = 1
-                    x.QtyForLigneContrat = 1
-                    x.MontantBaseForLigneContrat = -_Mastercontrat.Acompte
-                    x.TauxTvaLigne = 0
-                    x.PourcentageReduction = 0
-                    x.IdItem = 0
-                    x.IdEvt = 0
-                    x.IdFactEntete = 0
-                    x.IdMasterEvt = _Mastercontrat.NumMasterContrat
-                    m_LstLigneGrilleForBdd.Add(x)
+                    Dim ligne As New LigneGrille
+                    ligne.TypeLigneGrille = BlocItemType.Acompte
+                    ligne.ValeurCol1 = "Déduction acompte déjà versé (Montant TTC) "
+                    ligne.ValeurCol12 = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
+                    ligne.TotalLigne = String.Format("-{0:0.00}", _Mastercontrat.Acompte)
+                    b.LigneGrilleList.Add(ligne)
+                    ligne.Libelle = ligne.ValeurCol1
+                    ligne.MontantUnitaire = -_Mastercontrat.Acompte
+                    ligne.Duree = 1
+                    ligne.QtyForLigneContrat = 1
+                    ligne.MontantBaseForLigneContrat = -_Mastercontrat.Acompte
+                    ligne.TauxTvaLigne = 0
+                    ligne.PourcentageReduction = 0
+                    ligne.IdItem = 0
+                    ligne.IdEvt = 0
+                    ligne.IdFactEntete = 0
+                    ligne.IdMasterEvt = _Mastercontrat.NumMasterContrat
+                    m_LstLigneGrilleForBdd.Add(ligne)
                 End If
             End If
         End If
@@ -246,33 +246,33 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim tarif As TarificationSpecifMaterielTP = _contrat.TarificationLoc.TarificationSpecifique.TarificationMatTP
         Dim lstSpec As New List(Of LigneGrille)
         If tarif.FraisMiseEnService > 0 Then
-            Dim x As LigneGrille = CreateLigneFraisMiseEnRoute(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFraisMiseEnRoute(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.FraisNettoyage > 0 Then
-            Dim x As LigneGrille = CreateLigneFraisNettoyage(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFraisNettoyage(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.FraisCarburant > 0 Then
-            Dim x As LigneGrille = CreateLigneFraisCarburant(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFraisCarburant(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.FraisReparation > 0 Then
-            Dim x As LigneGrille = CreateLigneFraisReparation(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFraisReparation(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.FraisDivers > 0 Then
-            Dim x As LigneGrille = CreateLignefraisDivers(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLignefraisDivers(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If lstSpec.Count > 0 Then
@@ -423,105 +423,105 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim tarif As TarificationSpecifImmo = _contrat.TarificationLoc.TarificationSpecifique.TarificationImmo
         Dim lstSpec As New List(Of LigneGrille)
         If tarif.AppliquerHonoraireAgence AndAlso _tarifBase.TarifHonoraireAgence > 0 Then
-            Dim x As LigneGrille = CreateLigneHonoraireAgence(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneHonoraireAgence(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerNettoyageFinSejour AndAlso _tarifBase.TarifNettoyageFinSejour > 0 Then
-            Dim x As LigneGrille = CreateLigneNettoyageFinSejour(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneNettoyageFinSejour(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerFournitureDrap AndAlso _tarifBase.TarifFournitureDrap > 0 Then
-            Dim x As LigneGrille = CreateLigneFournitureDrap(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFournitureDrap(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerMenageJournalier AndAlso _tarifBase.TarifFemmeMenage > 0 Then
-            Dim x As LigneGrille = CreateLigneMenageJournalier(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneMenageJournalier(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerFournitureLinge AndAlso _tarifBase.TarifFournitureLinge > 0 Then
-            Dim x As LigneGrille = CreateLigneFournitureLinge(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFournitureLinge(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerFournitureVaisselle AndAlso _tarifBase.TarifFournitureVaisselle > 0 Then
-            Dim x As LigneGrille = CreateLigneFournitureVaisselle(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFournitureVaisselle(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerFournitureOrdi AndAlso _tarifBase.TarifOrdinateur > 0 Then
-            Dim x As LigneGrille = CreateLigneFournitureOrdinateur(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFournitureOrdinateur(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerInternet AndAlso _tarifBase.TarifInternet > 0 Then
-            Dim x As LigneGrille = CreateLigneInternet(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneInternet(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerWifi AndAlso _tarifBase.TarifWifi > 0 Then
-            Dim x As LigneGrille = CreateLigneWifi(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneWifi(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerElec AndAlso _tarifBase.TarifElec > 0 Then
-            Dim x As LigneGrille = CreateLigneElec(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneElec(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerChauffage AndAlso _tarifBase.TarifChauffage > 0 Then
-            Dim x As LigneGrille = CreateLigneChauffage(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneChauffage(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerEau AndAlso _tarifBase.TarifEau > 0 Then
-            Dim x As LigneGrille = CreateLigneEau(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneEau(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.AppliquerGaz AndAlso _tarifBase.TarifGaz > 0 Then
-            Dim x As LigneGrille = CreateLigneGaz(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneGaz(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.NombrePersTaxeSejour > 0 AndAlso _tarifBase.TarifTaxeSejour > 0 Then
-            Dim x As LigneGrille = CreateLigneTaxeSejour(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneTaxeSejour(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.NombreAnimaux > 0 AndAlso _tarifBase.TarifAnimal > 0 Then
-            Dim x As LigneGrille = CreateLigneAnimaux(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneAnimaux(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.NombreAdultSupp > 0 AndAlso _tarifBase.TarifAdultSupp > 0 Then
-            Dim x As LigneGrille = CreateLigneAdultSupp(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneAdultSupp(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.NombreEnfantSupp > 0 AndAlso _tarifBase.TarifEnfantSupp > 0 Then
-            Dim x As LigneGrille = CreateLigneEnfantSupp(_tmpItem, _tarifBase, _contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneEnfantSupp(_tmpItem, _tarifBase, _contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If lstSpec.Count > 0 Then
@@ -542,27 +542,27 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
         Dim tarif As TarificationSpecifImmo = _contrat.TarificationLoc.TarificationSpecifique.TarificationImmo
         Dim lstSpec As New List(Of LigneGrille)
         If tarif.MontantVehicule > 0 Then
-            Dim x As LigneGrille = CreateLigneVehicule(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneVehicule(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.MontantLoisir > 0 Then
-            Dim x As LigneGrille = CreateLigneLoisirSupp(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneLoisirSupp(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.MontantTel > 0 Then
-            Dim x As LigneGrille = CreateLigneTelSupp(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneTelSupp(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If tarif.MontantFraisDivers > 0 Then
-            Dim x As LigneGrille = CreateLigneFraisDiversImmo(_contrat, tarif)
-            If x IsNot Nothing Then
-                lstSpec.Add(x)
+            Dim ligne As LigneGrille = CreateLigneFraisDiversImmo(_contrat, tarif)
+            If ligne IsNot Nothing Then
+                lstSpec.Add(ligne)
             End If
         End If
         If lstSpec.Count > 0 Then
