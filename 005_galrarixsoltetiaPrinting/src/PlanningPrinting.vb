@@ -676,7 +676,7 @@ Public Class PlanningPrinting
         End Set
     End Property
     <DebuggerBrowsable(DebuggerBrowsableState.Never)>
-    Protected m_ModeAffichagePlanning As Short = 3
+    Protected m_ModeAffichagePlanning As Short = ModeAffichagePlanningEnum.MensuelMulti
 
     Public Property ModeAffichagePlanning() As Short
         Get
@@ -1033,7 +1033,7 @@ Public Class PlanningPrinting
         Dim CalendarSelectionStart As Date
         CalendarSelectionStart = m_CalendarSelectionStart
 
-        If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             ' Mode d'affichage par mois et par semaine
             ' 2 vues sont disponibles avec un mois de décalage
@@ -1069,7 +1069,7 @@ Public Class PlanningPrinting
                 m_DateFinMois2 = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, _objParamCal.DernierJourDuMois.Day)
 
             End If
-        ElseIf m_ModeAffichagePlanning = 2 OrElse m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
 
             ' Mode d'affichage par semaine
             ' 2 vues sont disponibles avec une semaine de décalage
@@ -1117,7 +1117,7 @@ Public Class PlanningPrinting
         Dim CalendarSelectionStart As Date
         CalendarSelectionStart = m_CalendarSelectionStart
 
-        If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             ' Mode d'affichage par mois et par semaine
             ' 2 vues sont disponibles avec un mois de décalage
@@ -1150,7 +1150,7 @@ Public Class PlanningPrinting
             m_DateFinMois2 = New Date(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, _Chantier.ParamCal2.DernierJourDuMois.Day)
 
 
-        ElseIf m_ModeAffichagePlanning = 2 OrElse m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
 
             ' Mode d'affichage par semaine
             ' 2 vues sont disponibles avec une semaine de décalage

@@ -702,7 +702,7 @@ Public Class PlanningPrintingMulti
     ''' 3 = Planning multi mois.
     ''' </summary>
     ''' <remarks></remarks>
-    Protected m_ModeAffichagePlanning As Short = 3
+    Protected m_ModeAffichagePlanning As Short = ModeAffichagePlanningEnum.MensuelMulti
     ''' <summary>
     ''' initialise_date treats 1 and 3 alike, where calendar 2 is the next month, and 2 and 4
     ''' alike, where calendar 2 starts from the next day. Other values leave the month fields
@@ -1332,7 +1332,7 @@ Public Class PlanningPrintingMulti
         ' m_DateFinMoisN from CalendarSelectionStart. Modes 1 and 3 behave alike, as do 2 and
         ' 4; any other mode changes nothing.
         Dim currentDate As Date = m_CalendarSelectionStart
-        If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             ' Calendar 1 shows the month of CalendarSelectionStart; the day is ignored in
             ' these modes.
@@ -1361,7 +1361,7 @@ Public Class PlanningPrintingMulti
                 m_DateDebutMois2 = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
                 m_DateFinMois2 = New Date(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, _objParamCal.DernierJourDuMois.Day)
             End If
-        ElseIf m_ModeAffichagePlanning = 2 OrElse m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
             ' In modes 2 and 4 the day is also kept in JourCourant, but the bounds still cover
             ' the whole month.
             If _objParamCal.IdCalendrier = 1 Then
@@ -1401,7 +1401,7 @@ Public Class PlanningPrintingMulti
         ' site at once. m_DateDebutMois1/2 end with this site's values, which are the same for
         ' every site.
         Dim currentDate As Date = m_CalendarSelectionStart
-        If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             _Chantier.ParamCal1.AnneeCourante = currentDate.Year
             _Chantier.ParamCal1.MoisCourant = currentDate.Month
@@ -1423,7 +1423,7 @@ Public Class PlanningPrintingMulti
             m_DateDebutMois2 = New Date(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1)
             m_DateFinMois2 = New Date(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, _Chantier.ParamCal2.DernierJourDuMois.Day)
 
-        ElseIf m_ModeAffichagePlanning = 2 OrElse m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
             _Chantier.ParamCal1.AnneeCourante = currentDate.Year
             _Chantier.ParamCal1.MoisCourant = currentDate.Month
             _Chantier.ParamCal1.JourCourant = currentDate.Day
