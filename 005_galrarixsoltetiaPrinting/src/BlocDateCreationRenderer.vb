@@ -53,12 +53,12 @@ Public Class BlocDateCreationRenderer
 
 
         'Calcul de la hauteur du texte
-        Dim _sg As XSize = g.MeasureString(cstLib & m_Bloc.DateCreation.ToShortDateString, _font, XStringFormats.TopLeft)
-        Dim nbLigneDateCreation As Integer = m_pdfTools.CalculNombreLigneUtilisee(_sg, m_Bloc.Rectangle.Width)
+        Dim tailleTexte As XSize = g.MeasureString(cstLib & m_Bloc.DateCreation.ToShortDateString, _font, XStringFormats.TopLeft)
+        Dim nbLigneDateCreation As Integer = m_pdfTools.CalculNombreLigneUtilisee(tailleTexte, m_Bloc.Rectangle.Width)
 
 
-        resultat.Width = CType(_sg.Width, Single)
-        resultat.Height = CType(_sg.Height, Single)
+        resultat.Width = CType(tailleTexte.Width, Single)
+        resultat.Height = CType(tailleTexte.Height, Single)
 
         ' The result is never smaller than the block rectangle, so callers reserve the whole
         ' configured area even for short text.
