@@ -194,7 +194,7 @@ Public Class CboFacturesMultiWpf
         Dim _criteria As New CoreStd.FactEntete2018Filtre
         _criteria.DateDebutPeriode = Me.DateDebutPeriode
         _criteria.DateFinPeriode = Me.DateFinPeriode
-        _criteria.TypeFacture = 1
+        _criteria.TypeFacture = CoreStd.FactureTypeEnum.Facture
         _criteria.IdClientFacturer = Me.IdClient
         Me.m_Factentetes = ServiceStd.ServiceFactory.CreateServiceFacture2018.GetFactEntete2018ListByFiltre(_criteria)
     End Sub
@@ -202,17 +202,17 @@ Public Class CboFacturesMultiWpf
         Dim _criteria As New CoreStd.FactEntete2018Filtre
         _criteria.DateDebutPeriode = Me.DateDebutPeriode
         _criteria.DateFinPeriode = Me.DateFinPeriode
-        _criteria.TypeFacture = 4
+        _criteria.TypeFacture = CoreStd.FactureTypeEnum.FactureAcompte
         _criteria.IdClientFacturer = Me.IdClient
-        _criteria.ListStatut.Add(7)
-        _criteria.ListStatut.Add(31)
-        _criteria.ListStatut.Add(8)
-        _criteria.ListStatut.Add(5)
+        _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteBrouillon)
+        _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteBrouillonAvecNumeroManuel)
+        _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteEditee)
+        _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteIntegree)
         ' Statuses 6 and 17 are requested only when UniquementAcompteNonUtiliser is False. The
         ' other four are always requested.
         If Not Me.UniquementAcompteNonUtiliser Then
-            _criteria.ListStatut.Add(6)
-            _criteria.ListStatut.Add(17)
+            _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteIntegreeEtDeduite)
+            _criteria.ListStatut.Add(CoreStd.StatutFactureEnum.FactureAcompteIntegreeAvantCbo)
         End If
         Me.m_Factentetes = ServiceStd.ServiceFactory.CreateServiceFacture2018.GetFactEntete2018ListByFiltre(_criteria)
     End Sub
@@ -224,14 +224,14 @@ Public Class CboFacturesMultiWpf
         Dim _criteria As New CoreStd.FactEntete2018Filtre
         _criteria.DateDebutPeriode = Me.DateDebutPeriode
         _criteria.DateFinPeriode = Me.DateFinPeriode
-        _criteria.TypeFacture = 2
+        _criteria.TypeFacture = CoreStd.FactureTypeEnum.Avoir
         Me.m_Factentetes = ServiceStd.ServiceFactory.CreateServiceFacture2018.GetFactEntete2018ListByFiltre(_criteria)
     End Sub
     Public Sub LoadDevis()
         Dim _criteria As New CoreStd.FactEntete2018Filtre
         _criteria.DateDebutPeriode = Me.DateDebutPeriode
         _criteria.DateFinPeriode = Me.DateFinPeriode
-        _criteria.TypeFacture = 3
+        _criteria.TypeFacture = CoreStd.FactureTypeEnum.Devis
         Me.m_Factentetes = ServiceStd.ServiceFactory.CreateServiceFacture2018.GetFactEntete2018ListByFiltre(_criteria)
     End Sub
 
@@ -246,13 +246,13 @@ Public Class CboFacturesMultiWpf
             ' Each value calls the loader that filters on that same TypeFacture. Any other value,
             ' including the default 0, loads every type for the client and period.
             Select Case Me.m_TypeFacture
-                Case 4
+                Case CoreStd.FactureTypeEnum.FactureAcompte
                     Me.LoadFactureAcompte()
-                Case 1
+                Case CoreStd.FactureTypeEnum.Facture
                     Me.LoadFacture()
-                Case 3
+                Case CoreStd.FactureTypeEnum.Devis
                     Me.LoadDevis()
-                Case 2
+                Case CoreStd.FactureTypeEnum.Avoir
                     Me.LoadFactureAvoir()
                 Case Else
                     Me.LoadAllFacture()
