@@ -381,14 +381,14 @@ Public Class CboFacturesMultiWpf
     Public Function GetMontantTotalFactureSelected() As Decimal
 
         Dim lstFacture As CoreStd.FactEntete2018List = Me.GetSelectedFactureList
-        Dim MontantTotalAhvRb As Decimal = 0D
+        Dim montantTotal As Decimal = 0D
         If lstFacture IsNot Nothing AndAlso lstFacture.Count > 0 Then
             For Each itm As CoreStd.FactEntete2018 In lstFacture
-                MontantTotalAhvRb = MontantTotalAhvRb + itm.MontantFacture
+                montantTotal = montantTotal + itm.MontantFacture
             Next
         End If
 
-        Return MontantTotalAhvRb
+        Return montantTotal
 
     End Function
 
