@@ -97,7 +97,7 @@ Public Class CboFacturesMultiWpf
         End Set
     End Property
 
-    Public Property CategorieAnnonces As CoreStd.FactEntete2018List
+    Public Property FactEntetes As CoreStd.FactEntete2018List
         Get
             Return m_Factentetes
         End Get
@@ -237,7 +237,7 @@ Public Class CboFacturesMultiWpf
 
     ''' <summary>
     ''' Queries again whenever the held list is Nothing or empty, so an empty result is queried on
-    ''' every call. A non-empty list set through CategorieAnnonces is shown without loading.
+    ''' every call. A non-empty list set through FactEntetes is shown without loading.
     ''' </summary>
     Public Sub ShowFactures()
 
