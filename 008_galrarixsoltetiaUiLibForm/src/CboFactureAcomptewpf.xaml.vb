@@ -83,7 +83,7 @@ Public Class CboFacturesWpf
     ''' Same list the Load methods fill and ShowFactures displays. A non-empty list set here is
     ''' shown as is by ShowFactures() with no service call.
     ''' </summary>
-    Public Property CategorieAnnonces As FactEntete2018List
+    Public Property FactEntetes As FactEntete2018List
         Get
             Return m_Factentetes
         End Get
@@ -230,7 +230,7 @@ Public Class CboFacturesWpf
 
     Public Sub ShowFactures()
         ' Reloads only when the list is Nothing or empty. A non-empty list from an earlier load or
-        ' from CategorieAnnonces is reused even if TypeFacture, IdClient or the dates changed
+        ' from FactEntetes is reused even if TypeFacture, IdClient or the dates changed
         ' since. Call ClearListFactures first to force a reload.
         If m_Factentetes Is Nothing OrElse m_Factentetes.Count = 0 Then
             Select Case m_TypeFacture
