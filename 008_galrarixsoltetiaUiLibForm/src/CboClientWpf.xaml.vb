@@ -43,10 +43,7 @@ Public Class CboClientWpf
     End Property
 
     Public Function CheckValues() As Boolean
-        Dim bRet As Boolean = True
-
-
-        Return bRet
+        Return True
     End Function
 
     Public Sub PerformLoad()

@@ -59,8 +59,7 @@ Public Class CboFacturesWpf
     End Property
 
     Public Function checkValues() As Boolean
-        Dim ok As Boolean = True
-        Return ok
+        Return True
     End Function
 
     Private Sub Cbo_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Cbo.SelectionChanged

@@ -55,9 +55,7 @@ Public Class CboFacturesMultiWpf
     End Property
 
     Function checkValues() As Boolean
-        Dim ret As Boolean = True
-
-        Return ret
+        Return True
     End Function
 
 #End Region

@@ -37,8 +37,7 @@ Public Class CboPermisConduireWpf
 
 
     Public Function checkValues() As Boolean
-        Dim bResult As Boolean = True
-        Return bResult
+        Return True
     End Function
 
 

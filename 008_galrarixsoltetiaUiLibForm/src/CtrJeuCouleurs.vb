@@ -69,9 +69,7 @@ Public Class CtrJeuCouleurs
     End Sub
     Public Function checkValues() As Boolean
 
-        Dim bRet As Boolean = True
-
-        Return bRet
+        Return True
     End Function
     Public Sub ShowJeuCouleur()
 

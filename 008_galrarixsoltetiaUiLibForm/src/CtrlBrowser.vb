@@ -86,9 +86,7 @@ Public Class CtrlBrowser
         End Get
     End Property
     Public Function checkValues() As Boolean
-        Dim s As Boolean = True
-
-        Return (s)
+        Return (True)
     End Function
 
     Public Sub ShowIEVersion()

@@ -66,11 +66,7 @@ Partial Public Class CtrlCboArticleComptableWpf
         End Get
     End Property
     Public Function checkValues() As Boolean
-        Dim r As Boolean = True
-
-        r = r
-
-        Return r
+        Return True
 
     End Function
 

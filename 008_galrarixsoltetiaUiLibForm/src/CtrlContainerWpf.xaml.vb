@@ -28,8 +28,7 @@ Public Class CtrlContainerWpf : Implements IContainable
     ''' </summary>
     Public Function PerformOK() As Boolean Implements IContainable.PerformOK
 
-        Dim cheked As Boolean = checkValues()
-        Return cheked
+        Return checkValues()
 
     End Function
 
@@ -50,8 +49,7 @@ Public Class CtrlContainerWpf : Implements IContainable
 
     Public Function checkValues() As Boolean
 
-        Dim bIsError As Boolean = True
-        Return bIsError
+        Return True
 
     End Function
 

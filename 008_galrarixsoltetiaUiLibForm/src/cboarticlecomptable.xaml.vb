@@ -81,8 +81,7 @@ Partial Public Class CboArticleComptable
     End Property
 
     Public Function checkValues() As Boolean
-        Dim _Result As Boolean = True
-        Return _Result
+        Return True
     End Function
 
     Public Sub PerformLoad()

@@ -42,8 +42,7 @@ Partial Public Class CboCategorieAnnonceWpf
     End Property
 
     Public Function checkValues() As Boolean
-        Dim isValid As Boolean = True
-        Return isValid
+        Return True
     End Function
 
     Public Event CategorieAnnonceSelected As EventHandler

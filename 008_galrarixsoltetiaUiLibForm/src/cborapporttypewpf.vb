@@ -44,8 +44,7 @@ Public Class CboRapportTypeWpf
     End Property
 
     Public Function checkValues() As Boolean
-        Dim myRes As Boolean = True
-        Return myRes
+        Return True
     End Function
 
     Public Delegate Sub TypeRapportEventHandler(sender As Object, e As EventSimpleIntegerEventArgs)

@@ -44,8 +44,7 @@ Partial Public Class CboSousCategorieAnnonceWpf
     End Property
 
     Public Function checkValues() As Boolean
-        Dim isValid As Boolean = True
-        Return isValid
+        Return True
     End Function
 #End Region
 
