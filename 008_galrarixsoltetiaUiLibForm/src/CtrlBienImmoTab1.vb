@@ -63,7 +63,7 @@ Public Class CtrlBienImmoTab1
         If ((txtIdItem.Text <> "") AndAlso (EstCreationDupliquer = False)) Then
             m_CurrentBienImmo.IdItem = CInt(txtIdItem.Text) ' ne devrait pas etre mis a jour (readonly) en principe
         Else
-            m_CurrentBienImmo.IdItem = CInt(0)
+            m_CurrentBienImmo.IdItem = 0
         End If
 
         ' With no type selected, the property keeps its previous type id.

@@ -351,7 +351,7 @@ Public Class CtrlClients
             ' DataPropertyName.
             If e.ColumnIndex = colTypeClient.Index Then
                 If TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is galrarix.soltetia.CoreStd.Client Then
-                    Dim row As DataGridViewRow = CType(DataGridView1.Rows(e.RowIndex), DataGridViewRow)
+                    Dim row As DataGridViewRow = DataGridView1.Rows(e.RowIndex)
                     Dim tmpType As Short = CType(row.DataBoundItem, galrarix.soltetia.CoreStd.Client).TypeClient
                     e.Value = galrarix.soltetia.CoreStd.ClientTypeEnumTools.GetLibelle(tmpType)
                 End If

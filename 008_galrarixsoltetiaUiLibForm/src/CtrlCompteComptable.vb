@@ -198,7 +198,7 @@ Public Class CtrlCompteComptable
 
         ' Filling the boxes fires the TextChanged handlers, which clear any error shown from an
         ' earlier check.
-        Me.txtId.Text = CStr(CInt(m_CurrentCompteComptable.Id))
+        Me.txtId.Text = CStr(m_CurrentCompteComptable.Id)
         Me.txtLibelle.Text = m_CurrentCompteComptable.Libelle
         Me.txtCodeComptable.Text = m_CurrentCompteComptable.CodeComptable
 

@@ -103,7 +103,7 @@ Public Class CtrlDepotGaranties
             Dim tmp As DepotGarantie = DepotGarantieCtrl.CurrentDepotGarantie
             ' The deposit is inserted before it is added to the grid, so a failed insert leaves
             ' the list unchanged.
-            svc.InsertDepotGarantie(DirectCast(tmp, DepotGarantie))
+            svc.InsertDepotGarantie(tmp)
             ' The id is read back from the service's current maximum after the insert.
             tmp.IdDepotGarantie = svc.GetMaxId()
             m_DepotGaranties.Add(tmp)

@@ -315,7 +315,7 @@ Public Class CtrlExerciceComptables
                     Dim tb As TextBox = TryCast(e.EditingElement, System.Windows.Controls.TextBox)
                     If tb IsNot Nothing Then
                         If tb.Text <> "" Then
-                            tmpExerciceComptable.Libelle = CType(tb.Text, String)
+                            tmpExerciceComptable.Libelle = tb.Text
                         End If
                     End If
 
