@@ -89,9 +89,7 @@ Public Class CboAccessoire
     <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Property SelectedAccessoire As Accessoire
         Get
-            Dim funcValue As Accessoire
-            funcValue = CType(cbo.SelectedItem, Accessoire)
-            Return funcValue
+            Return CType(cbo.SelectedItem, Accessoire)
         End Get
         Set(value As Accessoire)
             cbo.SelectedItem = value
