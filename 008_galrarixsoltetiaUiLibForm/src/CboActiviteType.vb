@@ -110,7 +110,7 @@ Public Class CboActiviteType
     Public Sub SelectLocation()
         Dim item As ActiviteType
         For Each item In Me.Cbo.Items
-            If item.IdActiviteType = 1 Then
+            If item.IdActiviteType = ActiviteTypeEnum.Location Then
                 Me.Cbo.SelectedItem = item
                 Return
             End If

@@ -70,7 +70,7 @@ Imports galrarix.soltetia.ServiceStd
         End Set
     End Property
 
-    Private m_ModeClassementItem As Short = 2
+    Private m_ModeClassementItem As Short = ModeClassementItemEnum.ParOrdreAlphabetique
     Public Property ModeClassementItem As Short
         Get
             Return m_ModeClassementItem

@@ -117,10 +117,10 @@ Partial Public Class CtrlBienImmobilierWPF
         End If
 
         ' Both ids are set on every save, before the tabs write their data.
-        m_CurrentBienImmo.IdItemGroup = 3
+        m_CurrentBienImmo.IdItemGroup = ItemGroupTypeEnum.BienImmobilier
 
         ' Dans le gestionnaire de propriétés, le bien n'est pas une activité 
-        m_CurrentBienImmo.IdActiviteType = 1
+        m_CurrentBienImmo.IdActiviteType = ActiviteTypeEnum.Location
 
         ' Re-assign the tabs because the property may have just been created above; without this
         ' they would write into the previous object or Nothing.

@@ -159,7 +159,7 @@ Public Class cboItemGroupType
         End If
 
         For Each itm In Me.m_ItemGroupTypes
-            If itm.IdItemGroupType = 1 Then
+            If itm.IdItemGroupType = ItemGroupTypeEnum.Generic Then
                 itm.Libelle = genericElement.NomGenericItem
             End If
             lst.Add(itm)
