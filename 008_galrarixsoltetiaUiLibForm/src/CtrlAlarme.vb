@@ -204,7 +204,7 @@ Public Class CtrlAlarme
         m_CurrentAlarme.DateDebut = m_CurrentAlarme.DateDeclenchement
         ' The event spans one minute, starting at the trigger time.
         m_CurrentAlarme.DateFin = m_CurrentAlarme.DateDeclenchement.AddMinutes(1)
-        m_CurrentAlarme.IdTypeEvenement = 3
+        m_CurrentAlarme.IdTypeEvenement = EvenementTypeEnum.Alarme
         ' These identifiers are reset to 0 on every update, whatever the alarm held before.
         m_CurrentAlarme.IdClientAFacturer = 0
         m_CurrentAlarme.IdChantier = 0
