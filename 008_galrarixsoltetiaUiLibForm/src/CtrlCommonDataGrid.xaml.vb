@@ -172,7 +172,7 @@ Partial Public Class CtrlCommonDataGrid
     End Sub
 
     Private Sub ContextMenu_AjouterFacture(sender As Object, e As RoutedEventArgs)
-        Me.AjouterFacture(1)
+        Me.AjouterFacture(FactureTypeEnum.Facture)
     End Sub
 
     ''' <summary>
@@ -182,7 +182,7 @@ Partial Public Class CtrlCommonDataGrid
     Public Sub AjouterFacture(ByVal _TypeFacture As Short)
         Dim tmpCtrlFact As New CtrlFactureWpf
         tmpCtrlFact.TypeFacture = _TypeFacture
-        If (_TypeFacture = 1) Then
+        If (_TypeFacture = FactureTypeEnum.Facture) Then
             tmpCtrlFact.TitreFormulaire = "Facture..."
         Else
             tmpCtrlFact.TitreFormulaire = "Avoir..."
@@ -221,7 +221,7 @@ Partial Public Class CtrlCommonDataGrid
         ' unsaved header does nothing.
         If Not _tmpFactEntete Is Nothing AndAlso _tmpFactEntete.Id > 0 Then
             Dim tmpCtrlFact As New CtrlFactureWpf
-            If (_tmpFactEntete.TypeFacture = 1) Then
+            If (_tmpFactEntete.TypeFacture = FactureTypeEnum.Facture) Then
                 tmpCtrlFact.TitreFormulaire = "Facture..."
             Else
                 tmpCtrlFact.TitreFormulaire = "Avoir..."
@@ -238,7 +238,7 @@ Partial Public Class CtrlCommonDataGrid
             If frm.ShowDialog = DialogResult.Cancel Then
                 tmpCtrlFact.UpdateFacture()
                 If Not tmpCtrlFact.CurrentFacture2018 Is Nothing Then
-                    If tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = 4 Then
+                    If tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = StatutFactureEnum.FactureDesactivee Then
                         System.Windows.Forms.MessageBox.Show("Modification interdite : impossible de modifier une facture ayant le statut 'désactivé' ")
                     ElseIf tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = 4 Then
                         System.Windows.Forms.MessageBox.Show("Modification interdite : impossible de modifier une facture ayant le statut 'avoir automatique' ")
