@@ -14,7 +14,7 @@ Class CtrlCalendarWPF
     ''' 1 => planning des journees ou des semaines pour 1 seul client ou 1 seule prestation ou 1 seule ressource
     ''' 3 => planning pour plusieurs ressources sur la journee
     ''' </summary>
-    Dim m_ModeAffichagePlanning As Short = 3
+    Dim m_ModeAffichagePlanning As Short = ModeAffichagePlanningEnum.MensuelMulti
     Public Property ModeAffichagePlanning As Short
         Get
             Return m_ModeAffichagePlanning
@@ -22,7 +22,7 @@ Class CtrlCalendarWPF
         Set(value As Short)
             m_ModeAffichagePlanning = value
             ' Modes 1 and 3 keep the calendar in year view; every other value uses month view.
-            If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+            If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
                 Cal1.DisplayMode = CalendarMode.Year
             Else
                 Cal1.DisplayMode = CalendarMode.Month
@@ -61,7 +61,7 @@ Class CtrlCalendarWPF
 
         ' In year view the chosen month comes from DisplayDate; SelectedDate is only read in month
         ' view.
-        If ModeAffichagePlanning = 1 OrElse ModeAffichagePlanning = 3 Then
+        If ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             ' Double-clicking the date already stored raises no event; only the date part of the
             ' stored value is compared.
@@ -87,7 +87,7 @@ Class CtrlCalendarWPF
     Private Sub Cal1_DisplayModeChanged(sender As Object, e As CalendarModeChangedEventArgs) Handles Cal1.DisplayModeChanged
 
         ' si planning multi resource ( avec fond d'agenda )
-        If m_ModeAffichagePlanning = 1 OrElse m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel OrElse m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
             ' On oblige l'affichage en mode ANNEE - 07/08/2015
             Cal1.DisplayMode = CalendarMode.Year
         Else
