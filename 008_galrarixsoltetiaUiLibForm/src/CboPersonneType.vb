@@ -35,9 +35,9 @@ Public Class CboPersonneType
     ''' </summary>
     Private Sub AddElementAucun(ByVal lst As CoreStd.PersonneTypeList)
         If Me.m_ShowElementAucun = True Then
-            Dim couloirAucun As New CoreStd.PersonneType
-            couloirAucun.Libelle = "Aucun"
-            lst.Insert(0, couloirAucun)
+            Dim personneTypeAucun As New CoreStd.PersonneType
+            personneTypeAucun.Libelle = "Aucun"
+            lst.Insert(0, personneTypeAucun)
         End If
     End Sub
 
