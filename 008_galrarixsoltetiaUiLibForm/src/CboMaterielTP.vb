@@ -43,9 +43,9 @@ Public Class CboMaterielTP
 
     Private Sub AddElementAucun(ByVal lst As MaterielTPList)
         If Me.ShowElementAucun Then
-            Dim _GroupeEnf = New MaterielTP
-            _GroupeEnf.Libelle = "Aucun"
-            lst.Insert(0, _GroupeEnf)
+            Dim elementAucun = New MaterielTP
+            elementAucun.Libelle = "Aucun"
+            lst.Insert(0, elementAucun)
         End If
     End Sub
 
@@ -80,10 +80,10 @@ Public Class CboMaterielTP
     End Sub
 
     Public Sub SelectMaterielTPByIdITem(ByVal _idItem As Short)
-        For Each _groupe As MaterielTP In cbo.Items
+        For Each materiel As MaterielTP In cbo.Items
             ' The loop does not stop at a match, so with duplicate ids the last one stays
             ' selected. With no match the selection is left unchanged.
-            If _groupe.IdItem = _idItem Then cbo.SelectedItem = _groupe
+            If materiel.IdItem = _idItem Then cbo.SelectedItem = materiel
         Next
     End Sub
 
