@@ -34,11 +34,11 @@ Public Class CboClientWpf
     ''' </summary>
     Public ReadOnly Property Properties() As ContainableProperties Implements IContainable.Properties
         Get
-            Dim te As New ContainableProperties
-            te.Title = "Clients..."
-            te.BackColor = Drawing.Color.Thistle
-            te.NoAcceptBouton = True
-            Return te
+            Dim props As New ContainableProperties
+            props.Title = "Clients..."
+            props.BackColor = Drawing.Color.Thistle
+            props.NoAcceptBouton = True
+            Return props
         End Get
     End Property
 
