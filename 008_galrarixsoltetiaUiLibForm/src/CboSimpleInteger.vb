@@ -51,8 +51,8 @@ Public Class CboSimpleInteger
     ''' the change handler overwrites the stored value with that item. With an empty list the given
     ''' value stays.
     ''' </summary>
-    Public Sub setValeurComboInteger(_bVal As Integer)
-        Me.m_SelectedNombre = _bVal
+    Public Sub setValeurComboInteger(_val As Integer)
+        Me.m_SelectedNombre = _val
         If (Cbo.Items.Contains(Me.m_SelectedNombre)) Then
             Cbo.SelectedItem = Me.m_SelectedNombre
         Else
