@@ -7,7 +7,7 @@ Partial Public Class CtrlCboArticleComptableWpf
 #Region "Events"
 
     Public Shared Event MyTest2 As EventHandler
-    Public Event CodeArticleSelected As MyTest
+    Public Event CodeArticleSelected As CodeArticleSelectedEventHandler
 
 #End Region
 
@@ -146,5 +146,5 @@ Partial Public Class CtrlCboArticleComptableWpf
     ''' <summary>
     ''' Signature of CodeArticleSelected; the event args carry the selected article's Id.
     ''' </summary>
-    Public Delegate Sub MyTest(ByVal sender As Object, ByVal e As EventCodeArticleSelectedEventArgs)
+    Public Delegate Sub CodeArticleSelectedEventHandler(ByVal sender As Object, ByVal e As EventCodeArticleSelectedEventArgs)
 End Class
