@@ -624,7 +624,7 @@ Public Class CtrlEditFormule
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Function
@@ -662,7 +662,7 @@ Public Class CtrlEditFormule
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             Return -1
 
         End Try

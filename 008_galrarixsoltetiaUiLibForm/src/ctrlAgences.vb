@@ -146,7 +146,7 @@ Public Class CtrlAgences
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
 
 
@@ -235,7 +235,7 @@ Public Class CtrlAgences
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -300,7 +300,7 @@ Public Class CtrlAgences
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreate))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
