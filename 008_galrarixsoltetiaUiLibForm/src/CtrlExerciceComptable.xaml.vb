@@ -134,7 +134,7 @@ Partial Public Class CtrlExerciceComptable
     ''' <summary>
     ''' CurrentExercice must be assigned before calling this.
     ''' </summary>
-    Public Sub ShowEcritureComptable()
+    Public Sub ShowExerciceComptable()
         If m_CurrentExercice Is Nothing Then
             Throw New NullReferenceException("Aucun exercice comptable assignée au control de gestion")
         End If
@@ -162,7 +162,7 @@ Partial Public Class CtrlExerciceComptable
     End Sub
 
     ''' <summary>
-    ''' Editing a field clears its error highlight. Programmatic changes from ShowEcritureComptable
+    ''' Editing a field clears its error highlight. Programmatic changes from ShowExerciceComptable
     ''' clear it too.
     ''' </summary>
     Private Sub TxtLibelle_TextChanged(sender As Object, e As TextChangedEventArgs) Handles TxtLibelle.TextChanged

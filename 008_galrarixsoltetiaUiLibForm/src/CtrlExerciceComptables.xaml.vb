@@ -248,7 +248,7 @@ Public Class CtrlExerciceComptables
         Dim ctrl As New CtrlExerciceComptable
         ctrl.PerformLoad()
         ctrl.CurrentExercice = tmpExerciceComptable
-        ctrl.ShowEcritureComptable()
+        ctrl.ShowExerciceComptable()
         'Display the User Control
         Using frmCont As New FrmContainerWpf(ctrl, False)
         If frmCont.ShowDialog = Forms.DialogResult.OK Then
