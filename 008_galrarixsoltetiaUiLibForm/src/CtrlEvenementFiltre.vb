@@ -216,7 +216,7 @@ Public Class CtrlEvenementFiltre
 
             ' Type 3 also moves the client combo to id 0, on top of setting the type in the
             ' filter.
-            If CboEvtType1.SelectedEvenementType.IdEvenementType = 3 Then
+            If CboEvtType1.SelectedEvenementType.IdEvenementType = EvenementTypeEnum.Alarme Then
                 Me.CboClient1.SelectClientById(0)
             End If
         Else
