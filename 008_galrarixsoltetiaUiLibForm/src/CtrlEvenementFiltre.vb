@@ -253,13 +253,12 @@ Public Class CtrlEvenementFiltre
     End Function
 
     Public Function CheckDates() As Boolean
-        Dim retour As Boolean = True
         ' The full date-time values are compared, and equal start and end are accepted.
         If DTP_DebutEvt.GetDateTime > DTP_FinEvt.GetDateTime Then
             Me.ErrorProvider1.SetError(DTP_FinEvt, "La date de fin doit être supérieure à la date de début")
             Return False
         End If
-        Return retour
+        Return True
     End Function
 
 End Class
