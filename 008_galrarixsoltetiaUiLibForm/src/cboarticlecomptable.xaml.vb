@@ -244,21 +244,21 @@ Partial Public Class CboArticleComptable
     ''' Handled on Loaded because the template parts can be found by then.
     ''' </summary>
     Private Sub cbo_loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Cbo.Loaded
-        Dim m_popup As System.Windows.Controls.Primitives.Popup = TryCast(Cbo.Template.FindName("PART_Popup", Cbo), System.Windows.Controls.Primitives.Popup)
-        Dim m_Txt As System.Windows.Controls.TextBox = TryCast(Cbo.Template.FindName("PART_EditableTextBox", Cbo), System.Windows.Controls.TextBox)
-        If (m_Txt IsNot Nothing AndAlso m_popup IsNot Nothing AndAlso m_Txt IsNot m_FilterTxt) Then
-            m_FilterTxt = m_Txt
-            AddHandler m_Txt.TextChanged, Sub(o, args)
+        Dim popupCbo As System.Windows.Controls.Primitives.Popup = TryCast(Cbo.Template.FindName("PART_Popup", Cbo), System.Windows.Controls.Primitives.Popup)
+        Dim textBoxCbo As System.Windows.Controls.TextBox = TryCast(Cbo.Template.FindName("PART_EditableTextBox", Cbo), System.Windows.Controls.TextBox)
+        If (textBoxCbo IsNot Nothing AndAlso popupCbo IsNot Nothing AndAlso textBoxCbo IsNot m_FilterTxt) Then
+            m_FilterTxt = textBoxCbo
+            AddHandler textBoxCbo.TextChanged, Sub(o, args)
                                               ' Opens the drop-down on every keystroke so the
                                               ' filtered items are visible.
-                                              m_popup.IsOpen = True
+                                              popupCbo.IsOpen = True
                                               Cbo.Items.Filter = Function(item)
                                                                      ' Below 3 non-blank characters every item is shown.
                                                                      ' For example "ab" shows all; "abc" keeps items
                                                                      ' whose ToString() text contains "abc", ignoring
                                                                      ' case.
-                                                                     If m_Txt.Text.Trim().Length < 3 Then Return True
-                                                                     Return item.ToString().ToLower().Contains(m_Txt.Text.ToLower().Trim())
+                                                                     If textBoxCbo.Text.Trim().Length < 3 Then Return True
+                                                                     Return item.ToString().ToLower().Contains(textBoxCbo.Text.ToLower().Trim())
                                                                  End Function
                                           End Sub
         End If
