@@ -900,8 +900,8 @@ Public Class CtrlEditFormule
 
         ' Digits with an optional comma followed by at least one digit. "12" and "12,5" pass;
         ' "-3", "12,", ",5" and "1 000" fail, so negative values are rejected.
-        Dim m_reg As New Regex("^[0-9]\d*(\,\d+)?$")
-        Return m_reg.IsMatch(_str)
+        Dim reg As New Regex("^[0-9]\d*(\,\d+)?$")
+        Return reg.IsMatch(_str)
 
     End Function
 
