@@ -48,9 +48,9 @@ Public Class CboModeleTarification
 
     Private Sub AddElementAucun(ByVal lst As ModeleTarificationList)
         If m_ShowElementAucun Then
-            Dim et As New ModeleTarification
-            et.Libelle = "Aucun"
-            lst.Insert(0, et)
+            Dim elementAucun As New ModeleTarification
+            elementAucun.Libelle = "Aucun"
+            lst.Insert(0, elementAucun)
         End If
     End Sub
 

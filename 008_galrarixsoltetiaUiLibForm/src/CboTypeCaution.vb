@@ -39,9 +39,9 @@ Public Class CboTypeCaution
     Private Sub AddElementAucun(ByVal lst As galrarix.soltetia.CoreStd.CautionTypeList)
         ' This is read only while filling, so a later change needs another ShowCautionTypes call.
         If m_ShowElementAucun Then
-            Dim et As New galrarix.soltetia.CoreStd.CautionType
-            et.Libelle = "Aucun"
-            lst.Insert(0, et)
+            Dim elementAucun As New galrarix.soltetia.CoreStd.CautionType
+            elementAucun.Libelle = "Aucun"
+            lst.Insert(0, elementAucun)
         End If
     End Sub
 

@@ -38,9 +38,9 @@ Public Class CboTypeOperationComptable
 
     Private Sub AddElementAucun(ByVal lst As TypeOperationComptableList)
         If m_ShowElementAucun Then
-            Dim e As New TypeOperationComptable
-            e.Libelle = "Aucun"
-            lst.Insert(0, e)
+            Dim elementAucun As New TypeOperationComptable
+            elementAucun.Libelle = "Aucun"
+            lst.Insert(0, elementAucun)
         End If
     End Sub
 

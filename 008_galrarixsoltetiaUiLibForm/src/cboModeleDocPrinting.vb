@@ -53,11 +53,11 @@ Public Class cboModeleDocPrinting
         ' The flag is read only here, so changing ShowElementAucun takes effect at the next
         ' ShowModeleDocPrintings call.
         If Me.m_ShowElementAucun Then
-            Dim y As New ModeleDocPrinting
-            With y
+            Dim elementAucun As New ModeleDocPrinting
+            With elementAucun
                 .Libelle = "Aucune"
             End With
-            lst.Insert(0, y)
+            lst.Insert(0, elementAucun)
         End If
 
     End Sub

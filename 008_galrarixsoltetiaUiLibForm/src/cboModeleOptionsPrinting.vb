@@ -50,11 +50,11 @@ Public Class cboModeleOptionsPrinting
 
     Private Sub AddElementAucun(ByVal lst As ModeleOptionsPrintingList)
         If Me.m_ShowElementAucun Then
-            Dim y As New ModeleOptionsPrinting
-            With y
+            Dim elementAucun As New ModeleOptionsPrinting
+            With elementAucun
                 .Libelle = "Aucun"
             End With
-            lst.Insert(0, y)
+            lst.Insert(0, elementAucun)
         End If
 
     End Sub

@@ -84,11 +84,11 @@ Public Class CboRapportTypeWpf
 
     Private Sub AddElementAucun(ByVal lst As EditionTypeList)
         If Me.m_ShowElementAucun Then
-            Dim y As New EditionType
-            With y
+            Dim elementAucun As New EditionType
+            With elementAucun
                 .Libelle = "Aucun "
             End With
-            lst.Insert(0, y)
+            lst.Insert(0, elementAucun)
         End If
 
     End Sub
