@@ -81,7 +81,7 @@ Public Class CtrlAdresseSimple
         Return checkResult
     End Function
 
-    Private Sub CboSociete1_SocieteSelected(sender As Object, e As EventArgs) Handles CboDepartement1.DepartementSelected
+    Private Sub CboDepartement1_DepartementSelected(sender As Object, e As EventArgs) Handles CboDepartement1.DepartementSelected
         RaiseEvent CboSocieteSelectionChanged(Me, EventArgs.Empty)
     End Sub
     ''' <summary>
