@@ -7,7 +7,7 @@ Public Class CtrlAdresseComplete
     ''' <summary>
     ''' Raised whenever a department is picked in CboDepartement1.
     ''' </summary>
-    Public Event CboSocieteSelectionChanged As EventHandler
+    Public Event CboDepartementSelectionChanged As EventHandler
 
     Private m_CurrentAdresse As Adresse
     Private m_AppContext As ParametrageGeneral
@@ -71,7 +71,7 @@ Public Class CtrlAdresseComplete
 
 
     Private Sub CboDepartement1_DepartementSelected(sender As Object, e As EventArgs) Handles CboDepartement1.DepartementSelected
-        RaiseEvent CboSocieteSelectionChanged(Me, EventArgs.Empty)
+        RaiseEvent CboDepartementSelectionChanged(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>

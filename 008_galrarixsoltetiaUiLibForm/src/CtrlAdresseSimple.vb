@@ -4,7 +4,7 @@ Public Class CtrlAdresseSimple
     ''' <summary>
     ''' Raised each time the department combo reports a selection.
     ''' </summary>
-    Public Event CboSocieteSelectionChanged As EventHandler
+    Public Event CboDepartementSelectionChanged As EventHandler
     ''---------------------------------------------------------
     ''  Membres privés hors propriétés
     ''---------------------------------------------------------
@@ -82,7 +82,7 @@ Public Class CtrlAdresseSimple
     End Function
 
     Private Sub CboDepartement1_DepartementSelected(sender As Object, e As EventArgs) Handles CboDepartement1.DepartementSelected
-        RaiseEvent CboSocieteSelectionChanged(Me, EventArgs.Empty)
+        RaiseEvent CboDepartementSelectionChanged(Me, EventArgs.Empty)
     End Sub
     ''' <summary>
     ''' Call this before ShowAdresse so the combos have items to select by id.
