@@ -131,12 +131,12 @@ Public Class CtrlAlarme
     ''' <summary>
     ''' Date and time changes both raise CtrlAlarmDateChanged.
     ''' </summary>
-    Private Sub CtrlDateTimePiker1_DateChanged(sender As Object, e As EventArgs) Handles CtrlDateTimeAlarme.DTP_DateChanged
+    Private Sub CtrlDateTimeAlarme_DTP_DateChanged(sender As Object, e As EventArgs) Handles CtrlDateTimeAlarme.DTP_DateChanged
         ErrorProvider1.SetError(Me.CtrlDateTimeAlarme, String.Empty)
         RaiseEvent CtrlAlarmDateChanged(Me, EventArgs.Empty)
     End Sub
 
-    Private Sub CtrlDateTimePiker1_TimeChanged(sender As Object, e As EventArgs) Handles CtrlDateTimeAlarme.DTP_TimeChanged
+    Private Sub CtrlDateTimeAlarme_DTP_TimeChanged(sender As Object, e As EventArgs) Handles CtrlDateTimeAlarme.DTP_TimeChanged
         ErrorProvider1.SetError(Me.CtrlDateTimeAlarme, String.Empty)
         RaiseEvent CtrlAlarmDateChanged(Me, EventArgs.Empty)
     End Sub
