@@ -124,7 +124,7 @@ Public Class CtrlEvenementFiltre
         End If
     End Sub
 
-    Private Sub DTP_FinEvt_DTP_TimeChanged(sender As Object, e As EventArgs) Handles DTP_FinEvt.DTP_DateChanged
+    Private Sub DTP_FinEvt_DTP_DateChanged(sender As Object, e As EventArgs) Handles DTP_FinEvt.DTP_DateChanged
         If Filtre Is Nothing Then Filtre = New EvenementFiltre
 
         ' An unset picker (Date.MinValue) leaves the previous DateFin in the filter.
