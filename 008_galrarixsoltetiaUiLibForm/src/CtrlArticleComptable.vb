@@ -323,7 +323,7 @@ Public Class CtrlArticleComptable
     ''' A linked element with IdItem above 0 locks the price at zero and allows the default flag.
     ''' Otherwise the price is editable and the default flag is cleared and locked.
     ''' </summary>
-    Private Sub CboItems1_ItemSelected(sender As Object, e As EventArgs) Handles CboItemLier1.ItemSelected
+    Private Sub CboItemLier1_ItemSelected(sender As Object, e As EventArgs) Handles CboItemLier1.ItemSelected
         Me.ErrorProvider1.SetError(Me.CboItemLier1, String.Empty)
         If Me.CboItemLier1.SelectedItem IsNot Nothing AndAlso Me.CboItemLier1.SelectedItem.IdItem > 0 Then
             Me.txtPrixDefaut.Text = "0.0000"
