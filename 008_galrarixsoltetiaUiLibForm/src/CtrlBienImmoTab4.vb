@@ -17,8 +17,8 @@ Public Class CtrlBienImmoTab4
         Get
             Return m_AppContext
         End Get
-        Set(ByVal _V As galrarix.soltetia.CoreStd.ParametrageGeneral)
-            m_AppContext = _V
+        Set(ByVal Value As galrarix.soltetia.CoreStd.ParametrageGeneral)
+            m_AppContext = Value
         End Set
     End Property
     Public Property EstCreationDupliquer() As Boolean
