@@ -170,5 +170,5 @@ Partial Public Class CboSousCategorieAnnonceWpf
         Cbo.SelectedIndex = -1
     End Sub
 
-    Public Delegate Sub TypeRapportEventHandler(ByVal sender As Object, ByVal e As EventSimpleIntegerEventArgs)
+    Public Delegate Sub CboSousCatAnnonceEventHandler(ByVal sender As Object, ByVal e As EventSimpleIntegerEventArgs)
 End Class
