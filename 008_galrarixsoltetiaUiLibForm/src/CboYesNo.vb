@@ -41,14 +41,14 @@ Imports galrarix.soltetia.CoreStd
         ' Each call builds a fresh list, so entries never pile up; Non sits at index 0 and Oui at
         ' index 1, which SelectNo and SelectYes rely on.
         m_YesNos = New YesNoList
-        Dim yn As New YesNo
-        yn.id = 0
-        yn.Libelle = "Non"
-        m_YesNos.Add(yn)
-        Dim yo As New YesNo
-        yo.id = 1
-        yo.Libelle = "Oui"
-        m_YesNos.Add(yo)
+        Dim non As New YesNo
+        non.id = 0
+        non.Libelle = "Non"
+        m_YesNos.Add(non)
+        Dim oui As New YesNo
+        oui.id = 1
+        oui.Libelle = "Oui"
+        m_YesNos.Add(oui)
 
         With Cbo
             ' The data source is cleared before Items, because the combo box refuses direct
