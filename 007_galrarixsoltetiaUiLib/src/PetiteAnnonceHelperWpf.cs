@@ -40,15 +40,15 @@ namespace galrarix.soltetia.UiLib
                 return null;
             }
 
-            PetiteAnnonce paPa = new PetiteAnnonce();
+            PetiteAnnonce annonce = new PetiteAnnonce();
 
             // Zero ids, an empty URL and type 0 mark a new ad that has not been published yet.
-            paPa.IdAnnonce = 0;
-            paPa.UrlAnnonce = "";
-            paPa.TypeAnnonce = 0;
-            paPa.IdItemLoca = tmpItem2018.IdItem;
+            annonce.IdAnnonce = 0;
+            annonce.UrlAnnonce = "";
+            annonce.TypeAnnonce = 0;
+            annonce.IdItemLoca = tmpItem2018.IdItem;
 
-            paPa.Titre = tmpItem2018.PetiteAnnonce.Titre;
+            annonce.Titre = tmpItem2018.PetiteAnnonce.Titre;
 
             // The short text keeps at most the first 80 characters of the plain description. For
             // example, a 100-character description becomes its first 80 characters plus "...", 83
@@ -58,68 +58,68 @@ namespace galrarix.soltetia.UiLib
             {
                 if (tmpItem2018.DescriptifEnTextBrut.Length < 80)
                 {
-                    paPa.TexteCourt = tmpItem2018.DescriptifEnTextBrut;
+                    annonce.TexteCourt = tmpItem2018.DescriptifEnTextBrut;
                 }
                 else
                 {
-                    paPa.TexteCourt = tmpItem2018.DescriptifEnTextBrut.Substring(0, 80) + "...";
+                    annonce.TexteCourt = tmpItem2018.DescriptifEnTextBrut.Substring(0, 80) + "...";
                 }                
-                paPa.TexteLong = tmpItem2018.DescriptifEnTextBrut;
+                annonce.TexteLong = tmpItem2018.DescriptifEnTextBrut;
             }
             else
             {
-                paPa.TexteCourt = tmpItem2018.Libelle;
-                paPa.TexteLong = tmpItem2018.Libelle;
+                annonce.TexteCourt = tmpItem2018.Libelle;
+                annonce.TexteLong = tmpItem2018.Libelle;
             }
 
-            paPa.DateCreation = DateTime.Now;
-            paPa.DateModif = DateTime.Now;
-            paPa.Publier = true;
-            paPa.IdAnnonceur = 0;
+            annonce.DateCreation = DateTime.Now;
+            annonce.DateModif = DateTime.Now;
+            annonce.Publier = true;
+            annonce.IdAnnonceur = 0;
 
-            paPa.IdUserRegisterLoca = _AppContext.CurrentUserRegister.IdUserRegister;
-            paPa.IdItemLoca = tmpItem2018.IdItem;
+            annonce.IdUserRegisterLoca = _AppContext.CurrentUserRegister.IdUserRegister;
+            annonce.IdItemLoca = tmpItem2018.IdItem;
             // TypeClient is converted to bool, so any nonzero value marks the advertiser as
             // professional.
-            paPa.EstProfessionnel = Convert.ToBoolean(_AppContext.ClientUserLogiciel.TypeClient);
-            paPa.Email = _AppContext.ClientUserLogiciel.Adresse.Email1;
-            paPa.Tel = _AppContext.ClientUserLogiciel.Adresse.Tel1;
-            paPa.Pseudo = tmpItem2018.PetiteAnnonce.Pseudo;
+            annonce.EstProfessionnel = Convert.ToBoolean(_AppContext.ClientUserLogiciel.TypeClient);
+            annonce.Email = _AppContext.ClientUserLogiciel.Adresse.Email1;
+            annonce.Tel = _AppContext.ClientUserLogiciel.Adresse.Tel1;
+            annonce.Pseudo = tmpItem2018.PetiteAnnonce.Pseudo;
 
-            paPa.IdCategorie = tmpItem2018.PetiteAnnonce.IdCategorie;
-            paPa.IdSousCategorie = tmpItem2018.PetiteAnnonce.IdSousCategorie;
+            annonce.IdCategorie = tmpItem2018.PetiteAnnonce.IdCategorie;
+            annonce.IdSousCategorie = tmpItem2018.PetiteAnnonce.IdSousCategorie;
 
-            paPa.PrixPrincipal = tmpItem2018.PetiteAnnonce.PrixPrincipal;
+            annonce.PrixPrincipal = tmpItem2018.PetiteAnnonce.PrixPrincipal;
             // The price currency is the application currency's short symbol, not a value taken
             // from the ad.
-            paPa.DevisePrix = galrarix.soltetia.CoreStd.DeviseEnumTools.GetLibelleCourtSymbole(_AppContext.Devise);
-            paPa.EntetePrix = "";
-            paPa.Password = "XXXXZZZXXXX";
+            annonce.DevisePrix = galrarix.soltetia.CoreStd.DeviseEnumTools.GetLibelleCourtSymbole(_AppContext.Devise);
+            annonce.EntetePrix = "";
+            annonce.Password = "XXXXZZZXXXX";
 
-            paPa.IdPays = tmpItem2018.PetiteAnnonce.IdPays;
-            paPa.IdDepartement = tmpItem2018.PetiteAnnonce.IdDepartement;
-            paPa.NomDepartement = tmpItem2018.PetiteAnnonce.NomDepartement;
-            paPa.CodePostal = tmpItem2018.PetiteAnnonce.CodePostal;
-            paPa.IdVille = tmpItem2018.PetiteAnnonce.IdVille;
-            paPa.NomVille = tmpItem2018.PetiteAnnonce.NomVille;
+            annonce.IdPays = tmpItem2018.PetiteAnnonce.IdPays;
+            annonce.IdDepartement = tmpItem2018.PetiteAnnonce.IdDepartement;
+            annonce.NomDepartement = tmpItem2018.PetiteAnnonce.NomDepartement;
+            annonce.CodePostal = tmpItem2018.PetiteAnnonce.CodePostal;
+            annonce.IdVille = tmpItem2018.PetiteAnnonce.IdVille;
+            annonce.NomVille = tmpItem2018.PetiteAnnonce.NomVille;
 
-            paPa.Prix_Heure_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_BasseSaison;
-            paPa.Prix_Heure_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_MoyenneSaison;
-            paPa.Prix_Heure_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_HauteSaison;
-            paPa.Prix_Jour_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_BasseSaison;
-            paPa.Prix_Jour_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_MoyenneSaison;
-            paPa.Prix_Jour_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_HauteSaison;
-            paPa.Prix_Weekend_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_BasseSaison;
-            paPa.Prix_Weekend_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_MoyenneSaison;
-            paPa.Prix_Weekend_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_HauteSaison;
-            paPa.Prix_Semaine_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_BasseSaison;
-            paPa.Prix_Semaine_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_MoyenneSaison;
-            paPa.Prix_Semaine_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_HauteSaison;
-            paPa.Prix_Mois_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_BasseSaison;
-            paPa.Prix_Mois_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_MoyenneSaison;
-            paPa.Prix_Mois_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_HauteSaison;
-            paPa.CompteurVisite = 1;
-            return paPa;
+            annonce.Prix_Heure_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_BasseSaison;
+            annonce.Prix_Heure_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_MoyenneSaison;
+            annonce.Prix_Heure_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Heure_HauteSaison;
+            annonce.Prix_Jour_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_BasseSaison;
+            annonce.Prix_Jour_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_MoyenneSaison;
+            annonce.Prix_Jour_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Jour_HauteSaison;
+            annonce.Prix_Weekend_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_BasseSaison;
+            annonce.Prix_Weekend_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_MoyenneSaison;
+            annonce.Prix_Weekend_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Weekend_HauteSaison;
+            annonce.Prix_Semaine_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_BasseSaison;
+            annonce.Prix_Semaine_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_MoyenneSaison;
+            annonce.Prix_Semaine_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Semaine_HauteSaison;
+            annonce.Prix_Mois_BasseSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_BasseSaison;
+            annonce.Prix_Mois_MoyenneSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_MoyenneSaison;
+            annonce.Prix_Mois_HauteSaison = tmpItem2018.PetiteAnnonce.Prix_Mois_HauteSaison;
+            annonce.CompteurVisite = 1;
+            return annonce;
         }
     }
 }
