@@ -362,7 +362,7 @@ namespace galrarix.soltetia.UiLib
         private Boolean CheckFormatTarif(StringBuilder _st)
         {
             Boolean _bOK = true;
-            Boolean mvOk = false;
+            Boolean formatOk = false;
 
             var libelleChampUnvalide = "Le format de certain(s) champ(s) est incorrect";
 
@@ -377,379 +377,379 @@ namespace galrarix.soltetia.UiLib
                 // afterwards, so it survives. Marking the error before this assignment would lose
                 // the red border.
                 txtTarifDemiH_A.Text = txtTarifDemiH_A.Text.Replace(".", ",");
-                // mvOk is reused for every field and holds only the result of the field just
+                // formatOk is reused for every field and holds only the result of the field just
                 // tested.
-                mvOk = CheckRegexDecimal(txtTarifDemiH_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_A);
-                // mvOk is computed before this line, so every non-empty field is still tested and
+                formatOk = CheckRegexDecimal(txtTarifDemiH_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_A);
+                // formatOk is computed before this line, so every non-empty field is still tested and
                 // bordered after an earlier failure. The user sees all faulty fields at once, not
                 // only the first.
-                _bOK = _bOK && mvOk;
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifH_A.Text != "")
             {
                 txtTarifH_A.Text = txtTarifH_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifH_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifH_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDemiJ_A.Text != "")
             {
                 txtTarifDemiJ_A.Text = txtTarifDemiJ_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDemiJ_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDemiJ_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifJ_A.Text != "")
             {
                 txtTarifJ_A.Text = txtTarifJ_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifJ_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifJ_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif_TTC_J_A.Text != "")
             {
                 txtTarif_TTC_J_A.Text = txtTarif_TTC_J_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif_TTC_J_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif_TTC_J_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif2J_A.Text != "")
             {
                 txtTarif2J_A.Text = txtTarif2J_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif2J_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif2J_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif3J_A.Text != "")
             {
                 txtTarif3J_A.Text = txtTarif3J_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif3J_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif3J_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif4J_A.Text != "")
             {
                 txtTarif4J_A.Text = txtTarif4J_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif4J_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif4J_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif5J_A.Text != "")
             {
                 txtTarif5J_A.Text = txtTarif5J_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif5J_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif5J_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_A);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtTarifWeekend_A.Text != "")
             {
                 txtTarifWeekend_A.Text = txtTarifWeekend_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifWeekend_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifWeekend_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifSemaine_A.Text != "")
             {
                 txtTarifSemaine_A.Text = txtTarifSemaine_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifSemaine_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifSemaine_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifMois_A.Text != "")
             {
                 txtTarifMois_A.Text = txtTarifMois_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifMois_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifMois_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifTrimestre_A.Text != "")
             {
                 txtTarifTrimestre_A.Text = txtTarifTrimestre_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifTrimestre_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifTrimestre_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifAnnee_A.Text != "")
             {
                 txtTarifAnnee_A.Text = txtTarifAnnee_A.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifAnnee_A.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_A);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifAnnee_A.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_A);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDemiH_B.Text != "")
             {
                 txtTarifDemiH_B.Text = txtTarifDemiH_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDemiH_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDemiH_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifH_B.Text != "")
             {
                 txtTarifH_B.Text = txtTarifH_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifH_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifH_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDemiJ_B.Text != "")
             {
                 txtTarifDemiJ_B.Text = txtTarifDemiJ_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDemiJ_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDemiJ_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifJ_B.Text != "")
             {
                 txtTarifJ_B.Text = txtTarifJ_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifJ_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifJ_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_B);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtTarif_TTC_J_B.Text != "")
             {
                 txtTarif_TTC_J_B.Text = txtTarif_TTC_J_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif_TTC_J_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif_TTC_J_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif2J_B.Text != "")
             {
                 txtTarif2J_B.Text = txtTarif2J_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif2J_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif2J_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif3J_B.Text != "")
             {
                 txtTarif3J_B.Text = txtTarif3J_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif3J_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif3J_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif4J_B.Text != "")
             {
                 txtTarif4J_B.Text = txtTarif4J_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif4J_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif4J_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif5J_B.Text != "")
             {
                 txtTarif5J_B.Text = txtTarif5J_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif5J_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif5J_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_B);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtTarifWeekend_B.Text != "")
             {
                 txtTarifWeekend_B.Text = txtTarifWeekend_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifWeekend_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifWeekend_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifSemaine_B.Text != "")
             {
                 txtTarifSemaine_B.Text = txtTarifSemaine_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifSemaine_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifSemaine_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifMois_B.Text != "")
             {
                 txtTarifMois_B.Text = txtTarifMois_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifMois_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifMois_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifTrimestre_B.Text != "")
             {
                 txtTarifTrimestre_B.Text = txtTarifTrimestre_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifTrimestre_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifTrimestre_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifAnnee_B.Text != "")
             {
                 txtTarifAnnee_B.Text = txtTarifAnnee_B.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifAnnee_B.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_B);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifAnnee_B.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_B);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDemiH_C.Text != "")
             {
                 txtTarifDemiH_C.Text = txtTarifDemiH_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDemiH_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDemiH_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiH_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifH_C.Text != "")
             {
                 txtTarifH_C.Text = txtTarifH_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifH_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifH_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifH_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDemiJ_C.Text != "")
             {
                 txtTarifDemiJ_C.Text = txtTarifDemiJ_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDemiJ_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDemiJ_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDemiJ_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifJ_C.Text != "")
             {
                 txtTarifJ_C.Text = txtTarifJ_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifJ_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifJ_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifJ_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif_TTC_J_C.Text != "")
             {
                 txtTarif_TTC_J_C.Text = txtTarif_TTC_J_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif_TTC_J_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif_TTC_J_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif_TTC_J_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif2J_C.Text != "")
             {
                 txtTarif2J_C.Text = txtTarif2J_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif2J_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif2J_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif2J_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif3J_C.Text != "")
             {
                 txtTarif3J_C.Text = txtTarif3J_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif3J_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif3J_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif3J_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif4J_C.Text != "")
             {
                 txtTarif4J_C.Text = txtTarif4J_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif4J_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif4J_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif4J_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarif5J_C.Text != "")
             {
                 txtTarif5J_C.Text = txtTarif5J_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarif5J_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarif5J_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarif5J_C);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtTarifWeekend_C.Text != "")
             {
                 txtTarifWeekend_C.Text = txtTarifWeekend_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifWeekend_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifWeekend_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWeekend_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifSemaine_C.Text != "")
             {
                 txtTarifSemaine_C.Text = txtTarifSemaine_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifSemaine_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifSemaine_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSemaine_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifMois_C.Text != "")
             {
                 txtTarifMois_C.Text = txtTarifMois_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifMois_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifMois_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMois_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifTrimestre_C.Text != "")
             {
                 txtTarifTrimestre_C.Text = txtTarifTrimestre_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifTrimestre_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifTrimestre_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTrimestre_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifAnnee_C.Text != "")
             {
                 txtTarifAnnee_C.Text = txtTarifAnnee_C.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifAnnee_C.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_C);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifAnnee_C.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnnee_C);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtAssur1erJour.Text != "")
             {
                 txtAssur1erJour.Text = txtAssur1erJour.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtAssur1erJour.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtAssur1erJour);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtAssur1erJour.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtAssur1erJour);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtAssurJourSuivant.Text != "")
             {
                 txtAssurJourSuivant.Text = txtAssurJourSuivant.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtAssurJourSuivant.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtAssurJourSuivant);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtAssurJourSuivant.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtAssurJourSuivant);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtAssur1erJour_TTC.Text != "")
             {
                 txtAssur1erJour_TTC.Text = txtAssur1erJour_TTC.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtAssur1erJour_TTC.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtAssur1erJour_TTC);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtAssur1erJour_TTC.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtAssur1erJour_TTC);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtAssurJourSuivant_TTC.Text != "")
             {
                 txtAssurJourSuivant_TTC.Text = txtAssurJourSuivant_TTC.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtAssurJourSuivant_TTC.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtAssurJourSuivant_TTC);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtAssurJourSuivant_TTC.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtAssurJourSuivant_TTC);
+                _bOK = _bOK && formatOk;
             }
 
             // Only the number of rents is checked as an integer, unlike the decimal fields around
@@ -769,193 +769,193 @@ namespace galrarix.soltetia.UiLib
             if (txtRepasMatin.Text != "")
             {
                 txtRepasMatin.Text = txtRepasMatin.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtRepasMatin.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtRepasMatin);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtRepasMatin.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtRepasMatin);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtRepasMidi.Text != "")
             {
                 txtRepasMidi.Text = txtRepasMidi.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtRepasMidi.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtRepasMidi);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtRepasMidi.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtRepasMidi);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtRepasSoir.Text != "")
             {
                 txtRepasSoir.Text = txtRepasSoir.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtRepasSoir.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtRepasSoir);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtRepasSoir.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtRepasSoir);
+                _bOK = _bOK && formatOk;
             }
 
 
             if (txtTarifHonorairesAgence.Text != "")
             {
                 txtTarifHonorairesAgence.Text = txtTarifHonorairesAgence.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifHonorairesAgence.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifHonorairesAgence);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifHonorairesAgence.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifHonorairesAgence);
+                _bOK = _bOK && formatOk;
             }
 
             if (txt1erLoyer.Text != "")
             {
                 txt1erLoyer.Text = txt1erLoyer.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txt1erLoyer.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txt1erLoyer);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txt1erLoyer.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txt1erLoyer);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtLoyerSuivant.Text != "")
             {
                 txtLoyerSuivant.Text = txtLoyerSuivant.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtLoyerSuivant.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtLoyerSuivant);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtLoyerSuivant.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtLoyerSuivant);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtOptionAchat.Text != "")
             {
                 txtOptionAchat.Text = txtOptionAchat.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtOptionAchat.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtOptionAchat);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtOptionAchat.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtOptionAchat);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifAssurance.Text != "")
             {
                 txtTarifAssurance.Text = txtTarifAssurance.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifAssurance.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAssurance);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifAssurance.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAssurance);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifNettoyage.Text != "")
             {
                 txtTarifNettoyage.Text = txtTarifNettoyage.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifNettoyage.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifNettoyage);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifNettoyage.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifNettoyage);
+                _bOK = _bOK && formatOk;
             }
             if (txtTarifTaxeSejour.Text != "")
             {
                 txtTarifTaxeSejour.Text = txtTarifTaxeSejour.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifTaxeSejour.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTaxeSejour);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifTaxeSejour.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifTaxeSejour);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifSuppAdulte.Text != "")
             {
                 txtTarifSuppAdulte.Text = txtTarifSuppAdulte.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifSuppAdulte.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSuppAdulte);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifSuppAdulte.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSuppAdulte);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifSuppEnfant.Text != "")
             {
                 txtTarifSuppEnfant.Text = txtTarifSuppEnfant.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifSuppEnfant.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSuppEnfant);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifSuppEnfant.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifSuppEnfant);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifAnimaux.Text != "")
             {
                 txtTarifAnimaux.Text = txtTarifAnimaux.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifAnimaux.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnimaux);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifAnimaux.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifAnimaux);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifMenage.Text != "")
             {
                 txtTarifMenage.Text = txtTarifMenage.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifMenage.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMenage);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifMenage.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifMenage);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifDraps.Text != "")
             {
                 txtTarifDraps.Text = txtTarifDraps.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifDraps.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDraps);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifDraps.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifDraps);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifLinge.Text != "")
             {
                 txtTarifLinge.Text = txtTarifLinge.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifLinge.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifLinge);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifLinge.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifLinge);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifVaisselle.Text != "")
             {
                 txtTarifVaisselle.Text = txtTarifVaisselle.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifVaisselle.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifVaisselle);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifVaisselle.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifVaisselle);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifChauffage.Text != "")
             {
                 txtTarifChauffage.Text = txtTarifChauffage.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifChauffage.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifChauffage);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifChauffage.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifChauffage);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifElec.Text != "")
             {
                 txtTarifElec.Text = txtTarifElec.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifElec.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifElec);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifElec.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifElec);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifGaz.Text != "")
             {
                 txtTarifGaz.Text = txtTarifGaz.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifGaz.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifGaz);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifGaz.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifGaz);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifEau.Text != "")
             {
                 txtTarifEau.Text = txtTarifEau.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifEau.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifEau);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifEau.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifEau);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifInternet.Text != "")
             {
                 txtTarifInternet.Text = txtTarifInternet.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifInternet.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifInternet);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifInternet.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifInternet);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifOrdi.Text != "")
             {
                 txtTarifOrdi.Text = txtTarifOrdi.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifOrdi.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifOrdi);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifOrdi.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifOrdi);
+                _bOK = _bOK && formatOk;
             }
 
             if (txtTarifWifi.Text != "")
             {
                 txtTarifWifi.Text = txtTarifWifi.Text.Replace(".", ",");
-                mvOk = CheckRegexDecimal(txtTarifWifi.Text);
-                if (!mvOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWifi);
-                _bOK = _bOK && mvOk;
+                formatOk = CheckRegexDecimal(txtTarifWifi.Text);
+                if (!formatOk) m_ErrorHelper.SetBorderAddErreur(txtTarifWifi);
+                _bOK = _bOK && formatOk;
             }
 
             #endregion
