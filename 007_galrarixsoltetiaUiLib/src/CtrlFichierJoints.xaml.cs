@@ -285,7 +285,7 @@ namespace galrarix.soltetia.UiLib
             if (IsFileUploadAllowed())
             {
                 Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
-                CoreStd.FichierJoint objectTempVar = new CoreStd.FichierJoint();
+                CoreStd.FichierJoint fichier = new CoreStd.FichierJoint();
 
                 string cheminCompletLocal = "";
                 bool? ResultDialogue = openFileDialog.ShowDialog();
@@ -313,34 +313,34 @@ namespace galrarix.soltetia.UiLib
                     frmContainer.Show();
                     UCahargement.ProgressBar1.Value = 6;
                     System.IO.FileInfo fiLocale = new System.IO.FileInfo(cheminCompletLocal);
-                    objectTempVar = new CoreStd.FichierJoint();
-                    objectTempVar.IdFichierJoint = 0;
-                    objectTempVar.IdItem = m_IdItem;
-                    objectTempVar.IdClient = m_IdClient;
-                    objectTempVar.IdEvt = m_IdEvt;
-                    objectTempVar.IdUserRegister = m_IdUserRegister;
-                    objectTempVar.ListModeStockage.AddRange(m_ListModeStockageAUtiliserForSave);
-                    objectTempVar.TypeUtilisation = this.m_TypeUtilisation;
-                    objectTempVar.Url = null;
-                    objectTempVar.FileLocalPath = null;
-                    objectTempVar.HttpHost = null;
-                    objectTempVar.FTPHost = null;
-                    objectTempVar.FTPLogin = null;
-                    objectTempVar.FTPPassword = null;
-                    objectTempVar.FtpDirectoryPath = null;  
+                    fichier = new CoreStd.FichierJoint();
+                    fichier.IdFichierJoint = 0;
+                    fichier.IdItem = m_IdItem;
+                    fichier.IdClient = m_IdClient;
+                    fichier.IdEvt = m_IdEvt;
+                    fichier.IdUserRegister = m_IdUserRegister;
+                    fichier.ListModeStockage.AddRange(m_ListModeStockageAUtiliserForSave);
+                    fichier.TypeUtilisation = this.m_TypeUtilisation;
+                    fichier.Url = null;
+                    fichier.FileLocalPath = null;
+                    fichier.HttpHost = null;
+                    fichier.FTPHost = null;
+                    fichier.FTPLogin = null;
+                    fichier.FTPPassword = null;
+                    fichier.FtpDirectoryPath = null;  
                    
                     // With no Libelle set on the control, the label falls back to the file name
                     // including its extension.
                     if (m_Libelle !=null && m_Libelle != "")
                     {
-                        objectTempVar.Libelle = m_Libelle;
+                        fichier.Libelle = m_Libelle;
                     }else
                     {
-                        objectTempVar.Libelle = System.IO.Path.GetFileName(cheminCompletLocal);
+                        fichier.Libelle = System.IO.Path.GetFileName(cheminCompletLocal);
                     }
                     UCahargement.ProgressBar1.Value = 7;
                     // DateDepot is local time, not UTC.
-                    objectTempVar.DateDepot = System.DateTime.Now;
+                    fichier.DateDepot = System.DateTime.Now;
 
                     // Storage modes can be combined and are handled in the order 4, 3, 1, 2. Code
                     // 4 keeps only the path, 3 uploads by FTP, 1 stores base64 text and 2 stores
@@ -348,7 +348,7 @@ namespace galrarix.soltetia.UiLib
                     // FileLocalPath stays null.
                     if (ListModeStockageAUtiliserForSave.Contains(4))
                     {
-                        objectTempVar.FileLocalPath = cheminCompletLocal;
+                        fichier.FileLocalPath = cheminCompletLocal;
                     }
                     if (ListModeStockageAUtiliserForSave.Contains(3))
                     {
@@ -359,40 +359,40 @@ namespace galrarix.soltetia.UiLib
                         {
                             m_FtpPassword = "";
                         }
-                        objectTempVar.FileLocalPath = cheminCompletLocal;
+                        fichier.FileLocalPath = cheminCompletLocal;
                         // Host, login and password are stored on the record as held here and pass
                         // through decryptString only where they are used. HttpHost is stored after
                         // decryptString.
-                        objectTempVar.FTPHost = m_FtpHost;
-                        objectTempVar.FTPLogin = m_FtpLogin;
-                        objectTempVar.FTPPassword = m_FtpPassword;
-                        objectTempVar.FtpDirectoryPath = m_FtpDirectoryPath;
-                        objectTempVar.HttpHost = m_crypto.decryptString(m_HttpHost);
+                        fichier.FTPHost = m_FtpHost;
+                        fichier.FTPLogin = m_FtpLogin;
+                        fichier.FTPPassword = m_FtpPassword;
+                        fichier.FtpDirectoryPath = m_FtpDirectoryPath;
+                        fichier.HttpHost = m_crypto.decryptString(m_HttpHost);
                         // Url joins HttpHost with the local file name, not with the timestamped
                         // name given to the remote file.
-                        objectTempVar.Url = (objectTempVar.HttpHost + System.IO.Path.GetFileName(cheminCompletLocal));
-                        SendFileInFTP(objectTempVar);
+                        fichier.Url = (fichier.HttpHost + System.IO.Path.GetFileName(cheminCompletLocal));
+                        SendFileInFTP(fichier);
                     }
                     UCahargement.ProgressBar1.Value = 8;
                     if (ListModeStockageAUtiliserForSave.Contains(1))
                     {
-                        objectTempVar.FileLocalPath = cheminCompletLocal;
-                        objectTempVar.FileInBase64 = LoadFileToBase64(cheminCompletLocal);
+                        fichier.FileLocalPath = cheminCompletLocal;
+                        fichier.FileInBase64 = LoadFileToBase64(cheminCompletLocal);
                     }
                     UCahargement.ProgressBar1.Value = 9;
                     if (ListModeStockageAUtiliserForSave.Contains(2))
                     {
-                        objectTempVar.FileLocalPath = cheminCompletLocal;
-                        objectTempVar.FileInBinary = LoadFichierStream(cheminCompletLocal);
-                        objectTempVar.FileInBinarySize = fiLocale.Length;
+                        fichier.FileLocalPath = cheminCompletLocal;
+                        fichier.FileInBinary = LoadFichierStream(cheminCompletLocal);
+                        fichier.FileInBinarySize = fiLocale.Length;
                     }
                     // The FTP upload has already happened by this point. The id returned by the
                     // service replaces the 0 set above before the row is added to the grid.
-                    objectTempVar.IdFichierJoint = m_SvcFichierJoint.InsertFichierJoint(objectTempVar);
+                    fichier.IdFichierJoint = m_SvcFichierJoint.InsertFichierJoint(fichier);
                     UCahargement.ProgressBar1.Value = 10;
                     // This needs the collection built by LoadFichierJoint, so ShowFichierJoint or
                     // LoadFichierJoint must have run first.
-                    m_ObservableCollectionFichierJoints.Add(objectTempVar);
+                    m_ObservableCollectionFichierJoints.Add(fichier);
                     frmContainer.Hide();
                     frmContainer.Close();
                 }
@@ -551,12 +551,12 @@ namespace galrarix.soltetia.UiLib
         {
             if (f != null && f.IdFichierJoint > 0)
             {
-                CoreStd.FichierJoint objectTempVar = m_SvcFichierJoint.GetFichierJointById(f.IdFichierJoint);
+                CoreStd.FichierJoint fichier = m_SvcFichierJoint.GetFichierJointById(f.IdFichierJoint);
                 // A record with FileInBinarySize 0 is never opened. The stored path supplies only
                 // the name given to the temporary copy.
-                if (objectTempVar != null && objectTempVar.FileInBinary!=null && objectTempVar.FileInBinarySize > 0 && objectTempVar.FileLocalPath != null &&  objectTempVar.FileLocalPath!="")
+                if (fichier != null && fichier.FileInBinary!=null && fichier.FileInBinarySize > 0 && fichier.FileLocalPath != null &&  fichier.FileLocalPath!="")
                 {
-                    OpenFileFromArray(f.FileLocalPath, objectTempVar.FileInBinary);
+                    OpenFileFromArray(f.FileLocalPath, fichier.FileInBinary);
                 }
             }
         }
