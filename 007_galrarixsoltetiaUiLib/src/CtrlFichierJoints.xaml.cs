@@ -477,13 +477,13 @@ namespace galrarix.soltetia.UiLib
         /// </summary>
         private string LoadFileToBase64(string _FilePath)
         {
-            var bttestfil = default(byte[]);
+            var contenu = default(byte[]);
             if (_FilePath != "")
             {
-                bttestfil = LoadFichierStream(_FilePath);
-                if (bttestfil != null)
+                contenu = LoadFichierStream(_FilePath);
+                if (contenu != null)
                 {
-                    return System.Convert.ToBase64String(bttestfil);
+                    return System.Convert.ToBase64String(contenu);
                 }
             }
 
