@@ -547,9 +547,9 @@ namespace galrarix.soltetia.UiLib
         private bool CheckRegexDecimal(string _str)
         {
             // Gestion séparateur
-            Regex rghex = new Regex("^[0-9]\\d*(\\,\\d+)?$");
+            Regex regex = new Regex("^[0-9]\\d*(\\,\\d+)?$");
 
-            return rghex.IsMatch(_str);
+            return regex.IsMatch(_str);
         }
 
 
