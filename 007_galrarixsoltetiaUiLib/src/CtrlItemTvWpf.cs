@@ -1145,10 +1145,10 @@ namespace galrarix.soltetia.UiLib
                                                         // box of the ticked item.
                                                         foreach (var item in l_gChk.Children)
                                                         {
-                                                            TextBox l_pctnElment = item as TextBox;
-                                                            if (l_pctnElment != null)
+                                                            TextBox l_txtQty = item as TextBox;
+                                                            if (l_txtQty != null)
                                                             {
-                                                                l_pctnElment.Text = "1";
+                                                                l_txtQty.Text = "1";
                                                                 l_chk.CustomValues.QtyItemLouer = 1;
                                                             }
                                                         }
@@ -1451,12 +1451,12 @@ namespace galrarix.soltetia.UiLib
                                                 {
                                                     foreach (var _ele in l_Grid.Children)
                                                     {
-                                                        TextBox l_pctntMod = _ele as TextBox;
-                                                        if (l_pctntMod != null)
+                                                        TextBox l_txtQty = _ele as TextBox;
+                                                        if (l_txtQty != null)
                                                         {
                                                             // Writing the box raises TextChanged, so a saved
                                                             // quantity of 0 is shown and read back as 1.
-                                                            l_pctntMod.Text = lien.QtyItemLouerInEvt.ToString();
+                                                            l_txtQty.Text = lien.QtyItemLouerInEvt.ToString();
                                                             l_chk.CustomValues.QtyItemLouer = lien.QtyItemLouerInEvt;
                                                         }
                                                     }
@@ -1674,19 +1674,19 @@ namespace galrarix.soltetia.UiLib
                                 {
                                     foreach (var item2 in l_GridChild.Children)
                                     {
-                                        TextBox l_pctn = item2 as TextBox;
-                                        if (l_pctn != null)
+                                        TextBox l_txtQty = item2 as TextBox;
+                                        if (l_txtQty != null)
                                         {
-                                            int l_pctnElment = 0;
+                                            int l_qty = 0;
                                             // "" gives 1, "abc" gives 1, "0" gives 1 and "4" gives
                                             // 4. The result is stored on the node whether or not
                                             // it is ticked.
-                                            int.TryParse(l_pctn.Text, out l_pctnElment);
-                                            if (l_pctnElment == 0)
+                                            int.TryParse(l_txtQty.Text, out l_qty);
+                                            if (l_qty == 0)
                                             {
-                                                l_pctnElment = 1;
+                                                l_qty = 1;
                                             }
-                                            l_chkChild.CustomValues.QtyItemLouer = l_pctnElment;
+                                            l_chkChild.CustomValues.QtyItemLouer = l_qty;
 
                                         }
                                     }
@@ -1755,16 +1755,16 @@ namespace galrarix.soltetia.UiLib
                                     {
                                         foreach (var item2 in l_GridChild.Children)
                                         {
-                                            TextBox l_pctn = item2 as TextBox;
-                                            if (l_pctn != null)
+                                            TextBox l_txtQty = item2 as TextBox;
+                                            if (l_txtQty != null)
                                             {
-                                                int l_pctnElment = 0;
-                                                int.TryParse(l_pctn.Text, out l_pctnElment);
-                                                if (l_pctnElment == 0)
+                                                int l_qty = 0;
+                                                int.TryParse(l_txtQty.Text, out l_qty);
+                                                if (l_qty == 0)
                                                 {
-                                                    l_pctnElment = 1;
+                                                    l_qty = 1;
                                                 }
-                                                l_chkChild.CustomValues.QtyItemLouer = l_pctnElment;
+                                                l_chkChild.CustomValues.QtyItemLouer = l_qty;
 
                                             }
                                         }
@@ -1792,15 +1792,15 @@ namespace galrarix.soltetia.UiLib
                                                 {
                                                     foreach (var item2 in l_GridSecondLevel.Children)
                                                     {
-                                                        TextBox l_pctn = item2 as TextBox;
-                                                        if (l_pctn != null)
+                                                        TextBox l_txtQty = item2 as TextBox;
+                                                        if (l_txtQty != null)
                                                         {
-                                                            int l_pctnElment = 0;
-                                                            int.TryParse(l_pctn.Text, out l_pctnElment);
-                                                            if (l_pctnElment==0) {
-                                                                l_pctnElment = 1;
+                                                            int l_qty = 0;
+                                                            int.TryParse(l_txtQty.Text, out l_qty);
+                                                            if (l_qty==0) {
+                                                                l_qty = 1;
                                                             }
-                                                            l_chkSecondLevel.CustomValues.QtyItemLouer = l_pctnElment;
+                                                            l_chkSecondLevel.CustomValues.QtyItemLouer = l_qty;
 
                                                         }
                                                     }
@@ -1884,16 +1884,16 @@ namespace galrarix.soltetia.UiLib
                                 {
                                     foreach (var item2 in l_Grid.Children)
                                     {
-                                        TextBox l_pctn = item2 as TextBox;
-                                        if (l_pctn != null)
+                                        TextBox l_txtQty = item2 as TextBox;
+                                        if (l_txtQty != null)
                                         {
-                                            int l_pctnElment = 0;
-                                            int.TryParse(l_pctn.Text, out l_pctnElment);
-                                            if (l_pctnElment == 0)
+                                            int l_qty = 0;
+                                            int.TryParse(l_txtQty.Text, out l_qty);
+                                            if (l_qty == 0)
                                             {
-                                                l_pctnElment = 1;
+                                                l_qty = 1;
                                             }
-                                            l_chkfirstLevelChantier.CustomValues.QtyItemLouer = l_pctnElment;
+                                            l_chkfirstLevelChantier.CustomValues.QtyItemLouer = l_qty;
 
                                         }
                                     }
@@ -1932,21 +1932,21 @@ namespace galrarix.soltetia.UiLib
                                                     {
                                                         foreach (var item2 in l_GridSecond.Children)
                                                         {
-                                                            TextBox l_pctn = item2 as TextBox;
-                                                            if (l_pctn != null)
+                                                            TextBox l_txtQty = item2 as TextBox;
+                                                            if (l_txtQty != null)
                                                             {
-                                                                int l_pctnElment = 0;
+                                                                int l_qty = 0;
                                                                 // Text that is empty, does not parse or equals 0
                                                                 // becomes 1: "" gives 1, "abc" gives 1, "0" gives 1
                                                                 // and "4" gives 4. The value is written back into
                                                                 // the node's values before the ticked test, so
                                                                 // unticked items are updated as well.
-                                                                int.TryParse(l_pctn.Text, out l_pctnElment);
-                                                                if (l_pctnElment == 0)
+                                                                int.TryParse(l_txtQty.Text, out l_qty);
+                                                                if (l_qty == 0)
                                                                 {
-                                                                    l_pctnElment = 1;
+                                                                    l_qty = 1;
                                                                 }
-                                                                l_chkSecondLevelEquipment.CustomValues.QtyItemLouer = l_pctnElment;
+                                                                l_chkSecondLevelEquipment.CustomValues.QtyItemLouer = l_qty;
 
                                                             }
                                                         }
@@ -2236,10 +2236,10 @@ namespace galrarix.soltetia.UiLib
                                 l_chkfirstLevelChantier.CustomValues.QtyItemLouer = 1;
                                 foreach (var item2 in l_Grid.Children)
                                 {
-                                    TextBox l_pctn = item2 as TextBox;
-                                    if (l_pctn != null)
+                                    TextBox l_txtQty = item2 as TextBox;
+                                    if (l_txtQty != null)
                                     {
-                                        l_pctn.Text = l_chkfirstLevelChantier.CustomValues.QtyItemLouer.ToString();
+                                        l_txtQty.Text = l_chkfirstLevelChantier.CustomValues.QtyItemLouer.ToString();
                                     }
                                 }
                             }
@@ -2266,10 +2266,10 @@ namespace galrarix.soltetia.UiLib
                                             l_chkSecondLevelEquipment.CustomValues.QtyItemLouer = 1;
                                             foreach (var item2 in l_Grid2.Children)
                                             {
-                                                TextBox l_pctn = item2 as TextBox;
-                                                if (l_pctn != null)
+                                                TextBox l_txtQty = item2 as TextBox;
+                                                if (l_txtQty != null)
                                                 {
-                                                    l_pctn.Text = l_chkSecondLevelEquipment.CustomValues.QtyItemLouer.ToString();
+                                                    l_txtQty.Text = l_chkSecondLevelEquipment.CustomValues.QtyItemLouer.ToString();
                                                 }
                                             }
                                         }
@@ -2296,10 +2296,10 @@ namespace galrarix.soltetia.UiLib
                                                         l_chkThirdLevel.CustomValues.QtyItemLouer = 1;
                                                         foreach (var item2 in l_Grid2.Children)
                                                         {
-                                                            TextBox l_pctn = item2 as TextBox;
-                                                            if (l_pctn != null)
+                                                            TextBox l_txtQty = item2 as TextBox;
+                                                            if (l_txtQty != null)
                                                             {
-                                                                l_pctn.Text = l_chkThirdLevel.CustomValues.QtyItemLouer.ToString();
+                                                                l_txtQty.Text = l_chkThirdLevel.CustomValues.QtyItemLouer.ToString();
                                                             }
                                                         }
                                                     }
@@ -2325,10 +2325,10 @@ namespace galrarix.soltetia.UiLib
                                                                     l_chkFourthLevel.CustomValues.QtyItemLouer = 1;
                                                                     foreach (var item2 in l_Grid3.Children)
                                                                     {
-                                                                        TextBox l_pctn = item2 as TextBox;
-                                                                        if (l_pctn != null)
+                                                                        TextBox l_txtQty = item2 as TextBox;
+                                                                        if (l_txtQty != null)
                                                                         {
-                                                                            l_pctn.Text = l_chkFourthLevel.CustomValues.QtyItemLouer.ToString();
+                                                                            l_txtQty.Text = l_chkFourthLevel.CustomValues.QtyItemLouer.ToString();
                                                                         }
                                                                     }
                                                                 }
