@@ -1308,11 +1308,11 @@ namespace galrarix.soltetia.UiLib
 
                         if (_itemFirstLevel != null && _itemFirstLevel.HasItems)
                         {
-                            foreach (TreeViewItem _3eChild in _itemFirstLevel.Items)
+                            foreach (TreeViewItem _childItem in _itemFirstLevel.Items)
                             {
-                                if (_3eChild != null)
+                                if (_childItem != null)
                                 {
-                                    CustomCheckboxItemTreeView l_chk = _3eChild.Header as CustomCheckboxItemTreeView;
+                                    CustomCheckboxItemTreeView l_chk = _childItem.Header as CustomCheckboxItemTreeView;
                                     if (l_chk != null && l_chk.CustomValues != null && l_chk.CustomValues.CurrentAccessoire != null && l_chk.CustomValues.CurrentAccessoire.idAcccessoire > 0 && _lstIdAcc.Contains(l_chk.CustomValues.CurrentAccessoire.idAcccessoire))
                                     {
                                         l_chk.IsChecked = true;
@@ -1344,11 +1344,11 @@ namespace galrarix.soltetia.UiLib
 
                         if (_itemFirstLevel != null && _itemFirstLevel.HasItems)
                         {
-                            foreach (TreeViewItem _3eChild in _itemFirstLevel.Items)
+                            foreach (TreeViewItem _childItem in _itemFirstLevel.Items)
                             {
-                                if (_3eChild != null)
+                                if (_childItem != null)
                                 {
-                                    CustomCheckboxItemTreeView l_chk = _3eChild.Header as CustomCheckboxItemTreeView;
+                                    CustomCheckboxItemTreeView l_chk = _childItem.Header as CustomCheckboxItemTreeView;
                                     if (l_chk != null && l_chk.CustomValues != null && l_chk.CustomValues.CurrentChantier != null && l_chk.CustomValues.CurrentChantier.IdChantier > 0 && _lstIdChantier.Contains(l_chk.CustomValues.CurrentChantier.IdChantier))
                                     {
                                         l_chk.IsChecked = true;
