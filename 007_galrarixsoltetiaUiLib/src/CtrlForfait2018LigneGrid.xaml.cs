@@ -338,13 +338,13 @@ namespace galrarix.soltetia.UiLib
         {
             if (m_CurrentForfaitLignes != null && m_CurrentForfaitLignes.Count > 0 && m_LstArticleComptable != null)
             {
-                foreach (Forfait2018Ligne dcl in m_CurrentForfaitLignes)
+                foreach (Forfait2018Ligne ligne in m_CurrentForfaitLignes)
                 {
-                    if (dcl.IdArticleComptable > 0)
+                    if (ligne.IdArticleComptable > 0)
                     {
                         // Article is filled only for lines with a positive IdArticleComptable. It
                         // supplies the read-only Article column through Article.Code.
-                        dcl.Article = m_LstArticleComptable.GetById(dcl.IdArticleComptable);
+                        ligne.Article = m_LstArticleComptable.GetById(ligne.IdArticleComptable);
                     }
                 }
             }
@@ -366,10 +366,10 @@ namespace galrarix.soltetia.UiLib
 
             foreach (Object obj in dataGridForfaitLigne.Items)
             {
-                Forfait2018Ligne dcl = obj as Forfait2018Ligne;
-                if (dcl != null)
+                Forfait2018Ligne ligne = obj as Forfait2018Ligne;
+                if (ligne != null)
                 {
-                    m_CurrentForfaitLignes.Add(dcl);
+                    m_CurrentForfaitLignes.Add(ligne);
                 }
             }
         }
