@@ -261,9 +261,9 @@ namespace galrarix.soltetia.UiLib {
             Forfait2018List _AllrowItem = new Forfait2018List();
             if (this.DataGridView1.Items != null && this.DataGridView1.Items.Count > 0) {
                 foreach (Object o in this.DataGridView1.Items) {
-                    Forfait2018 _d1 = o as Forfait2018;
-                    if (_d1 != null) {
-                        _AllrowItem.Add(_d1);
+                    Forfait2018 forfait = o as Forfait2018;
+                    if (forfait != null) {
+                        _AllrowItem.Add(forfait);
                     }
                 }
             }
