@@ -399,7 +399,7 @@ namespace galrarix.soltetia.UiLib
                     etatStock.LibelleItem = item.Libelle;
                     etatStock.IdItem = item.IdItem;
                     etatStock.QtyStockOrigine = (int)item.StockQty;
-                    etatStock.QtyRestantEnStock = (int)qtyRestanteEnStock;
+                    etatStock.QtyRestantEnStock = qtyRestanteEnStock;
 
                     // An IdItem of 0 or less stands for the "all items" entry shown by
                     // ShowTousLesElements, so every item passes. Otherwise only the selected item
