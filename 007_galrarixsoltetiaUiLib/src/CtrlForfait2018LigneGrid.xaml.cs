@@ -499,7 +499,7 @@ namespace galrarix.soltetia.UiLib
                     }
                     else
                     {
-                        wRowObject.MontantUnitaire = (decimal)0;
+                        wRowObject.MontantUnitaire = 0;
                     }
                 }
 
@@ -515,7 +515,7 @@ namespace galrarix.soltetia.UiLib
                     }
                     else
                     {
-                        wRowObject.PourcentageReduction = (decimal)0;
+                        wRowObject.PourcentageReduction = 0;
                     }
                 }
 
@@ -530,7 +530,7 @@ namespace galrarix.soltetia.UiLib
                     }
                     else
                     {
-                        wRowObject.Quantite = (decimal)0;
+                        wRowObject.Quantite = 0;
                     }
                 }
 
@@ -546,7 +546,7 @@ namespace galrarix.soltetia.UiLib
                     }
                     else
                     {
-                        wRowObject.TauxTva = (decimal)0;
+                        wRowObject.TauxTva = 0;
                     }
                 }
 
