@@ -346,11 +346,11 @@ namespace galrarix.soltetia.UiLib
                     // 4 keeps only the path, 3 uploads by FTP, 1 stores base64 text and 2 stores
                     // the raw bytes. With an empty list, only the metadata is inserted and
                     // FileLocalPath stays null.
-                    if (ListModeStockageAUtiliserForSave.Contains(4))
+                    if (ListModeStockageAUtiliserForSave.Contains((short)CoreStd.FichierJointModeStockageEnum.LocalPath))
                     {
                         fichier.FileLocalPath = cheminCompletLocal;
                     }
-                    if (ListModeStockageAUtiliserForSave.Contains(3))
+                    if (ListModeStockageAUtiliserForSave.Contains((short)CoreStd.FichierJointModeStockageEnum.FTP))
                     {
                         // A null password is turned into "" before it is copied onto the record.
                         // OpenFtpFile and btnDelete_Click treat a null FTPPassword as "no FTP
@@ -374,13 +374,13 @@ namespace galrarix.soltetia.UiLib
                         SendFileInFTP(fichier);
                     }
                     UCahargement.ProgressBar1.Value = 8;
-                    if (ListModeStockageAUtiliserForSave.Contains(1))
+                    if (ListModeStockageAUtiliserForSave.Contains((short)CoreStd.FichierJointModeStockageEnum.Bdd_Base64))
                     {
                         fichier.FileLocalPath = cheminCompletLocal;
                         fichier.FileInBase64 = LoadFileToBase64(cheminCompletLocal);
                     }
                     UCahargement.ProgressBar1.Value = 9;
-                    if (ListModeStockageAUtiliserForSave.Contains(2))
+                    if (ListModeStockageAUtiliserForSave.Contains((short)CoreStd.FichierJointModeStockageEnum.Bdd_Blob))
                     {
                         fichier.FileLocalPath = cheminCompletLocal;
                         fichier.FileInBinary = LoadFichierStream(cheminCompletLocal);
@@ -532,14 +532,14 @@ namespace galrarix.soltetia.UiLib
                     {
                         System.Diagnostics.Process.Start(f.FileLocalPath);
                     }
-                    else if (f.ListModeStockage.Contains(2))
+                    else if (f.ListModeStockage.Contains((short)CoreStd.FichierJointModeStockageEnum.Bdd_Blob))
                     {
                         OpenBlobFile(f);
                     }
-                    else if (f.ListModeStockage.Contains(1))
+                    else if (f.ListModeStockage.Contains((short)CoreStd.FichierJointModeStockageEnum.Bdd_Base64))
                     {
                         OpenBase64File(f);
-                    }else if(f.ListModeStockage.Contains(3))
+                    }else if(f.ListModeStockage.Contains((short)CoreStd.FichierJointModeStockageEnum.FTP))
                     {
                         OpenFtpFile(f);
                     }
