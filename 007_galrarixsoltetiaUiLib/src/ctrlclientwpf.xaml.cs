@@ -120,14 +120,14 @@ namespace galrarix.soltetia.UiLib
             CtrlFichierJoints1.TypeUtilisation = 1;
 
             // Mode 1 is listed for display but is not in the list used for saving.
-            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)4);
-            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)1);
-            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)2);
-            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)3);
+            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)FichierJointModeStockageEnum.LocalPath);
+            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)FichierJointModeStockageEnum.Bdd_Base64);
+            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)FichierJointModeStockageEnum.Bdd_Blob);
+            CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)FichierJointModeStockageEnum.FTP);
 
-            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)4);
-            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)2);
-            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)3);
+            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)FichierJointModeStockageEnum.LocalPath);
+            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)FichierJointModeStockageEnum.Bdd_Blob);
+            CtrlFichierJoints1.ListModeStockageAUtiliserForSave.Add((Int16)FichierJointModeStockageEnum.FTP);
 
             CtrlFichierJoints1.OnlyForIdClientSuperieurAZero = true;
             CtrlFichierJoints1.OnlyForIdItemSuperieurAZero = false;
