@@ -2431,13 +2431,13 @@ namespace galrarix.soltetia.UiLib
                     ctrlFichiers.IdEvt = m_CurrentLocation.IdEvenement;
                 }
                 ctrlFichiers.TypeUtilisation = 2;
-                ctrlFichiers.ListModeStockageAAfficher.Add(4);
-                ctrlFichiers.ListModeStockageAAfficher.Add(1);
-                ctrlFichiers.ListModeStockageAAfficher.Add(2);
-                ctrlFichiers.ListModeStockageAAfficher.Add(3);
-                ctrlFichiers.ListModeStockageAUtiliserForSave.Add(4);
-                ctrlFichiers.ListModeStockageAUtiliserForSave.Add(2);
-                ctrlFichiers.ListModeStockageAUtiliserForSave.Add(3);
+                ctrlFichiers.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.LocalPath);
+                ctrlFichiers.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.Bdd_Base64);
+                ctrlFichiers.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.Bdd_Blob);
+                ctrlFichiers.ListModeStockageAAfficher.Add((short)FichierJointModeStockageEnum.FTP);
+                ctrlFichiers.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.LocalPath);
+                ctrlFichiers.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.Bdd_Blob);
+                ctrlFichiers.ListModeStockageAUtiliserForSave.Add((short)FichierJointModeStockageEnum.FTP);
                 ctrlFichiers.OnlyForIdClientSuperieurAZero = false;
                 ctrlFichiers.OnlyForIdItemSuperieurAZero = false;
                 // Attached files are filtered to this event. A new location has IdEvt 0.
