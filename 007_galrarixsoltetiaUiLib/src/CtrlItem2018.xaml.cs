@@ -710,7 +710,7 @@ namespace galrarix.soltetia.UiLib
                     ctrl.IdItem = m_CurrentItem2018.IdItem;
                     ctrl.IdEvt = 0;
                     ctrl.IdClient = 0;
-                    ctrl.TypeUtilisation = 2; //pour l'item du produit
+                    ctrl.TypeUtilisation = (short)FichierJointTypeUtilisationEnum.PieceJointeItem; //pour l'item du produit
 
                     // Full-path documents are listed but are not among the modes offered for new
                     // saves.
