@@ -117,7 +117,7 @@ namespace galrarix.soltetia.UiLib
             }
             CtrlFichierJoints1.IdItem = 0;
             CtrlFichierJoints1.IdEvt = 0;
-            CtrlFichierJoints1.TypeUtilisation = 1;
+            CtrlFichierJoints1.TypeUtilisation = (short)FichierJointTypeUtilisationEnum.PieceJointeClient;
 
             // Mode 1 is listed for display but is not in the list used for saving.
             CtrlFichierJoints1.ListModeStockageAAfficher.Add((Int16)FichierJointModeStockageEnum.LocalPath);
