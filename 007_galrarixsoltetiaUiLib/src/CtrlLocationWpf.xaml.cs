@@ -1461,17 +1461,17 @@ namespace galrarix.soltetia.UiLib
             // radio unchecked.
             switch (m_CurrentMasterLocation.ContratLoc_ModeNumerotation)
             {
-                case 2:
+                case (short)ModeNumerotationContratEnum.Manuelle:
                     RadioNumContrat_Manuel.IsChecked = true;
                     txtNumContrat.Text = m_CurrentMasterLocation.ContratLoc_Numero;
                     txtNumContrat.IsEnabled = true;
                     break;
-                case 1:
+                case (short)ModeNumerotationContratEnum.Auto:
                     RadioNumContrat_Auto.IsChecked = true;
                     txtNumContrat.Text = m_CurrentMasterLocation.ContratLoc_Numero;
                     txtNumContrat.IsEnabled = false;
                     break;
-                case 3:
+                case (short)ModeNumerotationContratEnum.PasDeNumero:
                     RadioNumContrat_Aucun.IsChecked = true;
                     txtNumContrat.Text = "";
                     txtNumContrat.IsEnabled = false;
@@ -1771,15 +1771,15 @@ namespace galrarix.soltetia.UiLib
             // If no numbering radio is checked, the stored mode is left as it was.
             if (RadioNumContrat_Manuel.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = 2;
+                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = (short)ModeNumerotationContratEnum.Manuelle;
             }
             else if (RadioNumContrat_Auto.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = 1;
+                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = (short)ModeNumerotationContratEnum.Auto;
             }
             else if (RadioNumContrat_Aucun.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = 3;
+                m_CurrentMasterLocation.ContratLoc_ModeNumerotation = (short)ModeNumerotationContratEnum.PasDeNumero;
             }
             m_CurrentMasterLocation.ContratLoc_Numero = txtNumContrat.Text;
 
