@@ -1482,13 +1482,13 @@ namespace galrarix.soltetia.UiLib
             // mirrored in UpdateInfosContratLoc.
             switch (m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD)
             {
-                case 5:
+                case (short)EnumTypeTotalTarification.LLD_1erLoyer:
                     RadioLLD_1erLoyer.IsChecked = true;
                     break;
-                case 6:
+                case (short)EnumTypeTotalTarification.LLD_LoyerSuivant:
                     RadioLLD_MoisSuivant.IsChecked = true;
                     break;
-                case 4:
+                case (short)EnumTypeTotalTarification.Total_LLD:
                     RadioLLD_Totalite.IsChecked = true;
                     break;
             }
@@ -1785,15 +1785,15 @@ namespace galrarix.soltetia.UiLib
 
             if (RadioLLD_1erLoyer.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = 5;
+                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = (short)EnumTypeTotalTarification.LLD_1erLoyer;
             }
             else if (RadioLLD_MoisSuivant.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = 6;
+                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = (short)EnumTypeTotalTarification.LLD_LoyerSuivant;
             }
             else if (RadioLLD_Totalite.IsChecked == true)
             {
-                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = 4;
+                m_CurrentMasterLocation.ContratLoc_TypeLoyerLLD = (short)EnumTypeTotalTarification.Total_LLD;
             }
 
             if (DTP_DateContrat.SelectedDate.HasValue)
