@@ -440,7 +440,7 @@ namespace galrarix.soltetia.UiLib
             m_CurrentItem2018.EtatLocation = ChkEstEnLocation.IsChecked.Value;
             // Every item saved through this form gets these fixed values, whatever it was loaded
             // with.
-            m_CurrentItem2018.IdItemGroup = 5;
+            m_CurrentItem2018.IdItemGroup = (short)ItemGroupTypeEnum.Item2018;
             m_CurrentItem2018.IdActiviteType = 1;
             m_CurrentItem2018.Libelle = txtLibelleItem.Text;
             m_CurrentItem2018.Reference = txtReference.Text;
