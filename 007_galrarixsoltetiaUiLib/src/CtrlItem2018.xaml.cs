@@ -441,7 +441,7 @@ namespace galrarix.soltetia.UiLib
             // Every item saved through this form gets these fixed values, whatever it was loaded
             // with.
             m_CurrentItem2018.IdItemGroup = (short)ItemGroupTypeEnum.Item2018;
-            m_CurrentItem2018.IdActiviteType = 1;
+            m_CurrentItem2018.IdActiviteType = (short)ActiviteTypeEnum.Location;
             m_CurrentItem2018.Libelle = txtLibelleItem.Text;
             m_CurrentItem2018.Reference = txtReference.Text;
             m_CurrentItem2018.Immatriculation = txtImmat.Text;
