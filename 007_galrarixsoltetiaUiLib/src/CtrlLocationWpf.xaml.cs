@@ -1731,7 +1731,7 @@ namespace galrarix.soltetia.UiLib
             }
             // Type 1 marks the event as a location, which is also the type queried by the conflict
             // checks.
-            m_CurrentLocation.IdTypeEvenement = 1;
+            m_CurrentLocation.IdTypeEvenement = (short)EvenementTypeEnum.Location;
             m_CurrentLocation.EstCloturee = ChkCloturee.IsChecked.Value;
             m_CurrentLocation.Remarque = txtRemarque.Text;
 
