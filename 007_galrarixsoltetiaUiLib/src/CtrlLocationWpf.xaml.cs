@@ -2532,11 +2532,11 @@ namespace galrarix.soltetia.UiLib
                         // the whole-amount option.
                         if (RadioLLD_1erLoyer.IsChecked == true)
                         {
-                            options.LLD_TypeLoyerFacturer = 5;
+                            options.LLD_TypeLoyerFacturer = (short)EnumTypeTotalTarification.LLD_1erLoyer;
                         }
                         else
                         {
-                            options.LLD_TypeLoyerFacturer = 6;
+                            options.LLD_TypeLoyerFacturer = (short)EnumTypeTotalTarification.LLD_LoyerSuivant;
                         }
 
                         if (masterContrat != null && masterContrat.NumMasterContrat > 0)
