@@ -2600,7 +2600,7 @@ namespace galrarix.soltetia.UiLib
             CtrlTarificationLoc2018 ctrlTarif = new CtrlTarificationLoc2018();
             ctrlTarif.DEV_TARIFICATION_LIBRE_EN_COURS = DEV_TARIFICATION_LIBRE_EN_COURS;
             ctrlTarif.AppContext = m_AppContext;
-            ctrlTarif.TypeElementTarifer = 1;
+            ctrlTarif.TypeElementTarifer = (short)TypeElementTariferEnum.Location;
             ctrlTarif.CurrentTarification = m_CurrentTarification2018;
             ctrlTarif.CurrentMasterTarification = m_CurrentMasterTarification;
             ctrlTarif.CurrentLocation = m_CurrentLocation;
