@@ -2681,7 +2681,7 @@ namespace galrarix.soltetia.UiLib
                         ctrlFacture.Properties.AffichageBoutonFermer = true;
                         // TypeFacture 1 is used for the invoice and 3 for the quote. Both are
                         // otherwise built the same way from the contract.
-                        ctrlFacture.TypeFacture = 1;
+                        ctrlFacture.TypeFacture = (short)FactureTypeEnum.Facture;
                         ctrlFacture.TitreFormulaire = "Facture...";
                         ctrlFacture.EnteteFactureFromContratLoc = entete;
                         ctrlFacture.LstLigneFactureFromContratLoc = lstLignes;
@@ -2735,7 +2735,7 @@ namespace galrarix.soltetia.UiLib
 
                         CtrlFactureWpf ctrlDevis = new CtrlFactureWpf();
                         ctrlDevis.Properties.AffichageBoutonFermer = true;
-                        ctrlDevis.TypeFacture = 3;
+                        ctrlDevis.TypeFacture = (short)FactureTypeEnum.Devis;
                         ctrlDevis.TitreFormulaire = "Devis...";
                         ctrlDevis.EnteteFactureFromContratLoc = entete;
                         ctrlDevis.LstLigneFactureFromContratLoc = lstLignes;
