@@ -718,7 +718,7 @@ namespace galrarix.soltetia.UiLib
 
                     // Mode 1 is the free tariff. Its lines are converted to package lines for the
                     // grid, and a null or empty line list shows an empty grid.
-                    if (this.m_CurrentTarification.ModeTarification == 1)
+                    if (this.m_CurrentTarification.ModeTarification == (short)Tarification2018ModeEnum.TarificationLibre)
                     {
                         this.RadioTarifLibre.IsChecked = true;
 
@@ -751,19 +751,19 @@ namespace galrarix.soltetia.UiLib
                         // TxtTarifBase, so filling first would lose the stored amounts.
                         switch (m_CurrentTarification.ModeTarification)
                         {
-                            case 3:
+                            case (short)Tarification2018ModeEnum.TarificationAutoForfait:
                                 this.RadioTarifCalculerParSoft.IsChecked = true;
                                 this.RadioTotalCalculerForfait.IsChecked = true;
                                 break;
-                            case 4:
+                            case (short)Tarification2018ModeEnum.TarificationAutoForfaitJournalier:
                                 this.RadioTarifCalculerParSoft.IsChecked = true;
                                 this.RadioTotalCalculerForfaitJour.IsChecked = true;
                                 break;
-                            case 5:
+                            case (short)Tarification2018ModeEnum.TarificationAutoLLD:
                                 this.RadioTarifCalculerParSoft.IsChecked = true;
                                 this.RadioTotalCalculerLLD.IsChecked = true;
                                 break;
-                            case 1:
+                            case (short)Tarification2018ModeEnum.TarificationLibre:
                                 // Déja traiter un dessus
                                 break;
                             // Any mode other than 1, 3, 4 or 5, including 0 and 2, shows as the
@@ -1156,7 +1156,7 @@ namespace galrarix.soltetia.UiLib
                         // is mode 1.
                         if (this.RadioTotalCalculerForfait.IsChecked == true)
                         {
-                            m_CurrentTarification.ModeTarification = 3;
+                            m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoForfait;
 
                             m_CurrentTarification.TarificationLocationAuto.TypeTotal = 1;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = GetTarif_Forfait();
@@ -1172,7 +1172,7 @@ namespace galrarix.soltetia.UiLib
                         }
                         else if (this.RadioTotalCalculerForfaitJour.IsChecked == true)
                         {
-                            m_CurrentTarification.ModeTarification = 4;
+                            m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoForfaitJournalier;
 
                             m_CurrentTarification.TarificationLocationAuto.TypeTotal = 3;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
@@ -1187,7 +1187,7 @@ namespace galrarix.soltetia.UiLib
                         }
                         else if (this.RadioTotalCalculerFormule.IsChecked == true)
                         {
-                            m_CurrentTarification.ModeTarification = 2;
+                            m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoParFormule;
 
                             m_CurrentTarification.TarificationLocationAuto.TypeTotal = 2;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
@@ -1228,7 +1228,7 @@ namespace galrarix.soltetia.UiLib
                         }
                         else if (RadioTotalCalculerLLD.IsChecked == true)
                         {
-                            m_CurrentTarification.ModeTarification = 5;
+                            m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoLLD;
 
                             m_CurrentTarification.TarificationLocationAuto.TypeTotal = 4;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
@@ -1296,7 +1296,7 @@ namespace galrarix.soltetia.UiLib
                     {
                         // Tarif Libre
 
-                        m_CurrentTarification.ModeTarification = 1;
+                        m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationLibre;
 
                         // This branch reads m_AppContext without a null check. Without linked
                         // locations the scope is forced to this location only, and the scope radio
