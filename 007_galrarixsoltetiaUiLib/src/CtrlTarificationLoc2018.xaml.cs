@@ -1158,7 +1158,7 @@ namespace galrarix.soltetia.UiLib
                         {
                             m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoForfait;
 
-                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = 1;
+                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = (short)EnumTypeTotalTarification.TotalFixe;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = GetTarif_Forfait();
 
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeJournalierHT = 0;
@@ -1174,7 +1174,7 @@ namespace galrarix.soltetia.UiLib
                         {
                             m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoForfaitJournalier;
 
-                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = 3;
+                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = (short)EnumTypeTotalTarification.TotalFixeJournalier;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeJournalierHT = GetTarif_ForfaitJournalier();
 
@@ -1189,7 +1189,7 @@ namespace galrarix.soltetia.UiLib
                         {
                             m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoParFormule;
 
-                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = 2;
+                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = (short)EnumTypeTotalTarification.TotalCalculerParFormule;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeJournalierHT = 0;
                             m_CurrentTarification.TarificationLocationAuto.TotalCalculerParFormule = 0;
@@ -1230,7 +1230,7 @@ namespace galrarix.soltetia.UiLib
                         {
                             m_CurrentTarification.ModeTarification = (short)Tarification2018ModeEnum.TarificationAutoLLD;
 
-                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = 4;
+                            m_CurrentTarification.TarificationLocationAuto.TypeTotal = (short)EnumTypeTotalTarification.Total_LLD;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeHT = 0;
                             m_CurrentTarification.TarificationLocationAuto.TotalFixeJournalierHT = 0;
                             m_CurrentTarification.TarificationLocationAuto.TotalCalculerParFormule = 0;
