@@ -783,7 +783,7 @@ namespace galrarix.soltetia.UiLib
 
                             // TypeTarifBase 1 is a fixed base rate and 2 is the article sheet. For
                             // any other value the base section keeps its current state.
-                            if (this.m_CurrentTarification.TarificationLocationAuto.TypeTarifBase == 1) // Fixe
+                            if (this.m_CurrentTarification.TarificationLocationAuto.TypeTarifBase == (short)EnumTypeTarifBase.TarifUniqueFixeParItem) // Fixe
                             {
 
                                 if (m_AppContext.LimiteA2Decimal)
@@ -794,7 +794,7 @@ namespace galrarix.soltetia.UiLib
                                 this.RadioTarifBaseFixe.IsChecked = true;
 
                             }
-                            else if (this.m_CurrentTarification.TarificationLocationAuto.TypeTarifBase == 2)// Fiche Article
+                            else if (this.m_CurrentTarification.TarificationLocationAuto.TypeTarifBase == (short)EnumTypeTarifBase.TarifRenseignerDansFicheItem)// Fiche Article
                             {
 
                                 this.TxtTarifBase.Text = "";
@@ -1197,7 +1197,7 @@ namespace galrarix.soltetia.UiLib
 
                             if (this.RadioTarifBaseFixe.IsChecked == true)
                             {
-                                m_CurrentTarification.TarificationLocationAuto.TypeTarifBase = 1;
+                                m_CurrentTarification.TarificationLocationAuto.TypeTarifBase = (short)EnumTypeTarifBase.TarifUniqueFixeParItem;
 
                                 // A fixed base rate is always stored with frequency id 4 and no
                                 // tariff type. Id 4 is the same one PerformLoad preselects in the
@@ -1209,7 +1209,7 @@ namespace galrarix.soltetia.UiLib
                             }
                             else
                             {
-                                m_CurrentTarification.TarificationLocationAuto.TypeTarifBase = 2;
+                                m_CurrentTarification.TarificationLocationAuto.TypeTarifBase = (short)EnumTypeTarifBase.TarifRenseignerDansFicheItem;
                                 m_CurrentTarification.TarificationLocationAuto.TarifBaseHT = 0;
 
                                 // If a combo has no selection, the previous FrequenceTarifBase or
