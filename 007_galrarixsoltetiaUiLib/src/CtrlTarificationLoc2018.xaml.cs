@@ -705,10 +705,10 @@ namespace galrarix.soltetia.UiLib
                     // this location only.
                     switch (this.m_CurrentTarification.PorteeTarification)
                     {
-                        case 1:
+                        case (short)Tarificatrion2018PorteeEnum.UniquementLocationEnCours:
                             this.RadioAppliqTarificationUniquementACurrentLocation.IsChecked = true;
                             break;
-                        case 3:
+                        case (short)Tarificatrion2018PorteeEnum.ForfaitGlobal:
                             this.RadioAppliqTarificationGlobal.IsChecked = true;
                             break;
                         default:
@@ -1111,13 +1111,13 @@ namespace galrarix.soltetia.UiLib
                     if (m_CurrentTarification.IdTarification2018 == _IdTarificationGlobaleInMasterLoc)
                     {
                         m_CurrentTarification.EstGererParTarificationParent = false;
-                        m_CurrentTarification.PorteeTarification = 3;
+                        m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.ForfaitGlobal;
                         m_CurrentTarification.EstTarificationMaitre = true;
                     }
                     else
                     {
                         m_CurrentTarification.EstGererParTarificationParent = true;
-                        m_CurrentTarification.PorteeTarification = 1;
+                        m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.UniquementLocationEnCours;
                         m_CurrentTarification.EstTarificationMaitre = false;
                     }
                 }
@@ -1131,7 +1131,7 @@ namespace galrarix.soltetia.UiLib
                     // the scope radios show.
                     if (this.RadioTarifCalculerParSoft.IsChecked == true)
                     {
-                        m_CurrentTarification.PorteeTarification = 1;
+                        m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.UniquementLocationEnCours;
 
                         m_CurrentTarification.EstGererParTarificationParent = false;
                         
@@ -1306,7 +1306,7 @@ namespace galrarix.soltetia.UiLib
                             RadioAppliqTarificationUniquementACurrentLocation.IsChecked = true;
 
                             m_CurrentTarification.EstTarificationMaitre = false;
-                            m_CurrentTarification.PorteeTarification = 1;
+                            m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.UniquementLocationEnCours;
                             m_CurrentTarification.EstGererParTarificationParent = false;
                         }
                         else
@@ -1315,13 +1315,13 @@ namespace galrarix.soltetia.UiLib
 
                             if (this.RadioAppliqTarificationUniquementACurrentLocation.IsChecked == true)
                             {
-                                m_CurrentTarification.PorteeTarification = 1;
+                                m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.UniquementLocationEnCours;
                                 m_CurrentTarification.EstTarificationMaitre = false;
                             }
                             else if (this.RadioAppliqTarificationGlobal.IsChecked == true)
                             {
 
-                                m_CurrentTarification.PorteeTarification = 3;
+                                m_CurrentTarification.PorteeTarification = (short)Tarificatrion2018PorteeEnum.ForfaitGlobal;
                                 m_CurrentTarification.EstTarificationMaitre = true;
                             }
                         }
