@@ -843,15 +843,15 @@ namespace galrarix.soltetia.UiLib
                     // other positive code leaves the radio buttons as they were.
                     switch (m_CurrentTravelEtape.IdTypeEtape)
                     {
-                        case 1:
+                        case (short)TravelEtapeTypeEnum.TrajetAllerArriveeChezClient:
                             RadioTrajetAller.IsChecked = true;
                             break;
 
-                        case 2:
+                        case (short)TravelEtapeTypeEnum.TrajetRetourDepartClient:
                             RadioTrajetRetour.IsChecked = true;
                             break;
 
-                        case 10:
+                        case (short)TravelEtapeTypeEnum.Divers:
                             RadioTrajetAutre.IsChecked = true;
                             break;
                     }
@@ -1061,15 +1061,15 @@ namespace galrarix.soltetia.UiLib
             m_CurrentTravelEtape.IdTypeEtape = 0;
             if (RadioTrajetAller.IsChecked == true)
             {
-                m_CurrentTravelEtape.IdTypeEtape = 1;
+                m_CurrentTravelEtape.IdTypeEtape = (short)TravelEtapeTypeEnum.TrajetAllerArriveeChezClient;
             }
             else if (RadioTrajetRetour.IsChecked == true)
             {
-                m_CurrentTravelEtape.IdTypeEtape = 2;
+                m_CurrentTravelEtape.IdTypeEtape = (short)TravelEtapeTypeEnum.TrajetRetourDepartClient;
             }
             else if (RadioTrajetAutre.IsChecked == true)
             {
-                m_CurrentTravelEtape.IdTypeEtape = 10;
+                m_CurrentTravelEtape.IdTypeEtape = (short)TravelEtapeTypeEnum.Divers;
             }            
 
             m_CurrentTravelEtape.Libelle = TxtLibelle.Text;
