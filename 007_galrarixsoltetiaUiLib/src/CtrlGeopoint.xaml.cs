@@ -146,7 +146,7 @@ namespace galrarix.soltetia.UiLib
       m_CurrentGeopoint.Pays = TxtPays.Text;
       m_CurrentGeopoint.IdPays = 0;
       m_CurrentGeopoint.Horaires = string.Empty;
-      m_CurrentGeopoint.IdTypeGeoPoint = 1;
+      m_CurrentGeopoint.IdTypeGeoPoint = (short)GeopointTypeEnum.point_livraison;
       m_CurrentGeopoint.Latitude = TxtLatitude.Text;
       m_CurrentGeopoint.Longitude = TxtLongitude.Text;
       m_CurrentGeopoint.Descriptif = TxtDescriptif.Text;
