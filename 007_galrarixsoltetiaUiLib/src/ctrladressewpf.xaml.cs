@@ -307,7 +307,7 @@ namespace galrarix.soltetia.UiLib
                 // For example, with country 67, region 5 and department 12 selected, all three ids
                 // are stored. With country 3 and the same selections, IdPays becomes 3 and the
                 // other two become 0.
-                if (CboPays1.SelectedPays.IdPays == 67)
+                if (CboPays1.SelectedPays.IdPays == (short)PaysEnum.France)
                 {
                     if (CboRegion1.SelectedRegion != null && CboRegion1.SelectedRegion.IdRegion > 0)
                     {
