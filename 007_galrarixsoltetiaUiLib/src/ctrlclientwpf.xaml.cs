@@ -367,7 +367,7 @@ namespace galrarix.soltetia.UiLib
                 this.m_CurrentClient.Adresse.IdPays = this.CboPays1.SelectedPays.IdPays;
                 // Region and department are kept only for the country with id 67. Any other
                 // country saves both as 0, whatever the region and department combos still show.
-                if (this.CboPays1.SelectedPays.IdPays == 67)
+                if (this.CboPays1.SelectedPays.IdPays == (short)PaysEnum.France)
                 {
                     if ((this.CboRegion1.SelectedRegion != null) && (this.CboRegion1.SelectedRegion.IdRegion > 0))
                     {
