@@ -347,8 +347,8 @@ namespace galrarix.soltetia.UiLib
                     //il faut recréer les images
                     foreach (ImageStored img in m_CurrentItem2018.ListImageItem)
                     {
-                        img.IdItem = 1; //juste pour être sur que DoIExist renvoi false
-                        img.IdPetiteAnnonce = 1; //juste pour être sur que DoIExist renvoi false
+                        img.IdItem = (int)EnumTempNumber.NumItemTemporaireForCreateImageStoredList; //juste pour être sur que DoIExist renvoi false
+                        img.IdPetiteAnnonce = (int)EnumTempNumber.NumAnnonceTemporaireForCreateAnnonce; //juste pour être sur que DoIExist renvoi false
                         img.IdImage = m_helperImg.ReserveAndGetIdForImageAndMiniature();
                         m_svcImageStored.InsertImageStored(img);
                     }
@@ -511,8 +511,8 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                ctrlImageStroreds.IdItem = 1; //Juste pour avoir -2===1 dans le DoIExist du do in savechange
-                _Filtre.IdItem = new Nullable<int>(1);// Juste pour avoir -2===1 dans le DoIExist
+                ctrlImageStroreds.IdItem = (int)EnumTempNumber.NumItemTemporaireForCreateImageStoredList; //Juste pour avoir -2===1 dans le DoIExist du do in savechange
+                _Filtre.IdItem = new Nullable<int>((int)EnumTempNumber.NumItemTemporaireForCreateImageStoredList);// Juste pour avoir -2===1 dans le DoIExist
             }
 
             if (m_CurrentItem2018 != null && m_CurrentItem2018.PetiteAnnonce != null && m_CurrentItem2018.PetiteAnnonce.IdAnnonce > 0 && !m_EstCreationDupliquer)
@@ -521,7 +521,7 @@ namespace galrarix.soltetia.UiLib
             }
             else
             {
-                ctrlImageStroreds.IdAnnonce = 1; // Juste pour avoir -2===1 dans le DoIExist du do in savechange
+                ctrlImageStroreds.IdAnnonce = (int)EnumTempNumber.NumAnnonceTemporaireForCreateAnnonce; // Juste pour avoir -2===1 dans le DoIExist du do in savechange
             }
 
             ctrlImageStroreds.CurrentFiltre = _Filtre;
