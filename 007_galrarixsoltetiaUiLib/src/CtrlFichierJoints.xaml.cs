@@ -229,14 +229,14 @@ namespace galrarix.soltetia.UiLib
         //Méthodes internes
         public bool CheckValues()
         {
-            int k = 1;
+            int checkValue = 1;
             //j'utilise un stringbuilder pour constituer mon message
             StringBuilder ErreurMessage = new StringBuilder("Certains champs contiennent des erreurs :" + Environment.NewLine + Environment.NewLine);
-            if(k==0)
+            if(checkValue==0)
             {
                 System.Windows.MessageBox.Show(ErreurMessage.ToString());
             }
-            return (k == 1);   
+            return (checkValue == 1);   
         
         }
 
