@@ -115,9 +115,9 @@ namespace galrarix.soltetia.UiLib
     {
       if (m_ShowElementAucun)
       {
-        Forfait2018 oArticle = new Forfait2018();
-        oArticle.LibelleForfait = "Aucun";
-        lst.Insert(0, oArticle);
+        Forfait2018 oForfait = new Forfait2018();
+        oForfait.LibelleForfait = "Aucun";
+        lst.Insert(0, oForfait);
       }
     }
     public void ShowForfait2018s()
@@ -160,11 +160,11 @@ namespace galrarix.soltetia.UiLib
     /// </summary>
     public void SelectForfait2018ById(int _id)
     {
-      foreach (Forfait2018 oArticle in m_Forfait2018s)
+      foreach (Forfait2018 oForfait in m_Forfait2018s)
       {
-        if (_id == oArticle.IdForfait)
+        if (_id == oForfait.IdForfait)
         {
-          Cbo.SelectedItem = oArticle;
+          Cbo.SelectedItem = oForfait;
           break;
         }
       }
