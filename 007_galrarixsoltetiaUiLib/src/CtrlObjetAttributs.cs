@@ -140,8 +140,7 @@ namespace galrarix.soltetia.UiLib
                     // Each column is 124 wide, giving 248, which fits the 250-wide grid inside the
                     // 290-wide expander with a padding of 3.
                     grid.Width = 250.0;
-                    Thickness thickness4 = new Thickness(1.0, 1.0, 1.0, 1.0);
-                    grid.BorderThickness = thickness4;
+                    grid.BorderThickness = new Thickness(1.0, 1.0, 1.0, 1.0);
                     grid.BorderBrush = Brushes.LightSlateGray;
                     grid.HorizontalGridLinesBrush = Brushes.LightSlateGray;
                     grid.VerticalGridLinesBrush = Brushes.LightSlateGray;
@@ -152,16 +151,12 @@ namespace galrarix.soltetia.UiLib
                     grid.CellEditEnding += new EventHandler<DataGridCellEditEndingEventArgs>(this.DataGrid_CellEditEnding);
                     this.m_col1 = new DataGridTextColumn();
                     this.m_col1.Header = "Propriété";
-                    DataGridLength length = new DataGridLength(124.0);
-                    this.m_col1.Width = length;
-                    Binding binding = new Binding("Libelle");
-                    this.m_col1.Binding = binding;
+                    this.m_col1.Width = new DataGridLength(124.0);
+                    this.m_col1.Binding = new Binding("Libelle");
                     this.m_col2 = new DataGridTextColumn();
                     this.m_col2.Header = "Valeur";
-                    DataGridLength length2 = new DataGridLength(124.0);
-                    this.m_col2.Width = length2;
-                    Binding binding2 = new Binding("Valeur");
-                    this.m_col2.Binding = binding2;
+                    this.m_col2.Width = new DataGridLength(124.0);
+                    this.m_col2.Binding = new Binding("Valeur");
                     grid.Columns.Add(this.m_col1);
                     grid.Columns.Add(this.m_col2);
                     Expander expander = new Expander
@@ -173,8 +168,7 @@ namespace galrarix.soltetia.UiLib
                     expander.Header = current.Libelle;
                     expander.Foreground = Brushes.DodgerBlue;
                     expander.IsExpanded = true;
-                    Thickness thickness5 = new Thickness(3.0, 3.0, 3.0, 3.0);
-                    expander.Padding = thickness5;
+                    expander.Padding = new Thickness(3.0, 3.0, 3.0, 3.0);
                     expander.Width = 290.0;
                     expander.Content = grid;
                     this.MainWrapPanel.Children.Add(expander);
