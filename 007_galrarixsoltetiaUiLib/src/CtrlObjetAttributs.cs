@@ -319,26 +319,26 @@ namespace galrarix.soltetia.UiLib
                             }
                             else
                             {
-                                global::galrarix.soltetia.CoreStd.ObjetAttributList list2;
-                                DataGrid grid1;
-                                ObservableCollection<global::galrarix.soltetia.CoreStd.ObjetAttribut> collection1;
-                                global::galrarix.soltetia.CoreStd.ObjetAttributList list3;
-                                DataGrid grid2;
-                                ObservableCollection<global::galrarix.soltetia.CoreStd.ObjetAttribut> collection2;
+                                global::galrarix.soltetia.CoreStd.ObjetAttributList oldList;
+                                DataGrid oldGrid;
+                                ObservableCollection<global::galrarix.soltetia.CoreStd.ObjetAttribut> oldCollection;
+                                global::galrarix.soltetia.CoreStd.ObjetAttributList newList;
+                                DataGrid newGrid;
+                                ObservableCollection<global::galrarix.soltetia.CoreStd.ObjetAttribut> newCollection;
                                 // When the group changes, the row is moved from the old group's
                                 // list and collection into the new group's.
                                 // m_ListAllObjetAttributs holds the same instance and needs no
                                 // change. If either group has no grid here, that side of the move
                                 // is skipped.
-                                if (((this.IdGroupeBeforChange > 0) && this.dicoList.TryGetValue(this.IdGroupeBeforChange, out list2)) && (this.dicoDataGrid.TryGetValue(this.IdGroupeBeforChange, out grid1) && this.dicoCollection.TryGetValue(this.IdGroupeBeforChange, out collection1)))
+                                if (((this.IdGroupeBeforChange > 0) && this.dicoList.TryGetValue(this.IdGroupeBeforChange, out oldList)) && (this.dicoDataGrid.TryGetValue(this.IdGroupeBeforChange, out oldGrid) && this.dicoCollection.TryGetValue(this.IdGroupeBeforChange, out oldCollection)))
                                 {
-                                    list2.Remove(this.m_CurrentObjetAttribut);
-                                    collection1.Remove(this.m_CurrentObjetAttribut);
+                                    oldList.Remove(this.m_CurrentObjetAttribut);
+                                    oldCollection.Remove(this.m_CurrentObjetAttribut);
                                 }
-                                if ((this.dicoList.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out list3) && this.dicoDataGrid.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out grid2)) && this.dicoCollection.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out collection2))
+                                if ((this.dicoList.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out newList) && this.dicoDataGrid.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out newGrid)) && this.dicoCollection.TryGetValue(this.m_CurrentObjetAttribut.IdGroupeAttribut, out newCollection))
                                 {
-                                    list3.Add(this.m_CurrentObjetAttribut);
-                                    collection2.Add(this.m_CurrentObjetAttribut);
+                                    newList.Add(this.m_CurrentObjetAttribut);
+                                    newCollection.Add(this.m_CurrentObjetAttribut);
                                 }
                             }
                         }
