@@ -118,8 +118,7 @@ namespace galrarix.soltetia.UiLib
             get
             {
                 // No custom events are exposed; an empty set is returned.
-                ContainableEvents p = new ContainableEvents();
-                return p;
+                return new ContainableEvents();
             }
         }
 

@@ -86,8 +86,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents events = new ContainableEvents();
-                return events;
+                return new ContainableEvents();
             }
            
         }

@@ -288,8 +288,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents events = new ContainableEvents();
-                return events;
+                return new ContainableEvents();
             }
         }
         bool IContainable.PerformOK()

@@ -47,8 +47,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents cusEvts = new ContainableEvents();
-                return cusEvts;
+                return new ContainableEvents();
             }
         }
         /// <summary>

@@ -125,8 +125,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents ce = new ContainableEvents();
-                return ce;
+                return new ContainableEvents();
             }
         }
         /// <summary>

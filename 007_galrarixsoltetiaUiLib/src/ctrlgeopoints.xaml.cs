@@ -64,8 +64,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents events = new ContainableEvents();
-                return events;
+                return new ContainableEvents();
             }
         }
 
