@@ -630,7 +630,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Erreur :" + ex.Message.ToString());
+                MessageBox.Show("Erreur :" + ex.Message);
             }
 
         }
@@ -692,7 +692,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Erreur :" + ex.Message.ToString());
+                MessageBox.Show("Erreur :" + ex.Message);
             }
         }
 
@@ -743,7 +743,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Erreur :" + ex.Message.ToString());
+                MessageBox.Show("Erreur :" + ex.Message);
             }
         }
 

@@ -2455,7 +2455,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception ex)
             {
-                System.Windows.MessageBox.Show("Erreur :" + ex.Message.ToString());
+                System.Windows.MessageBox.Show("Erreur :" + ex.Message);
             }
         }
 
@@ -2567,7 +2567,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception ex)
             {
-                System.Windows.MessageBox.Show("Erreur :" + ex.Message.ToString());
+                System.Windows.MessageBox.Show("Erreur :" + ex.Message);
             }
         }
 

@@ -124,7 +124,7 @@ namespace galrarix.soltetia.UiLib
                 }
                 catch (Exception ex)
                 {
-                    MessageBox.Show("Erreur lors de lacréation de l'élément :" + ex.Message.ToString());
+                    MessageBox.Show("Erreur lors de lacréation de l'élément :" + ex.Message);
                 }
                 // This runs after both success and failure, so the current selection tracked by
                 // SelectionChanged is dropped after each add attempt.
@@ -183,7 +183,7 @@ namespace galrarix.soltetia.UiLib
                             }
                             catch (Exception ex)
                             {
-                                MessageBox.Show("Erreur lors de la mise à jour de l'élément :" + ex.Message.ToString());
+                                MessageBox.Show("Erreur lors de la mise à jour de l'élément :" + ex.Message);
                             }
                         }
                     }

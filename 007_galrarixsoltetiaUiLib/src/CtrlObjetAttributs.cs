@@ -230,7 +230,7 @@ namespace galrarix.soltetia.UiLib
             }
             catch (Exception exception)
             {
-                MessageBox.Show("Erreur lors de lacréation de l'élément :" + exception.Message.ToString());
+                MessageBox.Show("Erreur lors de lacréation de l'élément :" + exception.Message);
             }
         }
 
@@ -346,7 +346,7 @@ namespace galrarix.soltetia.UiLib
                 }
                 catch (Exception exception)
                 {
-                    string message = "Erreur lors de la mise à jour de l'élément :" + exception.Message.ToString();
+                    string message = "Erreur lors de la mise à jour de l'élément :" + exception.Message;
                     MessageBox.Show(message);
                 }
             }
