@@ -399,7 +399,7 @@ namespace galrarix.soltetia.UiLib
                 // After the add, rows are re-sorted by OrdreLigneSurForfait read as an integer.
                 // The sort builds a new collection, so ItemsSource has to be reassigned and
                 // m_lstLigneGridCollection replaced to keep them the same object.
-                m_lstLigneGridCollection = new ObservableCollection<Forfait2018Ligne>(m_lstLigneGridCollection.OrderBy(obj => Convert.ToInt32(obj.OrdreLigneSurForfait)));
+                m_lstLigneGridCollection = new ObservableCollection<Forfait2018Ligne>(m_lstLigneGridCollection.OrderBy(obj => obj.OrdreLigneSurForfait));
                 dataGridForfaitLigne.ItemsSource = m_lstLigneGridCollection;
                 this.RecalculeMontantTotalForfait();
             }
