@@ -526,16 +526,16 @@ namespace galrarix.soltetia.UiLib
         /// </summary>
         private void RefreshAndGetAllRowItem()
         {
-            EtatStockList lstContratTmp = new EtatStockList();
+            EtatStockList lstEtatTmp = new EtatStockList();
             if (this.DataGridView1.Items != null && this.DataGridView1.Items.Count > 0)
             {
 
                 foreach (var item2 in this.DataGridView1.Items)
                 {
-                    var mouvement = item2 as EtatStock;
-                    if (mouvement != null)
+                    var etat = item2 as EtatStock;
+                    if (etat != null)
                     {
-                        lstContratTmp.Add(mouvement);
+                        lstEtatTmp.Add(etat);
                     }
                 }
             }
@@ -545,11 +545,11 @@ namespace galrarix.soltetia.UiLib
             // because clearing the collection also empties DataGridView1.Items.
             this.m_lstLigneGridCollection.Clear();
 
-            if (lstContratTmp != null && lstContratTmp.Count > 0)
+            if (lstEtatTmp != null && lstEtatTmp.Count > 0)
             {
-                foreach (var cont in lstContratTmp)
+                foreach (var etat in lstEtatTmp)
                 {
-                    this.m_lstLigneGridCollection.Add(cont);
+                    this.m_lstLigneGridCollection.Add(etat);
                 }
             }
         }
