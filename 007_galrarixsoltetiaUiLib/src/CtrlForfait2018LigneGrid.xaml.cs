@@ -266,15 +266,15 @@ namespace galrarix.soltetia.UiLib
         {
             bool bReturn = true;
 
-            System.Text.StringBuilder bReturnMessage = new System.Text.StringBuilder();
-            bReturnMessage.Append("Certains champs contiennent des erreurs :" + System.Environment.NewLine + System.Environment.NewLine);
+            System.Text.StringBuilder sbMessage = new System.Text.StringBuilder();
+            sbMessage.Append("Certains champs contiennent des erreurs :" + System.Environment.NewLine + System.Environment.NewLine);
 
-            bReturn &= this.CheckLibelle(bReturnMessage);
+            bReturn &= this.CheckLibelle(sbMessage);
             
             // The accumulated message is shown only when at least one check has failed.
             if (bReturn == false)
             {
-                System.Windows.MessageBox.Show(bReturnMessage.ToString());
+                System.Windows.MessageBox.Show(sbMessage.ToString());
             }
 
             return bReturn;
