@@ -590,31 +590,31 @@ namespace galrarix.soltetia.UiLib
 
             if (dataGridForfaitLigne.Items != null && dataGridForfaitLigne.Items.Count > 0)
             {
-                Forfait2018Ligne currentFact2018Ligne;
+                Forfait2018Ligne currentForfaitLigne;
                 decimal mPrix = 0m;
                 decimal mTotalTvaLigne = 0m;
                 decimal mTotalTtcLigne = 0m;
 
                 foreach (Object obj in dataGridForfaitLigne.Items)
                 {
-                    currentFact2018Ligne = obj as Forfait2018Ligne;
-                    if (currentFact2018Ligne != null)
+                    currentForfaitLigne = obj as Forfait2018Ligne;
+                    if (currentForfaitLigne != null)
                     {
                         // Line total before tax = unit amount × quantity, reduced by the
                         // percentage. The VAT is then taken on the reduced amount. For example, 10
                         // × 3 = 30; a 20 % reduction gives 24; a VAT rate of 20 gives 4.8; the
                         // total including tax is 28.8.
-                        mPrix = currentFact2018Ligne.MontantUnitaire * currentFact2018Ligne.Quantite;
+                        mPrix = currentForfaitLigne.MontantUnitaire * currentForfaitLigne.Quantite;
 
                         // A reduction is applied only when it is strictly between 0 and 100. A
                         // value of 0, 100 or more, or a negative value, leaves the price
                         // unreduced.
-                        if (currentFact2018Ligne.PourcentageReduction > 0 && currentFact2018Ligne.PourcentageReduction < 100)
+                        if (currentForfaitLigne.PourcentageReduction > 0 && currentForfaitLigne.PourcentageReduction < 100)
                         {
-                            mPrix = mPrix * (1 - currentFact2018Ligne.PourcentageReduction / 100);
+                            mPrix = mPrix * (1 - currentForfaitLigne.PourcentageReduction / 100);
                         }
 
-                        mTotalTvaLigne = mPrix * currentFact2018Ligne.TauxTva / 100;
+                        mTotalTvaLigne = mPrix * currentForfaitLigne.TauxTva / 100;
                         mTotalTtcLigne = mPrix + mTotalTvaLigne;
 
                         mToTalHT = mToTalHT + mPrix;
