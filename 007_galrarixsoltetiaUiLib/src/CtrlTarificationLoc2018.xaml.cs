@@ -583,7 +583,7 @@ namespace galrarix.soltetia.UiLib
             CboFrequenceTarification1.ShowFrequenceTarifications();
             // Frequency id 4 is preselected. It is the same id UpdateTarification stores for a
             // fixed base rate.
-            CboFrequenceTarification1.SelectFrequenceTarificationById(4);
+            CboFrequenceTarification1.SelectFrequenceTarificationById((short)FrequenceTarificationEnum.Jour);
 
             CboTypeTarif1.ShowElementAucun = false;
             CboTypeTarif1.ShowTypeTarifs();
@@ -1202,7 +1202,7 @@ namespace galrarix.soltetia.UiLib
                                 // A fixed base rate is always stored with frequency id 4 and no
                                 // tariff type. Id 4 is the same one PerformLoad preselects in the
                                 // frequency combo.
-                                m_CurrentTarification.TarificationLocationAuto.FrequenceTarifBase = 4;
+                                m_CurrentTarification.TarificationLocationAuto.FrequenceTarifBase = (short)FrequenceTarificationEnum.Jour;
                                 m_CurrentTarification.TarificationLocationAuto.NumTarifABC = 0;
 
                                 m_CurrentTarification.TarificationLocationAuto.TarifBaseHT = GetTarif_TarifBase();
