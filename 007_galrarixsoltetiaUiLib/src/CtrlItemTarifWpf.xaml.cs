@@ -122,9 +122,7 @@ namespace galrarix.soltetia.UiLib
         {
             get
             {
-                ContainableEvents _obj = new ContainableEvents();
-
-                return _obj;
+                return new ContainableEvents();
             }
         }
 
