@@ -586,19 +586,19 @@ namespace galrarix.soltetia.UiLib
                 // This maps each item to the first chantier it was checked under. A later link to
                 // the same item under a different chantier is reported once for each extra
                 // occurrence.
-                var lstItemString = new Dictionary<int, int>();
+                var dicoChantierParItem = new Dictionary<int, int>();
                 foreach (var lien in lstAll)
                 {
                     if (lien != null && lien.IdChantier > 0 && lien.IdItem > 0)
                     {
-                        if (!lstItemString.ContainsKey(lien.IdItem))
+                        if (!dicoChantierParItem.ContainsKey(lien.IdItem))
                         {
-                            lstItemString.Add(lien.IdItem, lien.IdChantier);
+                            dicoChantierParItem.Add(lien.IdItem, lien.IdChantier);
                         }
                         else
                         {
-                            var valItem = lstItemString[lien.IdItem];
-                            if (valItem > 0 && valItem != lien.IdChantier)
+                            var idChantier = dicoChantierParItem[lien.IdItem];
+                            if (idChantier > 0 && idChantier != lien.IdChantier)
                             {
                                 var item = this.m_LstAllItems.getById(lien.IdItem);
                                 if (item != null && item.Libelle != "")
