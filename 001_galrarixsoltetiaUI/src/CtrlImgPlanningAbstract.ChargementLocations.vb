@@ -113,43 +113,43 @@ Partial Public Class CtrlImgPlanningAbstract
 
         If _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay IsNot Nothing AndAlso _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay IsNot Nothing Then
 
-            Dim oDicaission As New Dictionary(Of Integer, Integer)
+            Dim oDictDoublons As New Dictionary(Of Integer, Integer)
 
-            ' When both dictionaries are empty, oDicaission stays a new empty dictionary and
+            ' When both dictionaries are empty, oDictDoublons stays a new empty dictionary and
             ' the counters keep their earlier values until they are levelled below.
             If _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay.Count > 0 AndAlso _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay.Count > 0 Then
                 ' This is the same instance as ParamCal1's dictionary, not a copy, so the
                 ' merge below changes Cal1's dictionary in place.
-                oDicaission = _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay
+                oDictDoublons = _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay
 
                 For Each oKv As KeyValuePair(Of Integer, Integer) In _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay
 
-                    If oDicaission.ContainsKey(oKv.Key) Then
+                    If oDictDoublons.ContainsKey(oKv.Key) Then
 
-                        Dim oKvExist As KeyValuePair(Of Integer, Integer) = oDicaission.Single(Function(x) x.Key = oKv.Key)
+                        Dim oKvExist As KeyValuePair(Of Integer, Integer) = oDictDoublons.Single(Function(x) x.Key = oKv.Key)
 
                         ' The merge keeps the larger count per item. Example: Cal1 {5:2} and
                         ' Cal2 {5:3, 8:2} give {5:3, 8:2}, which means 2 + 1 = 3 extra lines
                         ' for each calendar.
                         If oKvExist.Value < oKv.Value Then
-                            oDicaission(oKv.Key) = oKv.Value
+                            oDictDoublons(oKv.Key) = oKv.Value
                         End If
 
                     Else
-                        oDicaission.Add(oKv.Key, oKv.Value)
+                        oDictDoublons.Add(oKv.Key, oKv.Value)
                     End If
                 Next
             ElseIf Not _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay.Count = 0 AndAlso _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay.Count = 0 Then
-                oDicaission = _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay
+                oDictDoublons = _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay
             ElseIf _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay.Count = 0 AndAlso Not _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay.Count = 0 Then
-                oDicaission = _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay
+                oDictDoublons = _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay
             End If
 
-            If oDicaission.Count > 0 Then
+            If oDictDoublons.Count > 0 Then
                 _Chantier.ParamCal1.NbLigneSuppCauseDoublonLoc = 0
                 _Chantier.ParamCal2.NbLigneSuppCauseDoublonLoc = 0
 
-                For Each oKeyVal As KeyValuePair(Of Integer, Integer) In oDicaission
+                For Each oKeyVal As KeyValuePair(Of Integer, Integer) In oDictDoublons
                     _Chantier.ParamCal1.NbLigneSuppCauseDoublonLoc += oKeyVal.Value - 1
                     _Chantier.ParamCal2.NbLigneSuppCauseDoublonLoc += oKeyVal.Value - 1
                 Next
@@ -163,8 +163,8 @@ Partial Public Class CtrlImgPlanningAbstract
 
             ' Both calendars now share one dictionary instance, so a later change made through
             ' either one is seen by the other.
-            _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay = oDicaission
-            _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay = oDicaission
+            _Chantier.ParamCal1.DictionnaryDoublonItemInSameDay = oDictDoublons
+            _Chantier.ParamCal2.DictionnaryDoublonItemInSameDay = oDictDoublons
 
             'on vérifie que le dictionnaire de la cal1 à bien été calculé pour caler les lignes pour
             'la cal 2
