@@ -173,7 +173,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.PremierJourDuMois = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
                 ' The month name follows the current culture.
-                _objParamCal.NomMoisCourant = CStr(dateHelper.ToString("MMMM"))
+                _objParamCal.NomMoisCourant = dateHelper.ToString("MMMM")
 
                 m_DateDebutMois1 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1, 0, 0, 0)
                 ' Ending at 23:59:59 lets a <= test cover the whole last day.
@@ -188,7 +188,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 _objParamCal.NbJourDansMois = DateTime.DaysInMonth(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.PremierJourDuMois = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
-                _objParamCal.NomMoisCourant = CStr(dateHelper2.ToString("MMMM"))
+                _objParamCal.NomMoisCourant = dateHelper2.ToString("MMMM")
 
 
                 m_DateDebutMois2 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1, 0, 0, 0)
@@ -203,7 +203,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 _objParamCal.NbJourDansMois = DateTime.DaysInMonth(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.PremierJourDuMois = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
-                _objParamCal.NomMoisCourant = CStr(dateHelper.ToString("MMMM"))
+                _objParamCal.NomMoisCourant = dateHelper.ToString("MMMM")
 
                 ' Even in day modes, the month limits cover the whole month that holds the
                 ' day.
@@ -220,7 +220,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 _objParamCal.NbJourDansMois = DateTime.DaysInMonth(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.PremierJourDuMois = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
-                _objParamCal.NomMoisCourant = CStr(dateHelper2.ToString("MMMM"))
+                _objParamCal.NomMoisCourant = dateHelper2.ToString("MMMM")
 
                 m_DateDebutMois2 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1, 0, 0, 0)
                 m_DateFinMois2 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, _objParamCal.DernierJourDuMois.Day, 23, 59, 59)
@@ -242,7 +242,7 @@ Partial Public Class CtrlImgPlanningAbstract
             _Chantier.ParamCal1.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant)
             _Chantier.ParamCal1.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant)
             _Chantier.ParamCal1.PremierJourDuMois = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, 1)
-            _Chantier.ParamCal1.NomMoisCourant = CStr(dateHelper.ToString("MMMM"))
+            _Chantier.ParamCal1.NomMoisCourant = dateHelper.ToString("MMMM")
 
             m_DateDebutMois1 = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, 1, 0, 0, 0)
             m_DateFinMois1 = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, _Chantier.ParamCal1.DernierJourDuMois.Day, 23, 59, 59)
@@ -254,7 +254,7 @@ Partial Public Class CtrlImgPlanningAbstract
             _Chantier.ParamCal2.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.PremierJourDuMois = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1)
-            _Chantier.ParamCal2.NomMoisCourant = CStr(dateHelper2.ToString("MMMM"))
+            _Chantier.ParamCal2.NomMoisCourant = dateHelper2.ToString("MMMM")
 
             m_DateDebutMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1, 0, 0, 0)
             m_DateFinMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, _Chantier.ParamCal2.DernierJourDuMois.Day, 23, 59, 59)
@@ -268,7 +268,7 @@ Partial Public Class CtrlImgPlanningAbstract
             _Chantier.ParamCal1.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant)
             _Chantier.ParamCal1.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant)
             _Chantier.ParamCal1.PremierJourDuMois = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, 1)
-            _Chantier.ParamCal1.NomMoisCourant = CStr(dateHelper.ToString("MMMM"))
+            _Chantier.ParamCal1.NomMoisCourant = dateHelper.ToString("MMMM")
 
             m_DateDebutMois1 = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, 1, 0, 0, 0)
             m_DateFinMois1 = New DateTime(_Chantier.ParamCal1.AnneeCourante, _Chantier.ParamCal1.MoisCourant, _Chantier.ParamCal1.DernierJourDuMois.Day, 23, 59, 59)
@@ -280,7 +280,7 @@ Partial Public Class CtrlImgPlanningAbstract
             _Chantier.ParamCal2.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.PremierJourDuMois = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1)
-            _Chantier.ParamCal2.NomMoisCourant = CStr(dateHelper2.ToString("MMMM"))
+            _Chantier.ParamCal2.NomMoisCourant = dateHelper2.ToString("MMMM")
 
             m_DateDebutMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1, 0, 0, 0)
             m_DateFinMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, _Chantier.ParamCal2.DernierJourDuMois.Day, 23, 59, 59)
