@@ -313,7 +313,7 @@ Partial Public Class MDIPrincipal
             If Not param Is Nothing AndAlso (Not param.UrlDownload Is Nothing) AndAlso (param.UrlDownload.Trim <> "") Then
 
                Dim pathnametoCreate As String = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData),
-                                                                             CType("LocaPlanning_v5\", String))
+                                                                             "LocaPlanning_v5\")
                Dim outputfile As String = System.IO.Path.Combine(New String() {pathnametoCreate & System.IO.Path.GetFileName(param.UrlDownload)})
                m_TmpLocalPathWhereMAJLogicielIsDownloaded = outputfile
                m_Webclient = New WebClientWithTimeout
