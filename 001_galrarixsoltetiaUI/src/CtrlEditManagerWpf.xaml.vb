@@ -92,7 +92,7 @@ Public Class CtrlEditManagerWpf
             frmRapport.StartPosition = FormStartPosition.CenterScreen
             frmRapport.AfficheRapport(rdata)
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
         Return False
     End Function

@@ -47,7 +47,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -156,7 +156,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanUpdateItem))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -253,7 +253,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 MessageBox.Show("Erreur, votre connexion Internet ne semble pas être foctionnelle")
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString, "Probleme recherche google map :")
+            MessageBox.Show(ex.Message, "Probleme recherche google map :")
         End Try
     End Sub
 

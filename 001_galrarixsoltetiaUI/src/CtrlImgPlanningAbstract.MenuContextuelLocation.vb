@@ -444,7 +444,7 @@ Partial Public Class CtrlImgPlanningAbstract
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -758,7 +758,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub

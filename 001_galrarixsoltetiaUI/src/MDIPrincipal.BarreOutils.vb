@@ -149,7 +149,7 @@ Partial Public Class MDIPrincipal
 
 
             Catch ex As Exception
-                MessageBox.Show(ex.Message.ToString)
+                MessageBox.Show(ex.Message)
             End Try
         Else
             MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(7))
@@ -290,7 +290,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -360,7 +360,7 @@ Partial Public Class MDIPrincipal
         Try
             GereImpressionFromMDI()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -378,7 +378,7 @@ Partial Public Class MDIPrincipal
             frm.PerformLoad()
             frm.Show()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -411,7 +411,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(21))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -451,7 +451,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -488,7 +488,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -526,7 +526,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -695,7 +695,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(32))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

@@ -96,7 +96,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFact))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -149,7 +149,7 @@ Partial Public Class MDIPrincipal
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub ToolStripButtonMessage_Click(sender As System.Object, e As System.EventArgs)
@@ -169,14 +169,14 @@ Partial Public Class MDIPrincipal
                 Next c
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub HelpToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
         Try
             Process.Start("http://www.editeur-logiciel.example/forum/")
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub ToolStripButtonConfiguration_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonConfiguration.Click
@@ -282,7 +282,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ' The planning windows host WPF: in a method of their own so that the settings screen runs where WPF is missing (Mono).
@@ -317,7 +317,7 @@ Partial Public Class MDIPrincipal
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Public Function EnvoiBugTracking(_mess As CoreStd.SuiviSoft) As Boolean

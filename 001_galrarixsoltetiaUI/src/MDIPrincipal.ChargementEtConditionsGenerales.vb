@@ -332,7 +332,7 @@ Partial Public Class MDIPrincipal
             Return
 
         Catch ex As Exception
-            MessageBox.Show("Erreur Loading MDI " & ex.Message.ToString() & System.Environment.NewLine & "Rapport : " & System.Environment.NewLine & strRapport.ToString)
+            MessageBox.Show("Erreur Loading MDI " & ex.Message & System.Environment.NewLine & "Rapport : " & System.Environment.NewLine & strRapport.ToString)
 
         End Try
 
@@ -661,7 +661,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -678,7 +678,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -708,7 +708,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -742,7 +742,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

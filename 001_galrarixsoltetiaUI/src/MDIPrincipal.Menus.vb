@@ -29,7 +29,7 @@ Partial Public Class MDIPrincipal
         Catch ex As Exception
             ' Any failure while building or loading the screen is reduced to a message box, so it
             ' never reaches the menu.
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -76,7 +76,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -270,7 +270,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -295,7 +295,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -320,7 +320,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -369,7 +369,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -436,7 +436,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(ex)
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub DevisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DevisToolStripMenuItem.Click
@@ -472,7 +472,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub FacturesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FacturesToolStripMenuItem.Click
@@ -504,7 +504,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -531,7 +531,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -558,7 +558,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub ReglementsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ReglementsToolStripMenuItem.Click
@@ -585,7 +585,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -613,7 +613,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -650,7 +650,7 @@ Partial Public Class MDIPrincipal
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

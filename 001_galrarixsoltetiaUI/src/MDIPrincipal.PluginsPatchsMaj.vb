@@ -71,7 +71,7 @@ Partial Public Class MDIPrincipal
             Me.PluginsToolStripMenuItem.Visible = True
          End If
       Catch ex As Exception
-         MessageBox.Show(ex.Message.ToString)
+         MessageBox.Show(ex.Message)
       End Try
    End Sub
 

@@ -24,7 +24,7 @@ Public Class Main
                 MDIPrincipal.Show()
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur lors du lancement de l'installer! Erreur:(" & ex.Message.ToString & ")")
+            MessageBox.Show("Erreur lors du lancement de l'installer! Erreur:(" & ex.Message & ")")
             LoadConfigXML = False
         End Try
     End Function
