@@ -162,7 +162,7 @@ Partial Public Class CtrlImgPlanningAbstract
         ' Modes 1 and 3 show two consecutive months: calendar 1 is the month of
         ' m_CalendarSelectionStart and calendar 2 the next one. Modes 2 and 4 show the start
         ' day and the day after. Any other mode changes nothing.
-        If m_ModeAffichagePlanning = 1 Or m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel Or m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
             ' IdCalendrier 1 fills the month-1 limits; every other value fills the month-2
             ' limits.
@@ -194,7 +194,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 m_DateDebutMois2 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1, 0, 0, 0)
                 m_DateFinMois2 = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, _objParamCal.DernierJourDuMois.Day, 23, 59, 59)
             End If
-        ElseIf m_ModeAffichagePlanning = 2 Or m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier Or m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
 
             If _objParamCal.IdCalendrier = 1 Then
                 _objParamCal.AnneeCourante = dateHelper.Year
@@ -234,7 +234,7 @@ Partial Public Class CtrlImgPlanningAbstract
         ' Both calendars are set in one call. The values depend only on
         ' m_CalendarSelectionStart, so calling this for each worksite writes the same shared
         ' month limits.
-        If m_ModeAffichagePlanning = 1 Or m_ModeAffichagePlanning = 3 Then
+        If m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel Or m_ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti Then
 
 
             _Chantier.ParamCal1.AnneeCourante = dateHelper.Year
@@ -259,7 +259,7 @@ Partial Public Class CtrlImgPlanningAbstract
             m_DateDebutMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1, 0, 0, 0)
             m_DateFinMois2 = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, _Chantier.ParamCal2.DernierJourDuMois.Day, 23, 59, 59)
 
-        ElseIf m_ModeAffichagePlanning = 2 Or m_ModeAffichagePlanning = 4 Then
+        ElseIf m_ModeAffichagePlanning = ModeAffichagePlanningEnum.Journalier Or m_ModeAffichagePlanning = ModeAffichagePlanningEnum.JournalierAvecChantier Then
 
 
             _Chantier.ParamCal1.AnneeCourante = dateHelper.Year
