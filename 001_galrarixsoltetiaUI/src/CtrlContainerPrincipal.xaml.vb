@@ -14,7 +14,7 @@ Public Class CtrlContainerPrincipal
     Public Event LinkDefinitionJeuCouleurCliked As System.EventHandler
 
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Performance", "CA1805:DoNotInitializeUnnecessarily")>
-    Public m_ModeAffichagePlanning As Int16 = 3
+    Public m_ModeAffichagePlanning As Int16 = ModeAffichagePlanningEnum.MensuelMulti
 
     Public Property ModeAffichagePlanning() As Int16
         Get
@@ -168,15 +168,15 @@ Public Class CtrlContainerPrincipal
     Private Sub CtrlOnglets1_ParamAffichagePlanningChanged(ByVal sender As Object, ByVal e As EventAffichageParamEventArgs) Handles ctrlonglets1.ParamAffichagePlanningChanged
 
         ' Mode 2 and any value other than 1 or 3 are ignored. Modes 1 and 3 both end up as mode 3.
-        If e.ModeAffichagePlanning <> 2 Then
+        If e.ModeAffichagePlanning <> ModeAffichagePlanningEnum.Journalier Then
 
-            If e.ModeAffichagePlanning = 3 OrElse e.ModeAffichagePlanning = 1 Then
+            If e.ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti OrElse e.ModeAffichagePlanning = ModeAffichagePlanningEnum.Mensuel Then
 
 
                 ' The mode is set through ModeAffichagePlanning, so
                 ' CtrlImgPlanning.ModeAffichagePlanning follows it here.
-                ModeAffichagePlanning = 3
-                ctrlcalandarwpf1.ModeAffichagePlanning = 3
+                ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti
+                ctrlcalandarwpf1.ModeAffichagePlanning = ModeAffichagePlanningEnum.MensuelMulti
                 CtrlImgPlanning.HauteurLigneItem = e.HauteurLigne
                 CtrlImgPlanning.RestrictionAffichageIdAgence = e.IdAgence
                 CtrlImgPlanning.RestrictionAffichageIdChantier = e.IdChantier
