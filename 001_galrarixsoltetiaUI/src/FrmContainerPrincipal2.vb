@@ -47,7 +47,7 @@ Public Class FrmContainerPrincipal2
         End Set
     End Property
     Private m_AppContext As CoreStd.ParametrageGeneral
-    Public m_ModeAffichagePlanning As Int16 = 3 'Initialisation au mode sauvegarde car contrôlé par le MDI
+    Public m_ModeAffichagePlanning As Int16 = CoreStd.ModeAffichagePlanningEnum.MensuelMulti 'Initialisation au mode sauvegarde car contrôlé par le MDI
     Private m_MSCAlendarSelectionStart As Date
     Public Property CurrentJeuCouleur As CoreStd.JeuCouleur
         Get
