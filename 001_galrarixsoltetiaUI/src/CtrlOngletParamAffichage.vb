@@ -28,11 +28,11 @@ Public Class CtrlOngletParamAffichage
             ' This runs on every AppContext assignment, unlike the fill in performLoad, so the
             ' default row height follows later changes to the settings.
             Me.CboSimpleInteger1.setValeurComboInteger(m_AppContext.HauteurLigneDefaut)
-            If m_AppContext.ModeAffichagePlanningParDefaut = 1 Then
+            If m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.Mensuel Then
                 Me.RadioAffichageMensuel.Checked = True
-            ElseIf m_AppContext.ModeAffichagePlanningParDefaut = 3 Then
+            ElseIf m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.MensuelMulti Then
                 Me.RadioAffichageMensuel.Checked = True
-            ElseIf m_AppContext.ModeAffichagePlanningParDefaut = 2 Then
+            ElseIf m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.Journalier Then
                 Me.RadioAffichageJournalier.Checked = True
             End If
 
@@ -242,9 +242,9 @@ Public Class CtrlOngletParamAffichage
 
         Dim modeAffichage As Integer
         If Me.RadioAffichageJournalier.Checked Then
-            modeAffichage = 2
+            modeAffichage = ModeAffichagePlanningEnum.Journalier
         Else
-            modeAffichage = 1
+            modeAffichage = ModeAffichagePlanningEnum.Mensuel
         End If
 
         ' If no height is selected (0), 40 is sent.
