@@ -560,9 +560,9 @@ Public Class CtrlOngletParametrageGeneral
 
         ' Values 1 and 3 both display as monthly, and UpdateParamGeneral writes 3 for monthly. A
         ' stored 1 therefore becomes 3 after the next save.
-        If Me.m_AppContext.ModeAffichagePlanningParDefaut = 1 OrElse Me.m_AppContext.ModeAffichagePlanningParDefaut = 3 Then
+        If Me.m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.Mensuel OrElse Me.m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.MensuelMulti Then
             CtrlParamGeneral1.RadioModeAffichageMensuel.Checked = True
-        ElseIf Me.m_AppContext.ModeAffichagePlanningParDefaut = 2 Then
+        ElseIf Me.m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.Journalier Then
             CtrlParamGeneral1.RadioModeAffichageJournalier.Checked = True
         Else
             CtrlParamGeneral1.RadioModeAffichageMensuel.Checked = True ' For Mode compact
@@ -840,11 +840,11 @@ Public Class CtrlOngletParametrageGeneral
     Private Sub UpdateParamGeneral()
 
         If CtrlParamGeneral1.RadioModeAffichageJournalier.Checked Then
-            m_AppContext.ModeAffichagePlanningParDefaut = 2
+            m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.Journalier
         ElseIf CtrlParamGeneral1.RadioModeAffichageMensuel.Checked Then
-            m_AppContext.ModeAffichagePlanningParDefaut = 3
+            m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.MensuelMulti
         Else ' modeCompact
-            m_AppContext.ModeAffichagePlanningParDefaut = 3
+            m_AppContext.ModeAffichagePlanningParDefaut = ModeAffichagePlanningEnum.MensuelMulti
         End If
 
         ' Each combo value is only written when it is above 0, so a combo with no selection keeps
