@@ -824,7 +824,7 @@ Public Class CtrlOngletParametrageGeneral
         Me.CtrlListBoxOrdreItem1.PerformLoad()
         ' ModeClassementItem 2 ticks the alphabetical box; any other value leaves it unticked. The
         ' list control receives the raw value as well.
-        If m_AppContext.ModeClassementItem = 2 Then
+        If m_AppContext.ModeClassementItem = ModeClassementItemEnum.ParOrdreAlphabetique Then
             Me.chkOrdreAlphabetique.Checked = True
         Else
             Me.chkOrdreAlphabetique.Checked = False
@@ -1100,9 +1100,9 @@ Public Class CtrlOngletParametrageGeneral
 
         ' Only 1 or 2 is ever written back, whatever value was loaded.
         If chkOrdreAlphabetique.Checked Then
-            m_AppContext.ModeClassementItem = 2
+            m_AppContext.ModeClassementItem = ModeClassementItemEnum.ParOrdreAlphabetique
         Else
-            m_AppContext.ModeClassementItem = 1
+            m_AppContext.ModeClassementItem = ModeClassementItemEnum.ParOrdreAffichageClassique
         End If
         ' The order chosen in the list control is saved by that control itself, not through
         ' m_AppContext.
@@ -1186,11 +1186,11 @@ Public Class CtrlOngletParametrageGeneral
     ''' </summary>
     Private Sub chkOrdreAlphabetique_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkOrdreAlphabetique.CheckedChanged
         If Me.chkOrdreAlphabetique.Checked Then
-            CtrlListBoxOrdreItem1.ModeClassementItem = 2
+            CtrlListBoxOrdreItem1.ModeClassementItem = ModeClassementItemEnum.ParOrdreAlphabetique
 
             CtrlListBoxOrdreItem1.ShowItems(Nothing)
         Else
-            CtrlListBoxOrdreItem1.ModeClassementItem = 1
+            CtrlListBoxOrdreItem1.ModeClassementItem = ModeClassementItemEnum.ParOrdreAffichageClassique
             CtrlListBoxOrdreItem1.ShowItems(Nothing)
         End If
     End Sub
