@@ -813,7 +813,7 @@ Public Class CtrlOngletParametrageGeneral
         ' When no group is flagged as displayed, group 1 is checked so the tree never opens empty.
         ' CheckDisplayedItemGroup rejects an empty selection.
         If listGroupIdTypeOk.Count = 0 Then
-            listGroupIdTypeOk.Add(1)
+            listGroupIdTypeOk.Add(ItemGroupTypeEnum.Generic)
         End If
         Me.CtrlItemsTV1.SetGroupItemACheckedByListId(listGroupIdTypeOk)
 
