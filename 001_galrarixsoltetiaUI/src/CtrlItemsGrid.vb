@@ -116,7 +116,7 @@ Public Class CtrlItemsGrid
         CboItemGroupType1.ShowItemGroupTypes()
         ' 999 is one of the two ids that ShowItemsByGroupId treats as the whole list. If selecting
         ' it raises ItemGroupTypeSelected, the grid is loaded with every item.
-        CboItemGroupType1.SelectItemGroupTypeById(999)
+        CboItemGroupType1.SelectItemGroupTypeById(ItemGroupTypeEnum.TousLesTypes)
     End Sub
 
     Private Sub AppliqueRestrictionPro()
@@ -303,7 +303,7 @@ Public Class CtrlItemsGrid
         ctrltp.CurrentMaterielTP = New MaterielTP
         ' The reload after saving uses IdItemGroup, so this value decides which group the grid
         ' shows once the item is saved.
-        ctrltp.CurrentMaterielTP.IdItemGroup = 2
+        ctrltp.CurrentMaterielTP.IdItemGroup = ItemGroupTypeEnum.MaterielTP
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
         ctrltp.performLoad()
@@ -432,7 +432,7 @@ Public Class CtrlItemsGrid
                 ctrl.CurrentGenericItemLibelle = m_AppContext.GenericItemLibelleParam
                 ctrl.TitreForm = m_AppContext.GenericItemLibelleParam.NomGenericItem
                 ctrl.CurrentGenericItem = New GenericItem
-                ctrl.CurrentGenericItem.IdItemGroup = 1
+                ctrl.CurrentGenericItem.IdItemGroup = ItemGroupTypeEnum.Generic
                 ctrl.PerformLoad()
                 Frm = New FrmContainer(ctrl)
 
@@ -452,7 +452,7 @@ Public Class CtrlItemsGrid
                     m_ItemsAll.Add(tmpGneriItem)
                     ' Same literal group as in AjouteGenericItem, so the grid reopens on that
                     ' group.
-                    m_IdGroupeItem = 1
+                    m_IdGroupeItem = ItemGroupTypeEnum.Generic
                     ReloadGrid(m_IdGroupeItem)
                 End If
                 Frm.Dispose()
@@ -494,7 +494,7 @@ Public Class CtrlItemsGrid
         ctrlbien.AppContext = AppContext
         ctrlbien.CurrentBienImmo = New BienImmobilier
         ' Read back at the end through bien.IdItemGroup to choose the group shown after saving.
-        ctrlbien.CurrentBienImmo.IdItemGroup = 3
+        ctrlbien.CurrentBienImmo.IdItemGroup = ItemGroupTypeEnum.BienImmobilier
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
         ctrlbien.performLoad()
@@ -558,7 +558,7 @@ Public Class CtrlItemsGrid
         ctrlItem2018.CurrentItem2018 = New Item2018
         ' Read back at the end through item2018.IdItemGroup to choose the group shown after
         ' saving.
-        ctrlItem2018.CurrentItem2018.IdItemGroup = 5
+        ctrlItem2018.CurrentItem2018.IdItemGroup = ItemGroupTypeEnum.Item2018
 
         CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
         ctrlItem2018.PerformLoad()
@@ -1234,7 +1234,7 @@ Public Class CtrlItemsGrid
             m_ItemsAll.Remove(m_ItemTmp)
             m_ItemsByGroup.Remove(m_ItemTmp)
             Me.DataGridView1.Refresh()
-            m_IdGroupeItem = 1
+            m_IdGroupeItem = ItemGroupTypeEnum.Generic
 
             ReloadGrid(m_IdGroupeItem)
         End If
@@ -1732,7 +1732,7 @@ Public Class CtrlItemsGrid
 
             ' Same literal group as in AjouteGenericItem, so the grid reopens on that group after
             ' the copy.
-            m_IdGroupeItem = 1
+            m_IdGroupeItem = ItemGroupTypeEnum.Generic
             ReloadGrid(m_IdGroupeItem)
         End If
         frmg.Dispose()
@@ -1977,7 +1977,7 @@ Public Class CtrlItemsGrid
     ''' </summary>
     Private Sub ShowItemsByGroupId(ByVal _id As Short)
 
-        If _id <> 0 And _id <> 999 Then
+        If _id <> 0 And _id <> ItemGroupTypeEnum.TousLesTypes Then
             ' The filtered view is a plain BindingList built by GetListItemsByIdGroup, not the
             ' SortableBindingList used for the full list.
             m_ItemsByGroup = New SortableBindingList(Of Item)
