@@ -434,11 +434,11 @@ Partial Public Class MDIPrincipal
                 userCtrl1.AppContext = Me.AppContext
                 ' The same type id is passed again to ShowEvenementsByType below, so the two must
                 ' stay equal.
-                userCtrl1.IdEvenementType = 1
+                userCtrl1.IdEvenementType = EvenementTypeEnum.Location
                 userCtrl1.TitreFormulaire = "Gestion des locations ..."
                 userCtrl1.Dock = DockStyle.Fill
                 userCtrl1.PerformLoad()
-                userCtrl1.ShowEvenementsByType(1)
+                userCtrl1.ShowEvenementsByType(EvenementTypeEnum.Location)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
@@ -470,11 +470,11 @@ Partial Public Class MDIPrincipal
                 AppliqueDebutPeriodePlanning(userCtrl1)
                 userCtrl1.AppContext = Me.AppContext
                 ' Keep this equal to the id passed to ShowEvenementsByType.
-                userCtrl1.IdEvenementType = 2
+                userCtrl1.IdEvenementType = EvenementTypeEnum.Livraison
                 userCtrl1.TitreFormulaire = "Gestion des livraisons ..."
                 userCtrl1.Dock = DockStyle.Fill
                 userCtrl1.PerformLoad()
-                userCtrl1.ShowEvenementsByType(2)
+                userCtrl1.ShowEvenementsByType(EvenementTypeEnum.Livraison)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
@@ -505,11 +505,11 @@ Partial Public Class MDIPrincipal
             Next
             userCtrl1.AppContext = Me.AppContext
             ' Keep this equal to the id passed to ShowEvenementsByType.
-            userCtrl1.IdEvenementType = 3
+            userCtrl1.IdEvenementType = EvenementTypeEnum.Alarme
             userCtrl1.TitreFormulaire = "Gestion des alarmes ..."
             userCtrl1.Dock = DockStyle.Fill
             userCtrl1.PerformLoad()
-            userCtrl1.ShowEvenementsByType(3)
+            userCtrl1.ShowEvenementsByType(EvenementTypeEnum.Alarme)
             Dim frm1 As New FrmContainer(userCtrl1)
 
             Dim result = frm1.ShowDialog()
@@ -545,14 +545,14 @@ Partial Public Class MDIPrincipal
                 userCtrl1.PerformLoad()
                 ' IdGroupeItem and the id passed to ShowItemsByGroupItem must stay equal, or the
                 ' grid would show a different group from the one it edits.
-                userCtrl1.IdGroupeItem = 3
+                userCtrl1.IdGroupeItem = ItemGroupTypeEnum.BienImmobilier
                 userCtrl1.TitreFormulaire = "Gestion des biens immobiliers..."
                 userCtrl1.Dock = DockStyle.Fill
                 ' The group selector is hidden so that the grid stays on the fixed group chosen
                 ' here.
                 userCtrl1.LblTypeGouptem.Visible = False
                 userCtrl1.CboItemGroupType1.Visible = False
-                userCtrl1.ShowItemsByGroupItem(3)
+                userCtrl1.ShowItemsByGroupItem(ItemGroupTypeEnum.BienImmobilier)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
@@ -586,7 +586,7 @@ Partial Public Class MDIPrincipal
                 userCtrl1.Dock = DockStyle.Fill
 
 
-                userCtrl1.IdGroupeItem = 1
+                userCtrl1.IdGroupeItem = ItemGroupTypeEnum.Generic
                 ' The custom name is used only when the setting exists, meaning idKey is greater
                 ' than 0, and its name is not empty. Otherwise the generic title is shown.
                 If Me.AppContext.GenericItemLibelleParam.idKey > 0 AndAlso Me.AppContext.GenericItemLibelleParam.NomGenericItem <> "" Then
@@ -597,7 +597,7 @@ Partial Public Class MDIPrincipal
 
                 userCtrl1.LblTypeGouptem.Visible = False
                 userCtrl1.CboItemGroupType1.Visible = False
-                userCtrl1.ShowItemsByGroupItem(1)
+                userCtrl1.ShowItemsByGroupItem(ItemGroupTypeEnum.Generic)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
@@ -626,12 +626,12 @@ Partial Public Class MDIPrincipal
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
-                userCtrl1.IdGroupeItem = 2
+                userCtrl1.IdGroupeItem = ItemGroupTypeEnum.MaterielTP
                 userCtrl1.TitreFormulaire = "Gestion Matériels / Véhicules ..."
                 userCtrl1.Dock = DockStyle.Fill
                 userCtrl1.LblTypeGouptem.Visible = False
                 userCtrl1.CboItemGroupType1.Visible = False
-                userCtrl1.ShowItemsByGroupItem(2)
+                userCtrl1.ShowItemsByGroupItem(ItemGroupTypeEnum.MaterielTP)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
@@ -660,12 +660,12 @@ Partial Public Class MDIPrincipal
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
-                userCtrl1.IdGroupeItem = 5
+                userCtrl1.IdGroupeItem = ItemGroupTypeEnum.Item2018
                 userCtrl1.TitreFormulaire = "Gestion des éléments louables ..."
                 userCtrl1.Dock = DockStyle.Fill
                 userCtrl1.LblTypeGouptem.Visible = False
                 userCtrl1.CboItemGroupType1.Visible = False
-                userCtrl1.ShowItemsByGroupItem(5)
+                userCtrl1.ShowItemsByGroupItem(ItemGroupTypeEnum.Item2018)
                 Dim frm1 As New FrmContainer(userCtrl1)
 
                 Dim result = frm1.ShowDialog()
