@@ -643,11 +643,11 @@ Partial Public Class MDIPrincipal
 
                 AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
-                ctrlEvenementsGrid.IdEvenementType = 1
+                ctrlEvenementsGrid.IdEvenementType = EvenementTypeEnum.Location
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des locations ..."
                 ctrlEvenementsGrid.Dock = DockStyle.Fill
                 ctrlEvenementsGrid.PerformLoad()
-                ctrlEvenementsGrid.ShowEvenementsByType(1)
+                ctrlEvenementsGrid.ShowEvenementsByType(EvenementTypeEnum.Location)
                 Dim frmCtrlEvenementsGrid As New FrmContainer(ctrlEvenementsGrid)
 
                 Dim ret As DialogResult
@@ -690,11 +690,11 @@ Partial Public Class MDIPrincipal
 
                 AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
-                ctrlEvenementsGrid.IdEvenementType = 2
+                ctrlEvenementsGrid.IdEvenementType = EvenementTypeEnum.Livraison
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des livraisons ..."
                 ctrlEvenementsGrid.Dock = DockStyle.Fill
                 ctrlEvenementsGrid.PerformLoad()
-                ctrlEvenementsGrid.ShowEvenementsByType(2)
+                ctrlEvenementsGrid.ShowEvenementsByType(EvenementTypeEnum.Livraison)
                 Dim frmCtrlEvenementsGrid As New FrmContainer(ctrlEvenementsGrid)
 
                 Dim ret As DialogResult
@@ -723,12 +723,12 @@ Partial Public Class MDIPrincipal
 
                 AppliqueDebutPeriodePlanning(ctrlEvenementsGrid)
                 ctrlEvenementsGrid.AppContext = Me.AppContext
-                ctrlEvenementsGrid.IdEvenementType = 3
+                ctrlEvenementsGrid.IdEvenementType = EvenementTypeEnum.Alarme
                 ctrlEvenementsGrid.TitreFormulaire = "Gestion des alarmes ..."
                 ctrlEvenementsGrid.Dock = DockStyle.Fill
 
                 ctrlEvenementsGrid.PerformLoad()
-                ctrlEvenementsGrid.ShowEvenementsByType(3)
+                ctrlEvenementsGrid.ShowEvenementsByType(EvenementTypeEnum.Alarme)
                 Dim frmCtrlEvenementsGrid As New FrmContainer(ctrlEvenementsGrid)
 
                 Dim ret As DialogResult
