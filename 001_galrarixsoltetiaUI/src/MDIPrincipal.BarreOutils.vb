@@ -85,7 +85,7 @@ Partial Public Class MDIPrincipal
         Try
             ' The same right id is passed to IsAutoriser and to the error message. Change both
             ' together.
-            If Me.m_userDroitHelper.IsAutoriser(13, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                 Dim UserCtrlAccessoires1 As New CtrlAccessoires
                 UserCtrlAccessoires1.Dock = DockStyle.Fill
                 UserCtrlAccessoires1.AppContext = Me.m_AppContext
@@ -93,7 +93,7 @@ Partial Public Class MDIPrincipal
                 Dim frm1 As New FrmContainer(UserCtrlAccessoires1)
                 frm1.Show()
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(13))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
         Catch ex As Exception
             ' ex.ToString shows the full exception with its stack trace, while other handlers show
@@ -113,7 +113,7 @@ Partial Public Class MDIPrincipal
     Private Sub ConnexionBddToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConnexionBddToolStripMenuItem.Click
         ' Right 7 gates the database connection screen. The same id feeds the refusal message
         ' below.
-        If Me.m_userDroitHelper.IsAutoriser(7, Me.m_AppContext) Then
+        If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanParam, Me.m_AppContext) Then
             Try
                 Dim statusNetwork = Me.m_svcInstaller.GetFonctionnementNetwork()
                 Dim UserCtrlIdentifiantConnectBdd1 As New CtrlIdentifiantConnectBdd
@@ -152,7 +152,7 @@ Partial Public Class MDIPrincipal
                 MessageBox.Show(ex.Message)
             End Try
         Else
-            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(7))
+            MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanParam))
         End If
     End Sub
 
@@ -392,7 +392,7 @@ Partial Public Class MDIPrincipal
     Public Sub GereChantierDepuisMDI()
         Try
             ' Right 21 gates the work sites screen. The same id feeds the refusal message.
-            If Me.m_userDroitHelper.IsAutoriser(21, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowChantier, Me.m_AppContext) Then
 
                 Dim userCtrl1 As New CtrlChantiers
                 userCtrl1.AppContext = Me.AppContext
@@ -408,7 +408,7 @@ Partial Public Class MDIPrincipal
                     DeclencheRafraichissementPlanningDepuisMDI()
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(21))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowChantier))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -425,7 +425,7 @@ Partial Public Class MDIPrincipal
     Public Sub GereLocationDepuisMDI()
         Try
             ' Deliveries use this same right 9.
-            If Me.m_userDroitHelper.IsAutoriser(9, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlEvenementsGrid
                 ' When several planning windows are open, the last one in MdiChildren sets the
                 ' start date. When none is open, DebutPeriodePlanning keeps the control's own
@@ -448,7 +448,7 @@ Partial Public Class MDIPrincipal
                     DeclencheRaffraichissementMessageFromMDI()
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -464,7 +464,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereLivraisonDepuisMDI()
         Try
-            If Me.m_userDroitHelper.IsAutoriser(9, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowEvt, Me.m_AppContext) Then
 
                 Dim userCtrl1 As New CtrlEvenementsGrid
                 AppliqueDebutPeriodePlanning(userCtrl1)
@@ -485,7 +485,7 @@ Partial Public Class MDIPrincipal
                     DeclencheRaffraichissementMessageFromMDI()
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(9))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowEvt))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -539,7 +539,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereBienImmoDepuisMDI()
         Try
-            If Me.m_userDroitHelper.IsAutoriser(13, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
@@ -563,7 +563,7 @@ Partial Public Class MDIPrincipal
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(13))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -579,7 +579,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereItemGenericDepuisMDI()
         Try
-            If Me.m_userDroitHelper.IsAutoriser(13, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
@@ -606,7 +606,7 @@ Partial Public Class MDIPrincipal
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(13))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -622,7 +622,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereMaterielTPDepuisMDI()
         Try
-            If Me.m_userDroitHelper.IsAutoriser(13, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
@@ -640,7 +640,7 @@ Partial Public Class MDIPrincipal
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(13))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -656,7 +656,7 @@ Partial Public Class MDIPrincipal
     ''' </summary>
     Public Sub GereItem2018DepuisMDI()
         Try
-            If Me.m_userDroitHelper.IsAutoriser(13, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanShowItem, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlItemsGrid
                 userCtrl1.AppContext = Me.AppContext
                 userCtrl1.PerformLoad()
@@ -674,7 +674,7 @@ Partial Public Class MDIPrincipal
                     Me.m_helperAppContext.RefreshOrLoadListAllItem(Me.m_AppContext)
                 End If
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(13))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanShowItem))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -684,7 +684,7 @@ Partial Public Class MDIPrincipal
     Private Sub ToolStripButtonCaution_Click(sender As Object, e As EventArgs)
         Try
             ' Right 32 gates the deposits screen. The same id feeds the refusal message.
-            If Me.m_userDroitHelper.IsAutoriser(32, Me.m_AppContext) Then
+            If Me.m_userDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFactCaution, Me.m_AppContext) Then
                 Dim userCtrl1 As New CtrlCautions
                 userCtrl1.TitreFormulaire = "Gestion des cautions ..."
                 userCtrl1.Dock = DockStyle.Fill
@@ -692,7 +692,7 @@ Partial Public Class MDIPrincipal
                 Dim frm1 As New FrmContainer(userCtrl1)
                 frm1.Show()
             Else
-                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(32))
+                MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanFactCaution))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
