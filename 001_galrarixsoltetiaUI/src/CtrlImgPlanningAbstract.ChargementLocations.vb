@@ -515,7 +515,7 @@ Partial Public Class CtrlImgPlanningAbstract
         ' Only event type 1 is handled. Types 2 and 3, and any other value, return without
         ' doing anything.
         Select Case oIdTypeEvt
-            Case 1
+            Case EvenementTypeEnum.Location
                 Dim oLoc As New Location
                 oLoc = svcLocation.GetLocationByIdEvt(_idEvent)
 
@@ -540,10 +540,10 @@ Partial Public Class CtrlImgPlanningAbstract
                         End If
                 End Select
 
-            Case 2
+            Case EvenementTypeEnum.Livraison
                 Exit Sub
 
-            Case 3
+            Case EvenementTypeEnum.Alarme
                 Exit Sub
         End Select
 
@@ -555,15 +555,15 @@ Partial Public Class CtrlImgPlanningAbstract
         Dim oIdTypeEvt = svcEvt.GetEvenementByIdEvt(_idEvent).IdTypeEvenement
 
         Select Case oIdTypeEvt
-            Case 1
+            Case EvenementTypeEnum.Location
                 Dim oLoc As New Location
                 oLoc = svcLocation.GetLocationByIdEvt(_idEvent)
                 Me.SupprimeLocation(oLoc)
 
-            Case 2
+            Case EvenementTypeEnum.Livraison
                 Exit Sub
 
-            Case 3
+            Case EvenementTypeEnum.Alarme
                 Exit Sub
         End Select
 
