@@ -503,7 +503,7 @@ Public Class CtrlLocation
         CtrlFichierJoints1.IdClient = 0
 
         'Params control Document 
-        CtrlFichierJoints1.TypeUtilisation = 3
+        CtrlFichierJoints1.TypeUtilisation = CoreStd.FichierJointTypeUtilisationEnum.PieceJointeEvt
         ' The wBDD mode is displayed but not used for saving; saves use only the three modes
         ' listed next.
         CtrlFichierJoints1.ListModeStockageAAfficher.Add(CoreStd.FichierJointModeStockageEnum.Bdd_Blob)
