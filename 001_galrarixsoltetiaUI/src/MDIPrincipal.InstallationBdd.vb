@@ -133,7 +133,7 @@ Partial Public Class MDIPrincipal
   NetworkType = m_svcInstaller.GetFonctionnementNetwork()
 
   Dim CtrlConnect As New CtrlIdentifiantConnectBdd
-  If NetworkType = 3 Then
+  If NetworkType = InstallerNetworkEnum.networkVPS Then
    CtrlConnect.txtBddName.Enabled = True
   End If
   CtrlConnect.StatutConnection = False
