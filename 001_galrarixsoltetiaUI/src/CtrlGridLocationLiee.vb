@@ -734,11 +734,11 @@ Public Class CtrlGridLocationLiee
                             ' Mode 2 prints the stored contract number, 1 the master id and 3 no
                             ' number. Any other value leaves NumContrat at its default.
                             Select Case (masterAVoirDernierContrat.ContratLoc_ModeNumerotation)
-                                Case Is = 2
+                                Case Is = ModeNumerotationContratEnum.Manuelle
                                     _optionsPrinting.NumContrat = masterAVoirDernierContrat.ContratLoc_Numero
-                                Case Is = 1
+                                Case Is = ModeNumerotationContratEnum.Auto
                                     _optionsPrinting.NumContrat = masterAVoirDernierContrat.IdMasterLoc.ToString()
-                                Case Is = 3
+                                Case Is = ModeNumerotationContratEnum.PasDeNumero
                                     _optionsPrinting.NumContrat = String.Empty
                             End Select
 
