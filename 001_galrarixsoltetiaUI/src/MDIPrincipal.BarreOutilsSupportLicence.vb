@@ -366,13 +366,13 @@ Partial Public Class MDIPrincipal
             ' Maps the stored category number: 1 Amelioration, 2 Annomalie, 3 Information,
             ' 4 Hotline; any other value leaves the category empty in the subject.
             Select Case _msg.Categorie
-                Case 1
+                Case CategorieSuiviEnum.Amelioration
                     _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Amelioration)
-                Case 2
+                Case CategorieSuiviEnum.Annomalie
                     _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Annomalie)
-                Case 4
+                Case CategorieSuiviEnum.Hotline
                     _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Hotline)
-                Case 3
+                Case CategorieSuiviEnum.Information
                     _strCategSuivi = CategorieSuiviEnumTools.GetLibelle(CategorieSuiviEnum.Information)
                 Case Else
                     _strCategSuivi = String.Empty
