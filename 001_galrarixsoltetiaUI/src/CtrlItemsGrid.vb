@@ -325,7 +325,7 @@ Public Class CtrlItemsGrid
             ' The insert returns the new IdItem. It must be set on the object before the
             ' accounting article, the chantier link, the ad and the images are written, because
             ' each of them refers to it.
-            Dim id As Integer = svcGrosMatTP.InsertMaterielTP(CType(materieltp, MaterielTP))
+            Dim id As Integer = svcGrosMatTP.InsertMaterielTP(materieltp)
             materieltp.IdItem = id
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
@@ -439,7 +439,7 @@ Public Class CtrlItemsGrid
                 If Frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ctrl.updateGenericItem()
                     Dim tmpGneriItem As GenericItem = ctrl.CurrentGenericItem
-                    Dim id As Integer = svcGenericItem.InsertGenericItem(CType(tmpGneriItem, GenericItem))
+                    Dim id As Integer = svcGenericItem.InsertGenericItem(tmpGneriItem)
                     tmpGneriItem.IdItem = id
 
 
@@ -511,7 +511,7 @@ Public Class CtrlItemsGrid
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
             Dim bien As BienImmobilier = ctrlbien.CurrentBienImmo
-            Dim id As Integer = svcBienImmo.InsertBienImmobilier(CType(bien, BienImmobilier))
+            Dim id As Integer = svcBienImmo.InsertBienImmobilier(bien)
             bien.IdItem = id
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
@@ -576,7 +576,7 @@ Public Class CtrlItemsGrid
             ctrlItem2018.UpdateItem2018()
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
             Dim item2018 As Item2018 = ctrlItem2018.CurrentItem2018
-            item2018.IdItem = svcItem2018.InsertItem2018(CType(item2018, Item2018))
+            item2018.IdItem = svcItem2018.InsertItem2018(item2018)
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
             ' The address, images, accessory links, accounting article, default chantier link and
@@ -1475,7 +1475,7 @@ Public Class CtrlItemsGrid
             Dim item2018 As Item2018 = ctrlItem2018.CurrentItem2018
             ' The copy's id comes only from this insert. Everything below attaches to the new id,
             ' never to the source item's.
-            item2018.IdItem = svcItem2018.InsertItem2018(CType(item2018, Item2018))
+            item2018.IdItem = svcItem2018.InsertItem2018(item2018)
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
             If item2018.IdItem > 0 Then
@@ -1610,7 +1610,7 @@ Public Class CtrlItemsGrid
             ctrltp.UpdateMaterielTP()
             Dim materieltp As MaterielTP = ctrltp.CurrentMaterielTP
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 3
-            Dim id As Integer = svcGrosMatTP.InsertMaterielTP(CType(materieltp, MaterielTP))
+            Dim id As Integer = svcGrosMatTP.InsertMaterielTP(materieltp)
             materieltp.IdItem = id
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
@@ -1719,7 +1719,7 @@ Public Class CtrlItemsGrid
             ctrlg.updateGenericItem()
 
             Dim tmpGneriItem As GenericItem = ctrlg.CurrentGenericItem
-            Dim id As Integer = svcGenericItem.InsertGenericItem(CType(tmpGneriItem, GenericItem))
+            Dim id As Integer = svcGenericItem.InsertGenericItem(tmpGneriItem)
             tmpGneriItem.IdItem = id
 
             'Ajoute l'item sur le chantier par defaut 
@@ -1783,7 +1783,7 @@ Public Class CtrlItemsGrid
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
 
             Dim bien As BienImmobilier = ctrlBienImmo.CurrentBienImmo
-            Dim id As Integer = svcBienImmo.InsertBienImmobilier(CType(bien, BienImmobilier))
+            Dim id As Integer = svcBienImmo.InsertBienImmobilier(bien)
 
             bien.IdItem = id
 
