@@ -342,7 +342,7 @@ Partial Public Class MDIPrincipal
 
    Private Sub MajLogiciel_DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
       If Not Me.CtrlProgressBarBgw_MajLogiciel Is Nothing Then
-         Me.CtrlProgressBarBgw_MajLogiciel.ActualiseProgress(CType(e.ProgressPercentage, Integer), 100)
+         Me.CtrlProgressBarBgw_MajLogiciel.ActualiseProgress(e.ProgressPercentage, 100)
       End If
    End Sub
 
