@@ -352,7 +352,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             For Each jour As JourFerie In m_ListJourFerie
                 ' Only the date part of value is compared, so any time of day matches.
-                If CDate(value.Date) = CDate(jour.DateJourFerie) Then
+                If value.Date = jour.DateJourFerie Then
 
                     Return True
                 End If
@@ -409,7 +409,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' A bar starts at the rental's first day or at the first day of the shown
                 ' month. It ends at the rental's last day or at the month's last day, so a
                 ' rental crossing the month edge is drawn clipped to this calendar.
-                If (objCoordonnee.PremierJourLoc Or CDate(objCoordonnee.DateCase.Date) = CDate(_objParamCal.PremierJourDuMois.Date)) And Not objCoordonnee.DernierJourLoc Then
+                If (objCoordonnee.PremierJourLoc Or objCoordonnee.DateCase.Date = _objParamCal.PremierJourDuMois.Date) And Not objCoordonnee.DernierJourLoc Then
                     NbJourLoc = 1
                     ' Start and end points are inset 5 pixels from the cell edges. For a start
                     ' cell with XDebutCase 100 and an end cell with XFinCase 300, the bar
@@ -417,7 +417,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     XDebutLoc = objCoordonnee.XDebutCase + 5
                     YDebutLoc = objCoordonnee.YDebutCase + 5
 
-                ElseIf (objCoordonnee.PremierJourLoc Or CDate(objCoordonnee.DateCase.Date) = CDate(_objParamCal.PremierJourDuMois.Date)) And objCoordonnee.DernierJourLoc Then
+                ElseIf (objCoordonnee.PremierJourLoc Or objCoordonnee.DateCase.Date = _objParamCal.PremierJourDuMois.Date) And objCoordonnee.DernierJourLoc Then
                     NbJourLoc = 1
                     XDebutLoc = objCoordonnee.XDebutCase + 5
                     YDebutLoc = objCoordonnee.YDebutCase + 5
@@ -427,7 +427,7 @@ Partial Public Class CtrlImgPlanningAbstract
                     Dim libellebarre = objCoordonnee.LibelleBarreEvent
                     Me.DessineLocationSelectionnee(_objParamCal, libellebarre, CInt(XDebutLoc), CInt(YDebutLoc), CInt(XFinLoc - XDebutLoc), CInt(YFinLoc - YDebutLoc))
                     NbJourLoc = 0
-                ElseIf Not objCoordonnee.PremierJourLoc And (objCoordonnee.DernierJourLoc Or CDate(objCoordonnee.DateCase.Date) = CDate(_objParamCal.DernierJourDuMois.Date)) Then
+                ElseIf Not objCoordonnee.PremierJourLoc And (objCoordonnee.DernierJourLoc Or objCoordonnee.DateCase.Date = _objParamCal.DernierJourDuMois.Date) Then
 
                     NbJourLoc += 1
                     XFinLoc = objCoordonnee.XFinCase - 5
