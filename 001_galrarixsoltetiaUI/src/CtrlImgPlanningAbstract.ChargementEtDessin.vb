@@ -184,7 +184,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' next year.
                 Dim dateHelper2 As Date = m_CalendarSelectionStart.AddMonths(1)
                 _objParamCal.MoisCourant = CShort(dateHelper2.Month)
-                _objParamCal.AnneeCourante = CInt(dateHelper2.Year)
+                _objParamCal.AnneeCourante = dateHelper2.Year
                 _objParamCal.NbJourDansMois = DateTime.DaysInMonth(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.PremierJourDuMois = New DateTime(_objParamCal.AnneeCourante, _objParamCal.MoisCourant, 1)
@@ -215,7 +215,7 @@ Partial Public Class CtrlImgPlanningAbstract
                 ' following month, and all calendar-2 fields then describe that month.
                 Dim dateHelper2 As Date = m_CalendarSelectionStart.AddDays(1)
                 _objParamCal.MoisCourant = CShort(dateHelper2.Month)
-                _objParamCal.AnneeCourante = CInt(dateHelper2.Year)
+                _objParamCal.AnneeCourante = dateHelper2.Year
                 _objParamCal.JourCourant = CShort(dateHelper2.Day)
                 _objParamCal.NbJourDansMois = DateTime.DaysInMonth(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
                 _objParamCal.DernierJourDuMois = Me.getDernierJourMois(_objParamCal.AnneeCourante, _objParamCal.MoisCourant)
@@ -250,7 +250,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             Dim dateHelper2 As Date = m_CalendarSelectionStart.AddMonths(1)
             _Chantier.ParamCal2.MoisCourant = CShort(dateHelper2.Month)
-            _Chantier.ParamCal2.AnneeCourante = CInt(dateHelper2.Year)
+            _Chantier.ParamCal2.AnneeCourante = dateHelper2.Year
             _Chantier.ParamCal2.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.PremierJourDuMois = New DateTime(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant, 1)
@@ -275,7 +275,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
             Dim dateHelper2 As Date = m_CalendarSelectionStart.AddDays(1)
             _Chantier.ParamCal2.MoisCourant = CShort(dateHelper2.Month)
-            _Chantier.ParamCal2.AnneeCourante = CInt(dateHelper2.Year)
+            _Chantier.ParamCal2.AnneeCourante = dateHelper2.Year
             _Chantier.ParamCal2.JourCourant = CShort(dateHelper2.Day)
             _Chantier.ParamCal2.NbJourDansMois = DateTime.DaysInMonth(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
             _Chantier.ParamCal2.DernierJourDuMois = Me.getDernierJourMois(_Chantier.ParamCal2.AnneeCourante, _Chantier.ParamCal2.MoisCourant)
