@@ -31,7 +31,7 @@ Namespace My
                         GetType(AssemblyCompanyAttribute)), _
                         AssemblyCompanyAttribute)
 
-                        company = CType(attr, AssemblyCompanyAttribute).Company
+                        company = attr.Company
 
                     End If
 
@@ -44,7 +44,7 @@ Namespace My
                             GetType(AssemblyProductAttribute)), _
                             AssemblyProductAttribute)
 
-                        product = CType(attr, AssemblyProductAttribute).Product
+                        product = attr.Product
 
                     End If
 
