@@ -418,7 +418,7 @@ Public Class CtrlGridLocationLiee
                 ' Only a location with an id above zero, one already stored, is written back. For
                 ' any other location the dialog result only triggers the grid refresh and planning
                 ' event.
-                If tmpLocation IsNot Nothing AndAlso CType(tmpLocation, Evenement).IdEvenement > 0 Then
+                If tmpLocation IsNot Nothing AndAlso tmpLocation.IdEvenement > 0 Then
                     ' AndAlso binds tighter than Or. The single location is updated on its own
                     ' when linked rentals are off, or when it had more than one item or accessory
                     ' link before the edit (2 links go here, 1 or 0 do not). In every other case
@@ -473,7 +473,7 @@ Public Class CtrlGridLocationLiee
 
             Dim result As DialogResult
 
-            If CType(tmpLivraison, Evenement).IdChantier <> CType(_tmpLocation, Evenement).IdChantier Then
+            If tmpLivraison.IdChantier <> _tmpLocation.IdChantier Then
                 result = DialogResult.Yes
             Else
                 result = MessageBox.Show("Voulez-vous également modifier la livraison de cette location ? ", "Plannification livraison", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
@@ -485,8 +485,8 @@ Public Class CtrlGridLocationLiee
                 ctrlLivraison.CurrentLivraison = tmpLivraison
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
                 ctrlLivraison.ParentIsLocation = True
-                ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
-                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
+                ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
+                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
                 ctrlLivraison.PerformLoad()
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
@@ -510,14 +510,14 @@ Public Class CtrlGridLocationLiee
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = Nothing
                 ctrlLivraison.ParentIsLocation = True
-                ctrlLivraison.IdChantierDeImagePlanning = CType(_tmpLocation, Evenement).IdChantier
-                ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & CType(_tmpLocation, Evenement).IdEvenement & "  (" & CType(_tmpLocation, Evenement).Libelle & ")"
+                ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
+                ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & _tmpLocation.IdEvenement & "  (" & _tmpLocation.Libelle & ")"
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 6
-                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_tmpLocation, Evenement).IdEvenement)
-                ctrlLivraison.CtrlDateTimeAller.SetDateTime(CType(_tmpLocation, Evenement).DateDebut)
-                ctrlLivraison.CtrlDateTimeRetour.SetDateTime(CType(_tmpLocation, Evenement).DateFin)
+                ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
+                ctrlLivraison.CtrlDateTimeAller.SetDateTime(_tmpLocation.DateDebut)
+                ctrlLivraison.CtrlDateTimeRetour.SetDateTime(_tmpLocation.DateFin)
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-                ctrlLivraison.IdClientDeLaLocation = CType(_tmpLocation, Evenement).IdClientAFacturer
+                ctrlLivraison.IdClientDeLaLocation = _tmpLocation.IdClientAFacturer
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
                 ctrlLivraison.PerformLoad()
                 CType(tmpContainer3.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
@@ -624,10 +624,10 @@ Public Class CtrlGridLocationLiee
         Dim tmpLigne As LigneGrilleLocLiee = New LigneGrilleLocLiee()
 
         tmpLigne.IdMasterLoc = _loc.IdMasterLocation
-        tmpLigne.IdLoc = CType(_loc, Evenement).IdEvenement
-        tmpLigne.DateDebutLoc = CType(_loc, Evenement).DateDebut
-        tmpLigne.DateFinLoc = CType(_loc, Evenement).DateFin
-        tmpLigne.Libelle = CType(_loc, Evenement).Libelle
+        tmpLigne.IdLoc = _loc.IdEvenement
+        tmpLigne.DateDebutLoc = _loc.DateDebut
+        tmpLigne.DateFinLoc = _loc.DateFin
+        tmpLigne.Libelle = _loc.Libelle
         CompleteInfoItemAccessoire(_loc, tmpLigne)
 
         Return tmpLigne
@@ -641,7 +641,7 @@ Public Class CtrlGridLocationLiee
     ''' both strings are empty.
     ''' </summary>
     Private Sub CompleteInfoItemAccessoire(_loc As Location, _tmpLigne As LigneGrilleLocLiee)
-        Dim lstLien As LienItemAccessoireChantierEventEtapeList = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(CType(_loc, Evenement).IdEvenement)
+        Dim lstLien As LienItemAccessoireChantierEventEtapeList = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_loc.IdEvenement)
         Dim strItem As StringBuilder = New StringBuilder()
         Dim strAccessoire As StringBuilder = New StringBuilder()
         If lstLien IsNot Nothing AndAlso lstLien.Count > 0 Then
@@ -699,12 +699,12 @@ Public Class CtrlGridLocationLiee
     Private Sub ContratDeLocationFactureToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContratDeLocationFactureToolStripMenuItem.Click
         Try
             If m_UserDroitHelper.IsAutoriser(UtilisateurDroitEnum.CanFact, m_AppContext) Then
-                If m_LocationSelectedInGrille IsNot Nothing AndAlso CType(m_LocationSelectedInGrille, Evenement).IdEvenement > 0 Then
+                If m_LocationSelectedInGrille IsNot Nothing AndAlso m_LocationSelectedInGrille.IdEvenement > 0 Then
                     Dim helper As ContratLocation2018Helper = New ContratLocation2018Helper()
                     helper.AppContext = AppContext
                     Dim masterAVoirDernierContrat As MasterLocation = ServiceFactory.CreateServiceMasterLocation().GetMasterLocationByIdMaster(m_LocationSelectedInGrille.IdMasterLocation)
                     If Not masterAVoirDernierContrat Is Nothing AndAlso masterAVoirDernierContrat.IdMasterLoc > 0 Then
-                        Dim Master_Location As MasterContratLocation = helper.CreateMasterContratLocation(CType(m_LocationSelectedInGrille, Evenement).IdEvenement)
+                        Dim Master_Location As MasterContratLocation = helper.CreateMasterContratLocation(m_LocationSelectedInGrille.IdEvenement)
                         If Master_Location IsNot Nothing Then
                             Dim _optionsPrinting As OptionsPrinting = New OptionsPrinting()
                             _optionsPrinting.CoordonneesAgence = masterAVoirDernierContrat.ContratLoc_CoordonneesAgence
