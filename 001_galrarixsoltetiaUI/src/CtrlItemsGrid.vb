@@ -407,7 +407,7 @@ Public Class CtrlItemsGrid
             ' The new item is added to m_ItemsAll before ReloadGrid. The group view is rebuilt
             ' from this in-memory list, so skipping the Add would hide the new row until the full
             ' list is fetched again.
-            m_ItemsAll.Add(CType(materieltp, Item))
+            m_ItemsAll.Add(materieltp)
             m_IdGroupeItem = materieltp.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ' Reloads with the new item's own group, so the user sees the group the item landed
@@ -521,7 +521,7 @@ Public Class CtrlItemsGrid
             lien.IdItem = bien.IdItem
             svcLienItemChantier.InsertLienChantierItem(lien)
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
-            m_ItemsAll.Add(CType(bien, Item))
+            m_ItemsAll.Add(bien)
             m_IdGroupeItem = bien.IdItemGroup
             ReloadGrid(m_IdGroupeItem)
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
@@ -668,7 +668,7 @@ Public Class CtrlItemsGrid
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-            If item2018.IdItem > 0 Then m_ItemsAll.Add(CType(item2018, Item))
+            If item2018.IdItem > 0 Then m_ItemsAll.Add(item2018)
             m_IdGroupeItem = item2018.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ReloadGrid(m_IdGroupeItem)
@@ -1554,7 +1554,7 @@ Public Class CtrlItemsGrid
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-            If item2018.IdItem > 0 Then m_ItemsAll.Add(CType(item2018, Item))
+            If item2018.IdItem > 0 Then m_ItemsAll.Add(item2018)
             m_IdGroupeItem = item2018.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ReloadGrid(m_IdGroupeItem)
@@ -1683,7 +1683,7 @@ Public Class CtrlItemsGrid
             End If
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 8
-            m_ItemsAll.Add(CType(materieltp, Item))
+            m_ItemsAll.Add(materieltp)
             m_IdGroupeItem = materieltp.IdItemGroup
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
             ReloadGrid(m_IdGroupeItem)
@@ -1795,7 +1795,7 @@ Public Class CtrlItemsGrid
             svcLienItemChantier.InsertLienChantierItem(lien)
 
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 9
-            m_ItemsAll.Add(CType(bien, Item))
+            m_ItemsAll.Add(bien)
             m_IdGroupeItem = bien.IdItemGroup
             ReloadGrid(m_IdGroupeItem)
             CType(frmpg.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
