@@ -136,7 +136,7 @@ Partial Public Class CtrlImgPlanningAbstract
 
         ' CType throws InvalidCastException if Location is not an Evenement. An IdEvenement of
         ' zero or less means nothing is printed and no dialog opens.
-        If contratLoc.Location IsNot Nothing AndAlso CType(contratLoc.Location, Evenement).IdEvenement > 0 Then
+        If contratLoc.Location IsNot Nothing AndAlso contratLoc.Location.IdEvenement > 0 Then
 
 
             Dim ctrlOptionsPrinting As CtrlOptionsPrinting
