@@ -505,7 +505,7 @@ Partial Public Class CtrlImgPlanningAbstract
         multiLigne += 1
         ' Reference is read through the Item type, while every other field on these rows is
         ' read from the BienImmobilier directly.
-        e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Ref : " & CType(_tmpImmo, Item).Reference, _font1, Brushes.DarkBlue, New Point(largeurColonne1, _hautligne * multiLigne + beginToolTipAt))
+        e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Ref : " & _tmpImmo.Reference, _font1, Brushes.DarkBlue, New Point(largeurColonne1, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Empl. : " & _tmpImmo.Emplacement, _font1, Brushes.DarkBlue, New Point(largeurColonne2, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Surf. : " & _tmpImmo.Surface, _font1, Brushes.DarkBlue, New Point(largeurColonne3, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Cap. : " & _tmpImmo.CapaciteMax, _font1, Brushes.DarkBlue, New Point(largeurColonne4, _hautligne * multiLigne + beginToolTipAt))
