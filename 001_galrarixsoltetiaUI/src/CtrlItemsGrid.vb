@@ -2030,7 +2030,7 @@ Public Class CtrlItemsGrid
                     ' For group 1 the name set up in the generic-item settings is shown. An empty
                     ' name or missing settings fall back to the standard group label, so the row
                     ' is never blank.
-                    If idgroup = 1 Then
+                    If idgroup = ItemGroupTypeEnum.Generic Then
                         If m_AppContext.GenericItemLibelleParam IsNot Nothing Then
                             If m_AppContext.GenericItemLibelleParam.NomGenericItem <> "" Then
                                 ' The spaces on each side widen the text, and with it the AllCells
