@@ -121,7 +121,7 @@ Partial Public Class MDIPrincipal
                 ' When GetFonctionnementNetwork returns 1, the database name is forced to the
                 ' local default and the field is locked. In any other mode the user may type the
                 ' name.
-                If statusNetwork = 1 Then
+                If statusNetwork = InstallerNetworkEnum.bdd_local Then
                     UserCtrlIdentifiantConnectBdd1.txtBddName.Text = Me.m_NomBddLocalParDefaut
                     UserCtrlIdentifiantConnectBdd1.txtBddName.Enabled = False
                 Else
