@@ -62,65 +62,65 @@ Public Class PetiteAnnonceHelper
             Return Nothing
         End If
 
-        Dim paPa As New PetiteAnnonce
-        paPa.IdAnnonce = 0
-        paPa.UrlAnnonce = ""
-        paPa.TypeAnnonce = 0
-        paPa.IdItemLoca = _tmpMaterielTP.IdItem
-        paPa.Titre = _tmpMaterielTP.PetiteAnnonce.Titre
+        Dim annonce As New PetiteAnnonce
+        annonce.IdAnnonce = 0
+        annonce.UrlAnnonce = ""
+        annonce.TypeAnnonce = 0
+        annonce.IdItemLoca = _tmpMaterielTP.IdItem
+        annonce.Titre = _tmpMaterielTP.PetiteAnnonce.Titre
 
         If _tmpMaterielTP.DescriptifEnTextBrut <> "" Then
             If _tmpMaterielTP.DescriptifEnTextBrut.Length < 80 Then
-                paPa.TexteCourt = _tmpMaterielTP.DescriptifEnTextBrut
+                annonce.TexteCourt = _tmpMaterielTP.DescriptifEnTextBrut
             Else
-                paPa.TexteCourt = _tmpMaterielTP.DescriptifEnTextBrut.Substring(0, 80) & "..."
+                annonce.TexteCourt = _tmpMaterielTP.DescriptifEnTextBrut.Substring(0, 80) & "..."
             End If
-            paPa.TexteLong = _tmpMaterielTP.DescriptifEnTextBrut
+            annonce.TexteLong = _tmpMaterielTP.DescriptifEnTextBrut
         Else
-            paPa.TexteCourt = _tmpMaterielTP.Libelle
-            paPa.TexteLong = _tmpMaterielTP.Libelle
+            annonce.TexteCourt = _tmpMaterielTP.Libelle
+            annonce.TexteLong = _tmpMaterielTP.Libelle
         End If
 
-        paPa.DateCreation = DateTime.Now
-        paPa.DateModif = DateTime.Now
-        paPa.Publier = True
-        paPa.IdAnnonceur = 0
-        paPa.IdUserRegisterLoca = _AppContext.CurrentUserRegister.IdUserRegister
-        paPa.EstProfessionnel = Convert.ToBoolean(_AppContext.ClientUserLogiciel.TypeClient)
-        paPa.Email = _AppContext.ClientUserLogiciel.Adresse.Email1
-        paPa.Tel = _AppContext.ClientUserLogiciel.Adresse.Tel1
-        paPa.Pseudo = _tmpMaterielTP.PetiteAnnonce.Pseudo
-        paPa.IdCategorie = _tmpMaterielTP.PetiteAnnonce.IdCategorie
-        paPa.IdSousCategorie = _tmpMaterielTP.PetiteAnnonce.IdSousCategorie
-        paPa.PrixPrincipal = _tmpMaterielTP.PetiteAnnonce.PrixPrincipal
-        paPa.DevisePrix = DeviseEnumTools.GetLibelleCourtSymbole(_AppContext.Devise)
-        paPa.EntetePrix = ""
-        paPa.Password = "XXXXZZZXXXX"
+        annonce.DateCreation = DateTime.Now
+        annonce.DateModif = DateTime.Now
+        annonce.Publier = True
+        annonce.IdAnnonceur = 0
+        annonce.IdUserRegisterLoca = _AppContext.CurrentUserRegister.IdUserRegister
+        annonce.EstProfessionnel = Convert.ToBoolean(_AppContext.ClientUserLogiciel.TypeClient)
+        annonce.Email = _AppContext.ClientUserLogiciel.Adresse.Email1
+        annonce.Tel = _AppContext.ClientUserLogiciel.Adresse.Tel1
+        annonce.Pseudo = _tmpMaterielTP.PetiteAnnonce.Pseudo
+        annonce.IdCategorie = _tmpMaterielTP.PetiteAnnonce.IdCategorie
+        annonce.IdSousCategorie = _tmpMaterielTP.PetiteAnnonce.IdSousCategorie
+        annonce.PrixPrincipal = _tmpMaterielTP.PetiteAnnonce.PrixPrincipal
+        annonce.DevisePrix = DeviseEnumTools.GetLibelleCourtSymbole(_AppContext.Devise)
+        annonce.EntetePrix = ""
+        annonce.Password = "XXXXZZZXXXX"
 
-        paPa.IdPays = _tmpMaterielTP.PetiteAnnonce.IdPays
-        paPa.IdDepartement = _tmpMaterielTP.PetiteAnnonce.IdDepartement
-        paPa.NomDepartement = _tmpMaterielTP.PetiteAnnonce.NomDepartement
-        paPa.CodePostal = _tmpMaterielTP.PetiteAnnonce.CodePostal
-        paPa.IdVille = _tmpMaterielTP.PetiteAnnonce.IdVille
-        paPa.NomVille = _tmpMaterielTP.PetiteAnnonce.NomVille
+        annonce.IdPays = _tmpMaterielTP.PetiteAnnonce.IdPays
+        annonce.IdDepartement = _tmpMaterielTP.PetiteAnnonce.IdDepartement
+        annonce.NomDepartement = _tmpMaterielTP.PetiteAnnonce.NomDepartement
+        annonce.CodePostal = _tmpMaterielTP.PetiteAnnonce.CodePostal
+        annonce.IdVille = _tmpMaterielTP.PetiteAnnonce.IdVille
+        annonce.NomVille = _tmpMaterielTP.PetiteAnnonce.NomVille
 
-        paPa.Prix_Heure_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_BasseSaison
-        paPa.Prix_Heure_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_MoyenneSaison
-        paPa.Prix_Heure_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_HauteSaison
-        paPa.Prix_Jour_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_BasseSaison
-        paPa.Prix_Jour_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_MoyenneSaison
-        paPa.Prix_Jour_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_HauteSaison
-        paPa.Prix_Weekend_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_BasseSaison
-        paPa.Prix_Weekend_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_MoyenneSaison
-        paPa.Prix_Weekend_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_HauteSaison
-        paPa.Prix_Semaine_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_BasseSaison
-        paPa.Prix_Semaine_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_MoyenneSaison
-        paPa.Prix_Semaine_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_HauteSaison
-        paPa.Prix_Mois_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_BasseSaison
-        paPa.Prix_Mois_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_MoyenneSaison
-        paPa.Prix_Mois_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_HauteSaison
-        paPa.CompteurVisite = 1
-        Return paPa
+        annonce.Prix_Heure_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_BasseSaison
+        annonce.Prix_Heure_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_MoyenneSaison
+        annonce.Prix_Heure_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Heure_HauteSaison
+        annonce.Prix_Jour_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_BasseSaison
+        annonce.Prix_Jour_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_MoyenneSaison
+        annonce.Prix_Jour_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Jour_HauteSaison
+        annonce.Prix_Weekend_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_BasseSaison
+        annonce.Prix_Weekend_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_MoyenneSaison
+        annonce.Prix_Weekend_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Weekend_HauteSaison
+        annonce.Prix_Semaine_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_BasseSaison
+        annonce.Prix_Semaine_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_MoyenneSaison
+        annonce.Prix_Semaine_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Semaine_HauteSaison
+        annonce.Prix_Mois_BasseSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_BasseSaison
+        annonce.Prix_Mois_MoyenneSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_MoyenneSaison
+        annonce.Prix_Mois_HauteSaison = _tmpMaterielTP.PetiteAnnonce.Prix_Mois_HauteSaison
+        annonce.CompteurVisite = 1
+        Return annonce
     End Function
 
     ''' <summary>
