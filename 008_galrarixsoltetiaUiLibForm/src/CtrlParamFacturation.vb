@@ -234,8 +234,8 @@ Public Class CtrlParamFacturation
 		' Matches only unsigned numbers with a leading digit and an optional comma part. "12" and
 		' "12,5" match; "-1", ",5", "12," and "12.5" do not, so callers must turn dots into commas
 		' first.
-		Dim evreg As New System.Text.RegularExpressions.Regex("^[0-9]\d*(\,\d+)?$")
-		Return evreg.IsMatch(_str)
+		Dim reg As New System.Text.RegularExpressions.Regex("^[0-9]\d*(\,\d+)?$")
+		Return reg.IsMatch(_str)
 	End Function
 
 	Public Sub PerformLoad()
