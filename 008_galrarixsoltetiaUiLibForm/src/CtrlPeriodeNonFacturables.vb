@@ -36,23 +36,23 @@ Public Class CtrlPeriodeNonFacturables
             Me.m_PeriodeNonFacturables.Clear()
         End If
 
-        Dim ftredition As New CoreStd.PeriodeNonFacturableFiltre
+        Dim filtre As New CoreStd.PeriodeNonFacturableFiltre
 
         ' A blank value, or one that is not a whole number, leaves IdEvt unset, so rental number is
         ' not a restriction. For example, "12" filters on rental 12.
         Dim idEvtSaisi As Integer
         If (Me.txtIdEvt.Text IsNot Nothing AndAlso Me.txtIdEvt.Text <> "" AndAlso Integer.TryParse(Me.txtIdEvt.Text, idEvtSaisi)) Then
-            ftredition.IdEvt = idEvtSaisi
+            filtre.IdEvt = idEvtSaisi
         End If
         ' A null selection or an id of 0 or less adds no restriction on work site. The same rule
         ' applies to the item below.
         If (CboChantier1.SelectedChantier IsNot Nothing AndAlso CboChantier1.SelectedChantier.IdChantier > 0) Then
-            ftredition.IdChantier = CboChantier1.SelectedChantier.IdChantier
+            filtre.IdChantier = CboChantier1.SelectedChantier.IdChantier
         End If
         If (Me.CboItems1.SelectedItem IsNot Nothing AndAlso Me.CboItems1.SelectedItem.IdItem > 0) Then
-            ftredition.IdItem = Me.CboItems1.SelectedItem.IdItem
+            filtre.IdItem = Me.CboItems1.SelectedItem.IdItem
         End If
-        ShowPeriodeNonFacturablesByFiltres(ftredition)
+        ShowPeriodeNonFacturablesByFiltres(filtre)
     End Sub
 
     Sub New()
