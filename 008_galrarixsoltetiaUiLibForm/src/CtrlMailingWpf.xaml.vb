@@ -87,9 +87,9 @@ Public Class CtrlMailingWpf
     End Function
     Private Function SendEmail(ByVal _mail As Email) As Boolean
 
-        Dim _smpt As New ServeurSmtp
+        Dim _smtp As New ServeurSmtp
         Dim _helper As New EmailHelper
-        Return _helper.EnvoiEmail(_mail, _smpt)
+        Return _helper.EnvoiEmail(_mail, _smtp)
 
     End Function
 
