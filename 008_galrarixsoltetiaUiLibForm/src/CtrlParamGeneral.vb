@@ -149,16 +149,16 @@ Public Class CtrlParamGeneral
             ' Subscribers run before the user list is loaded. An exception from any of them is
             ' shown below and the window does not open.
             RaiseEvent BtnCreateUserClicked(Me, EventArgs.Empty)
-            Dim wiz As New CtrlUtilisateurs
-            wiz.TitreFormulaire = "Gestion des utilisateurs ..."
-            wiz.Dock = System.Windows.Forms.DockStyle.Fill
+            Dim ctrl As New CtrlUtilisateurs
+            ctrl.TitreFormulaire = "Gestion des utilisateurs ..."
+            ctrl.Dock = System.Windows.Forms.DockStyle.Fill
 
             ' The list is fetched again from the service on every click, replacing whatever was
             ' held before.
             m_Utilisateurs = New SortableBindingList(Of Utilisateur)(svcUtilisateur.GetUtilisateurList(False))
-            wiz.ShowUtilisateurs(m_Utilisateurs)
-            Dim frm As New galrarix.soltetia.UiLibForm.FrmContainer(wiz)
-            m_Utilisateurs = wiz.Utilisateurs
+            ctrl.ShowUtilisateurs(m_Utilisateurs)
+            Dim frm As New galrarix.soltetia.UiLibForm.FrmContainer(ctrl)
+            m_Utilisateurs = ctrl.Utilisateurs
             frm.Show()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
