@@ -1058,16 +1058,16 @@ Public Class CtrlLivraison
         m_CurrentLivraison.ContactMail2 = txtMail2Contact.Text
         m_CurrentLivraison.ContactRemarque = txtRemarqueContact.Text
         ''''''Récup liste des Items à livrer ET accessoires à livrer (non obligatoire)'''''''''
-        Dim _lstvo As LienItemAccessoireList = Me.CtrlItemsTV1.GetLienItemAccessoireSelectedInTV()
+        Dim _lstLiens As LienItemAccessoireList = Me.CtrlItemsTV1.GetLienItemAccessoireSelectedInTV()
         ' When no link is selected, the delivery's existing list is left as it is rather than
         ' cleared. Rebuilt links carry only the item and accessory ids.
-        If _lstvo IsNot Nothing AndAlso _lstvo.Count > 0 Then
+        If _lstLiens IsNot Nothing AndAlso _lstLiens.Count > 0 Then
             If m_CurrentLivraison.LstLienItemAccessoireALivrer Is Nothing Then
                 m_CurrentLivraison.LstLienItemAccessoireALivrer = New LienItemAccessoireChantierEventEtapeList
             Else
                 m_CurrentLivraison.LstLienItemAccessoireALivrer.Clear()
             End If
-            For Each _llA As LienItemAccessoire In _lstvo
+            For Each _llA As LienItemAccessoire In _lstLiens
                 Dim _llAEtOrd As New LienItemAccessoireChantierEtapeEvent
                 _llAEtOrd.IdAccessoire = _llA.IdAccessoire
                 _llAEtOrd.IdItem = _llA.IdItem
