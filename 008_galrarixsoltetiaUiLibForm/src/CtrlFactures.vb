@@ -425,7 +425,7 @@ Public Class CtrlFactures
                 '     Statut = 2 : Edité
                 '          = 8 : Edité papier
                 '          = 12 : Imprimé
-                If (tmpFactEntete.Statut = 12 OrElse tmpFactEntete.Statut = 2) OrElse tmpFactEntete.Statut = 8 Then
+                If (tmpFactEntete.Statut = StatutFactureEnum.AvoirEditer OrElse tmpFactEntete.Statut = StatutFactureEnum.FactureEditee) OrElse tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteEditee Then
                     ' --- Le document a déjà été édité, il a donc un n° définitif 
                     '      Si on le supprimé on va créer un trou dans la numérotation unique des factures classique (imposé par la loi)
 
@@ -456,13 +456,13 @@ Public Class CtrlFactures
     Private Sub LanceProcedureSuppressionDocumentEditee(ByVal _tmpFactEntete As FactEntete2018, ByVal _rapport As Text.StringBuilder)
         If _tmpFactEntete IsNot Nothing AndAlso _rapport IsNot Nothing Then
             Dim message As String = ""
-            If _tmpFactEntete.Statut = 12 Then
+            If _tmpFactEntete.Statut = StatutFactureEnum.AvoirEditer Then
                 ' --- C'est un avoir
                 message = "Attention, cet avoir a déjà été édité et possède un n° de facturation définitif. " & Environment.NewLine
                 message &= "Si vous le supprimé vous allez briser la numérotation continue des factures imposée par la loi."
                 message &= Environment.NewLine & Environment.NewLine & "Etes-vous certain de vouloir supprimer cet avoir ?"
 
-            ElseIf _tmpFactEntete.Statut = 2 OrElse _tmpFactEntete.Statut = 8 Then
+            ElseIf _tmpFactEntete.Statut = StatutFactureEnum.FactureEditee OrElse _tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteEditee Then
                 ' --- C'est une facture
                 message = "Attention, cette facture a déjà été éditée et possède un n° de facturation définitif. " & Environment.NewLine
                 message &= "Si vous la supprimée, vous allez briser la numérotation continue des factures imposée par la loi."
@@ -500,24 +500,24 @@ Public Class CtrlFactures
             ' 4, 14 and 9 are deactivated documents, and 15 and 10 were generated to deactivate
             ' another document. None of these can be deleted. A status not listed in this method
             ' gets no message and no action.
-            If _tmpFactEntete.Statut = 4 OrElse _tmpFactEntete.Statut = 14 OrElse _tmpFactEntete.Statut = 9 Then
+            If _tmpFactEntete.Statut = StatutFactureEnum.FactureDesactivee OrElse _tmpFactEntete.Statut = StatutFactureEnum.Avoir_desactiver OrElse _tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteDesactivee Then
                 ' 4 : facture désactivée
                 ' 14 : facture désactivée (trop percu)
                 ' 9 : facture désactivée
                 ' --- Non autorisé
                 MessageBox.Show("Suppression interdite : impossible de supprimer une facture ou un avoir ayant le statut 'désactivé' ")
 
-            ElseIf _tmpFactEntete.Statut = 15 Then
+            ElseIf _tmpFactEntete.Statut = StatutFactureEnum.AvoirAutoForDesactiveFacture Then
                 MessageBox.Show("Suppression interdite : impossible de supprimer un avoir généré automatiquement pour désactiver une facture ")
 
-            ElseIf _tmpFactEntete.Statut = 10 Then
+            ElseIf _tmpFactEntete.Statut = StatutFactureEnum.FactureAutoForDesactiveAvoir Then
                 MessageBox.Show("Suppression interdite : impossible de supprimer une facture générée automatiquement pour désactiver un avoir ")
 
 
             Else
 
                 ' --- Suppression avoir 
-                If _tmpFactEntete.Statut = 13 Then
+                If _tmpFactEntete.Statut = StatutFactureEnum.AvoirIntegrerEnCompta Then
                     ' 13 : avoir intégré
 
                     If Me.m_AppContext.AutoriseSuppressionFactureIntegree Then
@@ -555,7 +555,7 @@ Public Class CtrlFactures
                     ' --- Suppression facture classique
                     ' 3 : facture intégrée
 
-                ElseIf _tmpFactEntete.Statut = 3 Then
+                ElseIf _tmpFactEntete.Statut = StatutFactureEnum.FactureIntegrerEnCompta Then
 
                     If Me.m_AppContext.AutoriseSuppressionFactureIntegree Then
 
@@ -589,7 +589,7 @@ Public Class CtrlFactures
                     ' --- Suppression facture d'acompte   
                     ' 5 : facture d'acompte  
 
-                ElseIf _tmpFactEntete.Statut = 5 Then
+                ElseIf _tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteIntegree Then
 
                     If Me.m_AppContext.AutoriseSuppressionFactureIntegree Then
 
@@ -620,7 +620,7 @@ Public Class CtrlFactures
                         End If
                     End If
                     ' --- Suppression facture d'acompte utilisée 
-                ElseIf _tmpFactEntete.Statut = 6 OrElse _tmpFactEntete.Statut = 17 Then
+                ElseIf _tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteIntegreeEtDeduite OrElse _tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteIntegreeAvantCbo Then
 
                     ' Statuses 6 and 17 (an acompte used in an invoice) are never deleted,
                     ' whatever the configuration. Only deactivation through an avoir is offered.
@@ -866,7 +866,7 @@ Public Class CtrlFactures
     Private Sub DupliquerFacture(ByVal tmpFactEntete As FactEntete2018)
 
         ' Deactivated (4, 9, 14) and generated (10, 15, 17) documents are never duplicated.
-        If tmpFactEntete.Statut = 15 Or tmpFactEntete.Statut = 14 Or tmpFactEntete.Statut = 9 Or tmpFactEntete.Statut = 17 Or tmpFactEntete.Statut = 10 Or tmpFactEntete.Statut = 4 Then
+        If tmpFactEntete.Statut = StatutFactureEnum.AvoirAutoForDesactiveFacture Or tmpFactEntete.Statut = StatutFactureEnum.Avoir_desactiver Or tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteDesactivee Or tmpFactEntete.Statut = StatutFactureEnum.FactureAcompteIntegreeAvantCbo Or tmpFactEntete.Statut = StatutFactureEnum.FactureAutoForDesactiveAvoir Or tmpFactEntete.Statut = StatutFactureEnum.FactureDesactivee Then
             MessageBox.Show("Impossible de dupliquer une facture qui a été désactivée ou générée automatiquement par le logiciel")
         Else
 
