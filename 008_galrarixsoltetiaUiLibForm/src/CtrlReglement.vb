@@ -98,11 +98,11 @@ Public Class CtrlReglement
             Dim oFactEntete As FactEntete2018 = CboFactEntete1.SelectedFactEntete2018
             ' These status codes get the credit-note message, and 10 and 4 the disabled-invoice
             ' one. Id <= 0 above counts as no invoice.
-            If oFactEntete.Statut = 11 Or oFactEntete.Statut = 12 Or oFactEntete.Statut = 15 Or oFactEntete.Statut = 14 Then
+            If oFactEntete.Statut = StatutFactureEnum.AvoirBrouillon Or oFactEntete.Statut = StatutFactureEnum.AvoirEditer Or oFactEntete.Statut = StatutFactureEnum.AvoirAutoForDesactiveFacture Or oFactEntete.Statut = StatutFactureEnum.Avoir_desactiver Then
                 ErrorProvider1.SetError(CboFactEntete1, "Impossible de saisir un règlement sur un avoir")
                 bRetour = False
             Else
-                If oFactEntete.Statut = 10 Or oFactEntete.Statut = 4 Then
+                If oFactEntete.Statut = StatutFactureEnum.FactureAutoForDesactiveAvoir Or oFactEntete.Statut = StatutFactureEnum.FactureDesactivee Then
                     ErrorProvider1.SetError(CboFactEntete1, "Impossible de saisir un règlement sur une facture désactivé ou sur une facture d'annulation d'avoir")
                     bRetour = False
                 End If
