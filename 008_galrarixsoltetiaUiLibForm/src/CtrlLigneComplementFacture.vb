@@ -219,7 +219,7 @@ Public Class CtrlLigneComplementFacture
             If Me.m_CurrentLigneComplementFacture Is Nothing Then
                 Me.m_CurrentLigneComplementFacture = New galrarix.soltetia.CoreStd.LigneComplementFacture()
                 Me.m_CurrentLigneComplementFacture.NumLigne = 0
-                Me.m_CurrentLigneComplementFacture.TypeLigne = 1005
+                Me.m_CurrentLigneComplementFacture.TypeLigne = EnumTypeLigneComplFacture.LigneManuelle
             End If
             Me.m_CurrentLigneComplementFacture.NumEvtLier = IdEvtLier
 
