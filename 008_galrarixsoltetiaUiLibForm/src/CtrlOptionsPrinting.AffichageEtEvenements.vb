@@ -144,10 +144,10 @@ Partial Public Class CtrlOptionsPrinting
             ' 5 checks RadioLLD_1erLoyer and 6 checks RadioLLD_LoyerSuivant, both with the group
             ' enabled. Any other value disables the group and leaves RadioLLD_1erLoyer checked as
             ' its default.
-            If m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = 5 Then
+            If m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_1erLoyer Then
                 RadioLLD_1erLoyer.Checked = True
                 GroupBoxLLD.Enabled = True
-            ElseIf m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = 6 Then
+            ElseIf m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_LoyerSuivant Then
                 RadioLLD_LoyerSuivant.Checked = True
                 GroupBoxLLD.Enabled = True
             Else

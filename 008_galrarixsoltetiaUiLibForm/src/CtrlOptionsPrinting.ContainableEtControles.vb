@@ -319,9 +319,9 @@ Partial Public Class CtrlOptionsPrinting
         '################## LLD
         'true si cocher premier loyer
         If Me.RadioLLD_1erLoyer.Checked Then
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = 5
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_1erLoyer
         ElseIf Me.RadioLLD_LoyerSuivant.Checked Then
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = 6
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.LLD_TypeLoyerFacturer = EnumTypeTotalTarification.LLD_LoyerSuivant
         End If
 
         m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ImprimerRectoVerso = Me.ChkImprimeRectoVerso.Checked
