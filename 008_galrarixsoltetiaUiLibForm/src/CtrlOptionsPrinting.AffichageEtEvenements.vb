@@ -161,9 +161,9 @@ Partial Public Class CtrlOptionsPrinting
             ' "auto". A value of 0 or below touches no radio, so the previous model's numbering
             ' choice stays on screen.
             If Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat > 0 Then
-                If Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = 3 Then
+                If Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = ModeNumerotationContratEnum.PasDeNumero Then
                     Me.RadioNumContratAucun.Checked = True
-                ElseIf Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = 2 Then
+                ElseIf Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = ModeNumerotationContratEnum.Manuelle Then
                     Me.RadioNumContratManuel.Checked = True
                     Me.TxtNumContratManuel.Text = Me.m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.NumContrat
                     ' This runs after ChkNumContratDansTitre is loaded from the model, so manual

@@ -233,15 +233,15 @@ Partial Public Class CtrlOptionsPrinting
         ' other value leaves the radio buttons and the number box as the designer set them. Only
         ' mode 2 shows m_NumeroContrat and enables the box for editing.
         Select Case m_ModeNumerotationContrat
-            Case 2
+            Case ModeNumerotationContratEnum.Manuelle
                 Me.RadioNumContratManuel.Checked = True
                 Me.TxtNumContratManuel.Text = Me.m_NumeroContrat
                 Me.TxtNumContratManuel.Enabled = True
-            Case 1
+            Case ModeNumerotationContratEnum.Auto
                 Me.RadioNumContratAuto.Checked = True
                 Me.TxtNumContratManuel.Text = String.Empty
                 Me.TxtNumContratManuel.Enabled = False
-            Case 3
+            Case ModeNumerotationContratEnum.PasDeNumero
                 Me.RadioNumContratAucun.Checked = True
                 Me.TxtNumContratManuel.Text = String.Empty
                 Me.TxtNumContratManuel.Enabled = False
@@ -417,15 +417,15 @@ Partial Public Class CtrlOptionsPrinting
         ' number is never put in the title. The manual number is stored as typed, including empty.
         ' If no radio button is checked, all three fields keep their previous values.
         If Me.RadioNumContratAuto.Checked Then
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = 1
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = ModeNumerotationContratEnum.Auto
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.NumContrat = String.Empty
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.MettreNumContratDansTitre = Me.ChkNumContratDansTitre.Checked
         ElseIf Me.RadioNumContratAucun.Checked Then
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = 3
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = ModeNumerotationContratEnum.PasDeNumero
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.NumContrat = String.Empty
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.MettreNumContratDansTitre = False
         ElseIf Me.RadioNumContratManuel.Checked Then
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = 2
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeNumerotationContrat = ModeNumerotationContratEnum.Manuelle
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.NumContrat = Me.TxtNumContratManuel.Text
             m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.MettreNumContratDansTitre = Me.ChkNumContratDansTitre.Checked
         End If
