@@ -79,7 +79,7 @@ Public Class CtrlMailBugTracking
 
         If CboCategorieSuiviSoft1.SelectedCategorieSuivi Is Nothing Then
             lValues = False
-            ErrorProvider1.SetError(CboCategorieSuiviSoft1, CStr("Le type de demande est obligatoire"))
+            ErrorProvider1.SetError(CboCategorieSuiviSoft1, "Le type de demande est obligatoire")
         End If
 
         Return lValues
@@ -92,7 +92,7 @@ Public Class CtrlMailBugTracking
         ' Only an exactly empty string fails; a title of spaces passes.
         If txtTitre.Text = "" Then
             lValues = False
-            ErrorProvider1.SetError(txtTitre, CStr("Le titre est obligatoire"))
+            ErrorProvider1.SetError(txtTitre, "Le titre est obligatoire")
         End If
 
         Return lValues
@@ -104,7 +104,7 @@ Public Class CtrlMailBugTracking
 
         If txtDescriptif.Text = "" Then
             lValues = False
-            ErrorProvider1.SetError(txtDescriptif, CStr("Le descriptif est obligatoire"))
+            ErrorProvider1.SetError(txtDescriptif, "Le descriptif est obligatoire")
         End If
 
         Return lValues
@@ -120,11 +120,11 @@ Public Class CtrlMailBugTracking
                 ErrorProvider1.SetError(txtDemandeurEmail, String.Empty)
                 Return True
             Else
-                ErrorProvider1.SetError(txtDemandeurEmail, CStr("Format email incorrect !"))
+                ErrorProvider1.SetError(txtDemandeurEmail, "Format email incorrect !")
                 Return False
             End If
         Else
-            ErrorProvider1.SetError(txtDemandeurEmail, CStr("L'email est obligatoire !"))
+            ErrorProvider1.SetError(txtDemandeurEmail, "L'email est obligatoire !")
             Return False
         End If
 
