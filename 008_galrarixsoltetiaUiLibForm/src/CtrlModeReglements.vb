@@ -255,7 +255,7 @@ Public Class CtrlModeReglements
         ' Only a single selected row yields a method. None or several return Nothing, and the
         ' callers then do nothing.
         If DataGridView1.Rows.GetRowCount(DataGridViewElementStates.Selected) = 1 Then
-            Dim row As DataGridViewRow = CType(DataGridView1.SelectedRows(0), DataGridViewRow)
+            Dim row As DataGridViewRow = DataGridView1.SelectedRows(0)
             If row.DataBoundItem IsNot Nothing Then
                 Return CType(row.DataBoundItem, ModeReglement)
             End If
