@@ -23,7 +23,7 @@ Public Class CtrlTarificationLocation
     Private m_CurrentTarification As Tarification
     Private m_AfficheElementAucun As Boolean = False
     Private m_CtrlActif As Boolean = True 'true par defaut
-    Private m_TypeTotal As Short = 1   'par defaut forfaitaire
+    Private m_TypeTotal As Short = EnumTypeTotalTarification.TotalFixe   'par defaut forfaitaire
     Private m_TmpFormule As String 'contient la formule sous forme de tableau json
     Private m_AppContext As ParametrageGeneral
 
@@ -439,7 +439,7 @@ Public Class CtrlTarificationLocation
             End If
 
 
-            m_TypeTotal = 2
+            m_TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
         End If
     End Sub
 
@@ -469,7 +469,7 @@ Public Class CtrlTarificationLocation
             CboFrequenceTarification1.Enabled = False
             CboTypeTarif1.Enabled = False
 
-            m_TypeTotal = 1
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixe
         End If
     End Sub
 
@@ -493,7 +493,7 @@ Public Class CtrlTarificationLocation
             txtMontantBase.Enabled = False
             CboFrequenceTarification1.Enabled = False 'desactive
             CboTypeTarif1.Enabled = False
-            m_TypeTotal = 3
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixeJournalier
         End If
     End Sub
     ''' <summary>
@@ -534,7 +534,7 @@ Public Class CtrlTarificationLocation
             Else
                 lblMessAlertTarifLocLiee.Visible = False
             End If
-            m_TypeTotal = 4
+            m_TypeTotal = EnumTypeTotalTarification.Total_LLD
         End If
     End Sub
 
@@ -560,12 +560,12 @@ Public Class CtrlTarificationLocation
 
         ' Setting RadioTarifBaseUnique triggers its handler, which disables the frequency combo;
         ' the next lines re-enable it.
-        If m_CurrentTarification.TypeTarifBase = 1 Then 'si tarif unique on inscrit le montant 
+        If m_CurrentTarification.TypeTarifBase = EnumTypeTarifBase.TarifUniqueFixeParItem Then 'si tarif unique on inscrit le montant 
             txtMontantBase.Text = CStr(m_CurrentTarification.TarifBaseHT)
             RadioTarifBaseUnique.Checked = True
             CboFrequenceTarification1.Enabled = True
             CboTypeTarif1.Enabled = False
-        ElseIf m_CurrentTarification.TypeTarifBase = 2 Then 'si tarif par element on selectionne la frequence de tarification
+        ElseIf m_CurrentTarification.TypeTarifBase = EnumTypeTarifBase.TarifRenseignerDansFicheItem Then 'si tarif par element on selectionne la frequence de tarification
             txtMontantBase.Text = ""
             txtMontantBase.Enabled = False
             RadioTarifBaseByItem.Checked = True
@@ -602,37 +602,37 @@ Public Class CtrlTarificationLocation
 
         ' Handled after the base rate, so a fixed total's handler clears txtMontantBase even for a
         ' single-rate record.
-        If m_CurrentTarification.TypeTotal = 1 Then
-            m_TypeTotal = 1
+        If m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixe
             RadioTotalFixe.Checked = True
             If m_CurrentTarification.TotalFixeHT > 0 Then
                 TxtTotalPredefini.Text = CStr(m_CurrentTarification.TotalFixeHT)
             Else
                 TxtTotalPredefini.Text = ""
             End If
-        ElseIf m_CurrentTarification.TypeTotal = 3 Then
-            m_TypeTotal = 3
+        ElseIf m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixeJournalier Then
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixeJournalier
             RadioTotalFixeJournalier.Checked = True
             If m_CurrentTarification.TotalFixeJournalierHT > 0 Then
                 TxtTotalPredefiniJournalier.Text = CStr(m_CurrentTarification.TotalFixeJournalierHT)
             Else
                 TxtTotalPredefiniJournalier.Text = ""
             End If
-        ElseIf m_CurrentTarification.TypeTotal = 2 Then
-            m_TypeTotal = 2
+        ElseIf m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule Then
+            m_TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
             RadioTotalCalculer.Checked = True
             TxtTotalPredefini.Text = ""
             TxtTotalPredefini.Enabled = False
             ' The formula has no editor here; it is kept so updateTarification can write it back
             ' unchanged for computed totals.
             m_TmpFormule = m_CurrentTarification.Formule 'on stocke temporairement la formule 
-        ElseIf m_CurrentTarification.TypeTotal = 4 Then
+        ElseIf m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.Total_LLD Then
             RadioTotalLLD.Checked = True
             TxtTotalPredefini.Text = ""
             TxtTotalPredefini.Enabled = False
             TxtTotalPredefiniJournalier.Text = ""
             TxtTotalPredefiniJournalier.Enabled = False
-            m_TypeTotal = 4
+            m_TypeTotal = EnumTypeTotalTarification.Total_LLD
         End If
 
         txtRemarque.Text = m_CurrentTarification.Remarque
@@ -670,35 +670,35 @@ Public Class CtrlTarificationLocation
         ' Each mode zeroes the amounts of the other modes. TypeTarifBase is written only for
         ' computed totals and otherwise keeps its earlier value.
         If RadioTotalFixe.Checked Then
-            m_CurrentTarification.TypeTotal = 1
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixe
             m_CurrentTarification.TotalFixeHT = GetTotalPredefini()
             m_CurrentTarification.TotalFixeJournalierHT = 0
             m_CurrentTarification.TotalCalculerParFormule = 0
             m_CurrentTarification.Formule = Nothing
             m_CurrentTarification.TarifBaseHT = 0
         ElseIf RadioTotalFixeJournalier.Checked Then
-            m_CurrentTarification.TypeTotal = 3
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixeJournalier
             m_CurrentTarification.TotalFixeJournalierHT = GetTotalJournalierPredefini()
             m_CurrentTarification.TotalCalculerParFormule = 0
             m_CurrentTarification.TotalFixeHT = 0
             m_CurrentTarification.Formule = Nothing
             m_CurrentTarification.TarifBaseHT = 0
         ElseIf RadioTotalCalculer.Checked Then
-            m_CurrentTarification.TypeTotal = 2
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
             m_CurrentTarification.TotalFixeHT = 0
             m_CurrentTarification.TotalFixeJournalierHT = 0
             ' Written back from m_TmpFormule, which only ShowTarification fills, so a new record
             ' gets whatever that field holds.
             m_CurrentTarification.Formule = m_TmpFormule
             If RadioTarifBaseUnique.Checked Then
-                m_CurrentTarification.TypeTarifBase = 1
+                m_CurrentTarification.TypeTarifBase = EnumTypeTarifBase.TarifUniqueFixeParItem
                 m_CurrentTarification.TarifBaseHT = GetMontantBaseHT()
             Else
-                m_CurrentTarification.TypeTarifBase = 2
+                m_CurrentTarification.TypeTarifBase = EnumTypeTarifBase.TarifRenseignerDansFicheItem
                 m_CurrentTarification.TarifBaseHT = 0
             End If
         ElseIf RadioTotalLLD.Checked Then
-            m_CurrentTarification.TypeTotal = 4
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.Total_LLD
             m_CurrentTarification.TotalFixeHT = 0
             m_CurrentTarification.TotalFixeJournalierHT = 0
             m_CurrentTarification.TotalCalculerParFormule = 0
