@@ -82,7 +82,7 @@ Public Class CtrlTarificationLivraison
     Private m_TmpFormule As String
     Private m_AfficheElementAucun As Boolean = False
     Private m_CtrlActif As Boolean = True
-    Private m_TypeTotal As Short = 1
+    Private m_TypeTotal As Short = EnumTypeTotalTarification.TotalFixe
     Private m_AppContext As ParametrageGeneral
 
     Public Function GetMontantBaseHT() As Decimal
@@ -417,14 +417,14 @@ Public Class CtrlTarificationLivraison
             Me.lblPrixKm.Enabled = True
             Me.lblTarifBase.Enabled = True
             Me.lblDistance.Enabled = True
-            m_TypeTotal = 2
+            m_TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
         End If
     End Sub
 
     Private Sub btRadioTotalFixe_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRadioTotalFixe.CheckedChanged
         If btRadioTotalFixe.Checked = True Then
             Me.txtTotalFixe.Enabled = True
-            m_TypeTotal = 1
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixe
             ' Switching back to the fixed amount empties base price, price per km and distance and
             ' clears their errors. This keeps stale entries from failing the format checks.
             Me.txtDistance.Text = String.Empty
@@ -516,8 +516,8 @@ Public Class CtrlTarificationLivraison
         End If
 
 
-        If m_CurrentTarification.TypeTotal = 1 Then
-            m_TypeTotal = 1
+        If m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixe Then
+            m_TypeTotal = EnumTypeTotalTarification.TotalFixe
             Me.btRadioTotalFixe.Checked = True
 
             If m_CurrentTarification.TotalFixeHT > 0 Then
@@ -530,7 +530,7 @@ Public Class CtrlTarificationLivraison
                 Me.txtTotalFixe.Text = ""
             End If
         Else
-            m_TypeTotal = 2
+            m_TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
             Me.btRadioTotalCalculer.Checked = True
         End If
 
@@ -574,7 +574,7 @@ Public Class CtrlTarificationLivraison
         ' Fixed mode zeroes the formula inputs and calculated mode zeroes the fixed total, so the
         ' stored record holds only one pricing mode.
         If btRadioTotalFixe.Checked Then
-            m_CurrentTarification.TypeTotal = 1
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalFixe
             m_CurrentTarification.TotalFixeHT = GetTotalFixe()
             m_CurrentTarification.TotalCalculerParFormule = 0
             m_CurrentTarification.Formule = Nothing
@@ -582,7 +582,7 @@ Public Class CtrlTarificationLivraison
             m_CurrentTarification.Distance = 0
             m_CurrentTarification.PrixKM = 0
         Else
-            m_CurrentTarification.TypeTotal = 2
+            m_CurrentTarification.TypeTotal = EnumTypeTotalTarification.TotalCalculerParFormule
             m_CurrentTarification.TotalFixeHT = 0
             ' TmpFormule is set in PerformLoad, so in calculated mode PerformLoad must run first
             ' or Formule is stored as Nothing.
