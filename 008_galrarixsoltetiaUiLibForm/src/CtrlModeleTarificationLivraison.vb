@@ -174,7 +174,7 @@ Public Class CtrlModeleTarificationLivraison
         m_CurrentModeleTarification.IdTarification = m_CurrentTarification.IdTarification
 
         ' Every saved template gets source value 2, whatever it held before.
-        m_CurrentModeleTarification.SourceModele = 2
+        m_CurrentModeleTarification.SourceModele = SourceModeleTarificationEnum.Livraison
         m_CurrentModeleTarification.MontantBaseHT = m_CurrentTarification.TarifBaseHT
         m_CurrentModeleTarification.PourcentageReduction = m_CurrentTarification.PourcentageReduction
         m_CurrentModeleTarification.Distance = m_CurrentTarification.Distance
