@@ -125,10 +125,10 @@ Public Class CtrlMaterielTP
     ' 2 the sales box, any other id shows neither. Later changes go through the else branch, which
     ' only leaves a visible section once its prices pass their format check.
     If GroupBoxVente.Visible = False And GroupBoxLoc.Visible = False Then
-      If CboActiviteType1.SelectedActiviteType.IdActiviteType = 1 Then
+      If CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Location Then
         GroupBoxVente.Visible = False
         GroupBoxLoc.Visible = True
-      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = 2 Then
+      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Vente Then
         GroupBoxVente.Visible = True
         GroupBoxLoc.Visible = False
       Else
@@ -136,7 +136,7 @@ Public Class CtrlMaterielTP
         GroupBoxLoc.Visible = False
       End If
     Else
-      If CboActiviteType1.SelectedActiviteType.IdActiviteType = 1 Then
+      If CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Location Then
         If GroupBoxLoc.Visible Then
           'On ne fait rien
 
@@ -149,13 +149,13 @@ Public Class CtrlMaterielTP
             ' Sales prices are invalid, so the combo is put back on activity 2. If that raises
             ' this handler again, the sales box is still visible and the branch does nothing, so
             ' the user stays on the invalid section with its error icons.
-            CboActiviteType1.SelectActiviteTypeById(2)
+            CboActiviteType1.SelectActiviteTypeById(ActiviteTypeEnum.Vente)
           End If
 
         Else
           ' Aucun groupe n'est visible
         End If
-      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = 2 Then
+      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Vente Then
         If GroupBoxVente.Visible Then
           'On ne fait rien
 
@@ -168,7 +168,7 @@ Public Class CtrlMaterielTP
           Else
             ' Same rollback for rental. The combo goes back to activity 1 while the rental box
             ' stays visible.
-            CboActiviteType1.SelectActiviteTypeById(1)
+            CboActiviteType1.SelectActiviteTypeById(ActiviteTypeEnum.Location)
           End If
 
 
@@ -176,20 +176,20 @@ Public Class CtrlMaterielTP
           ' Aucun groupe n'est visible
         End If
 
-      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = 3 Then
+      ElseIf CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Autre Then
         ' Activity 3 only hides the visible section, after its check passes. With both boxes
         ' hidden, the next selection takes the first branch and no check runs.
         If GroupBoxVente.Visible Then
           If CheckTarifVente() Then
             GroupBoxVente.Visible = False
           Else
-            CboActiviteType1.SelectActiviteTypeById(2)
+            CboActiviteType1.SelectActiviteTypeById(ActiviteTypeEnum.Vente)
           End If
         ElseIf GroupBoxLoc.Visible Then
           If CheckTarifLoc() Then
             GroupBoxLoc.Visible = False
           Else
-            CboActiviteType1.SelectActiviteTypeById(1)
+            CboActiviteType1.SelectActiviteTypeById(ActiviteTypeEnum.Location)
           End If
 
         Else
@@ -242,7 +242,7 @@ Public Class CtrlMaterielTP
   Private Function CheckLocationParam() As Boolean
     Dim ret As Boolean = True
     ' Rental checks apply only to activity 1. The yes/no choice is checked before the rates.
-    If CboActiviteType1.SelectedActiviteType.IdActiviteType = 1 Then
+    If CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Location Then
       ret = ret And CheckCboYesNoLoc()
       If ret Then ret = ret And CheckTarifLoc()
     End If
@@ -253,7 +253,7 @@ Public Class CtrlMaterielTP
     Dim ret As Boolean = True
 
     ' Sales price formats are checked only for activity 2.
-    If CboActiviteType1.SelectedActiviteType.IdActiviteType = 2 Then
+    If CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Vente Then
       ret = ret And CheckTarifVente()
     End If
     Return ret
@@ -287,7 +287,7 @@ Public Class CtrlMaterielTP
     ' This returns True when no activity is selected or the activity is not rental. Only a rental
     ' without a yes/no choice fails.
     If CboActiviteType1.SelectedActiviteType IsNot Nothing Then
-      If CboActiviteType1.SelectedActiviteType.IdActiviteType = 1 Then
+      If CboActiviteType1.SelectedActiviteType.IdActiviteType = ActiviteTypeEnum.Location Then
         If CboMettreEnLoc.SelectedYesNo IsNot Nothing Then
           ErrorProvider1.SetError(Me.CboMettreEnLoc, String.Empty)
           Return True
