@@ -241,8 +241,7 @@ Public Class CtrlFamilleComptables
             Dim tmpRow As DataGridViewRow = DataGridView1.SelectedRows(0)
             ' A row with no bound item yields Nothing instead of a failed cast.
             If (Not tmpRow.DataBoundItem Is Nothing) Then
-                Dim tmpFamille As FamilleComptable = DirectCast(tmpRow.DataBoundItem, FamilleComptable)
-                Return tmpFamille
+                Return DirectCast(tmpRow.DataBoundItem, FamilleComptable)
             End If
         End If
         Return Nothing
