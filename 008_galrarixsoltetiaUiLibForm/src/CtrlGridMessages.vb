@@ -111,8 +111,7 @@ Public Class CtrlGridMessages
         If DataGridView1.Rows.GetRowCount(DataGridViewElementStates.Selected) = 1 Then
             Dim row As DataGridViewRow = DataGridView1.SelectedRows(0)
             If IsNothing(row.DataBoundItem) = False Then
-                Dim theMessage As Message = CType(row.DataBoundItem, Message)
-                Return theMessage
+                Return CType(row.DataBoundItem, Message)
             End If
         End If
 
