@@ -366,8 +366,7 @@ Public Class CtrlItemEmplacements
         If DataGridView1.Rows.GetRowCount(DataGridViewElementStates.Selected) = 1 Then
             Dim myRow As DataGridViewRow = DataGridView1.SelectedRows(0)
             If Not myRow.DataBoundItem Is Nothing Then
-                Dim ItememplacementSelectionner As ItemEmplacement = myRow.DataBoundItem
-                Return ItememplacementSelectionner
+                Return myRow.DataBoundItem
             End If
         End If
         Return Nothing
