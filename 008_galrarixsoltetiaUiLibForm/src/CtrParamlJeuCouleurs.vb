@@ -142,9 +142,7 @@ Public Class CtrParamlJeuCouleurs
     ''' There are no checks yet. Any check added here can block the OK action through PerformOK.
     ''' </summary>
     Public Function checkValues() As Boolean
-        Dim myVal As Boolean = True
-
-        Return myVal
+        Return True
     End Function
 
     '/<remarks>passage de JeuCouleurs à the UI </remarks>'
