@@ -209,8 +209,7 @@ Public Class CtrlMaterielTPTab2
     ''' </summary>
     ''' <returns></returns>
     Public Function CheckValue() As Boolean
-        Dim bReturn As Boolean = True
-        Return bReturn
+        Return True
     End Function
 
 #End Region
