@@ -593,13 +593,11 @@ Partial Public Class CtrlMaterielTPTab4
     End Function
 
     Public Function CheckCategorie() As Boolean
-        Dim bAllCheckOK As Boolean = True
-        Return bAllCheckOK
+        Return True
     End Function
 
     Public Function CheckSousCategorie() As Boolean
-        Dim bAllCheckOK As Boolean = True
-        Return bAllCheckOK
+        Return True
     End Function
 
     Public Function CheckPseudo() As Boolean
