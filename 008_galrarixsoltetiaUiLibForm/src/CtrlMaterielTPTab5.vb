@@ -191,9 +191,7 @@ Public Class CtrlMaterielTPTab5
     End Sub
 
     Public Function CheckValue() As Boolean
-        Dim retour As Boolean = True
-
-        Return retour
+        Return True
     End Function
 
 End Class
