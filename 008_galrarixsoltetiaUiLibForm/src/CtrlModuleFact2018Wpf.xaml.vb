@@ -95,9 +95,7 @@ Public Class CtrlModuleFact2018Wpf
     End Sub
 
     Public Function checkValues() As Boolean
-        Dim bRet As Boolean = True
-
-        Return bRet
+        Return True
     End Function
 
     Public Delegate Sub btnSarchFactEventHandler(ByVal sender As Object, ByVal e As EventFiltreFactSearchEventArgs)
