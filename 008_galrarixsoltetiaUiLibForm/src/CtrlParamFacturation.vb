@@ -225,9 +225,7 @@ Public Class CtrlParamFacturation
 #End Region
 
 	Public Function CheckValues() As Boolean
-		Dim res As Boolean = True
-
-		Return res
+		Return True
 
 	End Function
 	Private Function CheckRegexDecimal(ByVal _str As String) As Boolean
