@@ -103,9 +103,7 @@ Public Class CtrlPersonneBase
     End Property
 
     Public Function CheckValues() As Boolean
-        Dim bResult As Boolean = True
-
-        Return bResult
+        Return True
     End Function
 
     Public Sub ShowBienImmo()
