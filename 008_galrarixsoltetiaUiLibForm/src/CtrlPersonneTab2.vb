@@ -44,9 +44,7 @@ Partial Public Class CtrlPersonneTab2
     ''' Always returns True because this tab makes no checks of its own.
     ''' </summary>
     Public Function CheckValue() As Boolean
-        Dim bRet As Boolean = True
-
-        Return bRet
+        Return True
 
     End Function
 
