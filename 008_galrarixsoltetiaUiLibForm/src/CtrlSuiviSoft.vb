@@ -57,9 +57,7 @@ Public Class CtrlSuiviSoft
 	End Property
 
 	Public Function checkValues() As Boolean
-        Dim retour As Boolean = True
-
-        Return retour
+        Return True
     End Function
 
 
