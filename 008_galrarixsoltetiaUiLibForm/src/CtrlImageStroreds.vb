@@ -65,7 +65,7 @@ Public Class CtrlImageStroreds
                 m_ImageStoreds.Add(img)
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -88,7 +88,7 @@ Public Class CtrlImageStroreds
                 DataGridView1.Refresh()
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -101,7 +101,7 @@ Public Class CtrlImageStroreds
                 m_ImageStoreds.Remove(img)
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
