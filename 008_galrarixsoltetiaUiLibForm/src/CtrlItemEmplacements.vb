@@ -171,7 +171,7 @@ Public Class CtrlItemEmplacements
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -232,7 +232,7 @@ Public Class CtrlItemEmplacements
             End If
 
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
@@ -256,7 +256,7 @@ Public Class CtrlItemEmplacements
                 MessageBox.Show(UtilisateurDroitEnumTools.GetMessageErreurDroitInsufisant(UtilisateurDroitEnum.CanCreateEvt))
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur :" & ex.Message.ToString)
+            MessageBox.Show("Erreur :" & ex.Message)
         End Try
     End Sub
 
