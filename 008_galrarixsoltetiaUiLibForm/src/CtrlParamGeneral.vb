@@ -161,7 +161,7 @@ Public Class CtrlParamGeneral
             m_Utilisateurs = ctrl.Utilisateurs
             frm.Show()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
