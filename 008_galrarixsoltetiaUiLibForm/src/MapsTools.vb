@@ -144,7 +144,7 @@ Public Class MapsTools
 
         Catch ex As Exception
             ' The error is shown to the user and Nothing is returned.
-            MessageBox.Show(ex.Message.ToString(), "Problem encountered while retrieving google map")
+            MessageBox.Show(ex.Message, "Problem encountered while retrieving google map")
         End Try
         Return Nothing
 
@@ -168,7 +168,7 @@ Public Class MapsTools
             Return sb.ToString()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString(), "Problem encountered while retrieving google map")
+            MessageBox.Show(ex.Message, "Problem encountered while retrieving google map")
         End Try
         Return Nothing
 
@@ -249,7 +249,7 @@ Public Class MapsTools
             Return sb.ToString()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString(), "Problem encountered while retrieving google map")
+            MessageBox.Show(ex.Message, "Problem encountered while retrieving google map")
         End Try
         Return Nothing
 
@@ -296,7 +296,7 @@ Public Class MapsTools
             Return sb.ToString()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString(), "Problem encountered while retrieving google map")
+            MessageBox.Show(ex.Message, "Problem encountered while retrieving google map")
         End Try
         Return Nothing
 
