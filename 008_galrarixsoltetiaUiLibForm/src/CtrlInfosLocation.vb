@@ -197,10 +197,10 @@ Public Class CtrlInfosLocation
     Private Function GetInfosCaution() As String
         If m_CurrentLocation.IdCaution > 0 Then
             Dim sbCaution As Text.StringBuilder = Nothing
-            Dim clt As Caution = svcCaution.GetCautionByIdCaution(m_CurrentLocation.IdCaution)
-            If clt IsNot Nothing Then
-                sbCaution = New Text.StringBuilder(clt.Montant.ToString)
-                Select Case clt.TypeCaution
+            Dim laCaution As Caution = svcCaution.GetCautionByIdCaution(m_CurrentLocation.IdCaution)
+            If laCaution IsNot Nothing Then
+                sbCaution = New Text.StringBuilder(laCaution.Montant.ToString)
+                Select Case laCaution.TypeCaution
                     Case 1
                         sbCaution.Append(" (Chèque)")
                     Case 2
