@@ -178,9 +178,9 @@ Public Class CtrlInfosLocation
                 If clt.Libelle IsNot Nothing Then
                     sBClient = New Text.StringBuilder(clt.Libelle)
                     Select Case clt.TypeClient
-                        Case 2
+                        Case ClientTypeEnum.particulier
                             sBClient.Append(" (Client particulier)")
-                        Case 1
+                        Case ClientTypeEnum.professionnel
                             sBClient.Append(" (Client professionnel)")
                     End Select
                     Return sBClient.ToString
@@ -201,9 +201,9 @@ Public Class CtrlInfosLocation
             If laCaution IsNot Nothing Then
                 sbCaution = New Text.StringBuilder(laCaution.Montant.ToString)
                 Select Case laCaution.TypeCaution
-                    Case 1
+                    Case CautionTypeEnum.Cheque
                         sbCaution.Append(" (Chèque)")
-                    Case 2
+                    Case CautionTypeEnum.Liquide
                         sbCaution.Append(" (Espèce)")
                 End Select
                 Return sbCaution.ToString
