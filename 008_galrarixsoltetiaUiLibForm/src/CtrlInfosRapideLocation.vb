@@ -191,9 +191,9 @@ Public Class CtrlInfosRapideLocation
                 If (Not (m_tmpEvtSelected.Client.Libelle) Is Nothing) Then
                     sbClt = New StringBuilder(m_tmpEvtSelected.Client.Libelle)
                     Select Case m_tmpEvtSelected.Client.TypeClient
-                        Case 2
+                        Case ClientTypeEnum.particulier
                             sbClt.Append(" (Particulier)")
-                        Case 1
+                        Case ClientTypeEnum.professionnel
                             sbClt.Append(" (Professionnel)")
                     End Select
                 End If
