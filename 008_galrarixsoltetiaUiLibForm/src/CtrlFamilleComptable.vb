@@ -247,19 +247,19 @@ Public Class CtrlFamilleComptable
         ' Ids 1 to 7 are the predefined families and are locked; any other id, including 0 given
         ' to a new family, counts as modifiable.
         Select Case m_CurrentFamilleComptable.Id
-            Case 2
+            Case FamilleComptableEnum.location_bien_immo
                 _modifiable = False
-            Case 1
+            Case FamilleComptableEnum.location_materiel_et_vehicule
                 _modifiable = False
-            Case 3
+            Case FamilleComptableEnum.location_tva_reduite
                 _modifiable = False
-            Case 4
+            Case FamilleComptableEnum.vente_marchandise
                 _modifiable = False
-            Case 5
+            Case FamilleComptableEnum.vente_produit_fini
                 _modifiable = False
-            Case 7
+            Case FamilleComptableEnum.reparation_entretien
                 _modifiable = False
-            Case 6
+            Case FamilleComptableEnum.revente_immobilisation
                 _modifiable = False
         End Select
 
