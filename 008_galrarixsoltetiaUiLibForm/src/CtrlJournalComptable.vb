@@ -92,13 +92,13 @@ Public Class CtrlJournalComptable
         ' editable.
         Select Case m_CurrentJournalComptable.Id
 
-            Case 2
+            Case JournalComptableEnum.journal_des_achats
                 _bModifiable = False
-            Case 1
+            Case JournalComptableEnum.journal_des_ventes
                 _bModifiable = False
-            Case 3
+            Case JournalComptableEnum.journal_de_banques
                 _bModifiable = False
-            Case 4
+            Case JournalComptableEnum.journal_op_diverses
                 _bModifiable = False
         End Select
 
