@@ -349,7 +349,7 @@ Partial Public Class CtrlMaterielTPTab4
             ' id stores only the country, postal code and free-text city, and zeroes the
             ' department and city id. With no country selected, none of the location fields are
             ' written and they keep their previous values.
-            If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = 67 Then
+            If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 Me.m_CurrentMaterielTP.PetiteAnnonce.IdPays = Me.CboPays1.SelectedPays.IdPays
                 If Me.CboDepartement1.SelectedDepartement IsNot Nothing AndAlso Me.CboDepartement1.SelectedDepartement.IdDepartement > 0 Then
                     Me.m_CurrentMaterielTP.PetiteAnnonce.IdDepartement = Me.CboDepartement1.SelectedDepartement.IdDepartement
@@ -838,7 +838,7 @@ Partial Public Class CtrlMaterielTPTab4
             ErrorProvider1.SetError(Me.CboPays1, String.Empty)
             ' Only country id 67 requires a department and postal code. Every other country needs
             ' just a city, from the list or typed in.
-            If Me.CboPays1.SelectedPays.IdPays = 67 Then
+            If Me.CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 bAllCheckOK = bAllCheckOK And CheckDepartement()
                 bAllCheckOK = bAllCheckOK And CheckCodePostal()
                 bAllCheckOK = bAllCheckOK And CheckVille()
@@ -945,7 +945,7 @@ Partial Public Class CtrlMaterielTPTab4
     Private Sub CboPays1_PaysSelected(sender As Object, e As EventArgs) Handles CboPays1.PaysSelected
         ErrorProvider1.SetError(Me.CboPays1, String.Empty)
         ' Country id 67 enables the department list and postal code.
-        If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = 67 Then
+        If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = PaysEnum.France Then
             Me.CboDepartement1.Enabled = True
             Me.txtCodePostalLieuObjet.Enabled = True
         Else
