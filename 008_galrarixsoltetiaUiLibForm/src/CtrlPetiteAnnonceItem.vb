@@ -390,7 +390,7 @@ Public Class CtrlPetiteAnnonceItem
             ' Pays 67 is the same id that CboPays1_PaysSelected and CheckInfosLocalisation single
             ' out. Only for it are the département and a listed city stored. When no pays is
             ' selected, neither branch runs and the location fields keep their previous values.
-            If Me.CboPays1.SelectedPays Is Nothing = False AndAlso Me.CboPays1.SelectedPays.IdPays = 67 Then
+            If Me.CboPays1.SelectedPays Is Nothing = False AndAlso Me.CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 Me.m_CurrentItem2018.PetiteAnnonce.IdPays = Me.CboPays1.SelectedPays.IdPays
                 If Me.CboDepartement1.SelectedDepartement IsNot Nothing AndAlso Me.CboDepartement1.SelectedDepartement.IdDepartement > 0 Then
                     m_CurrentItem2018.PetiteAnnonce.IdDepartement = Me.CboDepartement1.SelectedDepartement.IdDepartement
@@ -931,7 +931,7 @@ Public Class CtrlPetiteAnnonceItem
             Me.ErrorProvider1.SetError(Me.CboPays1, String.Empty)
             ' Pays 67 requires a département, a postal code and a city; any other pays requires
             ' only a city. And is used so that all three markers are set in one pass.
-            If CboPays1.SelectedPays.IdPays = 67 Then
+            If CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 isChecked = isChecked And Me.CheckDepartement
                 isChecked = isChecked And Me.CheckCodePostal
                 isChecked = isChecked And Me.CheckVille
@@ -1063,7 +1063,7 @@ Public Class CtrlPetiteAnnonceItem
     ''' </summary>
     Private Sub CboPays1_PaysSelected(sender As Object, e As System.EventArgs) Handles CboPays1.PaysSelected
         Me.ErrorProvider1.SetError(Me.CboPays1, String.Empty)
-        If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = 67 Then   'France
+        If Me.CboPays1.SelectedPays IsNot Nothing AndAlso Me.CboPays1.SelectedPays.IdPays = PaysEnum.France Then   'France
             Me.CboDepartement1.Enabled = True
 
             Me.txtCodePostalLieuObjet.Enabled = True
