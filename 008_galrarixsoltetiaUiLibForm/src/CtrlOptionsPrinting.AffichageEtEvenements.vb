@@ -247,7 +247,7 @@ Partial Public Class CtrlOptionsPrinting
     ''' </summary>
     Private Sub CboModeleDocPrinting1_ModeleDocPrintingSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboModeleDocPrinting1.ModeleDocPrintingSelected
         If Me.CboModeleDocPrinting1.SelectedModeleDocPrinting IsNot Nothing Then
-            If Me.CboModeleDocPrinting1.SelectedModeleDocPrinting.id = 4 Then
+            If Me.CboModeleDocPrinting1.SelectedModeleDocPrinting.id = ModeleDocPrintingEnum.MasterContratLocation1Blocs Then
                 Me.ChkImprimeBlocAccessoire.Checked = False
                 Me.ChkImprimeBlocAccessoire.Enabled = False
                 Me.ChkImprimeBlocLocation.Checked = False
