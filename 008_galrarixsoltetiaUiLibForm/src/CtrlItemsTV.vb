@@ -87,7 +87,7 @@ Public Class CtrlItemsTV
                 If m_AppContext.GenericItemLibelleParam.NomGenericItem <> "" AndAlso m_AppContext.GenericItemLibelleParam.idKey > 0 Then
                     'Application personnalisation libellé du TV
                     For Each _itemTypeGpoup As ItemGroupType In Me.ItemGroupTypes
-                        If _itemTypeGpoup.IdItemGroupType = 1 Then 'ITEM
+                        If _itemTypeGpoup.IdItemGroupType = ItemGroupTypeEnum.Generic Then 'ITEM
                             _itemTypeGpoup.Libelle = m_AppContext.GenericItemLibelleParam.NomGenericItem
                         End If
                     Next
