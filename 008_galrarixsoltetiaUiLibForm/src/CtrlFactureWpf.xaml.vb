@@ -840,7 +840,7 @@ Public Class CtrlFactureWpf
                     ' UpdateFacture compares against FacturePasAvalider when choosing the first
                     ' real status.
                     CurrentFacture2018.FactEntete.IdMasterEvt = 0
-                    CurrentFacture2018.FactEntete.Statut = 0
+                    CurrentFacture2018.FactEntete.Statut = StatutFacture2018Enum.FacturePasAvalider
                     CurrentFacture2018.FactEntete.DateCreation = Date.Now
                     CurrentFacture2018.FactEntete.DateEcheance = (New Date(Date.Now.Year, Date.Now.Month, 1)).AddMonths(1).AddDays(-1)
                     CurrentFacture2018.FactEntete.DateEdition = Nothing
