@@ -381,10 +381,10 @@ Public Class CtrlInfosRapideLocation
                 If m_tmpEvtSelected.Livraison.LatitudeLivraison <> "" AndAlso m_tmpEvtSelected.Livraison.LongitudeLivraison <> "" Then
 
                     Dim maptools As New MapsTools
-                    Dim latitude As New CoordonneesGPS
-                    latitude.Latitude = m_tmpEvtSelected.Livraison.LatitudeLivraison
-                    latitude.Longitude = m_tmpEvtSelected.Livraison.LongitudeLivraison
-                    urlMaps = maptools.PrepareRequestGetMapsByGeoCode(latitude)
+                    Dim coordonnees As New CoordonneesGPS
+                    coordonnees.Latitude = m_tmpEvtSelected.Livraison.LatitudeLivraison
+                    coordonnees.Longitude = m_tmpEvtSelected.Livraison.LongitudeLivraison
+                    urlMaps = maptools.PrepareRequestGetMapsByGeoCode(coordonnees)
 
                 ElseIf m_tmpEvtSelected.Livraison.CPLivraison <> "" _
                     OrElse m_tmpEvtSelected.Livraison.VilleLivraison <> "" Then
