@@ -51,10 +51,10 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
     Private Sub btnModifier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModifier.Click
         Try
             ' Nothing when not exactly one row is selected; the click then does nothing.
-            Dim sep As VehiculeLivraison = GetSelectedVehiculeLivraison()
+            Dim vehicule As VehiculeLivraison = GetSelectedVehiculeLivraison()
 
-            If sep IsNot Nothing Then
-                Modifier(sep)
+            If vehicule IsNot Nothing Then
+                Modifier(vehicule)
             End If
 
         Catch ex As Exception
@@ -262,10 +262,10 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
     Private Sub DataGridView_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
         Try
             Cursor.Current = Cursors.WaitCursor
-            Dim sep As VehiculeLivraison = GetSelectedVehiculeLivraison()
+            Dim vehicule As VehiculeLivraison = GetSelectedVehiculeLivraison()
 
-            If sep IsNot Nothing Then
-                Modifier(sep)
+            If vehicule IsNot Nothing Then
+                Modifier(vehicule)
             End If
             Cursor.Current = Cursors.Default
         Catch ex As Exception
