@@ -131,9 +131,9 @@ Public Class CtrlTauxTVA
 
         ' One or more digits, then optionally a comma and more digits. "5,5" and "20" match; "5,",
         ' ",5", "-1" and "5.5" fail.
-        Dim strRegex As New Regex("^[0-9]\d*(\,\d+)?$")
+        Dim reg As New Regex("^[0-9]\d*(\,\d+)?$")
 
-        Return strRegex.IsMatch(_str)
+        Return reg.IsMatch(_str)
 
     End Function
 
