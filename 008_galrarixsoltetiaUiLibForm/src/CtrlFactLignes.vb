@@ -130,20 +130,20 @@ Public Class CtrlFactLignes : Implements IContainable
     End Sub
 
     ''' <summary>
-    ''' Opens the line dialog on a new line tied to the same invoice header as _Facture. Nothing is
+    ''' Opens the line dialog on a new line tied to the same invoice header as _ligne. Nothing is
     ''' saved unless the dialog returns OK.
     ''' </summary>
-    Public Sub Ajouter(ByVal _Facture As FactLigne)
+    Public Sub Ajouter(ByVal _ligne As FactLigne)
 
         Dim myFormControl As New CtrlFactLigne
         myFormControl.PerformLoad()
 
         Dim tmpFactLigne As New FactLigne
-        tmpFactLigne.IdFactEntete = _Facture.IdFactEntete
+        tmpFactLigne.IdFactEntete = _ligne.IdFactEntete
         tmpFactLigne.IdEvtLie = 0
         tmpFactLigne.TypeEvtLie = 0
 
-        tmpFactLigne.IdFactEntete = _Facture.IdFactEntete
+        tmpFactLigne.IdFactEntete = _ligne.IdFactEntete
 
         myFormControl.CurrentFactLigne = tmpFactLigne
         myFormControl.ShowFactLigne()
