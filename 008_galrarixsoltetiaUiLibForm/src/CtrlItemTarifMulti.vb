@@ -591,9 +591,9 @@ Public Class CtrlItemTarifMulti
         ' There is no sign in the pattern, so a negative rate can never pass the check. The
         ' designer caps every box at 11 characters, which bounds how long a matching string can
         ' be.
-        Dim e As New System.Text.RegularExpressions.Regex("^[0-9]\d*(\,\d+)?$")
+        Dim reg As New System.Text.RegularExpressions.Regex("^[0-9]\d*(\,\d+)?$")
 
-        Return e.IsMatch(_str)
+        Return reg.IsMatch(_str)
 
     End Function
 
