@@ -34,16 +34,16 @@ Public Class EvenementHelperUI
     ''' </summary>
     Public Sub AddOrUpdateLivraisonFromLocation(ByVal _IdLivraisonBeforUpdate As Integer, ByVal _tmpLocation As Location)
 
-        Dim ctrlProgress2 As CtrlProgressBarSimple = New CtrlProgressBarSimple()
-        ctrlProgress2.ProgressBar1.Value = 0
-        ctrlProgress2.ProgressBar1.Maximum = 10
-        ctrlProgress2.TitreProgressBar = "Recherche des informations, merci de patienter..."
-        ctrlProgress2.Label1.Text = ""
-        ctrlProgress2.Label1.Visible = False
-        ctrlProgress2.AfficheUniquementBoutonFermer = True
-        Dim tmpContainer3 As FrmContainer = New FrmContainer(ctrlProgress2)
-        tmpContainer3.StartPosition = FormStartPosition.CenterScreen
-        tmpContainer3.FormBorderStyle = FormBorderStyle.FixedDialog
+        Dim ctrlProgress As CtrlProgressBarSimple = New CtrlProgressBarSimple()
+        ctrlProgress.ProgressBar1.Value = 0
+        ctrlProgress.ProgressBar1.Maximum = 10
+        ctrlProgress.TitreProgressBar = "Recherche des informations, merci de patienter..."
+        ctrlProgress.Label1.Text = ""
+        ctrlProgress.Label1.Visible = False
+        ctrlProgress.AfficheUniquementBoutonFermer = True
+        Dim tmpContainer As FrmContainer = New FrmContainer(ctrlProgress)
+        tmpContainer.StartPosition = FormStartPosition.CenterScreen
+        tmpContainer.FormBorderStyle = FormBorderStyle.FixedDialog
         Dim ctrlLivraison As CtrlLivraison = New CtrlLivraison()
 
         ctrlLivraison.AppContext = m_AppContext
@@ -59,19 +59,19 @@ Public Class EvenementHelperUI
             End If
 
             If result = DialogResult.Yes Then
-                tmpContainer3.Show()
-                ctrlProgress2.ProgressBar1.Value = 4
+                tmpContainer.Show()
+                ctrlProgress.ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = tmpLivraison
-                ctrlProgress2.ProgressBar1.Value = 6
+                ctrlProgress.ProgressBar1.Value = 6
                 ctrlLivraison.ParentIsLocation = True
                 ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
                 ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
-                ctrlProgress2.ProgressBar1.Value = 8
+                ctrlProgress.ProgressBar1.Value = 8
                 ctrlLivraison.PerformLoad()
-                ctrlProgress2.ProgressBar1.Value = 9
+                ctrlProgress.ProgressBar1.Value = 9
                 ctrlLivraison.ShowLivraison()
-                ctrlProgress2.ProgressBar1.Value = 10
-                tmpContainer3.Hide()
+                ctrlProgress.ProgressBar1.Value = 10
+                tmpContainer.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 If LivraisonContainer.ShowDialog() = DialogResult.OK Then
                     ctrlLivraison.updateLivraison()
@@ -82,22 +82,22 @@ Public Class EvenementHelperUI
             Dim result As DialogResult = MessageBox.Show("Voulez vous planifier une livraison pour cette location ? ", "Planification livraison", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
             If result = DialogResult.Yes Then
-                tmpContainer3.Show()
-                ctrlProgress2.ProgressBar1.Value = 4
+                tmpContainer.Show()
+                ctrlProgress.ProgressBar1.Value = 4
                 ctrlLivraison.CurrentLivraison = Nothing
                 ctrlLivraison.ParentIsLocation = True
                 ctrlLivraison.IdChantierDeImagePlanning = _tmpLocation.IdChantier
                 ctrlLivraison.TitreLivraisonViaLoc = "Livraison location n° " & _tmpLocation.IdEvenement & "  (" & _tmpLocation.Libelle & ")"
-                ctrlProgress2.ProgressBar1.Value = 6
+                ctrlProgress.ProgressBar1.Value = 6
                 ctrlLivraison.ListLienItemAccessoireDeLALoc = svcLienItemAccessoireEvt.GetLienItemAccessoireEventListByIdEvent(_tmpLocation.IdEvenement)
                 ctrlLivraison.CtrlDateTimeAller.SetDateTime(_tmpLocation.DateDebut)
                 ctrlLivraison.CtrlDateTimeRetour.SetDateTime(_tmpLocation.DateFin)
-                ctrlProgress2.ProgressBar1.Value = 8
+                ctrlProgress.ProgressBar1.Value = 8
                 ctrlLivraison.IdClientDeLaLocation = _tmpLocation.IdClientAFacturer
-                ctrlProgress2.ProgressBar1.Value = 9
+                ctrlProgress.ProgressBar1.Value = 9
                 ctrlLivraison.PerformLoad()
-                ctrlProgress2.ProgressBar1.Value = 10
-                tmpContainer3.Hide()
+                ctrlProgress.ProgressBar1.Value = 10
+                tmpContainer.Hide()
                 Dim LivraisonContainer As FrmContainer = New FrmContainer(ctrlLivraison)
                 If LivraisonContainer.ShowDialog() = DialogResult.OK Then
                     ctrlLivraison.updateLivraison()
