@@ -7,7 +7,7 @@ Public Class CtrlInfosRapideLocation
 #Region "Properties"
     Private m_IdEventSelectedInPlanning As Integer
     Private m_tmpEvtSelected As InfosEvtSelected
-    Private m_Evt1 As Evenement
+    Private m_Evt As Evenement
     Dim m_connexionHelper As New ConnexionHelper()
 
     Private svcLocation As galrarix.soltetia.ServiceStd.IserviceLocation
@@ -618,9 +618,9 @@ Public Class CtrlInfosRapideLocation
             ' find nothing to show for them.
             m_tmpEvtSelected = New InfosEvtSelected
             Me.m_IdEventSelectedInPlanning = _IdEventSelectedInPlanning
-            Me.m_Evt1 = Me.svcEvt.GetEvenementByIdEvt(Me.m_IdEventSelectedInPlanning)
+            Me.m_Evt = Me.svcEvt.GetEvenementByIdEvt(Me.m_IdEventSelectedInPlanning)
 
-            Select Case Me.m_Evt1.IdTypeEvenement
+            Select Case Me.m_Evt.IdTypeEvenement
                 Case EvenementTypeEnum.Location
 
                     Me.m_tmpEvtSelected.Location = Me.ChercheInfosLocation(Me.m_IdEventSelectedInPlanning)
