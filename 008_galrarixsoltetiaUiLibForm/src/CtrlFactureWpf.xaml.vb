@@ -1725,10 +1725,10 @@ Public Class CtrlFactureWpf
         ' The WPF control is hosted in a Windows Forms FrmContainer. The sender's window handle is
         ' mapped back to its Windows Forms control to close that form. The sender must be shown on
         ' screen, or PresentationSource returns Nothing.
-        Dim w As System.Windows.Interop.HwndSource = CType(PresentationSource.FromVisual(sender), System.Windows.Interop.HwndSource)
-        Dim u As System.Windows.Forms.Control = System.Windows.Forms.Control.FromChildHandle(w.Handle)
+        Dim source As System.Windows.Interop.HwndSource = CType(PresentationSource.FromVisual(sender), System.Windows.Interop.HwndSource)
+        Dim ctrlHote As System.Windows.Forms.Control = System.Windows.Forms.Control.FromChildHandle(source.Handle)
 
-        u.FindForm.Close()
+        ctrlHote.FindForm.Close()
     End Sub
 
     Private Sub btnSaveQuit_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnSaveQuit.Click
