@@ -152,7 +152,7 @@ Public Class CtrlTauxTVA
 
         Me.CboCompteComptable1.ShowElementAucun = False
         Me.CboCompteComptable1.ShowCompteComptables()
-        Me.CboCompteComptable1.SelectCompteComptableById(9)
+        Me.CboCompteComptable1.SelectCompteComptableById(CompteComptableEnum.Tva_collectee)
 
 
     End Sub
