@@ -295,7 +295,7 @@ Public Class CtrParamlJeuCouleurs
         End If
 
         ' The identifier is always forced to 1, whatever the assigned set held.
-        m_CurrentJeuCouleur.Id = 1
+        m_CurrentJeuCouleur.Id = JeuCouleurEnum.jeuCouleurNumero1
 
         ' Outside Pro, clearing every shadow box makes each colour below fall back to
         ' m_CouleurDefaut, whatever the buttons show or the user picked. This must stay before the
