@@ -234,7 +234,7 @@ Public Class CtrlParamGenericItemLibelle
         End If
 
         ' Always written as 1, whatever the loaded record held.
-        m_CurrentGenericItemLibelle.IdConfig = 1
+        m_CurrentGenericItemLibelle.IdConfig = GenericItemConfigEnum.ConfigBase
         m_CurrentGenericItemLibelle.NomGenericItem = txtNomGenericItem.Text
         m_CurrentGenericItemLibelle.Champ1Libelle = txtLibelleChamp1.Text
         m_CurrentGenericItemLibelle.Champ2Libelle = txtLibelleChamp2.Text
