@@ -36,7 +36,7 @@ Public Class CtrlListBoxOrdreItem
 
     Public Property VPro As Boolean
 
-    Private m_ModeClassementItem As Short = 1
+    Private m_ModeClassementItem As Short = ModeClassementItemEnum.ParOrdreAffichageClassique
     Public Property ModeClassementItem As Short
         Get
             Return m_ModeClassementItem
