@@ -752,7 +752,7 @@ Public Class CtrlLivraison
         Me.CtrlTarification1.PerformLoad()
 
         CboModeleTarification1.ShowElementAucun = False
-        CboModeleTarification1.ShowModeleTarificationsByIdSourceModele(2)
+        CboModeleTarification1.ShowModeleTarificationsByIdSourceModele(SourceModeleTarificationEnum.Livraison)
         CboModeleTarification1.SelectFirst()
         If ParentIsLocation Then
             Me.txtLibelle.Text = TitreLivraisonViaLoc
