@@ -370,8 +370,8 @@ Public Class CtrlFactLigne2018
                 If m_CurrentArticle.IdItemLier > 0 Then
                     CboFrequenceTarification1.Enabled = True
                     CboTypeTarif1.Enabled = True
-                    CboTypeTarif1.SelectTypeTarifById(1)
-                    CboFrequenceTarification1.SelectFrequenceTarificationById(4)
+                    CboTypeTarif1.SelectTypeTarifById(TypeTarifEnum.TarifA)
+                    CboFrequenceTarification1.SelectFrequenceTarificationById(FrequenceTarificationEnum.Jour)
                     'Tarif item comme prix par defaut
                     GetTarifItemLier()
                 Else
