@@ -163,7 +163,7 @@ Public Class CtrlTarificationLocation
     ''' </summary>
     Public Sub PerformLoad()
         CboFrequenceTarification1.ShowFrequenceTarifications()
-        CboFrequenceTarification1.SelectFrequenceTarificationById(4)
+        CboFrequenceTarification1.SelectFrequenceTarificationById(FrequenceTarificationEnum.Jour)
         CboTypeTarif1.AppContext = AppContext
         CboTypeTarif1.ShowElementAucun = False
         CboTypeTarif1.ShowTypeTarifs()
