@@ -84,12 +84,12 @@ Public Class CtrlPetiteAnnonceItem
         Me.CboVille1.ShowElementAucun = False
         Me.CboCategorieAnnonceWpf1.ShowElementAucun = False
         Me.CboCategorieAnnonceWpf1.ShowCategorieAnnonce()
-        Me.CboCategorieAnnonceWpf1.SelectCategorieAnnonceById(5) 'Etant donné que ce controle est mort dans un association annonce sous categorie petite annonce, 
+        Me.CboCategorieAnnonceWpf1.SelectCategorieAnnonceById(CategorieAnnonceEnum.MaterielPro) 'Etant donné que ce controle est mort dans un association annonce sous categorie petite annonce, 
         'il semble normal qu'il n'y est plus d'options autres que Location
         Me.CboSousCategorieAnnonceWpf1.ShowElementAucun = False
         ' Sub-categories are loaded for the same category id 5 selected above, so both combos
         ' agree before any selection event.
-        Me.CboSousCategorieAnnonceWpf1.ShowSousCategorieAnnonceByIdCat(5)
+        Me.CboSousCategorieAnnonceWpf1.ShowSousCategorieAnnonceByIdCat(CategorieAnnonceEnum.MaterielPro)
         Me.CboSousCategorieAnnonceWpf1.SelectFirst()
 
         'Lieu ou se trouve le matériel
