@@ -135,7 +135,7 @@ Public Class CtrlModuleFact2018Wpf
         Dim treeItem As System.Windows.Controls.TreeViewItem = CType(sender, System.Windows.Controls.TreeViewItem)
         If (treeItem IsNot Nothing) Then
             ' Shows invoices in the shared grid.
-            Me.CtrlDataGridMainCommon1.ShowGridInfos(1)
+            Me.CtrlDataGridMainCommon1.ShowGridInfos(Fact2018TypeElementEnum.Facture)
         End If
     End Sub
 
@@ -144,7 +144,7 @@ Public Class CtrlModuleFact2018Wpf
         Dim treeItem As System.Windows.Controls.TreeViewItem = CType(sender, System.Windows.Controls.TreeViewItem)
         If (treeItem IsNot Nothing) Then
             ' Shows payments in the same grid.
-            Me.CtrlDataGridMainCommon1.ShowGridInfos(3)
+            Me.CtrlDataGridMainCommon1.ShowGridInfos(Fact2018TypeElementEnum.Reglement)
         End If
     End Sub
 
