@@ -65,7 +65,7 @@ Public Class PetiteAnnonceHelper
         Dim annonce As New PetiteAnnonce
         annonce.IdAnnonce = 0
         annonce.UrlAnnonce = ""
-        annonce.TypeAnnonce = 0
+        annonce.TypeAnnonce = PetiteAnnonceTypeEnum.Location
         annonce.IdItemLoca = _tmpMaterielTP.IdItem
         annonce.Titre = _tmpMaterielTP.PetiteAnnonce.Titre
 
