@@ -348,7 +348,7 @@ Public Class CtrlFamilleComptable
         ' The direction combo is hidden, so no user picks a direction; a family is stored as a
         ' credit (2), as the built-in ones are.
         If CboSensOperationComptable1.SelectedSensOperationComptable IsNot Nothing Then
-            m_CurrentFamilleComptable.SensOperationComptable = 2
+            m_CurrentFamilleComptable.SensOperationComptable = SensOperationComptableEnum.Credit
         End If
         If CboTauxTva1.SelectedTauxTva IsNot Nothing Then
             m_CurrentFamilleComptable.IdTauxTva = CboTauxTva1.SelectedTauxTva.Id
