@@ -292,10 +292,10 @@ Partial Public Class CtrlOptionsPrinting
             If Me.CboModeleDocPrinting1.SelectedModeleDocPrinting.id > 0 Then
                 m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeleDocument = CShort(Me.CboModeleDocPrinting1.SelectedModeleDocPrinting.id)
             Else
-                m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeleDocument = 3  'vaud mais dévrait retourner PasDefini
+                m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeleDocument = ModeleDocPrintingEnum.MasterContratLocation3Blocs  'vaud mais dévrait retourner PasDefini
             End If
         Else
-            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeleDocument = 3  'vaud mais dévrait retourner PasDefini
+            m_CurrentModeleOptionsPrinting.OptionsPrintingConfig.ModeleDocument = ModeleDocPrintingEnum.MasterContratLocation3Blocs  'vaud mais dévrait retourner PasDefini
         End If
 
         ' IsNumeric guards CShort, so anything non-numeric or empty stores 0. CShort rounds
