@@ -70,9 +70,7 @@ Public Class CtrlParamGeneral
     End Property
 
     Public Function CheckValues() As Boolean
-        Dim bReturn As Boolean
-        bReturn = True
-        Return bReturn
+        Return True
     End Function
 #End Region
 
