@@ -32,10 +32,7 @@ Public Class CtrlReglement
     End Function
 
     Public Function PerformClosing() As Boolean Implements IContainable.PerformClosing
-        Dim bRetour As Boolean
-        bRetour = True
-
-        Return bRetour
+        Return True
     End Function
 
 #End Region
