@@ -164,7 +164,7 @@ Public Class CtrlAdresseSimple
             m_CurrentAdresse.IdPays = Me.CboPays1.SelectedPays.IdPays
         Else
             ' With no country selected, IdPays is set to 67 rather than left as it was.
-            m_CurrentAdresse.IdPays = 67
+            m_CurrentAdresse.IdPays = PaysEnum.France
         End If
 
         ' With no department selected, the address keeps its previous IdDepartement.

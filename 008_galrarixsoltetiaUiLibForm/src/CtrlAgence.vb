@@ -272,7 +272,7 @@ Public Class CtrlAgence
             ' Region and department are stored only for pays 67. Any other selected country resets
             ' both to 0. With no country selected, IdPays, IdRegion and IdDepartement keep their
             ' old values.
-            If CboPays1.SelectedPays.IdPays = 67 Then
+            If CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 If (Not CboRegion1.SelectedRegion Is Nothing AndAlso CboRegion1.SelectedRegion.IdRegion > 0) Then
                     m_CurrentAgence.Adresse.IdRegion = CboRegion1.SelectedRegion.IdRegion
                 End If
@@ -302,7 +302,7 @@ Public Class CtrlAgence
         If Not CboPays1.SelectedPays Is Nothing AndAlso CboPays1.SelectedPays.IdPays > 0 Then
             ' Region and department can be edited only for pays 67. Having no country selected
             ' leaves their enabled state unchanged.
-            If CboPays1.SelectedPays.IdPays = 67 Then
+            If CboPays1.SelectedPays.IdPays = PaysEnum.France Then
                 CboDepartement1.Enabled = True
                 CboRegion1.Enabled = True
             Else
