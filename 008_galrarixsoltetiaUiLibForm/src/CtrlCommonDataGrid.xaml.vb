@@ -65,7 +65,7 @@ Partial Public Class CtrlCommonDataGrid
     ''' </summary>
     Public Sub ShowGridInfos(ByVal _typeObjet As Int16)
         Select Case _typeObjet
-            Case 1
+            Case Fact2018TypeElementEnum.Facture
                 If m_Clients Is Nothing OrElse m_Clients.Count = 0 Then
                     m_Clients = m_svcClient.GetClientList()
                 End If
@@ -81,7 +81,7 @@ Partial Public Class CtrlCommonDataGrid
                 Me.CreateColumnsFactententete()
                 Me.DataGrid1.ItemsSource = m_lstCollectionEntetes
 
-            Case 3
+            Case Fact2018TypeElementEnum.Reglement
                 If m_allReglements Is Nothing OrElse m_allReglements.Count = 0 Then
                     m_allReglements = m_svcFact2018.GetReglementList
                 End If
@@ -249,7 +249,7 @@ Partial Public Class CtrlCommonDataGrid
             End If
             End Using
             ' The grid is rebuilt from the cached list whatever the dialog result was.
-            Me.ShowGridInfos(1)
+            Me.ShowGridInfos(Fact2018TypeElementEnum.Facture)
         End If
     End Sub
     'Supprimer facture
