@@ -239,7 +239,7 @@ Partial Public Class MDIPrincipal
       If Not lstTva Is Nothing AndAlso lstTva.Count > 0 Then
          For Each tva As TauxTVA In lstTva
             If tva.IdCompteComptable <= 0 Then
-               tva.IdCompteComptable = 9
+               tva.IdCompteComptable = CompteComptableEnum.Tva_collectee
                tva.CodeComptable = "44571000"
                svcFacture.UpdateTauxTva(tva)
             End If

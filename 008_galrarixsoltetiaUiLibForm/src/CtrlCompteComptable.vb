@@ -137,35 +137,35 @@ Public Class CtrlCompteComptable
         ' 9 also lock the code.
         Select Case m_CurrentCompteComptable.Id
 
-            Case 6
+            Case CompteComptableEnum.Clients
                 modifiableCompteComptable = False
                 modifiableCodeComptable = False
-            Case 5
+            Case CompteComptableEnum.Assurance_Transport
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 7
+            Case CompteComptableEnum.Banques
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 8
+            Case CompteComptableEnum.Caisses
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 4
+            Case CompteComptableEnum.Cession_immobilisations
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 10
+            Case CompteComptableEnum.Port_et_livraison
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 9
+            Case CompteComptableEnum.Tva_collectee
                 'Client Classique
                 modifiableCompteComptable = False
                 modifiableCodeComptable = False
-            Case 2
+            Case CompteComptableEnum.Vente_Marchandises
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 3
+            Case CompteComptableEnum.Vente_Produits_Finis
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
-            Case 1
+            Case CompteComptableEnum.Vente_Services
                 modifiableCompteComptable = False
                 modifiableCodeComptable = True
 
