@@ -309,7 +309,7 @@ Public Class CtrlEcritureComptable
             ' journal below overrides these.
             m_CurrentEcritureComptable = New EcritureComptable
             m_CurrentEcritureComptable.Id = 0
-            m_CurrentEcritureComptable.IdJournal = 1
+            m_CurrentEcritureComptable.IdJournal = JournalComptableEnum.journal_des_ventes
             m_CurrentEcritureComptable.CodeJournal = "VE"
         End If
 
