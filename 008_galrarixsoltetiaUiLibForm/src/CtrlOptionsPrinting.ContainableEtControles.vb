@@ -8,7 +8,7 @@ Partial Public Class CtrlOptionsPrinting
     Private m_AutorisePro As Boolean = False
 
     Private m_ForceQtyJourLoc1 As Boolean = False
-    Private m_ModeNumerotationContrat As Short = 1
+    Private m_ModeNumerotationContrat As Short = ModeNumerotationContratEnum.Auto
     Private m_NumeroContrat As String = String.Empty
     Private m_DateContrat As Date = Date.Now
 
