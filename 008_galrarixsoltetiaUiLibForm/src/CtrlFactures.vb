@@ -840,7 +840,7 @@ Public Class CtrlFactures
 
                 Dim rd As RapportData
                 ' Details are off. 11 is passed through to PreparePrintableFacture as it stands.
-                rd = tmpHelper.PreparePrintableFacture(tmpFacture, rapport, withDetailsOutPuts, 11)
+                rd = tmpHelper.PreparePrintableFacture(tmpFacture, rapport, withDetailsOutPuts, EditionTypeEnum.Facture2018_v2)
                 rd.Titre = "FACTURE D'ACOMPTE"
                 AfficheRapport(rd)
             End If
