@@ -519,13 +519,13 @@ namespace galrarix.soltetia.ServiceStd
                                 // Only item group 5 produces per-item lines.
                                 switch (item.IdItemGroup)
                                 {
-                                    case 1:
+                                    case (short)ItemGroupTypeEnum.Generic:
                                         break;
-                                    case 2:
+                                    case (short)ItemGroupTypeEnum.MaterielTP:
                                         break;
-                                    case 3:
+                                    case (short)ItemGroupTypeEnum.BienImmobilier:
                                         break;
-                                    case 5:             // Tarifs spécifique bien immobilier
+                                    case (short)ItemGroupTypeEnum.Item2018:             // Tarifs spécifique bien immobilier
                                         {
                                             if (contrat.Tarification_2018.TarificationLocationAuto.TarificationSpecifique.TarificationImmo != null)
                                             {

@@ -310,7 +310,7 @@ Public Class CtrlGenericItem
         CurrentGenericItem.Immatriculation = String.Empty
         ' These two ids are always set to 1 on save, and the registration is always emptied.
         CurrentGenericItem.IdActiviteType = 1
-        CurrentGenericItem.IdItemGroup = 1
+        CurrentGenericItem.IdItemGroup = ItemGroupTypeEnum.Generic
 
         ' A value is copied, with its current label, only when its box is not empty. An emptied
         ' box leaves the earlier value and label on the item.

@@ -69,7 +69,7 @@ Partial Public Class CtrlPersonneWpf
 
         ' Overwrites any existing values on every update, including for a Personne that was
         ' loaded.
-        m_CurrentPersonne.IdItemGroup = 4
+        m_CurrentPersonne.IdItemGroup = ItemGroupTypeEnum.Personne
         m_CurrentPersonne.IdActiviteType = 1
 
         ' Reassigned because the instance may have just been created above; otherwise the tabs
