@@ -745,7 +745,7 @@ namespace galrarix.soltetia.UiLib
             bool ok = true;
             // Type 1 is the event type this control assigns to a location in UpdateLocation, so
             // only other locations overlapping the chosen period are fetched.
-            List<Evenement> lstEvtDejaPlannifier = m_svcEvenement.GetEvenementListByTypeAndDate(1, CtrlDTP_DebutLoc.GetDateTime(), CtrlDTP_FinLoc.GetDateTime());
+            List<Evenement> lstEvtDejaPlannifier = m_svcEvenement.GetEvenementListByTypeAndDate((short)EvenementTypeEnum.Location, CtrlDTP_DebutLoc.GetDateTime(), CtrlDTP_FinLoc.GetDateTime());
             if (lstEvtDejaPlannifier != null && lstEvtDejaPlannifier.Count > 0)
             {
                 LienItemAccessoireList liItemAccNewLoc = CtrlItemTvWpf1.GetItemAccessoireCheckedInTV();
@@ -762,7 +762,7 @@ namespace galrarix.soltetia.UiLib
         private bool CheckConflitLocation_WidthQty(StringBuilder _st)
         {
             bool ok = true;
-            List<Evenement> lstEvtDejaPlannifier = m_svcEvenement.GetEvenementListByTypeAndDate(1, CtrlDTP_DebutLoc.GetDateTime(), CtrlDTP_FinLoc.GetDateTime());
+            List<Evenement> lstEvtDejaPlannifier = m_svcEvenement.GetEvenementListByTypeAndDate((short)EvenementTypeEnum.Location, CtrlDTP_DebutLoc.GetDateTime(), CtrlDTP_FinLoc.GetDateTime());
             if (lstEvtDejaPlannifier != null && lstEvtDejaPlannifier.Count > 0)
             {
                 LienItemAccessoireList liItemAccNewLoc = CtrlItemTvWpf1.GetItemAccessoireCheckedInTV_WithQty();
