@@ -420,7 +420,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     ' ajoutee que si une ligne de location est imprimee
     Dim LigneTitreLoc As New LigneGrille
     ' Type 100 puts this line in the location title zone of RegroupeLignesBloc.
-    LigneTitreLoc.TypeLigneGrille = 100
+    LigneTitreLoc.TypeLigneGrille = LigneGrilleTypeEnum.TitreBlocElementLouer
     LigneTitreLoc.ValeurCol1 = strb.ToString
 
 
@@ -1017,7 +1017,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
     Dim LigneTitreLivraison As New LigneGrille
     ' Type 101 puts this line in the delivery title zone of RegroupeLignesBloc.
-    LigneTitreLivraison.TypeLigneGrille = 101
+    LigneTitreLivraison.TypeLigneGrille = LigneGrilleTypeEnum.TitreBlocElementALivrer
     LigneTitreLivraison.ValeurCol1 = strb.ToString
 
 
@@ -1309,7 +1309,7 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
     ' ajoutee que si une ligne de complement est imprimee
     Dim ligneTitreComplement As New LigneGrille
     ' Type 102 puts this line in the complement title zone of RegroupeLignesBloc.
-    ligneTitreComplement.TypeLigneGrille = 102
+    ligneTitreComplement.TypeLigneGrille = LigneGrilleTypeEnum.TitreBlocComplement
     ligneTitreComplement.ValeurCol1 = strb.ToString
 
     ' On raz les arrhes et acompte afin de ne pas avoir de doublons 
@@ -2432,11 +2432,11 @@ Public Class MasterContratLoc1BlocSimplifierPrinting
 
         Case 4 'Constantes.TYPE_LIGNE_SPECIALE_TOTAL
 
-        Case 100 ' Constantes.TYPE_LIGNE_TITRE_LOC
+        Case LigneGrilleTypeEnum.TitreBlocElementLouer ' Constantes.TYPE_LIGNE_TITRE_LOC
           zoneLstTitreLoc.Add(lg)
-        Case 101 ' Constantes.TYPE_LIGNE_TITRE_LIVR
+        Case LigneGrilleTypeEnum.TitreBlocElementALivrer ' Constantes.TYPE_LIGNE_TITRE_LIVR
           zoneLstTitreLivr.Add(lg)
-        Case 102 ' Constantes.TYPE_LIGNE_TITRE_COMPLEMENT
+        Case LigneGrilleTypeEnum.TitreBlocComplement ' Constantes.TYPE_LIGNE_TITRE_COMPLEMENT
           zoneLstTitreComplement.Add(lg)
         Case BlocItemType.LigneLocation ' Constantes.TYPE_LIGNE_INFO_TARIF
           'Construction du contenu Location
