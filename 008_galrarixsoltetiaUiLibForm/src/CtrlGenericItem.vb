@@ -309,7 +309,7 @@ Public Class CtrlGenericItem
         CurrentGenericItem.Reference = txtReference.Text
         CurrentGenericItem.Immatriculation = String.Empty
         ' These two ids are always set to 1 on save, and the registration is always emptied.
-        CurrentGenericItem.IdActiviteType = 1
+        CurrentGenericItem.IdActiviteType = ActiviteTypeEnum.Location
         CurrentGenericItem.IdItemGroup = ItemGroupTypeEnum.Generic
 
         ' A value is copied, with its current label, only when its box is not empty. An emptied

@@ -70,7 +70,7 @@ Partial Public Class CtrlPersonneWpf
         ' Overwrites any existing values on every update, including for a Personne that was
         ' loaded.
         m_CurrentPersonne.IdItemGroup = ItemGroupTypeEnum.Personne
-        m_CurrentPersonne.IdActiviteType = 1
+        m_CurrentPersonne.IdActiviteType = ActiviteTypeEnum.Location
 
         ' Reassigned because the instance may have just been created above; otherwise the tabs
         ' would still hold Nothing or an older Personne.
