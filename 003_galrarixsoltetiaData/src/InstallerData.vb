@@ -104,7 +104,7 @@ Partial Public Class InstallerData
             r.Close()
 
 
-            If CShort(fileContent) = 1 Then
+            If CShort(fileContent) = InstallerNetworkEnum.bdd_local Then
                 Return True
             End If
 
@@ -156,7 +156,7 @@ Partial Public Class InstallerData
             End If
             r.Close()
 
-            If CShort(fileContent) = 3 Then
+            If CShort(fileContent) = InstallerNetworkEnum.networkVPS Then
                 Return True
             End If
 
@@ -414,7 +414,7 @@ Partial Public Class InstallerData
                 r = New XmlTextReader(filePath)
             End If
 
-            If GetFonctionnementNetwork() <> 0 Then
+            If GetFonctionnementNetwork() <> InstallerNetworkEnum.OrdiSeul Then
                 Do While (r.Read())
                     If r.NodeType = XmlNodeType.Element Then
                         If r.Name = "MysqlConnectionStringComplete" Then

@@ -899,7 +899,7 @@ namespace galrarix.soltetia.DataStd
                 // Any mode other than 0 reads MysqlConnectionStringComplete, mode 0 reads
                 // MysqlConnectionStringCompleteLocal; the mode is read from the XML files by a
                 // separate pass.
-                if (GetFonctionnementNetwork() != 0)
+                if (GetFonctionnementNetwork() != (short)InstallerNetworkEnum.OrdiSeul)
                 {
                     while (reader.Read())
                     {

@@ -118,13 +118,13 @@ Public Class ctrlInstallerModeNetworkVPS
         ' option. Setting Checked raises the CheckedChanged handlers, which resize the layout and
         ' set the text.
         Dim mode As Int16 = svcInstaller.GetFonctionnementNetwork()
-        If mode = 1 Then
+        If mode = InstallerNetworkEnum.bdd_local Then
             Me.RadioNetwork.Checked = True
             Me.lblDescriptif.Text = GetMessageNetwork()
-        ElseIf mode = 3 Then
+        ElseIf mode = InstallerNetworkEnum.networkVPS Then
             Me.RadioVPS.Checked = True
             Me.lblDescriptif.Text = GetMessageNetworkVPS()
-        ElseIf mode = 0 Then
+        ElseIf mode = InstallerNetworkEnum.OrdiSeul Then
             Me.RadioNetwork.Checked = True
             Me.lblDescriptif.Text = GetMessageNetwork()
         Else
