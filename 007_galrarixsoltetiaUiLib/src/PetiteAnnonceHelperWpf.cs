@@ -45,7 +45,7 @@ namespace galrarix.soltetia.UiLib
             // Zero ids, an empty URL and type 0 mark a new ad that has not been published yet.
             annonce.IdAnnonce = 0;
             annonce.UrlAnnonce = "";
-            annonce.TypeAnnonce = 0;
+            annonce.TypeAnnonce = (short)PetiteAnnonceTypeEnum.Location;
             annonce.IdItemLoca = tmpItem2018.IdItem;
 
             annonce.Titre = tmpItem2018.PetiteAnnonce.Titre;
