@@ -1061,7 +1061,7 @@ Public Class CtrlOngletParametrageGeneral
                 End If
                 ' The record is reloaded by config id 1 after the insert or update, so the control
                 ' and AppContext hold the stored idKey for the next save.
-                Me.CtrlGenericItemLibelle1.CurrentGenericItemLibelle = Me.svcGenericItemLibelle.GetGenericItemLibelleByIdConfig(1)
+                Me.CtrlGenericItemLibelle1.CurrentGenericItemLibelle = Me.svcGenericItemLibelle.GetGenericItemLibelleByIdConfig(GenericItemConfigEnum.ConfigBase)
                 Me.CtrlGenericItemLibelle1.ShowGenericItemLibelle()
                 Me.AppContext.GenericItemLibelleParam = Me.CtrlGenericItemLibelle1.CurrentGenericItemLibelle
                 ' GenericItemChanged is only raised when the generic item passed its own check and

@@ -149,7 +149,7 @@ Public Class cboItemGroupType
     Public Sub ChangeLibelleElementGeneric()
         Dim genericElement As GenericItemLibelle
         Dim lst As New ItemGroupTypeList()
-        genericElement = svcItemGenric.GetGenericItemLibelleByIdConfig(1)
+        genericElement = svcItemGenric.GetGenericItemLibelleByIdConfig(GenericItemConfigEnum.ConfigBase)
         ' Without a configured generic name, the stored list and its labels stay unchanged.
         If genericElement Is Nothing OrElse genericElement.NomGenericItem = "" Then
             Exit Sub
