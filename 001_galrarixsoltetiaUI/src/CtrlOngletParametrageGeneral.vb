@@ -151,7 +151,7 @@ Public Class CtrlOngletParametrageGeneral
         If Me.m_AppContext Is Nothing Then m_AppContext = New ParametrageGeneral
 
         ' The general settings are kept as a single record with id 1.
-        Me.m_AppContext.IdParamGeneral = 1
+        Me.m_AppContext.IdParamGeneral = EnumParametrageGeneral.AppContext
         'Update Client Utilisateur ...
         UpdateParamGeneral()
         UpdateParamFacturation()
