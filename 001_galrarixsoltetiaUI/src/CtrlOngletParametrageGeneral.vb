@@ -915,7 +915,7 @@ Public Class CtrlOngletParametrageGeneral
         If CtrlParamFacturation1.cboDevise1.SelectedDevise IsNot Nothing Then
             m_AppContext.Devise = CtrlParamFacturation1.cboDevise1.SelectedDevise.IdDevise
         Else
-            m_AppContext.Devise = 1
+            m_AppContext.Devise = DeviseEnum.Euro
         End If
 
         UpdateImpressionContratLoc()
