@@ -47,7 +47,7 @@ namespace galrarix.soltetia.ServiceStd
         int InsertEmplacement(ItemEmplacement _emplacement);
         int UpdateEmplacement(ItemEmplacement _emplacement);
         /// <summary>
-        /// Rewrites item locations that pointed at an agency that has just been deleted.
+        /// Rewrites item locations that point at an agency, before that agency is deleted.
         /// </summary>
         int UpdateEmplacementItemSuiteSuppressionAgence(int _numAgencquiVientDetreSupprimee);
         int DeleteEmplacement(ItemEmplacement _emplacement);

@@ -148,7 +148,7 @@ namespace galrarix.soltetia.ServiceStd
         }
 
         /// <summary>
-        /// Suppression de l'emplacement de l'agence car elle vient d'être supprimée
+        /// Suppression de l'emplacement de l'agence avant qu'elle soit supprimée
         /// </summary>
         int IServiceItem.UpdateEmplacementItemSuiteSuppressionAgence(int _numAgencquiVientDetreSupprimee)
         {
