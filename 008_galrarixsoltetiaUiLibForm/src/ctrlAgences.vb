@@ -137,7 +137,6 @@ Public Class CtrlAgences
                     m_Agences.Add(tmpAgence)
 
                     frmProgressContainer.Hide()
-                    frmProgressContainer.Dispose()
 
                 End If
                 End Using
@@ -223,7 +222,6 @@ Public Class CtrlAgences
                     DirectCast(frmProgressContainer.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
 
                     frmProgressContainer.Hide()
-                    frmProgressContainer.Dispose()
                     ' The bound list is not replaced here. Refresh repaints the rows from the
                     ' objects the list holds.
                     Me.DataGridView1.Refresh()
