@@ -106,7 +106,7 @@ Public Class CtrlFactLignes : Implements IContainable
         ' is parsed as an Integer before it reaches ShowFactLignesByNumFac.
         Try
             Dim numFacture As Integer
-            If txtNumFacture.Text <> "" AndAlso Integer.TryParse(txtNumFacture.Text, numFacture) Then
+            If Integer.TryParse(txtNumFacture.Text, numFacture) Then
                 ShowFactLignesByNumFac(numFacture)
             Else
                 ErrorProvider1.SetError(txtNumFacture, "N° facture obligatoire")
