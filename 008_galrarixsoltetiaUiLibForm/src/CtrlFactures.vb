@@ -839,7 +839,7 @@ Public Class CtrlFactures
             If tmpFacture IsNot Nothing Then
 
                 Dim rd As RapportData
-                ' Details are off. 11 is passed through to PreparePrintableFacture as it stands.
+                ' Details are off, and the acompte is printed with the Facture2018_v2 edition model.
                 rd = tmpHelper.PreparePrintableFacture(tmpFacture, rapport, withDetailsOutPuts, EditionTypeEnum.Facture2018_v2)
                 rd.Titre = "FACTURE D'ACOMPTE"
                 AfficheRapport(rd)
