@@ -134,8 +134,6 @@ Public Class PdfTools
         ' Returns the same document it was given, or Nothing when given Nothing. A count of zero
         ' or less adds no pages and leaves HauteurPage and LargeurPage unchanged.
         If Not _doc Is Nothing Then
-            Dim Page As Pdf.PdfPage
-
             For i As Integer = 1 To _nbPageACreer
                 Page = New Pdf.PdfPage
                 'Initialisation du document
@@ -152,7 +150,6 @@ Public Class PdfTools
                     Page.Orientation = PdfSharp.PageOrientation.Landscape
                 End If
                 _doc.AddPage(Page)
-                Me.Page = Page
             Next
 
             Return _doc
