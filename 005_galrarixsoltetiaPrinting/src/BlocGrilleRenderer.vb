@@ -713,8 +713,6 @@ Public Class BlocGrilleRenderer
                                                  HauteurDispo As Single, _HauteurMiniLigne As Single, _ForceLigneFictive As Boolean, _dessineTraitFinLigne As Boolean)
         Dim HauteurDejaAffiche As Double = 0
         Dim Hauteur As Double
-        Dim totalGeneral As Decimal
-        totalGeneral = m_Bloc.TotalGeneral
         Dim multiplicateurHauteurLigne As Short = 1
         Dim PremiereLigneInf As Single
 
