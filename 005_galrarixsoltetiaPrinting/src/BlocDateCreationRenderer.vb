@@ -54,7 +54,6 @@ Public Class BlocDateCreationRenderer
 
         'Calcul de la hauteur du texte
         Dim tailleTexte As XSize = g.MeasureString(cstLib & m_Bloc.DateCreation.ToShortDateString, _font, XStringFormats.TopLeft)
-        Dim nbLigneDateCreation As Integer = m_pdfTools.CalculNombreLigneUtilisee(tailleTexte, m_Bloc.Rectangle.Width)
 
 
         resultat.Width = CType(tailleTexte.Width, Single)
