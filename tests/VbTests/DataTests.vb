@@ -125,9 +125,11 @@ Public Class DataTests
         bien.AdresseBien.Remarque = "Code 1234"
         Dim idBien As Integer = BienImmobilierData.Insert(bien)
 
-        Assert.Equal({"Chauffeur", "Sonner deux fois"}, {PersonneData.GetPersonneByIdItem(idPersonne).Remarque, PersonneData.GetPersonneByIdItem(idPersonne).AdressePersonne.Remarque})
+        Dim personneLue As Personne = PersonneData.GetPersonneByIdItem(idPersonne)
+        Assert.Equal({"Chauffeur", "Sonner deux fois"}, {personneLue.Remarque, personneLue.AdressePersonne.Remarque})
         Assert.Equal("Sonner deux fois", PersonneData.GetPersonneList().Single(Function(x) x.IdItem = idPersonne).AdressePersonne.Remarque)
-        Assert.Equal({"Vue", "Code 1234"}, {BienImmobilierData.GetBienImmobilierByIdItem(idBien).Remarque, BienImmobilierData.GetBienImmobilierByIdItem(idBien).AdresseBien.Remarque})
+        Dim bienLu As BienImmobilier = BienImmobilierData.GetBienImmobilierByIdItem(idBien)
+        Assert.Equal({"Vue", "Code 1234"}, {bienLu.Remarque, bienLu.AdresseBien.Remarque})
         Assert.Equal("Code 1234", BienImmobilierData.GetBienImmobilierList().Single(Function(x) x.IdItem = idBien).AdresseBien.Remarque)
     End Sub
 
