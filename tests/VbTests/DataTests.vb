@@ -106,7 +106,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub EquipmentWithoutTechnicalTextReadsItAsEmpty()
+    Public Sub EquipmentWithoutTechnicalTextReadsItAsNothing()
         Dim id As Integer = MaterielTPData.Insert(New MaterielTP() With {.Libelle = "Pelle", .IdItemGroup = 2})
         Dim lu As MaterielTP = MaterielTPData.GetMaterielTPByIdItem(id)
         Dim liste As MaterielTP = MaterielTPData.GetMaterielTPList().Single(Function(m) m.IdItem = id)
