@@ -97,7 +97,7 @@ Public Class DataTests
 
     <Fact>
     Public Sub PropertyReadByItsIdKeepsItsStreetNumber()
-        Dim bien As New BienImmobilier() With {.Libelle = "Studio", .IdItemGroup = 3}
+        Dim bien As New BienImmobilier() With {.Libelle = "Studio", .IdItemGroup = ItemGroupTypeEnum.BienImmobilier}
         bien.AdresseBien.Numero = "12 bis"
         bien.AdresseBien.AdresseLigne1 = "rue de la Paix"
         Dim id As Integer = BienImmobilierData.Insert(bien)
@@ -107,7 +107,7 @@ Public Class DataTests
 
     <Fact>
     Public Sub EquipmentWithoutTechnicalTextReadsItAsNothing()
-        Dim id As Integer = MaterielTPData.Insert(New MaterielTP() With {.Libelle = "Pelle", .IdItemGroup = 2})
+        Dim id As Integer = MaterielTPData.Insert(New MaterielTP() With {.Libelle = "Pelle", .IdItemGroup = ItemGroupTypeEnum.MaterielTP})
         Dim lu As MaterielTP = MaterielTPData.GetMaterielTPByIdItem(id)
         Dim liste As MaterielTP = MaterielTPData.GetMaterielTPList().Single(Function(m) m.IdItem = id)
         Assert.All({lu.RoueMotrice, lu.Volume, lu.Turbo, liste.RoueMotrice, liste.Volume, liste.Turbo}, Sub(t) Assert.Null(t))
@@ -115,13 +115,13 @@ Public Class DataTests
 
     <Fact>
     Public Sub PersonAndPropertyKeepTheRemarkOfTheirAddress()
-        Dim p As New Personne() With {.Libelle = "Martin", .IdItemGroup = 4, .Remarque = "Chauffeur"}
+        Dim p As New Personne() With {.Libelle = "Martin", .IdItemGroup = ItemGroupTypeEnum.Personne, .Remarque = "Chauffeur"}
         p.AdressePersonne.Remarque = "Sonner deux fois"
         Dim idPersonne As Integer = PersonneData.Insert(p)
         ' Insert leaves the address without its item; saving the person again ties it.
         p.AdressePersonne.IdItem = idPersonne
         PersonneData.Update(p)
-        Dim bien As New BienImmobilier() With {.Libelle = "Loft", .IdItemGroup = 3, .Remarque = "Vue"}
+        Dim bien As New BienImmobilier() With {.Libelle = "Loft", .IdItemGroup = ItemGroupTypeEnum.BienImmobilier, .Remarque = "Vue"}
         bien.AdresseBien.Remarque = "Code 1234"
         Dim idBien As Integer = BienImmobilierData.Insert(bien)
 
