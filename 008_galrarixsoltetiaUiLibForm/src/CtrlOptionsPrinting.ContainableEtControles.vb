@@ -192,7 +192,7 @@ Partial Public Class CtrlOptionsPrinting
     Private Function CheckIfIsValideImage(ByVal _path As String) As Boolean
 
         Try
-            Dim img As Image = Image.FromFile(_path)
+            Image.FromFile(_path)
         Catch ex As OutOfMemoryException
             'Image invalide
             Return False
