@@ -38,7 +38,7 @@ Public Class EmailHelper
                 End If
 
                 Using smtpClient As New SmtpClient(_smtp.SmtpHost, CInt(_smtp.SmtpPort))
-                smtpClient.EnableSsl = False
+                smtpClient.EnableSsl = True
                 smtpClient.Credentials = New System.Net.NetworkCredential(_smtp.SmtpLogin, _smtp.SmtpPassword)
 
                 smtpClient.Send(mail)

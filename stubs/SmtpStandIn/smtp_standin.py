@@ -1,6 +1,7 @@
 #!/usr/bin/env python3
 """Stand-in for the support's SMTP server, which can't be had here: a receiving SMTP server on this
-machine that keeps each message it is sent as a .eml file in a folder, so a try shows what was sent.
+machine that keeps each message it is sent as a .eml file in a folder, so a try shows what was sent
+(and, in an X-TLS line, whether it came over TLS).
 It offers STARTTLS (the program sends with EnableSsl) over a self-signed certificate made on first
 run, and no AUTH, so no credentials are sent to it.
 Usage: smtp_standin.py [folder] [port]   (defaults: /tmp/smtp-standin, 587)"""
@@ -45,7 +46,7 @@ class Session(socketserver.StreamRequestHandler):
                     data.append(raw[1:] if raw.startswith(b"..") else raw)
                 name = os.path.join(DOSSIER, time.strftime("%Y%m%d-%H%M%S-") + str(time.time_ns() % 10**9) + ".eml")
                 with open(name, "wb") as f:
-                    f.write("".join("X-Envelope: " + e + "\r\n" for e in envelope).encode() + b"".join(data))
+                    f.write(("X-TLS: %s\r\n" % tls + "".join("X-Envelope: " + e + "\r\n" for e in envelope)).encode() + b"".join(data))
                 envelope = []
                 self.reply("250 kept in " + name)
             elif verb in ("RSET", "NOOP"):

@@ -132,11 +132,14 @@ Public Class ToolsJobsTests
         Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
         Try
             Threading.Thread.Sleep(2000)
+            ' The login goes to the server only over TLS, so Mono must trust the stand-in's certificate (README).
+            Process.Start("cert-sync", $"--user ""{Path.Combine(dossier, "cert.pem")}""").WaitForExit()
             Assert.True(New EmailHelper().EnvoiEmail(mail, New ServeurSmtp()))
         Finally
             standIn.Kill()
         End Try
         Dim recu = File.ReadAllText(Directory.GetFiles(dossier, "*.eml").OrderBy(Function(f) File.GetLastWriteTime(f)).Last())
+        Assert.Contains("X-TLS: True", recu)
         Assert.Contains("Subject: Planning vide", recu)
         Assert.Contains("X-Envelope: RCPT TO:<contact@editeur-logiciel.example>", recu)
 
