@@ -126,19 +126,19 @@ Partial Public Class CtrlImgPlanningAbstract
         ' Skipping one row leaves a blank line between the measurements, which end at row 11,
         ' and the yes/no grid, which runs from row 13 to row 21.
         nbligne += 2
-        e.currentDrawTooltipEventargs.graphics.drawstring("Poss. chauffeur: " & GetStrValeurBool(_tmpIt.Autoporter), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Poss. chauffeur: " & GetStrValeurBool(_tmpIt.PossibiliteChauffeur), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Eq. incendie: " & GetStrValeurBool(_tmpIt.EquipementIncendie), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Eq. secours: " & GetStrValeurBool(_tmpIt.EquipementDeSecours), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Eq. Rangement: " & GetStrValeurBool(_tmpIt.Autoporter), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Frigorifique: " & GetStrValeurBool(_tmpIt.Lumiere), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Eq. Rangement: " & GetStrValeurBool(_tmpIt.EquiperDeRangement), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Frigorifique: " & GetStrValeurBool(_tmpIt.Frigorifique), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1
         e.currentDrawTooltipEventargs.graphics.drawstring("Isotherme: " & GetStrValeurBool(_tmpIt.Isotherme), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Alimentaire: " & GetStrValeurBool(_tmpIt.Treuil), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Alimentaire: " & GetStrValeurBool(_tmpIt.Alimentaire), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Etanche: " & GetStrValeurBool(_tmpIt.Etanche), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Blindé: " & GetStrValeurBool(_tmpIt.Blindage), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Clim: " & GetStrValeurBool(_tmpIt.Autoporter), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Clim: " & GetStrValeurBool(_tmpIt.Climatisation), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1
-        e.currentDrawTooltipEventargs.graphics.drawstring("Chauffage: " & GetStrValeurBool(_tmpIt.Tracter), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Chauffage: " & GetStrValeurBool(_tmpIt.Chauffage), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Cabine: " & GetStrValeurBool(_tmpIt.Cabine), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Arceau: " & GetStrValeurBool(_tmpIt.ArceauSecurite), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Chenille: " & GetStrValeurBool(_tmpIt.Chenille), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
@@ -146,27 +146,27 @@ Partial Public Class CtrlImgPlanningAbstract
         nbligne += 1
         e.currentDrawTooltipEventargs.graphics.drawstring("Marche av.: " & GetStrValeurBool(_tmpIt.MarcheAvant), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Marche ar.: " & GetStrValeurBool(_tmpIt.MarcheArriere), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Homologué: " & GetStrValeurBool(_tmpIt.Etanche), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Homologué: " & GetStrValeurBool(_tmpIt.Homologuer), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Autoporté: " & GetStrValeurBool(_tmpIt.Autoporter), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Tracté: " & GetStrValeurBool(_tmpIt.Tracter), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1
         e.currentDrawTooltipEventargs.graphics.drawstring("Sanitaire: " & GetStrValeurBool(_tmpIt.Sanitaire), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("salle eau: " & GetStrValeurBool(_tmpIt.SalleEau), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Eau chaude: " & GetStrValeurBool(_tmpIt.Lumiere), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Eau froide: " & GetStrValeurBool(_tmpIt.Etanche), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Eau chaude: " & GetStrValeurBool(_tmpIt.EauChaude), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Eau froide: " & GetStrValeurBool(_tmpIt.EauFroide), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
         ' Two properties feed this single cell, so the tooltip cannot show which of the two is
         ' set. The same applies to "Bain soleil" and "Prise force".
         e.currentDrawTooltipEventargs.graphics.drawstring("Douche: " & GetStrValeurBoolOR(_tmpIt.Douche, _tmpIt.DouchedePont), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1
         e.currentDrawTooltipEventargs.graphics.drawstring("Pilot auto: " & GetStrValeurBool(_tmpIt.PiloteAutomatique), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Taud soleil: " & GetStrValeurBool(_tmpIt.SalleEau), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Taud soleil: " & GetStrValeurBool(_tmpIt.TaudDeSoleil), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Bain soleil: " & GetStrValeurBoolOR(_tmpIt.BainSoleilArriere, _tmpIt.BainSoleilAvant), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Sondeur: " & GetStrValeurBool(_tmpIt.Sondeur), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("VHF: " & GetStrValeurBool(_tmpIt.VHF), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1
         e.currentDrawTooltipEventargs.graphics.drawstring("Assist. elec: " & GetStrValeurBool(_tmpIt.AssistanceElectrique), _font1, Brushes.DarkBlue, New Point(ligne, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Lumières: " & GetStrValeurBool(_tmpIt.Lumiere), _font1, Brushes.DarkBlue, New Point(col2, _hautligne * (nbligne) + (hautligneDecalage)))
-        e.currentDrawTooltipEventargs.graphics.drawstring("Démarreur: " & GetStrValeurBool(_tmpIt.Tracter), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
+        e.currentDrawTooltipEventargs.graphics.drawstring("Démarreur: " & GetStrValeurBool(_tmpIt.Demarreur), _font1, Brushes.DarkBlue, New Point(col4, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Av. sonor: " & GetStrValeurBool(_tmpIt.AvertisseurSonor), _font1, Brushes.DarkBlue, New Point(col6, _hautligne * (nbligne) + (hautligneDecalage)))
         e.currentDrawTooltipEventargs.graphics.drawstring("Laser: " & GetStrValeurBool(_tmpIt.Laser), _font1, Brushes.DarkBlue, New Point(col7, _hautligne * (nbligne) + (hautligneDecalage)))
         nbligne += 1

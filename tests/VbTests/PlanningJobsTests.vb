@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports galrarix.soltetia.ServiceStd
@@ -189,6 +190,18 @@ Public Class PlanningJobsTests
         Assert.Empty(ServiceFactory.CreateServiceLienItemAccessoireEvent().GetLienItemAccessoireEventListByListIdEvent(New List(Of Integer)))
     End Sub
 
+    <Fact>
+    Public Sub EquipmentToolTipShowsEachFlagOfTheItem()
+        ' The yes/no grid of an equipment item's tooltip: each flag, set alone, changes the picture.
+        Dim aucun = Dessin("DessineInfosDescriptifMatTP", New MaterielTP())
+        For Each drapeau In {"PossibiliteChauffeur", "EquiperDeRangement", "Frigorifique", "Alimentaire", "Climatisation", "Chauffage",
+                             "Homologuer", "EauChaude", "EauFroide", "TaudDeSoleil", "Demarreur"}
+            Dim it As New MaterielTP()
+            CallByName(it, drapeau, CallType.Let, True)
+            Assert.False(aucun.SequenceEqual(Dessin("DessineInfosDescriptifMatTP", it)), drapeau)
+        Next
+    End Sub
+
     ''' <summary>
     ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
@@ -270,6 +283,20 @@ Public Class PlanningJobsTests
         LienChantierItemData.Insert(New LienChantierItem() With {.IdChantier = 1, .IdItem = it.IdItem})
         LienItemAccessoireEventData.Insert(New LienItemAccessoireChantierEtapeEvent() With {.IdItem = it.IdItem, .IdEvenement = loc.IdEvenement, .QtyItemLouerInEvt = 1})
         Return loc
+    End Function
+
+    ''' <summary>The pixels of one block of an item's tooltip, drawn as the planning's RempliTootipWith... draws it.</summary>
+    Private Shared Function Dessin(bloc As String, item As Object) As Byte()
+        Using planning As New CtrlImgPlanningMensuelMulti(), image As New Bitmap(800, 500), g = Graphics.FromImage(image), police As New Font("Verdana", 8)
+            Dim type = GetType(CtrlImgPlanningAbstract)
+            type.GetField("m_AppContext", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(planning, New ParametrageGeneral())
+            Dim e As New DrawToolTipEventArgs(g, Nothing, planning, New Rectangle(0, 0, 800, 500), "", Color.WhiteSmoke, Color.Black, police)
+            type.GetMethod(bloc, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(planning, {New CtrlImgPlanningAbstract.PersoTooltipEventArgs(item, e), item, police, 20, 1})
+            Using flux As New IO.MemoryStream()
+                image.Save(flux, Imaging.ImageFormat.Bmp)
+                Return flux.ToArray()
+            End Using
+        End Using
     End Function
 
     Private Shared Function Grille(liste As Control) As DataGridView
