@@ -532,7 +532,7 @@ Partial Public Class CtrlImgPlanningAbstract
         multiLigne += 1
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Parking : " & GetStrValeurBool(_tmpImmo.ParkingOK), _font1, Brushes.DarkBlue, New Point(largeurColonne1, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Animaux : " & GetStrValeurBool(_tmpImmo.AnimauxAccepterOK), _font1, Brushes.DarkBlue, New Point(largeurColonne2, _hautligne * multiLigne + beginToolTipAt))
-        e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Equip. bébé : " & GetStrValeurBool(_tmpImmo.BalconOK), _font1, Brushes.DarkBlue, New Point(largeurColonne3, _hautligne * multiLigne + beginToolTipAt))
+        e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Equip. bébé : " & GetStrValeurBool(_tmpImmo.EquipementBebeOK), _font1, Brushes.DarkBlue, New Point(largeurColonne3, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Meublé : " & GetStrValeurBool(_tmpImmo.BienMeublerOK), _font1, Brushes.DarkBlue, New Point(largeurColonne4, _hautligne * multiLigne + beginToolTipAt))
         e.CurrentDrawToolTipEventArgs.Graphics.DrawString("Cuisine Equip : " & GetStrValeurBool(_tmpImmo.CuisineEquipeeOK), _font1, Brushes.DarkBlue, New Point(largeurColonne5, _hautligne * multiLigne + beginToolTipAt))
 

@@ -202,6 +202,13 @@ Public Class PlanningJobsTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub PropertyToolTipShowsItsBabyEquipment()
+        ' A property with baby equipment and no balcony is drawn otherwise than one with neither.
+        Assert.False(Dessin("DessineInfosDescriptifBienImmo", New BienImmobilier()).SequenceEqual(
+                     Dessin("DessineInfosDescriptifBienImmo", New BienImmobilier() With {.EquipementBebeOK = True})))
+    End Sub
+
     ''' <summary>
     ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
