@@ -527,7 +527,7 @@ Public Class LocationData
     End Function
 
     Public Shared Function DeleteDetail(value As Location) As Integer
-        Dim sql As String = "DELETE FROM " & m_NomTable2 & " WHERE `ID_EVT` = @ID_EVT "
+        Dim sql As String = "DELETE FROM " & m_NomTable1 & " WHERE `ID_EVT` = @ID_EVT "
 
         Try
             conn = InitialiseConnectionInXmlFile(True)

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
@@ -134,6 +135,17 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub DeletedRentalLeavesNoRentalRow()
+        Dim loc As New Location() With {.Libelle = "Chantier Confluence", .IdTypeEvenement = 1,
+            .DateDebut = New Date(2026, 3, 2, 8, 0, 0), .DateFin = New Date(2026, 3, 5, 8, 0, 0)}
+        loc.IdEvenement = LocationData.Insert(loc)
+        Const lignes As String = "SELECT COUNT(*) FROM `location` WHERE `ID_EVT` = @id"
+        Assert.Equal(1L, Valeur(lignes, loc.IdEvenement))
+        Assert.Equal(2, LocationData.Delete(loc))
+        Assert.Equal(0L, Valeur(lignes, loc.IdEvenement))
+    End Sub
+
+    <Fact>
     Public Sub MaxIdOfAnEmptyTableIsZero()
         Assert.Equal({0, 0}, {ArrhesData.GetMaxId(), DepotGarantieData.GetMaxId()})
     End Sub
@@ -185,4 +197,19 @@ Public Class DataTests
             InstallerData.UpdateConnectionStringComplete(TestDatabase.Light, TestDatabase.Base)
         End Try
     End Sub
+
+    ''' <summary>A connection of the test's own to the test database.</summary>
+    Private Shared Function Connexion() As MySqlConnection
+        Dim c As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base & ";")
+        c.Open()
+        Return c
+    End Function
+
+    ''' <summary>The single value a query on one id gives, read outside the data classes.</summary>
+    Private Shared Function Valeur(sql As String, id As Integer) As Object
+        Using c = Connexion(), cmd As New MySqlCommand(sql, c)
+            cmd.Parameters.AddWithValue("@id", id)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
 End Class
