@@ -17,7 +17,7 @@ Public Class MasterLocationData
 
     ''' <summary>
     ''' conn, cmd and dr are reassigned by every method call. A method that calls another method
-    ''' here, as Insert calls GetMaxId, finds them replaced after that call returns.
+    ''' here finds them replaced after that call returns.
     ''' </summary>
     <System.ThreadStatic> Private Shared conn As MySqlConnection
     <System.ThreadStatic> Private Shared cmd As MySqlCommand
@@ -211,7 +211,7 @@ Public Class MasterLocationData
 
     Public Shared Function Insert(ByVal value As MasterLocation) As Integer
         ' Sert à insérer une entrée dans la table master_location
-        ' L'id de la nouvelle entrée est calculé à partir de l'id maximum existant + 1
+        ' L'id de la nouvelle entrée est donné par l'AUTO_INCREMENT du serveur
         Sql = "INSERT INTO `master_location` VALUES (" & _
                                 "@ID_MASTER," & _
                                 "@ID_TARIFICATION_GLOBAL," & _
@@ -235,16 +235,11 @@ Public Class MasterLocationData
                                 ")"
 
         Try
-            ' GetMaxId opens and then closes the shared conn in its own Finally, so it must run
-            ' before the insert connection is opened here. Opening first would leave the insert
-            ' using a connection that GetMaxId has already closed. If the highest stored id is 41,
-            ' the new row gets 42; on an empty table it gets 1.
-            Dim _newId As Integer = GetMaxId() + 1
             conn = InitialiseConnectionInXmlFile(True)
             cmd = CreateCommande(conn, Sql)
-            ' The id comes from GetMaxId and not from the server, so the value returned to the
-            ' caller is the one written into ID_MASTER.
-            cmd.Parameters.AddWithValue("@ID_MASTER", _newId)
+            ' NULL lets the server give ID_MASTER its AUTO_INCREMENT value, which this insert
+            ' reads back on its own connection, so an insert by another user cannot take it.
+            cmd.Parameters.AddWithValue("@ID_MASTER", DBNull.Value)
             cmd.Parameters("@ID_MASTER").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@ID_TARIFICATION_GLOBAL", value.IdTarification2018Globale)
             cmd.Parameters("@ID_TARIFICATION_GLOBAL").Direction = ParameterDirection.Input
@@ -283,7 +278,7 @@ Public Class MasterLocationData
             cmd.Parameters.AddWithValue("@AFFICHER_CG", value.ContratLoc_AfficherPageCG)
             cmd.Parameters("@AFFICHER_CG").Direction = ParameterDirection.Input
             cmd.ExecuteNonQuery()
-            Return _newId
+            Return CInt(cmd.LastInsertedId)
         Catch mySqlExcept As MySqlException
             Throw New Exception("Error request inserting to Database: " + mySqlExcept.Message)
         Finally
@@ -390,8 +385,7 @@ Public Class MasterLocationData
 
     Public Shared Function GetMaxId() As Integer
         Dim retMax As Integer
-        ' Sql is declared locally here, so when Insert calls this method it does not overwrite the
-        ' shared Sql text that Insert has already built for its INSERT statement.
+        ' Sql is declared locally here, so this method does not overwrite the shared Sql text.
         Dim Sql As String = "SELECT MAX(`ID_MASTER`) AS MAX_ID FROM `master_location`"
         Try
             conn = InitialiseConnectionInXmlFile(True)
@@ -399,7 +393,7 @@ Public Class MasterLocationData
             dr = ExecuteSelectRequete(cmd)
             While dr.Read()
                 ' MAX over an empty table returns one row holding NULL, so retMax keeps its
-                ' default of 0 and the caller's +1 gives 1.
+                ' default of 0.
                 If dr("MAX_ID") IsNot DBNull.Value Then retMax = dr.GetInt32("MAX_ID")
             End While
             Return retMax

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Threading.Tasks
 Imports MySql.Data.MySqlClient
 Imports Xunit
 
@@ -143,6 +144,20 @@ Public Class DataTests
         Assert.Equal(1L, Valeur(lignes, loc.IdEvenement))
         Assert.Equal(2, LocationData.Delete(loc))
         Assert.Equal(0L, Valeur(lignes, loc.IdEvenement))
+    End Sub
+
+    <Fact>
+    Public Sub ContractInsertedWhileAnotherIsPendingGetsItsOwnId()
+        ' Another user's contract, inserted and not yet committed.
+        Using autre = Connexion(), tx = autre.BeginTransaction()
+            Dim cmd As New MySqlCommand("INSERT INTO `master_location` (`ID_MASTER`) VALUES (NULL)", autre, tx)
+            cmd.ExecuteNonQuery()
+            Dim insertion = Task.Run(Function() MasterLocationData.Insert(New MasterLocation() With {.ContratLoc_Date = New Date(2026, 3, 1)}))
+            insertion.Wait(1000)
+            tx.Commit()
+            Assert.True(insertion.Wait(30000))
+            Assert.NotEqual(CInt(cmd.LastInsertedId), insertion.Result)
+        End Using
     End Sub
 
     <Fact>
