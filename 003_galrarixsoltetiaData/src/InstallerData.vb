@@ -277,7 +277,7 @@ Partial Public Class InstallerData
 
             Do While (r.Read())
                 If r.NodeType = XmlNodeType.Element Then
-                    If r.Name = "MysqlConnectionStringlocalLight" Then
+                    If r.Name = "MysqlConnectionStringLightLocal" Then
                         fileContent = crypto.decryptString(r.ReadElementString())
                     End If
                 End If

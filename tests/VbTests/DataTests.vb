@@ -161,6 +161,18 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub LocalLightConnectionIsReadFromTheSettingsFile()
+        Dim avant As String = File.ReadAllText(db.SettingsFile)
+        File.WriteAllText(db.SettingsFile, avant.Replace("</userSettings>", "<MysqlConnectionStringLightLocal>" &
+            New CryptoTools().EncryptString("server=poste-local;") & "</MysqlConnectionStringLightLocal></userSettings>"))
+        Try
+            Assert.Equal("server=poste-local;", InstallerData.GetConnectionStringLightLocal())
+        Finally
+            File.WriteAllText(db.SettingsFile, avant)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MaxIdOfAnEmptyTableIsZero()
         Assert.Equal({0, 0}, {ArrhesData.GetMaxId(), DepotGarantieData.GetMaxId()})
     End Sub
