@@ -523,7 +523,7 @@ Public Class PersonneData
             cmd.Parameters.AddWithValue("@NOM", value.Nom)
             cmd.Parameters.Item("@NOM").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PRENOM", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PRENOM", value.Prenom)
             cmd.Parameters.Item("@PRENOM").Direction = ParameterDirection.Input
 
             cmd.Parameters.AddWithValue("@ID_FONCTION", value.IdFonctionPersonne)
@@ -754,7 +754,7 @@ Public Class PersonneData
             cmd.Parameters.AddWithValue("@NOM", value.Nom)
             cmd.Parameters.Item("@NOM").Direction = ParameterDirection.Input
 
-            cmd.Parameters.AddWithValue("@PRENOM", value.PathImageItem)
+            cmd.Parameters.AddWithValue("@PRENOM", value.Prenom)
             cmd.Parameters.Item("@PRENOM").Direction = ParameterDirection.Input
 
             cmd.Parameters.AddWithValue("@ID_FONCTION", value.IdFonctionPersonne)

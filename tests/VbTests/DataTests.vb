@@ -116,13 +116,17 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub PersonAndPropertyKeepTheRemarkOfTheirAddress()
-        Dim p As New Personne() With {.Libelle = "Martin", .IdItemGroup = ItemGroupTypeEnum.Personne, .Remarque = "Chauffeur"}
+    Public Sub PersonKeepsItsFirstNameAndPersonAndPropertyKeepTheRemarkOfTheirAddress()
+        Dim p As New Personne() With {.Libelle = "Martin", .IdItemGroup = ItemGroupTypeEnum.Personne, .Remarque = "Chauffeur", .Prenom = "Paul"}
         p.AdressePersonne.Remarque = "Sonner deux fois"
         Dim idPersonne As Integer = PersonneData.Insert(p)
+        Const prenom As String = "SELECT `PRENOM` FROM `personne` WHERE `ID_ITEM` = @id"
+        Assert.Equal("Paul", Valeur(prenom, idPersonne))
         ' Insert leaves the address without its item; saving the person again ties it.
         p.AdressePersonne.IdItem = idPersonne
+        p.Prenom = "Pierre"
         PersonneData.Update(p)
+        Assert.Equal("Pierre", Valeur(prenom, idPersonne))
         Dim bien As New BienImmobilier() With {.Libelle = "Loft", .IdItemGroup = ItemGroupTypeEnum.BienImmobilier, .Remarque = "Vue"}
         bien.AdresseBien.Remarque = "Code 1234"
         Dim idBien As Integer = BienImmobilierData.Insert(bien)
