@@ -145,7 +145,7 @@ namespace galrarix.soltetia.CoreStd
 		{}
 		
 		// Methods
-		public Acompte GetById(short id)
+		public Acompte GetById(int id)
 		{
 			return this.Find(it => it.IdAcompte == id);
 		}

@@ -28,6 +28,12 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void ListsFindRecordsWhoseIdIsAboveTheShortRange()
+        {
+            Assert.Equal(40000, new AcompteList { new Acompte { IdAcompte = 7 }, new Acompte { IdAcompte = 40000 } }.GetById(40000).IdAcompte);
+        }
+
+        [Fact]
         public void InvoiceFilterKeepsHeadersThatMatchEveryCriterion()
         {
             var entetes = new FactEntete2018List
