@@ -528,10 +528,9 @@ namespace galrarix.soltetia.CoreStd
         #region Méthodes
 
         /// <summary>
-        /// The short argument is widened to int for the comparison. The method returns the first ad
-        /// with that IdAnnonce, or null when none matches.
+        /// Returns the first ad with that IdAnnonce, or null when none matches.
         /// </summary>
-        public PetiteAnnonce GetById(short id)
+        public PetiteAnnonce GetById(int id)
         {
             return this.Find(it => it.IdAnnonce == id);
         }
