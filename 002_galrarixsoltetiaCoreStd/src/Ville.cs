@@ -121,9 +121,6 @@ namespace galrarix.soltetia.CoreStd
         [System.Diagnostics.DebuggerBrowsable(System.Diagnostics.DebuggerBrowsableState.Never)]
         private int m_Zmax;
 
-        /// <summary>
-        /// IdVille is an int, wider than the short that GetById takes.
-        /// </summary>
         public int IdVille
         {
 
@@ -533,11 +530,9 @@ namespace galrarix.soltetia.CoreStd
         }
 
         /// <summary>
-        /// The short parameter is widened to int, so a town whose IdVille lies outside
-        /// -32768..32767 can never be found here. Returns the first match after a linear scan, or
-        /// null.
+        /// Returns the first match after a linear scan, or null.
         /// </summary>
-        public Ville GetById(short id)
+        public Ville GetById(int id)
         {
             return this.Find(it => it.IdVille == id);
         }
