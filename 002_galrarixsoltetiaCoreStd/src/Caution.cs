@@ -146,7 +146,7 @@ namespace galrarix.soltetia.CoreStd
 		{}
 		
 		// Methods
-		public Caution GetById(short id)
+		public Caution GetById(int id)
 		{
 			return this.Find(it => it.IdCaution == id);
 		}

@@ -33,6 +33,7 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new AcompteList { new Acompte { IdAcompte = 7 }, new Acompte { IdAcompte = 40000 } }.GetById(40000).IdAcompte);
             Assert.Equal(40000, new PetiteAnnonceList { new PetiteAnnonce { IdAnnonce = 40000 } }.GetById(40000).IdAnnonce);
             Assert.Equal(40000, new VilleList { new Ville { IdVille = 40000 } }.GetById(40000).IdVille);
+            Assert.Equal(40000, new CautionList { new Caution { IdCaution = 40000 } }.GetById(40000).IdCaution);
         }
 
         [Fact]
