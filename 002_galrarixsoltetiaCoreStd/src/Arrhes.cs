@@ -140,7 +140,7 @@ public class ArrhesList : System.Collections.Generic.List<Arrhes>
 	{}
 	
 	// Methods
-	public Arrhes GetById(short id)
+	public Arrhes GetById(int id)
 	{
 		return this.Find(it => it.IdArrhes == id);
 	}

@@ -34,6 +34,7 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new PetiteAnnonceList { new PetiteAnnonce { IdAnnonce = 40000 } }.GetById(40000).IdAnnonce);
             Assert.Equal(40000, new VilleList { new Ville { IdVille = 40000 } }.GetById(40000).IdVille);
             Assert.Equal(40000, new CautionList { new Caution { IdCaution = 40000 } }.GetById(40000).IdCaution);
+            Assert.Equal(40000, new ArrhesList { new Arrhes { IdArrhes = 40000 } }.GetById(40000).IdArrhes);
         }
 
         [Fact]
