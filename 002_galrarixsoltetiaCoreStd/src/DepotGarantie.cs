@@ -146,7 +146,7 @@ namespace galrarix.soltetia.CoreStd
 		{}
 		
 		// Methods
-		public DepotGarantie GetById(short id)
+		public DepotGarantie GetById(int id)
 		{
 			return this.Find(it => it.IdDepotGarantie == id);
 		}

@@ -35,6 +35,7 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new VilleList { new Ville { IdVille = 40000 } }.GetById(40000).IdVille);
             Assert.Equal(40000, new CautionList { new Caution { IdCaution = 40000 } }.GetById(40000).IdCaution);
             Assert.Equal(40000, new ArrhesList { new Arrhes { IdArrhes = 40000 } }.GetById(40000).IdArrhes);
+            Assert.Equal(40000, new DepotGarantieList { new DepotGarantie { IdDepotGarantie = 40000 } }.GetById(40000).IdDepotGarantie);
         }
 
         [Fact]
