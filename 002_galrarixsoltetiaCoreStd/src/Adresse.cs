@@ -549,11 +549,9 @@ namespace galrarix.soltetia.CoreStd
         }
 
         /// <summary>
-        /// The short id is widened to int for the comparison, so only IdAdresse values from -32768
-        /// to 32767 can be matched. Returns the first match in list order, or null when none
-        /// matches, after a linear scan.
+        /// Returns the first match in list order, or null when none matches, after a linear scan.
         /// </summary>
-        public Adresse GetById(short id)
+        public Adresse GetById(int id)
         {
             return this.Find(it => it.IdAdresse == id);
         }

@@ -36,6 +36,7 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new CautionList { new Caution { IdCaution = 40000 } }.GetById(40000).IdCaution);
             Assert.Equal(40000, new ArrhesList { new Arrhes { IdArrhes = 40000 } }.GetById(40000).IdArrhes);
             Assert.Equal(40000, new DepotGarantieList { new DepotGarantie { IdDepotGarantie = 40000 } }.GetById(40000).IdDepotGarantie);
+            Assert.Equal(40000, new AdresseList { new Adresse { IdAdresse = 40000 } }.GetById(40000).IdAdresse);
         }
 
         [Fact]
