@@ -564,11 +564,7 @@ namespace galrarix.soltetia.CoreStd
         {
         }
 
-        /// <summary>
-        /// The short argument is widened to compare against the int IdModele, so templates whose
-        /// identifier is above short.MaxValue cannot be reached through this method.
-        /// </summary>
-        public ModeleTarification GetById(short id)
+        public ModeleTarification GetById(int id)
         {
             return Find((CoreStd.ModeleTarification it) => it.IdModele == id);
         }
@@ -904,11 +900,9 @@ namespace galrarix.soltetia.CoreStd
         }
 
         /// <summary>
-        /// The argument is a short compared against the int IdTarification, so records whose
-        /// identifier is above short.MaxValue are never found. When nothing matches, this returns
-        /// null.
+        /// When nothing matches, this returns null.
         /// </summary>
-        public Tarification GetById(short id)
+        public Tarification GetById(int id)
         {
             return Find((CoreStd.Tarification it) => it.IdTarification == id);
         }

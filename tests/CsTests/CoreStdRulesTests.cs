@@ -37,6 +37,8 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new ArrhesList { new Arrhes { IdArrhes = 40000 } }.GetById(40000).IdArrhes);
             Assert.Equal(40000, new DepotGarantieList { new DepotGarantie { IdDepotGarantie = 40000 } }.GetById(40000).IdDepotGarantie);
             Assert.Equal(40000, new AdresseList { new Adresse { IdAdresse = 40000 } }.GetById(40000).IdAdresse);
+            Assert.Equal(40000, new ModeleTarificationList { new ModeleTarification { IdModele = 40000 } }.GetById(40000).IdModele);
+            Assert.Equal(40000, new TarificationList { new Tarification { IdTarification = 40000 } }.GetById(40000).IdTarification);
         }
 
         [Fact]
