@@ -564,10 +564,6 @@ namespace galrarix.soltetia.CoreStd
             }
         }
 
-        /// <summary>
-        /// An int, while GetById takes a short. Values outside the short range can be stored here
-        /// but cannot be found through that lookup.
-        /// </summary>
         public int IdOption
         {
             get
@@ -1533,10 +1529,9 @@ namespace galrarix.soltetia.CoreStd
         /// <summary>
         /// Returns the first entry whose IdOption equals id, or null when none matches, so callers
         /// must handle null. If several entries share an identifier, only the earliest in list
-        /// order is returned. The short argument is widened to int for the comparison, so
-        /// identifiers above 32767 cannot be reached through this method.
+        /// order is returned.
         /// </summary>
-        public OptionsPrinting GetById(short id)
+        public OptionsPrinting GetById(int id)
         {
             // The search is linear and walks the list in order on every call. It runs no indexing
             // or caching, so changes to the list are seen at once without any refresh step.

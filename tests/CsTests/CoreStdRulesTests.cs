@@ -39,6 +39,7 @@ namespace galrarix.soltetia.Tests
             Assert.Equal(40000, new AdresseList { new Adresse { IdAdresse = 40000 } }.GetById(40000).IdAdresse);
             Assert.Equal(40000, new ModeleTarificationList { new ModeleTarification { IdModele = 40000 } }.GetById(40000).IdModele);
             Assert.Equal(40000, new TarificationList { new Tarification { IdTarification = 40000 } }.GetById(40000).IdTarification);
+            Assert.Equal(40000, new OptionsPrintingList { new OptionsPrinting { IdOption = 40000 } }.GetById(40000).IdOption);
         }
 
         [Fact]
