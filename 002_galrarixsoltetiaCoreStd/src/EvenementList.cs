@@ -57,7 +57,7 @@ namespace galrarix.soltetia.CoreStd
 
             foreach (Evenement t in this)
             {
-                if (t.IdEvenement == _Idtype)
+                if (t.IdTypeEvenement == _Idtype)
                 {
                     evts.Add(t);
                 }

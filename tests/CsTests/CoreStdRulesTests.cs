@@ -43,6 +43,18 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void EventsAreSelectedByTheirEventType()
+        {
+            var evts = new EvenementList
+            {
+                new Evenement { IdEvenement = 1, IdTypeEvenement = 2 },
+                new Evenement { IdEvenement = 2, IdTypeEvenement = 5 },
+                new Evenement { IdEvenement = 3, IdTypeEvenement = 2 },
+            };
+            Assert.Equal(new[] { 1, 3 }, evts.GetEvenementListByIdType(2).Select(e => e.IdEvenement));
+        }
+
+        [Fact]
         public void InvoiceFilterKeepsHeadersThatMatchEveryCriterion()
         {
             var entetes = new FactEntete2018List
