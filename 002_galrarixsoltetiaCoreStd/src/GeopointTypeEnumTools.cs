@@ -40,8 +40,8 @@ namespace galrarix.soltetia.CoreStd
                     return (GeopointTypeEnum)Enum.ToObject(typeof(GeopointTypeEnum), value.Value);
                 }
             }
-            // A null or undefined code falls back to the enum member whose value is 0.
-            return (GeopointTypeEnum)Enum.ToObject(typeof(GeopointTypeEnum), 0);
+            // A null or undefined code falls back to the delivery point.
+            return GeopointTypeEnum.point_livraison;
         }
         private static GeopointType CreateGeopointType(GeopointTypeEnum IdType)
         {

@@ -28,6 +28,14 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void GeopointTypeFallsBackToTheDeliveryPoint()
+        {
+            Assert.Equal(GeopointTypeEnum.point_livraison, GeopointTypeEnumTools.GetValue(null));
+            Assert.Equal(GeopointTypeEnum.point_livraison, GeopointTypeEnumTools.GetValue(5));
+            Assert.Equal(GeopointTypeEnum.tous_les_types, GeopointTypeEnumTools.GetValue(999));
+        }
+
+        [Fact]
         public void ListsFindRecordsWhoseIdIsAboveTheShortRange()
         {
             Assert.Equal(40000, new AcompteList { new Acompte { IdAcompte = 7 }, new Acompte { IdAcompte = 40000 } }.GetById(40000).IdAcompte);
