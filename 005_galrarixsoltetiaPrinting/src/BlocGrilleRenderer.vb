@@ -800,12 +800,14 @@ Public Class BlocGrilleRenderer
                     ' After a row is drawn, the loop stops once the footer plus m_MarginText no
                     ' longer fit under the rows. If that row was the last one, the table is not
                     ' marked as split, so the footer shows the total instead of the continuation
-                    ' notice.
+                    ' notice. The drawn row is counted before leaving, so the resume point is the
+                    ' next row.
                     If HauteurDispo <= Hauteur + m_Bloc.HauteurPiedTableau + m_MarginText And Not DejaScinder Then
                         If Not (LigneAEcrire + 1 = list.Count) Then
                             m_Bloc.EnregistrementDejaEcrit = LigneAEcrire + 1
                             m_Bloc.TableauScinde = True
                         End If
+                        LigneAEcrire = LigneAEcrire + 1
                         Exit For
                     End If
                 End If
@@ -826,10 +828,9 @@ Public Class BlocGrilleRenderer
             ' three rows of 14 give Hauteur 42 and LigneAEcrire 3, so the content height is 45. A
             ' first pass keeps its result in HauteurContenuTab1 and clears HauteurContenuTab2.
             m_Bloc.HauteurContenuTab1 = Hauteur + LigneAEcrire
-            ' EnregistrementDejaEcrit always ends up equal to LigneAEcrire, which replaces any
-            ' value stored inside the loop. LigneAEcrire is the index where the loop stopped, or
-            ' the row count when the loop ran to the end. The loop exits before LigneAEcrire is
-            ' incremented, so after a stop that follows a drawn row this is that row's own index.
+            ' EnregistrementDejaEcrit always ends up equal to LigneAEcrire, the same value any
+            ' split inside the loop stored: the index of the first row not drawn, or the row
+            ' count when every row was drawn.
             m_Bloc.EnregistrementDejaEcrit = LigneAEcrire
             m_Bloc.HauteurContenuTab2 = 0
             m_Bloc.HauteurContenuTableau = m_Bloc.HauteurContenuTab1
