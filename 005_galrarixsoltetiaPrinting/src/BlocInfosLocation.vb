@@ -98,10 +98,10 @@ Public Class BlocInfosLocationRendere
   If (xSizeTitle.Width < xSizeNumLoc.Width) Then resultRectangle.Width = xSizeNumLoc.Width
 
   Dim xSizeDateLoc As PdfSharp.Drawing.XSize = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
-  If (xSizeNumLoc.Width < xSizeDateLoc.Width) Then resultRectangle.Width = xSizeDateLoc.Width
+  If (resultRectangle.Width < xSizeDateLoc.Width) Then resultRectangle.Width = xSizeDateLoc.Width
 
   Dim xSizePrix As PdfSharp.Drawing.XSize = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
-  If (xSizeDateLoc.Width < xSizePrix.Width) Then resultRectangle.Width = xSizePrix.Width
+  If (resultRectangle.Width < xSizePrix.Width) Then resultRectangle.Width = xSizePrix.Width
 
   Dim xSizeCaution As PdfSharp.Drawing.XSize
   ' Measuring and drawing use the same "> 0" test, so a zero or negative amount gets no line in
@@ -114,7 +114,7 @@ Public Class BlocInfosLocationRendere
    xSizeCaution = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
   End If
 
-  If (xSizePrix.Width < xSizeCaution.Width) Then resultRectangle.Width = xSizeCaution.Width
+  If (resultRectangle.Width < xSizeCaution.Width) Then resultRectangle.Width = xSizeCaution.Width
 
   Dim xSizeAcompte As PdfSharp.Drawing.XSize
   If m_Bloc.Acompte > 0 Then
@@ -123,7 +123,7 @@ Public Class BlocInfosLocationRendere
    xSizeAcompte = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
   End If
 
-  If (xSizeCaution.Width < xSizeAcompte.Width) Then resultRectangle.Width = xSizeAcompte.Width
+  If (resultRectangle.Width < xSizeAcompte.Width) Then resultRectangle.Width = xSizeAcompte.Width
 
   Dim xSizeDepotGarantie As PdfSharp.Drawing.XSize
   If m_Bloc.DepotGarantie > 0 Then
@@ -132,7 +132,7 @@ Public Class BlocInfosLocationRendere
    xSizeDepotGarantie = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
   End If
 
-  If (xSizeAcompte.Width < xSizeDepotGarantie.Width) Then resultRectangle.Width = xSizeDepotGarantie.Width
+  If (resultRectangle.Width < xSizeDepotGarantie.Width) Then resultRectangle.Width = xSizeDepotGarantie.Width
 
   Dim xSizeArrhes As PdfSharp.Drawing.XSize
   If m_Bloc.Arrhes > 0 Then
@@ -141,7 +141,7 @@ Public Class BlocInfosLocationRendere
    xSizeArrhes = g.MeasureString("", xFont, PdfSharp.Drawing.XStringFormats.TopLeft)
   End If
 
-  If (xSizeDepotGarantie.Width < xSizeArrhes.Width) Then resultRectangle.Width = xSizeArrhes.Width
+  If (resultRectangle.Width < xSizeArrhes.Width) Then resultRectangle.Width = xSizeArrhes.Width
 
   Dim nLigneTitle As Integer = m_pdfTools.CalculNombreLigneUtilisee(xSizeTitle, m_Bloc.Rectangle.Width)
   Dim nLigneNumLoc As Integer = m_pdfTools.CalculNombreLigneUtilisee(xSizeNumLoc, m_Bloc.Rectangle.Width)

@@ -180,6 +180,19 @@ Public Class PrintingTests
     End Function
 
     ''' <summary>
+    ''' The rental details block is as wide as its widest line: a long contract number keeps its
+    ''' width under a shorter deposit line.
+    ''' </summary>
+    <Fact>
+    Public Sub RentalDetailsBlockIsAsWideAsItsWidestLine()
+        Dim police As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World)
+        Dim b As New BlocInfosLocation() With {.NumeroContrat = "LOC-2026-03-000457-LYON", .Caution = 500D, .Devise = "EUR", .Rectangle = New RectangleF(20, 0, 100, 0)}
+        Dim g = XGraphics.FromPdfPage(New PdfPage(New PdfDocument()))
+        Dim r = New BlocInfosLocationRendere(b, police, police, police, police, New PdfTools(), False).Render(g, False)
+        Assert.Equal(g.MeasureString("N° contrat: " & b.NumeroContrat, PdfTools.ToXFont(police), XStringFormats.TopLeft).Width, r.Width, 1)
+    End Sub
+
+    ''' <summary>
     ''' Printing a down-payment invoice from the invoice list (CtrlFactures.Imprimer): the report
     ''' goes through FrmRapportContainer, the viewer renders it, and the PDF is saved where the user
     ''' says and opened.
