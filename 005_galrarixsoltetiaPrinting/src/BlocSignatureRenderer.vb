@@ -44,11 +44,12 @@ Public Class BlocSignatureRenderer
             result.Height = m_Bloc.Rectangle.Height
         End If
         Dim locationTIC As PointF = m_Bloc.Rectangle.Location
-        ' Drawing here does not check the rendering flag, so a measuring pass also draws the
-        ' frame and the text.
-        m_pdfTools.DessineRectangle(g, result, XBrushes.Transparent, m_pdfTools.PenDefaut)
-        ' The text rectangle is the frame itself, with no inner margin.
-        m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.Texte, New RectangleF(locationTIC.X, locationTIC.Y, result.Width, result.Height), XBrushes.Black, XParagraphAlignment.Left)
+        ' A measuring pass only returns the size; the frame and the text are drawn when rendering.
+        If rendering Then
+            m_pdfTools.DessineRectangle(g, result, XBrushes.Transparent, m_pdfTools.PenDefaut)
+            ' The text rectangle is the frame itself, with no inner margin.
+            m_pdfTools.DessineTextInInvisibleRectangle(g, mFont, m_Bloc.Texte, New RectangleF(locationTIC.X, locationTIC.Y, result.Width, result.Height), XBrushes.Black, XParagraphAlignment.Left)
+        End If
         Return result
     End Function
 

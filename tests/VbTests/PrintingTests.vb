@@ -193,6 +193,23 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' A measuring pass of a signature box gives its size and leaves the page blank.
+    ''' </summary>
+    <Fact>
+    Public Sub SignatureBoxMeasuringPassDrawsNothing()
+        Dim doc As New PdfDocument()
+        Dim b As New BlocSignature() With {.Texte = "Signature client", .Rectangle = New RectangleF(20, 20, 150, 50)}
+        Using g = XGraphics.FromPdfPage(doc.AddPage())
+            Assert.Equal(New SizeF(150, 50), New BlocSignatureRenderer(b, New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World), New PdfTools()).Render(g, False).Size)
+        End Using
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_signature.pdf")
+        doc.Save(fichier)
+        Dim texte As String = Nothing
+        Pdf.Lit(fichier, texte)
+        Assert.DoesNotContain("Signature client", texte)
+    End Sub
+
+    ''' <summary>
     ''' Printing a down-payment invoice from the invoice list (CtrlFactures.Imprimer): the report
     ''' goes through FrmRapportContainer, the viewer renders it, and the PDF is saved where the user
     ''' says and opened.
