@@ -23,7 +23,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
     ''' Merges the groups into one list in a fixed print order that differs from the parameter
     ''' order. Each title is followed by its own items (rental, then delivery), then come the
     ''' complement title, fees, stay charges, supplies and utilities, and last the reductions,
-    ''' manual entries, insurance, deposit and Ahrres. A group that is Nothing or empty is
+    ''' manual entries, insurance, VAT, deposit and Ahrres. A group that is Nothing or empty is
     ''' skipped, so callers may pass Nothing for any group. Lines keep their order within each
     ''' group.
     ''' </summary>
@@ -261,7 +261,7 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
             Next
         End If
 
-        ' Manual entries, insurance, deposit and Ahrres close the list, in that order.
+        ' Manual entries, insurance, VAT, deposit and Ahrres close the list, in that order.
         If lstLigneSaisieManuelle IsNot Nothing AndAlso lstLigneSaisieManuelle.Count > 0 Then
             For Each itemLigne In lstLigneSaisieManuelle
                 r.Add(itemLigne)
@@ -270,6 +270,12 @@ Partial Public Class MasterContratLoc3BlocSimplifierPrinting
 
         If lstLigneAssurance IsNot Nothing AndAlso lstLigneAssurance.Count > 0 Then
             For Each itemLigne In lstLigneAssurance
+                r.Add(itemLigne)
+            Next
+        End If
+
+        If lstLigneTva IsNot Nothing AndAlso lstLigneTva.Count > 0 Then
+            For Each itemLigne In lstLigneTva
                 r.Add(itemLigne)
             Next
         End If

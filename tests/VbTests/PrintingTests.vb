@@ -210,6 +210,16 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The complement block keeps its VAT lines, printed after the manual entries and before the
+    ''' down payment.
+    ''' </summary>
+    <Fact>
+    Public Sub ComplementBlockKeepsItsVatLines()
+        Dim lignes = {BlocItemType.LigneSaisieManuelle, BlocItemType.LigneTva, BlocItemType.Acompte}.Select(Function(t) New LigneGrille() With {.TypeLigneGrille = t}).ToList()
+        Assert.Equal(lignes, New Imprimeur().Complement(lignes))
+    End Sub
+
+    ''' <summary>
     ''' Printing a down-payment invoice from the invoice list (CtrlFactures.Imprimer): the report
     ''' goes through FrmRapportContainer, the viewer renders it, and the PDF is saved where the user
     ''' says and opened.
@@ -248,6 +258,10 @@ Public Class PrintingTests
             Dim lignes = c.ListItemLouer.Select(Function(it) CreateFactLigneLocWithTotalFixe(c, it, c.ListItemLouer.Count, New OptionsPrinting(), total)).ToList()
             lignes.Add(CreateLigneSousTotalForfaitFixe(c, total, c.ListItemLouer.Count, New OptionsPrinting()))
             Return lignes
+        End Function
+
+        Public Function Complement(lignes As List(Of LigneGrille)) As List(Of LigneGrille)
+            Return RegroupeLignesBlocComplement(lignes)
         End Function
 
         Public ReadOnly Property LignesEnregistrees As List(Of LigneGrille)
