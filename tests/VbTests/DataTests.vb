@@ -140,6 +140,21 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub PersonReadsBackItsNamesBirthDateFunctionAndFlags()
+        Dim p As New Personne() With {.Libelle = "Durand", .IdItemGroup = ItemGroupTypeEnum.Personne, .Nom = "Durand", .Prenom = "Anne",
+            .DateNaissance = New Date(1985, 3, 14), .IdFonctionPersonne = 2, .EN_Parler_OK = True, .Permis_B_OK = True, .NivBAC8_OK = True}
+        Dim id As Integer = PersonneData.Insert(p)
+        p.AdressePersonne.IdItem = id
+        PersonneData.Update(p)
+        For Each lu As Personne In {PersonneData.GetPersonneByIdItem(id), PersonneData.GetPersonneList().Single(Function(x) x.IdItem = id)}
+            Assert.Equal({"Durand", "Anne"}, {lu.Nom, lu.Prenom})
+            Assert.Equal(New Date(1985, 3, 14), lu.DateNaissance)
+            Assert.Equal(2S, lu.IdFonctionPersonne)
+            Assert.Equal({True, True, True, False, False}, {lu.EN_Parler_OK, lu.Permis_B_OK, lu.NivBAC8_OK, lu.FR_Lecture_OK, lu.BAFA_OK})
+        Next
+    End Sub
+
+    <Fact>
     Public Sub DeletedRentalLeavesNoRentalRow()
         Dim loc As New Location() With {.Libelle = "Chantier Confluence", .IdTypeEvenement = 1,
             .DateDebut = New Date(2026, 3, 2, 8, 0, 0), .DateFin = New Date(2026, 3, 5, 8, 0, 0)}
