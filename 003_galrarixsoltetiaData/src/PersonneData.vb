@@ -547,6 +547,8 @@ Public Class PersonneData
             If value.IdItem > 0 Then
                 ' Any id already on the address is cleared before it is inserted as a new row.
                 value.AdressePersonne.IdAdresse = 0
+                ' Links the address row to the new item, which is the key the select joins use.
+                value.AdressePersonne.IdItem = value.IdItem
                 ' AdresseData.Insert returns the id the database assigned to its insert.
                 value.AdressePersonne.IdAdresse = AdresseData.Insert(value.AdressePersonne)
             End If

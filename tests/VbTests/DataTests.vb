@@ -144,8 +144,6 @@ Public Class DataTests
         Dim p As New Personne() With {.Libelle = "Durand", .IdItemGroup = ItemGroupTypeEnum.Personne, .Nom = "Durand", .Prenom = "Anne",
             .DateNaissance = New Date(1985, 3, 14), .IdFonctionPersonne = 2, .EN_Parler_OK = True, .Permis_B_OK = True, .NivBAC8_OK = True}
         Dim id As Integer = PersonneData.Insert(p)
-        p.AdressePersonne.IdItem = id
-        PersonneData.Update(p)
         For Each lu As Personne In {PersonneData.GetPersonneByIdItem(id), PersonneData.GetPersonneList().Single(Function(x) x.IdItem = id)}
             Assert.Equal({"Durand", "Anne"}, {lu.Nom, lu.Prenom})
             Assert.Equal(New Date(1985, 3, 14), lu.DateNaissance)
