@@ -59,7 +59,7 @@ class Session(socketserver.StreamRequestHandler):
 if __name__ == "__main__":
     os.makedirs(DOSSIER, exist_ok=True)
     if not os.path.exists(CERT):
-        subprocess.run(["openssl", "req", "-x509", "-newkey", "rsa:2048", "-nodes", "-days", "3650", "-subj", "/CN=localhost",
+        subprocess.run(["openssl", "req", "-x509", "-newkey", "rsa:2048", "-nodes", "-days", "3650", "-subj", "/CN=localhost/O=SMTP stand-in %d" % time.time_ns(),
                         "-addext", "subjectAltName=DNS:localhost", "-keyout", CLE, "-out", CERT], check=True, capture_output=True)
     ssl_context = ssl.create_default_context(ssl.Purpose.CLIENT_AUTH)
     ssl_context.load_cert_chain(CERT, CLE)
