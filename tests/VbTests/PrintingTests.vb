@@ -185,11 +185,11 @@ Public Class PrintingTests
     ''' </summary>
     <Fact>
     Public Sub RentalDetailsBlockIsAsWideAsItsWidestLine()
-        Dim police As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World)
         Dim b As New BlocInfosLocation() With {.NumeroContrat = "LOC-2026-03-000457-LYON", .Caution = 500D, .Devise = "EUR", .Rectangle = New RectangleF(20, 0, 100, 0)}
-        Dim g = XGraphics.FromPdfPage(New PdfPage(New PdfDocument()))
-        Dim r = New BlocInfosLocationRendere(b, police, police, police, police, New PdfTools(), False).Render(g, False)
-        Assert.Equal(g.MeasureString("N° contrat: " & b.NumeroContrat, PdfTools.ToXFont(police), XStringFormats.TopLeft).Width, r.Width, 1)
+        Using police As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World), g = XGraphics.FromPdfPage(New PdfPage(New PdfDocument()))
+            Dim r = New BlocInfosLocationRendere(b, police, police, police, police, New PdfTools(), False).Render(g, False)
+            Assert.Equal(g.MeasureString("N° contrat: " & b.NumeroContrat, PdfTools.ToXFont(police), XStringFormats.TopLeft).Width, r.Width, 1)
+        End Using
     End Sub
 
     ''' <summary>
@@ -199,8 +199,8 @@ Public Class PrintingTests
     Public Sub SignatureBoxMeasuringPassDrawsNothing()
         Dim doc As New PdfDocument()
         Dim b As New BlocSignature() With {.Texte = "Signature client", .Rectangle = New RectangleF(20, 20, 150, 50)}
-        Using g = XGraphics.FromPdfPage(doc.AddPage())
-            Assert.Equal(New SizeF(150, 50), New BlocSignatureRenderer(b, New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World), New PdfTools()).Render(g, False).Size)
+        Using g = XGraphics.FromPdfPage(doc.AddPage()), police As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World)
+            Assert.Equal(New SizeF(150, 50), New BlocSignatureRenderer(b, police, New PdfTools()).Render(g, False).Size)
         End Using
         Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_signature.pdf")
         doc.Save(fichier)
