@@ -175,47 +175,7 @@ Public Class PersonneData
                     ' is disposed. A file that is not a valid image throws, and the error
                     ' reaches the caller.
                     If System.IO.File.Exists(i.PathImageItem) Then i.ImageItem = Image.FromFile(i.PathImageItem) Else i.ImageItem = Nothing
-                    If Not _dr.Item("NOM") Is System.DBNull.Value Then i.Nom = _dr.GetString("NOM") Else i.Nom = Nothing
-                    If Not _dr.Item("PRENOM") Is System.DBNull.Value Then i.Prenom = _dr.GetString("PRENOM") Else i.Prenom = Nothing
-                    If Not _dr.Item("ID_FONCTION") Is System.DBNull.Value Then i.IdFonctionPersonne = _dr.GetInt16("ID_FONCTION") Else i.IdFonctionPersonne = 0
-                    If Not _dr.Item("DATE_NAISSANCE") Is System.DBNull.Value Then i.DateNaissance = _dr.GetDateTime("DATE_NAISSANCE") Else i.DateNaissance = Date.MinValue
-                    If Not _dr.Item("FR_LU") Is System.DBNull.Value Then i.FR_Lecture_OK = _dr.GetBoolean("FR_LU") Else i.FR_Lecture_OK = False
-                    If Not _dr.Item("FR_ECRIT") Is System.DBNull.Value Then i.FR_Ecriture_OK = _dr.GetBoolean("FR_ECRIT") Else i.FR_Ecriture_OK = False
-                    If Not _dr.Item("FR_PARLER") Is System.DBNull.Value Then i.FR_Parler_OK = _dr.GetBoolean("FR_PARLER") Else i.FR_Parler_OK = False
-                    If Not _dr.Item("EN_LU") Is System.DBNull.Value Then i.EN_Lecture_OK = _dr.GetBoolean("EN_LU") Else i.EN_Lecture_OK = False
-                    If Not _dr.Item("EN_ECRIT") Is System.DBNull.Value Then i.EN_Ecriture_OK = _dr.GetBoolean("EN_ECRIT") Else i.EN_Ecriture_OK = False
-                    If Not _dr.Item("EN_PARLER") Is System.DBNull.Value Then i.EN_Parler_OK = _dr.GetBoolean("EN_PARLER") Else i.EN_Parler_OK = False
-                    If Not _dr.Item("ES_LU") Is System.DBNull.Value Then i.ES_Lecture_OK = _dr.GetBoolean("ES_LU") Else i.ES_Lecture_OK = False
-                    If Not _dr.Item("ES_ECRIT") Is System.DBNull.Value Then i.ES_Ecriture_OK = _dr.GetBoolean("ES_ECRIT") Else i.ES_Ecriture_OK = False
-                    If Not _dr.Item("ES_PARLER") Is System.DBNull.Value Then i.ES_Parler_OK = _dr.GetBoolean("ES_PARLER") Else i.ES_Parler_OK = False
-                    If Not _dr.Item("DE_LU") Is System.DBNull.Value Then i.DE_Lecture_OK = _dr.GetBoolean("DE_LU") Else i.DE_Lecture_OK = False
-                    If Not _dr.Item("DE_ECRIT") Is System.DBNull.Value Then i.DE_Ecriture_OK = _dr.GetBoolean("DE_ECRIT") Else i.DE_Ecriture_OK = False
-                    If Not _dr.Item("DE_PARLER") Is System.DBNull.Value Then i.DE_Parler_OK = _dr.GetBoolean("DE_PARLER") Else i.DE_Parler_OK = False
-                    If Not _dr.Item("PERMIS_A") Is System.DBNull.Value Then i.Permis_A_OK = _dr.GetBoolean("PERMIS_A") Else i.Permis_A_OK = False
-                    If Not _dr.Item("PERMIS_B") Is System.DBNull.Value Then i.Permis_B_OK = _dr.GetBoolean("PERMIS_B") Else i.Permis_B_OK = False
-                    If Not _dr.Item("PERMIS_C") Is System.DBNull.Value Then i.Permis_C_OK = _dr.GetBoolean("PERMIS_C") Else i.Permis_C_OK = False
-                    If Not _dr.Item("PERMIS_D") Is System.DBNull.Value Then i.Permis_D_OK = _dr.GetBoolean("PERMIS_D") Else i.Permis_D_OK = False
-                    If Not _dr.Item("CACES_1") Is System.DBNull.Value Then i.Permis_CACES1_OK = _dr.GetBoolean("CACES_1") Else i.Permis_CACES1_OK = False
-                    If Not _dr.Item("CACES_2") Is System.DBNull.Value Then i.Permis_CACES2_OK = _dr.GetBoolean("CACES_2") Else i.Permis_CACES2_OK = False
-                    If Not _dr.Item("CACES_3") Is System.DBNull.Value Then i.Permis_CACES3_OK = _dr.GetBoolean("CACES_3") Else i.Permis_CACES3_OK = False
-                    If Not _dr.Item("CACES_4") Is System.DBNull.Value Then i.Permis_CACES4_OK = _dr.GetBoolean("CACES_4") Else i.Permis_CACES4_OK = False
-                    If Not _dr.Item("CACES_5") Is System.DBNull.Value Then i.Permis_CACES5_OK = _dr.GetBoolean("CACES_5") Else i.Permis_CACES5_OK = False
-                    If Not _dr.Item("CACES_6") Is System.DBNull.Value Then i.Permis_CACES6_OK = _dr.GetBoolean("CACES_6") Else i.Permis_CACES6_OK = False
-                    If Not _dr.Item("VOL_ATPL") Is System.DBNull.Value Then i.Permis_Avion_ATPL_OK = _dr.GetBoolean("VOL_ATPL") Else i.Permis_Avion_ATPL_OK = False
-                    If Not _dr.Item("VOL_PPL") Is System.DBNull.Value Then i.Permis_Avion_PPL_OK = _dr.GetBoolean("VOL_PPL") Else i.Permis_Avion_PPL_OK = False
-                    If Not _dr.Item("VOL_CPL") Is System.DBNull.Value Then i.Permis_Avion_CPL_OK = _dr.GetBoolean("VOL_CPL") Else i.Permis_Avion_CPL_OK = False
-                    If Not _dr.Item("BAFA") Is System.DBNull.Value Then i.BAFA_OK = _dr.GetBoolean("BAFA") Else i.BAFA_OK = False
-                    If Not _dr.Item("BAFD") Is System.DBNull.Value Then i.BAFD_OK = _dr.GetBoolean("BAFD") Else i.BAFD_OK = False
-                    If Not _dr.Item("NIV_COLLEGE") Is System.DBNull.Value Then i.NivCollege_OK = _dr.GetBoolean("NIV_COLLEGE") Else i.NivCollege_OK = False
-                    If Not _dr.Item("NIV_CAP") Is System.DBNull.Value Then i.NivCAP_OK = _dr.GetBoolean("NIV_CAP") Else i.NivCAP_OK = False
-                    If Not _dr.Item("NIV_BEP") Is System.DBNull.Value Then i.NivBEP_OK = _dr.GetBoolean("NIV_BEP") Else i.NivBEP_OK = False
-                    If Not _dr.Item("NIV_BACPRO") Is System.DBNull.Value Then i.NivBACPRO_OK = _dr.GetBoolean("NIV_BACPRO") Else i.NivBACPRO_OK = False
-                    If Not _dr.Item("NIV_BAC") Is System.DBNull.Value Then i.NivBAC_OK = _dr.GetBoolean("NIV_BAC") Else i.NivBAC_OK = False
-                    If Not _dr.Item("NIV_BAC2") Is System.DBNull.Value Then i.NivBAC2_OK = _dr.GetBoolean("NIV_BAC2") Else i.NivBAC2_OK = False
-                    If Not _dr.Item("NIV_BAC3") Is System.DBNull.Value Then i.NivBAC3_OK = _dr.GetBoolean("NIV_BAC3") Else i.NivBAC3_OK = False
-                    If Not _dr.Item("NIV_BAC4") Is System.DBNull.Value Then i.NivBAC4_OK = _dr.GetBoolean("NIV_BAC4") Else i.NivBAC4_OK = False
-                    If Not _dr.Item("NIV_BAC5") Is System.DBNull.Value Then i.NivBAC5_OK = _dr.GetBoolean("NIV_BAC5") Else i.NivBAC5_OK = False
-                    If Not _dr.Item("NIV_BAC8") Is System.DBNull.Value Then i.NivBAC8_OK = _dr.GetBoolean("NIV_BAC8") Else i.NivBAC8_OK = False
+                    LitColonnesPersonne(_dr, i)
 
                     ' ID_ADRESSE replaces the ID_ADRESSE_BIEN value set a few lines above. The
                     ' object keeps this later assignment.
@@ -319,6 +279,54 @@ Public Class PersonneData
     End Function
 
     ''' <summary>
+    ''' Reads the person's own columns of `personne` (names, function, birth date and the language,
+    ''' permit and diploma flags), for both mappers.
+    ''' </summary>
+    Private Shared Sub LitColonnesPersonne(_dr As MySqlDataReader, i As CoreStd.Personne)
+        If Not _dr.Item("NOM") Is System.DBNull.Value Then i.Nom = _dr.GetString("NOM") Else i.Nom = Nothing
+        If Not _dr.Item("PRENOM") Is System.DBNull.Value Then i.Prenom = _dr.GetString("PRENOM") Else i.Prenom = Nothing
+        If Not _dr.Item("ID_FONCTION") Is System.DBNull.Value Then i.IdFonctionPersonne = _dr.GetInt16("ID_FONCTION") Else i.IdFonctionPersonne = 0
+        If Not _dr.Item("DATE_NAISSANCE") Is System.DBNull.Value Then i.DateNaissance = _dr.GetDateTime("DATE_NAISSANCE") Else i.DateNaissance = Date.MinValue
+        If Not _dr.Item("FR_LU") Is System.DBNull.Value Then i.FR_Lecture_OK = _dr.GetBoolean("FR_LU") Else i.FR_Lecture_OK = False
+        If Not _dr.Item("FR_ECRIT") Is System.DBNull.Value Then i.FR_Ecriture_OK = _dr.GetBoolean("FR_ECRIT") Else i.FR_Ecriture_OK = False
+        If Not _dr.Item("FR_PARLER") Is System.DBNull.Value Then i.FR_Parler_OK = _dr.GetBoolean("FR_PARLER") Else i.FR_Parler_OK = False
+        If Not _dr.Item("EN_LU") Is System.DBNull.Value Then i.EN_Lecture_OK = _dr.GetBoolean("EN_LU") Else i.EN_Lecture_OK = False
+        If Not _dr.Item("EN_ECRIT") Is System.DBNull.Value Then i.EN_Ecriture_OK = _dr.GetBoolean("EN_ECRIT") Else i.EN_Ecriture_OK = False
+        If Not _dr.Item("EN_PARLER") Is System.DBNull.Value Then i.EN_Parler_OK = _dr.GetBoolean("EN_PARLER") Else i.EN_Parler_OK = False
+        If Not _dr.Item("ES_LU") Is System.DBNull.Value Then i.ES_Lecture_OK = _dr.GetBoolean("ES_LU") Else i.ES_Lecture_OK = False
+        If Not _dr.Item("ES_ECRIT") Is System.DBNull.Value Then i.ES_Ecriture_OK = _dr.GetBoolean("ES_ECRIT") Else i.ES_Ecriture_OK = False
+        If Not _dr.Item("ES_PARLER") Is System.DBNull.Value Then i.ES_Parler_OK = _dr.GetBoolean("ES_PARLER") Else i.ES_Parler_OK = False
+        If Not _dr.Item("DE_LU") Is System.DBNull.Value Then i.DE_Lecture_OK = _dr.GetBoolean("DE_LU") Else i.DE_Lecture_OK = False
+        If Not _dr.Item("DE_ECRIT") Is System.DBNull.Value Then i.DE_Ecriture_OK = _dr.GetBoolean("DE_ECRIT") Else i.DE_Ecriture_OK = False
+        If Not _dr.Item("DE_PARLER") Is System.DBNull.Value Then i.DE_Parler_OK = _dr.GetBoolean("DE_PARLER") Else i.DE_Parler_OK = False
+        If Not _dr.Item("PERMIS_A") Is System.DBNull.Value Then i.Permis_A_OK = _dr.GetBoolean("PERMIS_A") Else i.Permis_A_OK = False
+        If Not _dr.Item("PERMIS_B") Is System.DBNull.Value Then i.Permis_B_OK = _dr.GetBoolean("PERMIS_B") Else i.Permis_B_OK = False
+        If Not _dr.Item("PERMIS_C") Is System.DBNull.Value Then i.Permis_C_OK = _dr.GetBoolean("PERMIS_C") Else i.Permis_C_OK = False
+        If Not _dr.Item("PERMIS_D") Is System.DBNull.Value Then i.Permis_D_OK = _dr.GetBoolean("PERMIS_D") Else i.Permis_D_OK = False
+        If Not _dr.Item("CACES_1") Is System.DBNull.Value Then i.Permis_CACES1_OK = _dr.GetBoolean("CACES_1") Else i.Permis_CACES1_OK = False
+        If Not _dr.Item("CACES_2") Is System.DBNull.Value Then i.Permis_CACES2_OK = _dr.GetBoolean("CACES_2") Else i.Permis_CACES2_OK = False
+        If Not _dr.Item("CACES_3") Is System.DBNull.Value Then i.Permis_CACES3_OK = _dr.GetBoolean("CACES_3") Else i.Permis_CACES3_OK = False
+        If Not _dr.Item("CACES_4") Is System.DBNull.Value Then i.Permis_CACES4_OK = _dr.GetBoolean("CACES_4") Else i.Permis_CACES4_OK = False
+        If Not _dr.Item("CACES_5") Is System.DBNull.Value Then i.Permis_CACES5_OK = _dr.GetBoolean("CACES_5") Else i.Permis_CACES5_OK = False
+        If Not _dr.Item("CACES_6") Is System.DBNull.Value Then i.Permis_CACES6_OK = _dr.GetBoolean("CACES_6") Else i.Permis_CACES6_OK = False
+        If Not _dr.Item("VOL_ATPL") Is System.DBNull.Value Then i.Permis_Avion_ATPL_OK = _dr.GetBoolean("VOL_ATPL") Else i.Permis_Avion_ATPL_OK = False
+        If Not _dr.Item("VOL_PPL") Is System.DBNull.Value Then i.Permis_Avion_PPL_OK = _dr.GetBoolean("VOL_PPL") Else i.Permis_Avion_PPL_OK = False
+        If Not _dr.Item("VOL_CPL") Is System.DBNull.Value Then i.Permis_Avion_CPL_OK = _dr.GetBoolean("VOL_CPL") Else i.Permis_Avion_CPL_OK = False
+        If Not _dr.Item("BAFA") Is System.DBNull.Value Then i.BAFA_OK = _dr.GetBoolean("BAFA") Else i.BAFA_OK = False
+        If Not _dr.Item("BAFD") Is System.DBNull.Value Then i.BAFD_OK = _dr.GetBoolean("BAFD") Else i.BAFD_OK = False
+        If Not _dr.Item("NIV_COLLEGE") Is System.DBNull.Value Then i.NivCollege_OK = _dr.GetBoolean("NIV_COLLEGE") Else i.NivCollege_OK = False
+        If Not _dr.Item("NIV_CAP") Is System.DBNull.Value Then i.NivCAP_OK = _dr.GetBoolean("NIV_CAP") Else i.NivCAP_OK = False
+        If Not _dr.Item("NIV_BEP") Is System.DBNull.Value Then i.NivBEP_OK = _dr.GetBoolean("NIV_BEP") Else i.NivBEP_OK = False
+        If Not _dr.Item("NIV_BACPRO") Is System.DBNull.Value Then i.NivBACPRO_OK = _dr.GetBoolean("NIV_BACPRO") Else i.NivBACPRO_OK = False
+        If Not _dr.Item("NIV_BAC") Is System.DBNull.Value Then i.NivBAC_OK = _dr.GetBoolean("NIV_BAC") Else i.NivBAC_OK = False
+        If Not _dr.Item("NIV_BAC2") Is System.DBNull.Value Then i.NivBAC2_OK = _dr.GetBoolean("NIV_BAC2") Else i.NivBAC2_OK = False
+        If Not _dr.Item("NIV_BAC3") Is System.DBNull.Value Then i.NivBAC3_OK = _dr.GetBoolean("NIV_BAC3") Else i.NivBAC3_OK = False
+        If Not _dr.Item("NIV_BAC4") Is System.DBNull.Value Then i.NivBAC4_OK = _dr.GetBoolean("NIV_BAC4") Else i.NivBAC4_OK = False
+        If Not _dr.Item("NIV_BAC5") Is System.DBNull.Value Then i.NivBAC5_OK = _dr.GetBoolean("NIV_BAC5") Else i.NivBAC5_OK = False
+        If Not _dr.Item("NIV_BAC8") Is System.DBNull.Value Then i.NivBAC8_OK = _dr.GetBoolean("NIV_BAC8") Else i.NivBAC8_OK = False
+    End Sub
+
+    ''' <summary>
     ''' Maps the rows of a reader onto one Personne. Each row overwrites the same object, so
     ''' with several rows the last one wins. With no rows, the result is a Personne holding only
     ''' its constructor defaults. Passes on the error when any read fails.
@@ -354,47 +362,7 @@ Public Class PersonneData
                     If Not _dr.Item("REMARQUE") Is System.DBNull.Value Then i.Remarque = _dr.GetString("REMARQUE") Else i.Remarque = Nothing
                     If Not _dr.Item("CHEMIN_PHOTO") Is System.DBNull.Value Then i.PathImageItem = _dr.GetString("CHEMIN_PHOTO") Else i.PathImageItem = ""
                     If System.IO.File.Exists(i.PathImageItem) Then i.ImageItem = Image.FromFile(i.PathImageItem) Else i.ImageItem = Nothing
-                    If Not _dr.Item("NOM") Is System.DBNull.Value Then i.Nom = _dr.GetString("NOM") Else i.Nom = Nothing
-                    If Not _dr.Item("PRENOM") Is System.DBNull.Value Then i.Prenom = _dr.GetString("PRENOM") Else i.Prenom = Nothing
-                    If Not _dr.Item("ID_FONCTION") Is System.DBNull.Value Then i.IdFonctionPersonne = _dr.GetInt16("ID_FONCTION") Else i.IdFonctionPersonne = 0
-                    If Not _dr.Item("DATE_NAISSANCE") Is System.DBNull.Value Then i.DateNaissance = _dr.GetDateTime("DATE_NAISSANCE") Else i.DateNaissance = Date.MinValue
-                    If Not _dr.Item("FR_LU") Is System.DBNull.Value Then i.FR_Lecture_OK = _dr.GetBoolean("FR_LU") Else i.FR_Lecture_OK = False
-                    If Not _dr.Item("FR_ECRIT") Is System.DBNull.Value Then i.FR_Ecriture_OK = _dr.GetBoolean("FR_ECRIT") Else i.FR_Ecriture_OK = False
-                    If Not _dr.Item("FR_PARLER") Is System.DBNull.Value Then i.FR_Parler_OK = _dr.GetBoolean("FR_PARLER") Else i.FR_Parler_OK = False
-                    If Not _dr.Item("EN_LU") Is System.DBNull.Value Then i.EN_Lecture_OK = _dr.GetBoolean("EN_LU") Else i.EN_Lecture_OK = False
-                    If Not _dr.Item("EN_ECRIT") Is System.DBNull.Value Then i.EN_Ecriture_OK = _dr.GetBoolean("EN_ECRIT") Else i.EN_Ecriture_OK = False
-                    If Not _dr.Item("EN_PARLER") Is System.DBNull.Value Then i.EN_Parler_OK = _dr.GetBoolean("EN_PARLER") Else i.EN_Parler_OK = False
-                    If Not _dr.Item("ES_LU") Is System.DBNull.Value Then i.ES_Lecture_OK = _dr.GetBoolean("ES_LU") Else i.ES_Lecture_OK = False
-                    If Not _dr.Item("ES_ECRIT") Is System.DBNull.Value Then i.ES_Ecriture_OK = _dr.GetBoolean("ES_ECRIT") Else i.ES_Ecriture_OK = False
-                    If Not _dr.Item("ES_PARLER") Is System.DBNull.Value Then i.ES_Parler_OK = _dr.GetBoolean("ES_PARLER") Else i.ES_Parler_OK = False
-                    If Not _dr.Item("DE_LU") Is System.DBNull.Value Then i.DE_Lecture_OK = _dr.GetBoolean("DE_LU") Else i.DE_Lecture_OK = False
-                    If Not _dr.Item("DE_ECRIT") Is System.DBNull.Value Then i.DE_Ecriture_OK = _dr.GetBoolean("DE_ECRIT") Else i.DE_Ecriture_OK = False
-                    If Not _dr.Item("DE_PARLER") Is System.DBNull.Value Then i.DE_Parler_OK = _dr.GetBoolean("DE_PARLER") Else i.DE_Parler_OK = False
-                    If Not _dr.Item("PERMIS_A") Is System.DBNull.Value Then i.Permis_A_OK = _dr.GetBoolean("PERMIS_A") Else i.Permis_A_OK = False
-                    If Not _dr.Item("PERMIS_B") Is System.DBNull.Value Then i.Permis_B_OK = _dr.GetBoolean("PERMIS_B") Else i.Permis_B_OK = False
-                    If Not _dr.Item("PERMIS_C") Is System.DBNull.Value Then i.Permis_C_OK = _dr.GetBoolean("PERMIS_C") Else i.Permis_C_OK = False
-                    If Not _dr.Item("PERMIS_D") Is System.DBNull.Value Then i.Permis_D_OK = _dr.GetBoolean("PERMIS_D") Else i.Permis_D_OK = False
-                    If Not _dr.Item("CACES_1") Is System.DBNull.Value Then i.Permis_CACES1_OK = _dr.GetBoolean("CACES_1") Else i.Permis_CACES1_OK = False
-                    If Not _dr.Item("CACES_2") Is System.DBNull.Value Then i.Permis_CACES2_OK = _dr.GetBoolean("CACES_2") Else i.Permis_CACES2_OK = False
-                    If Not _dr.Item("CACES_3") Is System.DBNull.Value Then i.Permis_CACES3_OK = _dr.GetBoolean("CACES_3") Else i.Permis_CACES3_OK = False
-                    If Not _dr.Item("CACES_4") Is System.DBNull.Value Then i.Permis_CACES4_OK = _dr.GetBoolean("CACES_4") Else i.Permis_CACES4_OK = False
-                    If Not _dr.Item("CACES_5") Is System.DBNull.Value Then i.Permis_CACES5_OK = _dr.GetBoolean("CACES_5") Else i.Permis_CACES5_OK = False
-                    If Not _dr.Item("CACES_6") Is System.DBNull.Value Then i.Permis_CACES6_OK = _dr.GetBoolean("CACES_6") Else i.Permis_CACES6_OK = False
-                    If Not _dr.Item("VOL_ATPL") Is System.DBNull.Value Then i.Permis_Avion_ATPL_OK = _dr.GetBoolean("VOL_ATPL") Else i.Permis_Avion_ATPL_OK = False
-                    If Not _dr.Item("VOL_PPL") Is System.DBNull.Value Then i.Permis_Avion_PPL_OK = _dr.GetBoolean("VOL_PPL") Else i.Permis_Avion_PPL_OK = False
-                    If Not _dr.Item("VOL_CPL") Is System.DBNull.Value Then i.Permis_Avion_CPL_OK = _dr.GetBoolean("VOL_CPL") Else i.Permis_Avion_CPL_OK = False
-                    If Not _dr.Item("BAFA") Is System.DBNull.Value Then i.BAFA_OK = _dr.GetBoolean("BAFA") Else i.BAFA_OK = False
-                    If Not _dr.Item("BAFD") Is System.DBNull.Value Then i.BAFD_OK = _dr.GetBoolean("BAFD") Else i.BAFD_OK = False
-                    If Not _dr.Item("NIV_COLLEGE") Is System.DBNull.Value Then i.NivCollege_OK = _dr.GetBoolean("NIV_COLLEGE") Else i.NivCollege_OK = False
-                    If Not _dr.Item("NIV_CAP") Is System.DBNull.Value Then i.NivCAP_OK = _dr.GetBoolean("NIV_CAP") Else i.NivCAP_OK = False
-                    If Not _dr.Item("NIV_BEP") Is System.DBNull.Value Then i.NivBEP_OK = _dr.GetBoolean("NIV_BEP") Else i.NivBEP_OK = False
-                    If Not _dr.Item("NIV_BACPRO") Is System.DBNull.Value Then i.NivBACPRO_OK = _dr.GetBoolean("NIV_BACPRO") Else i.NivBACPRO_OK = False
-                    If Not _dr.Item("NIV_BAC") Is System.DBNull.Value Then i.NivBAC_OK = _dr.GetBoolean("NIV_BAC") Else i.NivBAC_OK = False
-                    If Not _dr.Item("NIV_BAC2") Is System.DBNull.Value Then i.NivBAC2_OK = _dr.GetBoolean("NIV_BAC2") Else i.NivBAC2_OK = False
-                    If Not _dr.Item("NIV_BAC3") Is System.DBNull.Value Then i.NivBAC3_OK = _dr.GetBoolean("NIV_BAC3") Else i.NivBAC3_OK = False
-                    If Not _dr.Item("NIV_BAC4") Is System.DBNull.Value Then i.NivBAC4_OK = _dr.GetBoolean("NIV_BAC4") Else i.NivBAC4_OK = False
-                    If Not _dr.Item("NIV_BAC5") Is System.DBNull.Value Then i.NivBAC5_OK = _dr.GetBoolean("NIV_BAC5") Else i.NivBAC5_OK = False
-                    If Not _dr.Item("NIV_BAC8") Is System.DBNull.Value Then i.NivBAC8_OK = _dr.GetBoolean("NIV_BAC8") Else i.NivBAC8_OK = False
+                    LitColonnesPersonne(_dr, i)
 
                     i.AdressePersonne.IdAdresse = _dr.GetInt32("ID_ADRESSE")
                     i.AdressePersonne.IdItem = _dr.GetInt32("ID_ITEM")
