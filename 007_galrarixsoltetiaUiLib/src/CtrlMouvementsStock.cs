@@ -44,13 +44,13 @@ namespace galrarix.soltetia.UiLib
     public ParametrageGeneral AppContext { get => m_AppContext; set => m_AppContext = value; }
     public string TitreFormulaire { get => m_TitreFormulaire; set => m_TitreFormulaire = value; }
     /// <summary>
-    /// Filter fields used by ShowMouvementStock; the date pickers and item combo never write to
-    /// them, so the query ignores the on-screen selection.
+    /// Filter fields used by ShowMouvementStock, which fills them from the date pickers and the
+    /// item combo before each query, so the query follows the on-screen selection.
     /// </summary>
     DateTime m_DateDebutFiltre = new DateTime(2020, 1, 4);
     /// <summary>
-    /// End bound is the last second of its day (23:59:59), so movements timed late that day fall
-    /// inside the range.
+    /// Starting end bound is the last second of its day (23:59:59); ShowMouvementStock replaces it
+    /// with the end picker's date and time.
     /// </summary>
     DateTime m_DateFinFiltre = new DateTime(2020, 1, 14, 23, 59, 59);
     int m_IdItemFiltre = 3;
@@ -244,6 +244,9 @@ namespace galrarix.soltetia.UiLib
     public void ShowMouvementStock()
     {
       MouvementStockFiltre oFilter = new MouvementStockFiltre();
+      m_DateDebutFiltre = CtrlDTP_DebutLoc.GetDateTime();
+      m_DateFinFiltre = CtrlDTP_FinLoc.GetDateTime();
+      m_IdItemFiltre = CboItems1.SelectedItem != null ? CboItems1.SelectedItem.IdItem : 0;
 
       oFilter.DateDebutPriseEnCompteEvt = m_DateDebutFiltre;
       oFilter.DateFinPriseEnCompteEvt = m_DateFinFiltre;
