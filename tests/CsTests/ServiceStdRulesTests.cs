@@ -163,5 +163,28 @@ namespace galrarix.soltetia.Tests
             // Friday 10:00 to Sunday 09:00 takes the Saturday and the Sunday: one weekend.
             Assert.Equal(1m, helper.Qty(Contrat(new DateTime(2026, 3, 6, 10, 0, 0), new DateTime(2026, 3, 8, 9, 0, 0), (short)FrequenceTarificationEnum.Weekend), o));
         }
+
+        [Fact]
+        public void EachDurationOfEachTierGivesItsOwnBaseRate()
+        {
+            // Rate = duration id, plus 10 for tier B and 20 for tier C.
+            var t = new TarifsBaseItem
+            {
+                Tarif_DemiH_A = 1m, Tarif_1H_A = 2m, Tarif_DemiJ_A = 3m, Tarif_1J_A = 4m, Tarif_3J_A = 5m,
+                Tarif_5J_A = 6m, Tarif_Semaine_A = 7m, Tarif_Mois_A = 8m, Tarif_Trimestre_A = 9m, Tarif_Annee_A = 10m,
+                Tarif_DemiH_B = 11m, Tarif_1H_B = 12m, Tarif_DemiJ_B = 13m, Tarif_1J_B = 14m, Tarif_3J_B = 15m,
+                Tarif_5J_B = 16m, Tarif_Semaine_B = 17m, Tarif_Mois_B = 18m, Tarif_Trimestre_B = 19m, Tarif_Annee_B = 20m,
+                Tarif_DemiH_C = 21m, Tarif_1H_C = 22m, Tarif_DemiJ_C = 23m, Tarif_1J_C = 24m, Tarif_3J_C = 25m,
+                Tarif_5J_C = 26m, Tarif_Semaine_C = 27m, Tarif_Mois_C = 28m, Tarif_Trimestre_C = 29m, Tarif_Annee_C = 30m
+            };
+            var helper = new Tarification2018Helper();
+            for (short tier = (short)TypeTarifEnum.TarifA; tier <= (short)TypeTarifEnum.TarifC; tier++)
+            {
+                for (short duree = (short)FrequenceTarificationEnum.Demi_Heure; duree <= (short)FrequenceTarificationEnum.Annee; duree++)
+                {
+                    Assert.Equal(duree + 10m * (tier - 1), helper.GetTarifBaseItem(t, duree, tier));
+                }
+            }
+        }
     }
 }
