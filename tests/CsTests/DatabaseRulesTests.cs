@@ -188,6 +188,16 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void DisplayItemGroupMaxIdIsReadFromItsOwnTable()
+        {
+            IServiceDisplayItemGroup svc = ServiceFactory.CreateServiceDisplayItemGroup();
+            db.Exec("INSERT INTO caution (ID_CAUTION, MONTANT) VALUES (9000, 500)");
+            svc.InsertDisplayItemGroup(new DisplayItemGroup { IdGroup = 7, Display = true });
+
+            Assert.Equal(7, svc.GetMaxId());
+        }
+
+        [Fact]
         public void RentalConflictsWhenOverlappingBookingsExceedTheStock()
         {
             int item = db.Exec("INSERT INTO item (LIBELLE, ID_GROUP, STOCK_QTY) VALUES ('Barrière', 1, 10)");
