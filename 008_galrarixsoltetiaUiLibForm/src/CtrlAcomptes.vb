@@ -89,9 +89,8 @@ Public Class CtrlAcomptes
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             pCtrlAcompte.updateAcompte()
             Dim tmpAcompte = pCtrlAcompte.CurrentAcompte
-            svc.InsertAcompte(tmpAcompte)
             ' Récupère le Id de l'acompte inséré
-            tmpAcompte.IdAcompte = svc.GetMaxId
+            tmpAcompte.IdAcompte = svc.InsertAcompte(tmpAcompte)
             ' Adding to the bound list shows the new row without a reload. m_Acomptes is set only
             ' by ShowAcomptes, so ShowAcomptes must run before Ajouter or Supprimer.
             m_Acomptes.Add(tmpAcompte)

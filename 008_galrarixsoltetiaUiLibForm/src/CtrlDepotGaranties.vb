@@ -102,10 +102,8 @@ Public Class CtrlDepotGaranties
             DepotGarantieCtrl.updateDepotGarantie()
             Dim tmp As DepotGarantie = DepotGarantieCtrl.CurrentDepotGarantie
             ' The deposit is inserted before it is added to the grid, so a failed insert leaves
-            ' the list unchanged.
-            svc.InsertDepotGarantie(tmp)
-            ' The id is read back from the service's current maximum after the insert.
-            tmp.IdDepotGarantie = svc.GetMaxId()
+            ' the list unchanged. Its id is the one the insert gave the new row.
+            tmp.IdDepotGarantie = svc.InsertDepotGarantie(tmp)
             m_DepotGaranties.Add(tmp)
         End If
         End Using

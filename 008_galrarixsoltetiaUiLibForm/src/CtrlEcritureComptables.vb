@@ -173,10 +173,9 @@ Public Class CtrlEcritureComptables
             ctrl.updateEcritureComptable()
             Dim tmpEcritureComptable As EcritureComptable = ctrl.CurrentEcritureComptable
             '
-            m_svcFact2018.InsertEcritureComptable(tmpEcritureComptable)
-            ' The Id is read back as the highest stored Id after the insert, so later updates and
-            ' deletes of this row use the stored Id.
-            tmpEcritureComptable.Id = m_svcFact2018.GetMaxIdEcritureComptable()
+            ' The Id is the one the insert gave the new row, so later updates and deletes of this
+            ' row use the stored Id.
+            tmpEcritureComptable.Id = m_svcFact2018.InsertEcritureComptable(tmpEcritureComptable)
             ' Before the first search there is no list. The entry is saved but only appears after
             ' the next search.
             If m_EcritureComptables IsNot Nothing Then

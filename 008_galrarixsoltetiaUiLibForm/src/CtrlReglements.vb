@@ -105,10 +105,9 @@ Public Class CtrlReglements
         If tmpExitStatus = Windows.Forms.DialogResult.OK Then
             tmpCtrl.updateReglement()
             Dim tmpReglement As Reglement = tmpCtrl.CurrentReglement
-            m_svcFact2018.InsertReglement(tmpReglement)
-            ' InsertReglement does not hand back the new id, so it is read back as the highest
-            ' stored id before the payment is posted and added to the grid.
-            tmpReglement.IdReglement = m_svcFact2018.GetMaxIdReglement()
+            ' InsertReglement hands back the new id, which the payment takes before it is posted
+            ' and added to the grid.
+            tmpReglement.IdReglement = m_svcFact2018.InsertReglement(tmpReglement)
             Dim tmpMsgErreur As String = ""
             m_helperFact2018.IntegrerReglementEnCompta(tmpReglement, tmpMsgErreur)
             ' A posting error is only shown; the payment stays saved and the balance below is

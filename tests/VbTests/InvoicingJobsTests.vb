@@ -1,10 +1,12 @@
 Imports System.Globalization
+Imports System.Threading.Tasks
 Imports System.Windows.Forms
 Imports galrarix.soltetia.CoreStd
 Imports galrarix.soltetia.Data
 Imports galrarix.soltetia.Printing
 Imports galrarix.soltetia.ServiceStd
 Imports galrarix.soltetia.UiLibForm
+Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
@@ -47,6 +49,36 @@ Public Class InvoicingJobsTests
     Public Sub DownPaymentIsAddedEditedAndDeletedFromItsList()
         Dim liste As New CtrlAcomptes With {.TitreFormulaire = "Gestion des acomptes ..."}
         Cycle(Of CtrlAcompte)(liste, AddressOf liste.ShowAcomptes, "CboTypeAcompte1", Function() ServiceFactory.CreateServiceAcompte().GetAcompteList())
+    End Sub
+
+    <Fact>
+    Public Sub SecurityDepositAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlDepotGaranties()
+        liste.ShowDepotGaranties()
+        AjoutPendantCeluiDUnAutre("depot_garantie", "ID_DEPOT_GARANTIE",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlDepotGarantie)(
+                    Sub(c)
+                        Texte(c, "txtMontant", "80")
+                        Membre(c, "CboTypeDepotGarantie1").SelectCautionTypeById(1)
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdDepotGarantie)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub DownPaymentAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlAcomptes()
+        liste.ShowAcomptes()
+        AjoutPendantCeluiDUnAutre("acompte", "ID_ACOMPTE",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlAcompte)(
+                    Sub(c)
+                        Texte(c, "txtMontant", "80")
+                        Membre(c, "CboTypeAcompte1").SelectCautionTypeById(1)
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdAcompte)
+            End Function)
     End Sub
 
     <Fact>
@@ -190,6 +222,26 @@ Public Class InvoicingJobsTests
     End Function
 
     <Fact>
+    Public Sub AccountingEntryAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlEcritureComptables With {.AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        Texte(liste, "txtNumFacture", "F-0920")
+        liste.ShowEcritureComptables()
+        AjoutPendantCeluiDUnAutre("fact2018_ecriture", "ID",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlEcritureComptable)(
+                    Sub(c)
+                        Texte(c, "txtLibelle", "Facture F-0920")
+                        Texte(c, "txtNumEcriture", "4")
+                        Texte(c, "txtRefPiece", "F-0920")
+                        Texte(c, "txtCodeComptable", "411000")
+                        Texte(c, "txtDebit", "80")
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().Id)
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub InvoiceListShowsItsTypeFiltersExportsAndDeletes()
         Dim helper As New Facture2018Helper() With {.AppContext = New ParametrageGeneral()}
         For Each doc In {("F-0100", FactureTypeEnum.Facture), ("F-0101", FactureTypeEnum.Facture), ("D-0001", FactureTypeEnum.Devis)}
@@ -278,6 +330,25 @@ Public Class InvoicingJobsTests
         Assert.Equal(120D, Entete(idEntete).RestantARegler)
     End Sub
 
+    <Fact>
+    Public Sub PaymentAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0220", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
+            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
+        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Dim liste As New CtrlReglements With {.AppContext = New ParametrageGeneral()}
+        liste.ShowReglements()
+        AjoutPendantCeluiDUnAutre("fact2018_reglement", "ID_REGLEMENT",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlReglement)(
+                    Sub(c)
+                        Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
+                        Texte(c, "txtLibelle", "Acompte")
+                        Texte(c, "txtMontant", "50")
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdReglement)
+            End Function)
+    End Sub
+
     ''' <summary>
     ''' What the menu's list screens of cautions, earnest money, deposits and down payments offer:
     ''' add an amount of a type, reopen, edit it, reopen, delete it; each step read back from the
@@ -306,6 +377,44 @@ Public Class InvoicingJobsTests
         montrer()
         Assert.Empty(Lignes(liste))
         Assert.Empty(lire())
+    End Sub
+
+    ''' <summary>
+    ''' A list screen adds a row while another user adds one to the same table: the other user's
+    ''' open transaction has read the whole table for update, so the screen's insert takes its id
+    ''' and waits; the other user then inserts and commits, and the screen goes on. The id the
+    ''' screen gives its new row must be its own, not the other user's. The rows of both are then
+    ''' deleted.
+    ''' </summary>
+    Private Shared Sub AjoutPendantCeluiDUnAutre(table As String, cle As String, ajouter As Func(Of Integer))
+        Dim prochainId = "SELECT AUTO_INCREMENT FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = '" & table & "'"
+        Using autre As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base & ";"),
+              veille As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base & ";")
+            autre.Open()
+            veille.Open()
+            Dim premier = CLng(New MySqlCommand(prochainId, veille).ExecuteScalar())
+            Dim tx = autre.BeginTransaction()
+            Call New MySqlCommand("SELECT * FROM `" & table & "` FOR UPDATE", autre, tx).ExecuteReader().Close()
+            Dim autreAjout = Task.Run(Function()
+                                          ' The other user inserts once the screen's insert has taken its id.
+                                          Dim limite = Date.Now.AddSeconds(30)
+                                          While CLng(New MySqlCommand(prochainId, veille).ExecuteScalar()) = premier AndAlso Date.Now < limite
+                                              Threading.Thread.Sleep(20)
+                                          End While
+                                          Dim cmd As New MySqlCommand("INSERT INTO `" & table & "` () VALUES ()", autre, tx)
+                                          cmd.ExecuteNonQuery()
+                                          tx.Commit()
+                                          Return CInt(cmd.LastInsertedId)
+                                      End Function)
+            Try
+                Dim idEcran = ajouter()
+                Assert.True(autreAjout.Wait(30000))
+                Assert.NotEqual(autreAjout.Result, idEcran)
+            Finally
+                autreAjout.Wait(30000)
+                Call New MySqlCommand("DELETE FROM `" & table & "` WHERE `" & cle & "` >= " & premier, veille).ExecuteNonQuery()
+            End Try
+        End Using
     End Sub
 
     ''' <summary>
