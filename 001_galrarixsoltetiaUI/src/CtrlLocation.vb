@@ -721,9 +721,8 @@ Public Class CtrlLocation
                     svcClient = ServiceFactory.CreateServiceClient
 
 
-                    ' The new client's id is taken as the highest id after the insert.
-                    svcClient.InsertClient(Client)
-                    Client.idClient = svcClient.GetMaxId
+                    ' The new client's id is the one the database gave its insert.
+                    Client.idClient = svcClient.InsertClient(Client)
 
                     '############ Actualisation de la liste Client ####################
                     Me.CboClient1.Clients = Nothing
