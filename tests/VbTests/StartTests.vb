@@ -51,6 +51,27 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UpdateWhoseScriptFailsEndsTheWorkerInError()
+        ' The update runs over a connection the server no longer grants: each script fails.
+        Dim avant = File.ReadAllText(m_base.SettingsFile)
+        Dim mdi As New MDIPrincipal()
+        Try
+            m_svc.UpdateConnectionStringComplete(TestDatabase.Light, TestDatabase.Base & "_perdue")
+            ' What ExecuteSQLUpdateBdd gives the worker before UpdateBddInstallation starts it.
+            For Each champ In {("m_AncienneVersionSQL", CObj(99)), ("m_NouvelleVersionSQL", CObj(100)), ("strRapport", CObj(New Text.StringBuilder()))}
+                GetType(MDIPrincipal).GetField(champ.Item1, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mdi, champ.Item2)
+            Next
+            Dim travail = GetType(MDIPrincipal).GetMethod("BgwDoWorkUpdateBddInstall", BindingFlags.Instance Or BindingFlags.NonPublic)
+            ' Only an exception leaving DoWork gives the completed handler an e.Error; else it reports success.
+            Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() travail.Invoke(mdi, {Nothing, New ComponentModel.DoWorkEventArgs(3)}))
+            Assert.Equal("La connexion vers la base de données n'a pas pu être établie", ex.InnerException.Message)
+        Finally
+            File.WriteAllText(m_base.SettingsFile, avant)
+            mdi.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShippedSettingsFileReadsAsTheFirstStartNeedsIt()
         Dim avant = File.ReadAllText(m_base.SettingsFile)
         Try
