@@ -209,6 +209,27 @@ Public Class PlanningJobsTests
                      Dessin("DessineInfosDescriptifBienImmo", New BienImmobilier() With {.EquipementBebeOK = True})))
     End Sub
 
+    <Fact>
+    Public Sub GenericItemToolTipShowsTheEighthFieldsOwnValue()
+        ' Eight labelled fields; only the eighth value differs between the two items.
+        Dim dessine = Function(huitieme As String) As Byte()
+                          Dim it As New GenericItem() With {.Libelle = "Cabane de chantier", .Champ8Value = huitieme}
+                          For i = 1 To 8
+                              CallByName(it, "Champ" & i & "Libelle", CallType.Let, "Champ " & i)
+                              If i < 8 Then CallByName(it, "Champ" & i & "Value", CallType.Let, "valeur " & i)
+                          Next
+                          Using planning As New CtrlImgPlanningMensuelMulti(), image As New Bitmap(600, 400), g = Graphics.FromImage(image), police As New Font("Verdana", 8)
+                              Dim e As New DrawToolTipEventArgs(g, Nothing, planning, New Rectangle(0, 0, 600, 400), "", Color.WhiteSmoke, Color.Black, police)
+                              GetType(CtrlImgPlanningAbstract).GetMethod("RempliTootipWithGenericItem", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(planning, {it, New CtrlImgPlanningAbstract.PersoTooltipEventArgs(it, e)})
+                              Using flux As New IO.MemoryStream()
+                                  image.Save(flux, Imaging.ImageFormat.Bmp)
+                                  Return flux.ToArray()
+                              End Using
+                          End Using
+                      End Function
+        Assert.False(dessine("4 m²").SequenceEqual(dessine("9 m²")))
+    End Sub
+
     ''' <summary>
     ''' The user's way through a list screen: Add with the fields typed and OK, reopen; Modify on
     ''' that row, reopen; Delete on that row answered Yes, reopen. Each reopen reads the database.
