@@ -240,7 +240,7 @@ Partial Public Class CtrlCommonDataGrid
                 If Not tmpCtrlFact.CurrentFacture2018 Is Nothing Then
                     If tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = StatutFactureEnum.FactureDesactivee Then
                         System.Windows.Forms.MessageBox.Show("Modification interdite : impossible de modifier une facture ayant le statut 'désactivé' ")
-                    ElseIf tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = 4 Then
+                    ElseIf tmpCtrlFact.CurrentFacture2018.FactEntete.Statut = StatutFactureEnum.AvoirAutoForDesactiveFacture Then
                         System.Windows.Forms.MessageBox.Show("Modification interdite : impossible de modifier une facture ayant le statut 'avoir automatique' ")
                     Else
                         Dim tmpId As Integer = Me.m_helperFact2018.SaveFacture(tmpCtrlFact.CurrentFacture2018)
