@@ -70,8 +70,15 @@ Public Class CtrlPeriodeNonFacturable
         Dim retour = True
 
         ' Dates are checked first. The confirmation prompt only appears once both dates are set
-        ' and in order, so the user is never asked to confirm an invalid period.
+        ' and in order and the rental number, if any, is a whole number, so the user is never asked
+        ' to confirm an invalid period.
         retour = retour And CheckDate()
+        If Me.txtIdEvt.Text <> "" AndAlso Not Integer.TryParse(Me.txtIdEvt.Text, Nothing) Then
+            Me.ErrorProvider1.SetError(Me.txtIdEvt, "Le format saisi est incorrect")
+            retour = False
+        Else
+            Me.ErrorProvider1.SetError(Me.txtIdEvt, String.Empty)
+        End If
 
         If retour Then
             retour = retour And AvertiSiPasDeRestriction()

@@ -448,6 +448,14 @@ Public Class InvoicingJobsTests
         periodes.ShowPeriodeNonFacturables()
         Assert.Equal("La date de fin doit être supérieure à la date de début", Refuse(Of CtrlPeriodeNonFacturable)(AddressOf periodes.Ajouter, "CtrlDateTimePikerFin",
             Sub(c) Membre(c, "CtrlDateTimePikerFin").SetDateTime(Date.Today)))
+        ' A rental number that is not a number, on an item (so that no confirmation is asked).
+        Dim groupe As New Item() With {.Libelle = "Groupe 20 kVA", .IdItemGroup = 1, .StockQty = 1}
+        ItemData.Insert(groupe)
+        Assert.Equal("Le format saisi est incorrect", Refuse(Of CtrlPeriodeNonFacturable)(AddressOf periodes.Ajouter, "txtIdEvt",
+            Sub(c)
+                Membre(c, "CboItems1").SelectItemById(groupe.IdItem)
+                Texte(c, "txtIdEvt", "12a")
+            End Sub))
         Assert.Empty(ServiceFactory.CreateServicePeriodeNonFacturable().GetPeriodeNonFacturableList(New PeriodeNonFacturableFiltre()))
 
         Dim modeles As New CtrlModeleTarifications(SourceModeleTarificationEnum.Livraison) With {.AppContext = New ParametrageGeneral()}
