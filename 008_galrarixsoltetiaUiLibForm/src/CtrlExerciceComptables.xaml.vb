@@ -452,9 +452,9 @@ Public Class CtrlExerciceComptables
                 Dim tmpExerciceComptable As ExerciceComptable = TryCast(DataGridView1.SelectedItem, ExerciceComptable)
                 If tmpExerciceComptable IsNot Nothing Then
                     Dim EstExerciceCourant As Boolean? = checkBox.IsChecked
-                    ' Only a check on a row not yet marked current is saved. Unchecking saves
-                    ' nothing here and only refreshes the rows.
-                    If EstExerciceCourant IsNot Nothing AndAlso EstExerciceCourant = True AndAlso tmpExerciceComptable.EstExerciceCourant = False Then
+                    ' Only a check is saved; the two-way binding has already set the row's flag
+                    ' when Click fires. Unchecking saves nothing here and only refreshes the rows.
+                    If EstExerciceCourant IsNot Nothing AndAlso EstExerciceCourant = True Then
                         tmpExerciceComptable.EstExerciceCourant = True
                         ' The Id is passed so that this row keeps its flag. Every other row marked
                         ' current is cleared and saved one at a time before this row is saved, so
