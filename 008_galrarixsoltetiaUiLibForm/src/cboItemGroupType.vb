@@ -127,6 +127,11 @@ Public Class cboItemGroupType
 
         Me.m_ItemGroupTypes = lst
 
+        ' Runs before the combo is filled, which takes each item's text as it is added. It renames
+        ' the matching items of the caller's list in place and then swaps in a new list holding the
+        ' same items in the same order.
+        Me.ChangeLibelleElementGeneric()
+
         ' On ajoute un élément aucun
         Dim lstVue As New ItemGroupTypeList(Me.m_ItemGroupTypes)
 
@@ -139,10 +144,6 @@ Public Class cboItemGroupType
             .DisplayMember = "libelle"
             .ValueMember = "IdItemGroupType"
         End With
-
-        ' Runs after the combo is filled. It renames the matching items of the caller's list in
-        ' place and then swaps in a new list holding the same items in the same order.
-        Me.ChangeLibelleElementGeneric()
 
     End Sub
 
