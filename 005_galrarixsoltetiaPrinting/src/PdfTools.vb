@@ -250,7 +250,7 @@ Public Class PdfTools
 
     End Sub
 
-    Public Sub DessineText(ByVal sMonText As String, ByVal iXDebut As Double, ByVal iYDebut As Double, ByVal iXFin As Double, ByVal iYFin As Double, _
+    Public Sub DessineText(ByVal _g As XGraphics, ByVal sMonText As String, ByVal iXDebut As Double, ByVal iYDebut As Double, ByVal iXFin As Double, ByVal iYFin As Double, _
                            Optional ByVal iCouleurText As Integer = 9)
         'PointD pour integre des valeurs decimales
 
@@ -273,7 +273,7 @@ Public Class PdfTools
         Dim couleur As XBrush = appliqueCouleur(iCouleurText)
 
 
-        gfx.DrawString(sMonText, m_FontDefaut, couleur, New XRect(iXDebut, iYDebut, iXFin, iYFin), XStringFormats.TopLeft)
+        _g.DrawString(sMonText, m_FontDefaut, couleur, New XRect(iXDebut, iYDebut, iXFin, iYFin), XStringFormats.TopLeft)
 
     End Sub
 

@@ -210,6 +210,24 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The page-number text of a new document is drawn with the page's graphics, counted back
+    ''' from the bottom right corner.
+    ''' </summary>
+    <Fact>
+    Public Sub TextIsDrawnOnThePageFromItsCorner()
+        Dim outil As New PdfTools()
+        Dim doc As PdfDocument = outil.CreateNewPdfDocument("Contrat", 1)
+        Using g = XGraphics.FromPdfPage(doc.Pages(0))
+            outil.DessineText(g, "Page 1 / 1", -80, -30, 60, 12)
+        End Using
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_texte.pdf")
+        doc.Save(fichier)
+        Dim texte As String = Nothing
+        Pdf.Lit(fichier, texte)
+        Assert.Contains("Page 1 / 1", texte)
+    End Sub
+
+    ''' <summary>
     ''' The complement block keeps its VAT lines, printed after the manual entries and before the
     ''' down payment.
     ''' </summary>
