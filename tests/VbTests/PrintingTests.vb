@@ -98,6 +98,29 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' A titled column 8 of the rented items that the options hide stays off the contract,
+    ''' while column 9 is still shown.
+    ''' </summary>
+    <Fact>
+    Public Sub ContractLeavesOutTheHiddenColumn8()
+        Dim helper As New FacturationHelper() With {.AppContext = New ParametrageGeneral()}
+        Dim master As MasterContratLocation = helper.CreateMasterContratLocation(EcritLocation())
+        master.AppContext = helper.AppContext
+        Dim o As OptionsPrinting = Options(helper.AppContext)
+        o.ElementLouerTitreCol8 = "Compteur"
+        o.AfficherElementLouerCol8 = False
+        o.AfficherElementLouerCol9 = True
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_colonne8.pdf")
+
+        Dialogues.Repond(fichier, Sub() Call New MasterContratLoc3BlocSimplifierPrinting().createDocumentAImprimer(master, o))
+
+        Dim texte As String = Nothing
+        Pdf.Lit(fichier, texte)
+        Assert.Contains("Nb Elément", texte)
+        Assert.DoesNotContain("Compteur", texte)
+    End Sub
+
+    ''' <summary>
     ''' The job's progress window is closed, not just hidden, once the contract is shown.
     ''' </summary>
     <Fact>
