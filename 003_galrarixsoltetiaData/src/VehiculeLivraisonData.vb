@@ -179,8 +179,9 @@ Public Class VehiculeLivraisonData
             cmd.Parameters.AddWithValue("@REMARQUE", value.Remarque)
             cmd.Parameters("@REMARQUE").Direction = ParameterDirection.Input
 
-            ' Returns the affected row count, normally 1.
-            Return cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
+            ' Returns the id generated for this insert, taken from this command.
+            Return CInt(cmd.LastInsertedId)
         Catch myerror As MySqlException
             Throw New Exception("Error request inserting to Database: " & myerror.Message)
         Finally

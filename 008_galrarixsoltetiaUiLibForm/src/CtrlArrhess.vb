@@ -74,10 +74,8 @@ Public Class CtrlArrhess
         If (frmAjouter.ShowDialog = DialogResult.OK) Then
             tmpCtrlArrhes.updateArrhes()
             Dim tmpArrhes = tmpCtrlArrhes.CurrentArrhes
-            Me.svc.InsertArrhes(tmpArrhes)
-            ' The id is read back from the service after the insert, so the insert must come
-            ' first.
-            tmpArrhes.IdArrhes = Me.svc.GetMaxId()
+            ' The id is the one the insert gave the new row.
+            tmpArrhes.IdArrhes = Me.svc.InsertArrhes(tmpArrhes)
             ' Needs ShowArrhess to have run first; otherwise the list is Nothing and the button
             ' handler reports the error.
             Me.m_Arrhess.Add(tmpArrhes)

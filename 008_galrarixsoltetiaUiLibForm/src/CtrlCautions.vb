@@ -79,10 +79,9 @@ Public Class CtrlCautions
             ' CurrentCaution is read.
             formCaution.updateCaution()
             Dim newCaution As Caution = formCaution.CurrentCaution
-            svc.InsertCaution(newCaution)
-            ' The id is read back from the service right after the insert and set before the row
-            ' is added, so the new row carries it.
-            newCaution.IdCaution = svc.GetMaxId()
+            ' The id is the one the insert gave the new row, set before the row is added, so the
+            ' new row carries it.
+            newCaution.IdCaution = svc.InsertCaution(newCaution)
             m_Cautions.Add(newCaution)
         End If
         End Using

@@ -142,11 +142,9 @@ Public Class CtrlClients
                     ' are not copied into the client.
                     CtrlClientUI.updateClient()
                     Dim tmpClient As galrarix.soltetia.CoreStd.Client = CtrlClientUI.CurrentClient
-                    ' The insert must come before GetMaxId, because the id is taken as the highest
-                    ' id after the insert. The list is only updated once the service call has
-                    ' succeeded.
-                    svc.InsertClient(tmpClient)
-                    tmpClient.idClient = svc.GetMaxId
+                    ' The id is the one the insert gave the new row. The list is only updated once
+                    ' the service call has succeeded.
+                    tmpClient.idClient = svc.InsertClient(tmpClient)
                     m_Clients.Add(tmpClient)
                 End If
                 End Using

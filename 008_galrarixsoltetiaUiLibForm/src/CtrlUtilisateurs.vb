@@ -92,10 +92,8 @@ Public Class CtrlUtilisateurs
             Dim tmpUtilisateur As Utilisateur = ctrl.CurrentUtilisateur
             ' The row is added to the list only after the insert returns, so a failed insert
             ' leaves the grid unchanged.
-            svc.InsertUtilisateur(tmpUtilisateur, False)
-            ' The new id is read back as the highest id after the insert, not returned by
-            ' InsertUtilisateur.
-            tmpUtilisateur.IdUserLogiciel = svc.GetMaxIdUser(False)
+            ' The new id is the one InsertUtilisateur returns for the inserted row.
+            tmpUtilisateur.IdUserLogiciel = svc.InsertUtilisateur(tmpUtilisateur, False)
 
             ' Adding to the bound list is what makes the new row appear in the grid.
             m_Utilisateurs.Add(tmpUtilisateur)

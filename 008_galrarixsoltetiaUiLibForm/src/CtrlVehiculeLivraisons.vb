@@ -134,10 +134,9 @@ Public Class CtrlVehiculeLivraisons : Implements IContainable
             ctrl.updateVehiculeLivraison()
             ' mettre a jour de l'element dans la base
             Dim tmpVehiculeLivraison As VehiculeLivraison = ctrl.CurrentVehiculeLivraison
-            svc.InsertVehiculeLivraison(tmpVehiculeLivraison)
-            ' The new id is read as the highest id after the insert, so this must follow
-            ' InsertVehiculeLivraison. CShort throws if that id exceeds 32767.
-            tmpVehiculeLivraison.id = CShort(svc.GetMaxId())
+            ' The new id is the one the insert gave the row. CShort throws if that id exceeds
+            ' 32767.
+            tmpVehiculeLivraison.id = CShort(svc.InsertVehiculeLivraison(tmpVehiculeLivraison))
             ' Adding to the bound list shows the new row without reloading from the service.
             m_VehiculeLivraisons.Add(tmpVehiculeLivraison)
         End If
