@@ -126,10 +126,8 @@ Public Class CtrlArticleComptables
             tmpCtrl.updateArticleComptable()
             Dim tmpArticleComptable As ArticleComptable = tmpCtrl.CurrentArticleComptable
 
-            m_svcFact2018.InsertArticleComptable(tmpArticleComptable)
-            ' The new Id is taken as the current maximum right after the insert. This only holds
-            ' if no other insert lands between the two calls.
-            tmpArticleComptable.Id = m_svcFact2018.GetMaxIdArticleComptable()
+            ' The new Id is the one the insert gave the new row.
+            tmpArticleComptable.Id = m_svcFact2018.InsertArticleComptable(tmpArticleComptable)
 
             ' Adding to the bound list shows the row without a reload. The same instance also goes
             ' into the contract panel's list, so both panels hold one object.

@@ -125,10 +125,10 @@ Partial Public Class CtrlCboArticleComptableWpf
         If frm.ShowDialog() = DialogResult.OK Then
             tmpCtrlArticle.updateArticleComptable()
             Dim tmpArt As ArticleComptable = tmpCtrlArticle.CurrentArticleComptable
-            m_svcFact2018.InsertArticleComptable(tmpArt)
-            ' The combo is cleared and reloaded before the selection, so the new Id is in the list
-            ' when SelectArticleComptableById runs.
-            tmpArt.Id = m_svcFact2018.GetMaxIdArticleComptable
+            ' The new Id is the one the insert gave the row. The combo is cleared and reloaded
+            ' before the selection, so the new Id is in the list when SelectArticleComptableById
+            ' runs.
+            tmpArt.Id = m_svcFact2018.InsertArticleComptable(tmpArt)
             Me.CboGridArticleComptable1.ClearTextBoxCbo()
             Me.CboGridArticleComptable1.Clear()
             Me.CboGridArticleComptable1.ShowArticleComptable()

@@ -116,9 +116,8 @@ Public Class CtrlCompteComptables
 
             Dim tmpCompteComptable As CompteComptable = ctrl.CurrentCompteComptable
 
-            m_svcFact2018.InsertCompteComptable(tmpCompteComptable)
-            ' The insert does not return the new Id, so it is read back as the highest stored Id.
-            tmpCompteComptable.Id = m_svcFact2018.GetMaxIdCompteComptable()
+            ' The insert returns the Id it gave the new row.
+            tmpCompteComptable.Id = CShort(m_svcFact2018.InsertCompteComptable(tmpCompteComptable))
 
             ' Adding to the bound list makes the new row appear in the grid without reloading.
             m_CompteComptables.Add(tmpCompteComptable)

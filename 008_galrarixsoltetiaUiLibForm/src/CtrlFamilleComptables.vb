@@ -119,10 +119,8 @@ Public Class CtrlFamilleComptables
             If rep = DialogResult.OK Then
                 ctrl.updateFamilleComptable()
                 Dim tmpFamilleComptable As FamilleComptable = ctrl.CurrentFamilleComptable
-                svcFact2018.InsertFamilleComptable(tmpFamilleComptable)
-                ' The new family takes the highest Id stored after the insert. Supprimer later deletes
-                ' by this Id.
-                tmpFamilleComptable.Id = svcFact2018.GetMaxIdFamilleComptable()
+                ' The new family takes the Id its insert gave it. Supprimer later deletes by this Id.
+                tmpFamilleComptable.Id = svcFact2018.InsertFamilleComptable(tmpFamilleComptable)
                 m_FamilleComptables.Add(tmpFamilleComptable)
             End If
         End Using

@@ -125,10 +125,8 @@ Public Class CtrlJournalComptables
 			Dim tmpJournalComptable As JournalComptable = ctrlEditJournalComptable.CurrentJournalComptable
 
 			' Enregistrer dans la BDD
-			m_svcFact2018.InsertJournalComptable(tmpJournalComptable)
-			' The new Id is read back as the service's highest journal Id, so this call must come
-			' after the insert.
-			tmpJournalComptable.Id = m_svcFact2018.GetMaxIdJournalComptable()
+			' The new Id is the one the insert gave the new journal.
+			tmpJournalComptable.Id = m_svcFact2018.InsertJournalComptable(tmpJournalComptable)
 
 			'Ajouter le nouveau journal à la liste => auto-refresh de la datagrid
 			m_JournalComptables.Add(tmpJournalComptable)

@@ -113,11 +113,10 @@ Public Class CtrlModeReglements
             Dim tmpModeReglement As ModeReglement
             ctrlModeReglement.updateModeReglement()
             tmpModeReglement = ctrlModeReglement.CurrentModeReglement
-            m_svcFact2018.InsertModeReglement(tmpModeReglement)
 
-            ' The new id is read back as the highest id in storage, so this must run right after
-            ' InsertModeReglement and before the object is added to the list.
-            tmpModeReglement.Id = m_svcFact2018.GetMaxIdModeReglement
+            ' The new id is the one InsertModeReglement gave the row; it is set before the object
+            ' is added to the list.
+            tmpModeReglement.Id = CShort(m_svcFact2018.InsertModeReglement(tmpModeReglement))
             ' Adding to the bound list shows the new row without reloading the grid.
             m_ModeReglements.Add(tmpModeReglement)
 

@@ -85,10 +85,8 @@ Public Class CtrlTauxTVAs
             ' unchanged.
             ctrlSaisie.updateTauxTVA()
             Dim tmpTauxTVA As TauxTVA = ctrlSaisie.CurrentTauxTVA
-            m_svcFact2018.InsertTauxTva(tmpTauxTVA)
-            ' The Id is read back as the current maximum, so this relies on the insert having
-            ' produced the highest Id.
-            tmpTauxTVA.Id = m_svcFact2018.GetMaxIdTauxTva()
+            ' The Id is the one the insert gave the new row.
+            tmpTauxTVA.Id = m_svcFact2018.InsertTauxTva(tmpTauxTVA)
             Me.m_TauxTVAs.Add(tmpTauxTVA)
         End If
         End Using
