@@ -155,11 +155,8 @@ Public Class CtrlFactLignes : Implements IContainable
             myFormControl.updateFactLigne()
             tmpFactLigne = myFormControl.CurrentFactLigne
 
-            svcFactLigne.InsertFactLigne(tmpFactLigne)
-
-            ' The id is only known after the insert. It is read back as the service's highest id,
-            ' so this must follow InsertFactLigne directly.
-            tmpFactLigne.IdLigne = svcFactLigne.GetMaxId()
+            ' The id is only known after the insert, which returns the id it gave the new row.
+            tmpFactLigne.IdLigne = svcFactLigne.InsertFactLigne(tmpFactLigne)
 
             ' m_FactLignes is the grid's data source, so adding here shows the new row without
             ' reloading.

@@ -1581,10 +1581,8 @@ Public Class CtrlFactureWpf
                     ctrl.updateClient()
                     Dim _client As Client = ctrl.CurrentClient
                     m_svcClient = ServiceFactory.CreateServiceClient
-                    m_svcClient.InsertClient(_client)
-                    ' The new client's Id is read back as the highest Id just after the insert.
-                    ' Nothing should run between the insert and this read.
-                    _client.idClient = m_svcClient.GetMaxId
+                    ' The new client's Id is the one the insert gave the new row.
+                    _client.idClient = m_svcClient.InsertClient(_client)
 
                     'Ajouter le client dans les Combo Box clients de l'interface graphique
                     CboClient1.Clear()
@@ -2252,10 +2250,9 @@ Public Class CtrlFactureWpf
                             If Frmcont.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 ctrlReglement.updateReglement()
                                 Dim _Reglement = ctrlReglement.CurrentReglement
-                                m_svcFact2018.InsertReglement(_Reglement)
-                                ' The new payment's Id is read back as the highest payment Id
-                                ' right after the insert. Posting the payment needs this Id.
-                                _Reglement.IdReglement = m_svcFact2018.GetMaxIdReglement
+                                ' The new payment's Id is the one the insert gave the new row.
+                                ' Posting the payment needs this Id.
+                                _Reglement.IdReglement = m_svcFact2018.InsertReglement(_Reglement)
                                 'Intégration en comptabilité
                                 Dim msgErr As String = ""
                                 ' Posting errors come back as text and are shown. The remaining

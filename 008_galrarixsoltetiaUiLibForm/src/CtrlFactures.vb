@@ -782,10 +782,9 @@ Public Class CtrlFactures
             newCtrl.updateReglement()
 
             Dim tmpReg As Reglement = newCtrl.CurrentReglement
-            m_svcFact2018.InsertReglement(tmpReg)
-            ' The saved payment gets the highest stored payment id before it is integrated into
+            ' The saved payment gets the id its insert gave it before it is integrated into
             ' accounting.
-            tmpReg.IdReglement = m_svcFact2018.GetMaxIdReglement
+            tmpReg.IdReglement = m_svcFact2018.InsertReglement(tmpReg)
             Dim messageIntegrationReglement As String = ""
             m_helperFact2018.IntegrerReglementEnCompta(tmpReg, messageIntegrationReglement)
             ' Integration reports problems through this text; an empty text means nothing is
