@@ -2102,15 +2102,13 @@ namespace galrarix.soltetia.UiLib
                     ctrlClient.PerformLoad();
                     WpfContainer container = new WpfContainer(ctrlClient, UtilisateurDroitEnum.CanUpdateClient, m_AppContext, false);
 
-                    // The new client's id is read back with GetMaxId right after the insert, so it
-                    // assumes the insert produced the highest id.
+                    // The new client's id is the one the insert gave the new row.
                     if (container.ShowDialog() == true)
                     {
                         ctrlClient.UpdateClient();
                         var client = ctrlClient.CurrentClient;
                         m_svcClient = ServiceFactory.CreateServiceClient();
-                        m_svcClient.InsertClient(client);
-                        client.idClient = m_svcClient.GetMaxId();
+                        client.idClient = m_svcClient.InsertClient(client);
 
                         // Clearing Clients forces the combo to reload, so the client just inserted
                         // can be selected.
