@@ -22,11 +22,25 @@ Public Class ConfigurationListsTests
     End Sub
 
     <Fact>
+    Public Sub PaymentModeAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlModeReglements() With {.AppContext = Contexte()}
+        liste.ShowModeReglements()
+        AjoutPendantCeluiDUnAutre(Of CtrlModeReglement)(liste, AddressOf liste.Ajouter, "fact2018_mode_reglement", "ID", {"txtLibelle", "Prélèvement", "txtLibelleCourt", "PRL"})
+    End Sub
+
+    <Fact>
     Public Sub VatRatesAreAddedEditedAndDeletedFromTheirList()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
         PlanningJobsTests.Parcourir(Of CtrlTauxTVA)(Function() New CtrlTauxTVAs() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlTauxTVAs).ShowTauxTVAs(), "Libelle",
                                   {"txtLibelle", "TVA réduite", "txtTaux", "5,5"}, {"txtLibelle", "TVA intermédiaire", "txtTaux", "10"})
+    End Sub
+
+    <Fact>
+    Public Sub VatRateAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlTauxTVAs() With {.AppContext = Contexte()}
+        liste.ShowTauxTVAs()
+        AjoutPendantCeluiDUnAutre(Of CtrlTauxTVA)(liste, AddressOf liste.Ajouter, "fact2018_tva", "ID", {"txtLibelle", "TVA super réduite", "txtTaux", "2"})
     End Sub
 
     <Fact>
@@ -57,6 +71,13 @@ Public Class ConfigurationListsTests
     End Sub
 
     <Fact>
+    Public Sub AccountAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlCompteComptables() With {.AppContext = Contexte()}
+        liste.ShowCompteComptables()
+        AjoutPendantCeluiDUnAutre(Of CtrlCompteComptable)(liste, AddressOf liste.Ajouter, "fact2018_compte", "ID", {"txtLibelle", "Ventes marchandises", "txtCodeComptable", "707000"})
+    End Sub
+
+    <Fact>
     Public Sub FamiliesAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlFamilleComptable)(Function() New CtrlFamilleComptables() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlFamilleComptables).ShowFamilleComptables(), "Libelle",
@@ -64,10 +85,24 @@ Public Class ConfigurationListsTests
     End Sub
 
     <Fact>
+    Public Sub FamilyAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlFamilleComptables() With {.AppContext = Contexte()}
+        liste.ShowFamilleComptables()
+        AjoutPendantCeluiDUnAutre(Of CtrlFamilleComptable)(liste, AddressOf liste.Ajouter, "fact2018_famille", "ID", {"txtLibelle", "Location échafaudages"})
+    End Sub
+
+    <Fact>
     Public Sub JournalsAreAddedEditedAndDeletedFromTheirList()
         PlanningJobsTests.Parcourir(Of CtrlJournalComptable)(Function() New CtrlJournalComptables() With {.AppContext = Contexte()},
                                   Sub(l) DirectCast(l, CtrlJournalComptables).ShowJournalComptables(), "Libelle",
                                   {"txtLibelle", "Journal des achats", "txtCodeJournal", "HA"}, {"txtLibelle", "Journal des opérations diverses"})
+    End Sub
+
+    <Fact>
+    Public Sub JournalAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlJournalComptables() With {.AppContext = Contexte()}
+        liste.ShowJournalComptables()
+        AjoutPendantCeluiDUnAutre(Of CtrlJournalComptable)(liste, AddressOf liste.Ajouter, "fact2018_journal", "ID", {"txtLibelle", "Journal des ventes", "txtCodeJournal", "VT"})
     End Sub
 
     <Fact>
@@ -85,6 +120,22 @@ Public Class ConfigurationListsTests
         PlanningJobsTests.Parcourir(Of CtrlUtilisateur)(Function() New CtrlUtilisateurs(),
                                   Sub(l) DirectCast(l, CtrlUtilisateurs).ShowUtilisateurs(), "Login",
                                   {"txtLogin", "jdupont", "txtNomPrenom", "Jean Dupont", "txtPassword", "secret"}, {"txtLogin", "jdupont2"})
+    End Sub
+
+    <Fact>
+    Public Sub UserAddedThenDeletedFromTheSameListIsGone()
+        Dim liste As New CtrlUtilisateurs()
+        liste.ShowUtilisateurs()
+        Fenetres.Suivre(AddressOf liste.Ajouter, PlanningJobsTests.Saisir(Of CtrlUtilisateur)({"txtLogin", "pmartin", "txtNomPrenom", "Paul Martin", "txtPassword", "secret"}))
+        Dim rangs = Lignes(liste)
+        Fenetres.Suivre(Sub() liste.Supprimer(DirectCast(rangs(rangs.Count - 1), Utilisateur)), oui:=True)
+        liste.ShowUtilisateurs()
+        Assert.DoesNotContain("pmartin", Lignes(liste).Cast(Of Utilisateur)().Select(Function(u) u.Login))
+        ' The list shows the users that have rights; the user's own row must be gone too.
+        Using c As New MySql.Data.MySqlClient.MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base)
+            c.Open()
+            Assert.Equal(0L, CLng(New MySql.Data.MySqlClient.MySqlCommand("SELECT COUNT(*) FROM `user` WHERE LOGIN = 'pmartin'", c).ExecuteScalar()))
+        End Using
     End Sub
 
     <Fact>
@@ -108,6 +159,24 @@ Public Class ConfigurationListsTests
             Assert.Equal(cas.Item3, DirectCast(UiLibFormRulesTests.Membre(ecran, "ErrorProvider1"), ErrorProvider).GetError(UiLibFormRulesTests.Membre(ecran, cas.Item2)))
         Next
     End Sub
+
+    ''' <summary>
+    ''' Adds a row from the list, the fields typed and OK, while another user adds one to the same
+    ''' table (InvoicingJobsTests.AjoutPendantCeluiDUnAutre): the list's new row must keep its own id.
+    ''' </summary>
+    Private Shared Sub AjoutPendantCeluiDUnAutre(Of T As Control)(liste As Control, ajouter As Action, table As String, cle As String, champs As String())
+        InvoicingJobsTests.AjoutPendantCeluiDUnAutre(table, cle,
+            Function()
+                Fenetres.Suivre(ajouter, PlanningJobsTests.Saisir(Of T)(champs))
+                Dim rangs = Lignes(liste)
+                Return CInt(CallByName(rangs(rangs.Count - 1), "Id", CallType.Get))
+            End Function)
+    End Sub
+
+    ''' <summary>The rows a list screen shows: its grid's data source.</summary>
+    Private Shared Function Lignes(liste As Control) As IList
+        Return DirectCast(DirectCast(UiLibFormRulesTests.Membre(liste, "DataGridView1"), DataGridView).DataSource, IList)
+    End Function
 
     ''' <summary>The settings as the main window loads them at start (MDIPrincipal_Load, in
     ''' MDIPrincipal.ChargementEtConditionsGenerales.vb).</summary>

@@ -52,6 +52,36 @@ Public Class InvoicingJobsTests
     End Sub
 
     <Fact>
+    Public Sub CautionAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlCautions()
+        liste.ShowCautions()
+        AjoutPendantCeluiDUnAutre("caution", "ID_CAUTION",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlCaution)(
+                    Sub(c)
+                        Texte(c, "txtMontant", "80")
+                        Membre(c, "CboTypeCaution1").SelectCautionTypeById(1)
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdCaution)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub EarnestMoneyAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlArrhess()
+        liste.ShowArrhess()
+        AjoutPendantCeluiDUnAutre("arrhes", "ID_ARRHES",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlArrhes)(
+                    Sub(c)
+                        Texte(c, "txtMontant", "80")
+                        Membre(c, "CboTypeArrhes1").SelectCautionTypeById(1)
+                    End Sub))
+                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdArrhes)
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub SecurityDepositAddedWhileAnotherUserAddsOneKeepsItsOwnId()
         Dim liste As New CtrlDepotGaranties()
         liste.ShowDepotGaranties()
@@ -386,7 +416,7 @@ Public Class InvoicingJobsTests
     ''' screen gives its new row must be its own, not the other user's. The rows of both are then
     ''' deleted.
     ''' </summary>
-    Private Shared Sub AjoutPendantCeluiDUnAutre(table As String, cle As String, ajouter As Func(Of Integer))
+    Friend Shared Sub AjoutPendantCeluiDUnAutre(table As String, cle As String, ajouter As Func(Of Integer))
         Dim prochainId = "SELECT AUTO_INCREMENT FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = '" & table & "'"
         Using autre As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base & ";"),
               veille As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base & ";")

@@ -28,6 +28,17 @@ Public Class PlanningJobsTests
     End Sub
 
     <Fact>
+    Public Sub VehicleAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        Dim liste As New CtrlVehiculeLivraisons()
+        liste.ShowVehiculeLivraisons()
+        InvoicingJobsTests.AjoutPendantCeluiDUnAutre("vehicule_livraison", "ID",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Saisir(Of CtrlVehiculeLivraison)({"txtLibelle", "Camion grue", "txtImmat", "EF-456-GH"}))
+                Return DirectCast(Grille(liste).DataSource, IList).Cast(Of VehiculeLivraison)().Last().id
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub WorksitesAreAddedEditedAndDeletedFromTheirList()
         Dim refus = Cliquer(Function() New CtrlChantiers() With {.AppContext = New ParametrageGeneral()},
                             Sub(l) DirectCast(l, CtrlChantiers).ShowChantiers(""), "btnSupprimer", "DEFAUT", Nothing)
@@ -49,6 +60,22 @@ Public Class PlanningJobsTests
                                       DirectCast(l, CtrlClients).ShowClients()
                                   End Sub, "Libelle",
                                   {"txtLibelleClient", "Mairie de Bron"}, {"txtLibelleClient", "Mairie de Vénissieux"})
+    End Sub
+
+    <Fact>
+    Public Sub ClientAddedWhileAnotherUserAddsOneKeepsItsOwnId()
+        ' A new user's few clients: the free version's cap (5 listed) is another test's.
+        For Each c As Client In ClientData.GetClientList()
+            ClientData.Delete(c)
+        Next
+        Dim liste As New CtrlClients() With {.AppContext = New ParametrageGeneral()}
+        liste.PerformLoad()
+        liste.ShowClients()
+        InvoicingJobsTests.AjoutPendantCeluiDUnAutre("client", "ID_CLIENT",
+            Function()
+                Fenetres.Suivre(AddressOf liste.Ajouter, Saisir(Of CtrlClient)({"txtLibelleClient", "Mairie de Décines"}))
+                Return DirectCast(Grille(liste).DataSource, IList).Cast(Of Client)().Last().idClient
+            End Function)
     End Sub
 
     <Fact>
@@ -279,7 +306,7 @@ Public Class PlanningJobsTests
     End Function
 
     ''' <summary>Types the values into the named text boxes of the screen the window hosts, then OK.</summary>
-    Private Shared Function Saisir(Of T As Control)(champs As String()) As Action(Of Form)
+    Friend Shared Function Saisir(Of T As Control)(champs As String()) As Action(Of Form)
         Return Sub(f)
                    Dim ecran = UiLibFormRulesTests.Tous(f).OfType(Of T)().First()
                    For i = 0 To champs.Length - 1 Step 2
