@@ -379,6 +379,38 @@ Public Class InvoicingJobsTests
             End Function)
     End Sub
 
+    <Fact>
+    Public Sub PaymentAddedFromTheInvoiceListWhileAnotherUserAddsOneIsPostedUnderItsOwnId()
+        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0230", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
+            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
+        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Dim liste As New CtrlFactures With {.TypeFacture = FactureTypeEnum.Facture, .AppContext = New ParametrageGeneral()}
+        liste.Performload()
+        Dim svc = ServiceFactory.CreateServiceFacture2018()
+        Dim comptabilise = Function() svc.GetEcritureComptableList().Where(Function(e) e.ReferencePiece = "F-0230").ToList()
+        Try
+            AjoutPendantCeluiDUnAutre("fact2018_reglement", "ID_REGLEMENT",
+                Function()
+                    Fenetres.Suivre(Sub() liste.AddReglement(Entete(idEntete)), Valider(Of CtrlReglement)(
+                        Sub(c)
+                            Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
+                            Texte(c, "txtLibelle", "Acompte")
+                            Texte(c, "txtMontant", "50")
+                        End Sub))
+                    ' The payment id its accounting entries were posted under (the entry list does
+                    ' not read it back).
+                    Using c As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base)
+                        c.Open()
+                        Return CInt(New MySqlCommand("SELECT DISTINCT ID_REGLEMENT FROM fact2018_ecriture WHERE REF_PIECE = 'F-0230'", c).ExecuteScalar())
+                    End Using
+                End Function)
+        Finally
+            For Each e In comptabilise()
+                svc.DeleteEcritureComptableById(e.Id)
+            Next
+        End Try
+    End Sub
+
     ''' <summary>
     ''' What the menu's list screens of cautions, earnest money, deposits and down payments offer:
     ''' add an amount of a type, reopen, edit it, reopen, delete it; each step read back from the
