@@ -54,61 +54,25 @@ Public Class InvoicingJobsTests
     <Fact>
     Public Sub CautionAddedWhileAnotherUserAddsOneKeepsItsOwnId()
         Dim liste As New CtrlCautions()
-        liste.ShowCautions()
-        AjoutPendantCeluiDUnAutre("caution", "ID_CAUTION",
-            Function()
-                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlCaution)(
-                    Sub(c)
-                        Texte(c, "txtMontant", "80")
-                        Membre(c, "CboTypeCaution1").SelectCautionTypeById(1)
-                    End Sub))
-                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdCaution)
-            End Function)
+        AjoutMontantPendantCeluiDUnAutre(Of CtrlCaution)(liste, AddressOf liste.ShowCautions, "CboTypeCaution1", "caution", "ID_CAUTION", "IdCaution")
     End Sub
 
     <Fact>
     Public Sub EarnestMoneyAddedWhileAnotherUserAddsOneKeepsItsOwnId()
         Dim liste As New CtrlArrhess()
-        liste.ShowArrhess()
-        AjoutPendantCeluiDUnAutre("arrhes", "ID_ARRHES",
-            Function()
-                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlArrhes)(
-                    Sub(c)
-                        Texte(c, "txtMontant", "80")
-                        Membre(c, "CboTypeArrhes1").SelectCautionTypeById(1)
-                    End Sub))
-                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdArrhes)
-            End Function)
+        AjoutMontantPendantCeluiDUnAutre(Of CtrlArrhes)(liste, AddressOf liste.ShowArrhess, "CboTypeArrhes1", "arrhes", "ID_ARRHES", "IdArrhes")
     End Sub
 
     <Fact>
     Public Sub SecurityDepositAddedWhileAnotherUserAddsOneKeepsItsOwnId()
         Dim liste As New CtrlDepotGaranties()
-        liste.ShowDepotGaranties()
-        AjoutPendantCeluiDUnAutre("depot_garantie", "ID_DEPOT_GARANTIE",
-            Function()
-                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlDepotGarantie)(
-                    Sub(c)
-                        Texte(c, "txtMontant", "80")
-                        Membre(c, "CboTypeDepotGarantie1").SelectCautionTypeById(1)
-                    End Sub))
-                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdDepotGarantie)
-            End Function)
+        AjoutMontantPendantCeluiDUnAutre(Of CtrlDepotGarantie)(liste, AddressOf liste.ShowDepotGaranties, "CboTypeDepotGarantie1", "depot_garantie", "ID_DEPOT_GARANTIE", "IdDepotGarantie")
     End Sub
 
     <Fact>
     Public Sub DownPaymentAddedWhileAnotherUserAddsOneKeepsItsOwnId()
         Dim liste As New CtrlAcomptes()
-        liste.ShowAcomptes()
-        AjoutPendantCeluiDUnAutre("acompte", "ID_ACOMPTE",
-            Function()
-                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlAcompte)(
-                    Sub(c)
-                        Texte(c, "txtMontant", "80")
-                        Membre(c, "CboTypeAcompte1").SelectCautionTypeById(1)
-                    End Sub))
-                Return CInt(Lignes(liste).Cast(Of Object)().Last().IdAcompte)
-            End Function)
+        AjoutMontantPendantCeluiDUnAutre(Of CtrlAcompte)(liste, AddressOf liste.ShowAcomptes, "CboTypeAcompte1", "acompte", "ID_ACOMPTE", "IdAcompte")
     End Sub
 
     <Fact>
@@ -439,6 +403,23 @@ Public Class InvoicingJobsTests
         montrer()
         Assert.Empty(Lignes(liste))
         Assert.Empty(lire())
+    End Sub
+
+    ''' <summary>
+    ''' One of those amount list screens adds an amount of a type while another user adds a row to
+    ''' its table (AjoutPendantCeluiDUnAutre); idPropriete names the id of the list's rows.
+    ''' </summary>
+    Private Shared Sub AjoutMontantPendantCeluiDUnAutre(Of T As Control)(liste As Object, montrer As Action, cboType As String, table As String, cle As String, idPropriete As String)
+        montrer()
+        AjoutPendantCeluiDUnAutre(table, cle,
+            Function()
+                Fenetres.Suivre(Sub() liste.Ajouter(), Valider(Of T)(
+                    Sub(c)
+                        Texte(c, "txtMontant", "80")
+                        Membre(c, cboType).SelectCautionTypeById(1)
+                    End Sub))
+                Return CInt(CallByName(Lignes(liste).Cast(Of Object)().Last(), idPropriete, CallType.Get))
+            End Function)
     End Sub
 
     ''' <summary>
