@@ -906,8 +906,8 @@ Public Class BienImmobilierData
             cmd.Parameters("@ID_ITEM").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@TYPE_BIEN", value.IdTypeBienImmo)
             cmd.Parameters("@TYPE_BIEN").Direction = ParameterDirection.Input
-            ' Both link ids come from the MAX queries run in Insert. InsertDetail stores them as
-            ' they are, without checking them.
+            ' Both link ids were written by the tariff and address inserts run in Insert.
+            ' InsertDetail stores them as they are, without checking them.
             cmd.Parameters.AddWithValue("@ID_TARIF_BASE", value.TarifBaseItem.IdTarifsBaseItem)
             cmd.Parameters("@ID_TARIF_BASE").Direction = ParameterDirection.Input
             cmd.Parameters.AddWithValue("@ID_ADRESSE_BIEN", value.AdresseBien.IdAdresse)
