@@ -60,8 +60,10 @@ Public Class BlocTitreRenderer
         If m_Bloc.Rectangle.Height > result.Height Then
             result.Height = m_Bloc.Rectangle.Height
         End If
-        ' Drawing here does not check the rendering flag, so a measuring pass also draws.
-        m_pdfTools.DessineTextWithRectangleContour(g, mFont, m_Bloc.Titre, result, XBrushes.Transparent, m_pdfTools.PenDefaut, XBrushes.Black, XParagraphAlignment.Center)
+        ' A measuring pass only returns the size; the frame and the title are drawn when rendering.
+        If rendering Then
+            m_pdfTools.DessineTextWithRectangleContour(g, mFont, m_Bloc.Titre, result, XBrushes.Transparent, m_pdfTools.PenDefaut, XBrushes.Black, XParagraphAlignment.Center)
+        End If
         Return result
     End Function
 End Class

@@ -233,6 +233,23 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' A measuring pass of the contract title gives its frame's size and leaves the page blank.
+    ''' </summary>
+    <Fact>
+    Public Sub TitleMeasuringPassDrawsNothing()
+        Dim doc As New PdfDocument()
+        Dim b As New BlocTitre() With {.Titre = "Contrat de location", .Rectangle = New RectangleF(20, 20, 555, 0)}
+        Using g = XGraphics.FromPdfPage(doc.AddPage()), police As New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.World)
+            Assert.Equal(555, New BlocTitreRenderer(b, police, police, police, police, New PdfTools()).Render(g, False).Width)
+        End Using
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_titre.pdf")
+        doc.Save(fichier)
+        Dim texte As String = Nothing
+        Pdf.Lit(fichier, texte)
+        Assert.DoesNotContain("Contrat de location", texte)
+    End Sub
+
+    ''' <summary>
     ''' The page-number text of a new document is drawn with the page's graphics, counted back
     ''' from the bottom right corner.
     ''' </summary>
