@@ -93,7 +93,7 @@ Public Class PlanningPrinting
     ''' <summary>
     ''' CreateDocument must come first because AddPage adds to m_DocumentPdf. AddPage must precede
     ''' the drawing because page cutting draws through m_gfx and m_ImagePageVierge. When there are
-    ''' no active chantiers, the saved document holds one blank page.
+    ''' no active chantiers, or none with a shown item, the saved document holds one blank page.
     ''' </summary>
     Public Sub ImprimePlanning()
         CreateDocument()
@@ -1309,6 +1309,8 @@ Public Class PlanningPrinting
                     ChargeLocationDuChantier(chtr)
                 Next
 
+                ' With no chantier left to show, nothing is drawn and the document keeps its blank page.
+                If m_ListChantierAvecItem.Count > 0 Then
                 CType(frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 4
                 'Initialisation Planning
                 Initialise_PenBrushFont()
@@ -1335,6 +1337,7 @@ Public Class PlanningPrinting
                 AssembleAllImageCalVierge()
                 CType(frm.InnerControl, CtrlProgressBarSimple).ProgressBar1.Value = 10
                 DecoupeImageForMultiplePage()
+                End If
 
                 frm.Hide()
             End If
@@ -1794,7 +1797,7 @@ Public Class PlanningPrinting
         ' Dimensionne l'image
         m_ImageCalendrierVierge = New Bitmap(m_LargeurImgCalendrier, m_HauteurImgCalendrier, PixelFormat.Format32bppArgb)
         ' With no chantier in m_ListChantierAvecItem, the computed height is 0, and the Bitmap
-        ' constructor throws ArgumentException for a zero size.
+        ' constructor throws ArgumentException for a zero size, so dessinePlanning skips the drawing then.
         m_ImageCalendrierViergeCal1 = New Bitmap(m_LargeurImgCalendrier, m_HauteurImgCalendrier, PixelFormat.Format32bppArgb)
         m_ImageCalendrierViergeCal2 = New Bitmap(m_LargeurImgCalendrier, m_HauteurImgCalendrier, PixelFormat.Format32bppArgb)
 

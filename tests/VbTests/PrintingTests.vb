@@ -137,6 +137,22 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The planning printed with a keyword that no item matches: the active chantier has nothing
+    ''' to show, so the PDF saved and opened holds one blank page.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanningWithoutShownItemIsOneBlankPage()
+        Dim planning As New PlanningPrinting() With {.AppContext = New ParametrageGeneral(), .CalendarSelectionStart = New Date(2026, 3, 1),
+                                                     .RestrictionAffichageMotCle = "Grue 80 t", .ListChantierAvecItem = New ChantierList()}
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_planning.pdf")
+
+        Assert.Equal(fichier, Dialogues.Repond(fichier, AddressOf planning.ImprimePlanning))
+
+        Dim texte As String = Nothing
+        Assert.Equal(1, Pdf.Lit(fichier, texte))
+    End Sub
+
+    ''' <summary>
     ''' A day rate bills the rental's span in days (2.5 from Monday 08:00 to Wednesday 20:00),
     ''' rounded up to whole days only when the settings ask for it.
     ''' </summary>
