@@ -433,9 +433,10 @@ Public Class RapportHelper
             Dim lstTmpAcc As New List(Of Integer)
             '''''''''''''''''''''
             For Each loc As Location In _rdata.ListLocation
-              ' Item deduplication is reset for each location. An item linked several times to the
-              ' same event is therefore attached once to that location.
+              ' Item and accessory deduplication is reset for each location. An item linked several
+              ' times to the same event is therefore attached once to that location.
               lstTmpItem.Clear()
+              lstTmpAcc.Clear()
               For Each liItemAccEvt In _rdata.ListLienItemAccEvtLoc
                 If liItemAccEvt.IdEvenement = loc.IdEvenement Then
                   If loc.LstItemLouer Is Nothing Then
@@ -628,6 +629,7 @@ Public Class RapportHelper
         If _rdata.ListLienItemAccEvtLivr IsNot Nothing Then
           For Each livr In _rdata.ListLivraison
             lstTmpItem.Clear()
+            lstTmpAcc.Clear()
             For Each liItemAccEvt In _rdata.ListLienItemAccEvtLivr
               If liItemAccEvt.IdEvenement = livr.IdEvenement Then
                 If livr.lstItemALivrer Is Nothing Then

@@ -318,6 +318,30 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The rental and the delivery listings of the editions manager (CtrlEditManagerWpf) show an
+    ''' accessory on the line of each event of the period that carries it.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ListingShowsASharedAccessoryOnEachLine(livraisons As Boolean)
+        Dim idAcc As Integer = AccessoireData.Insert(New Accessoire() With {.Libelle = "Harnais antichute"})
+        Dim jour As New Date(2031, If(livraisons, 5, 6), 2, 8, 0, 0)
+        For Each debut In {jour, jour.AddDays(1)}
+            Dim id As Integer = If(livraisons, LivraisonData.Insert(New Livraison() With {.Libelle = "Tournée", .DateDebut = debut, .DateFin = debut.AddHours(8)}),
+                                   LocationData.Insert(New Location() With {.Libelle = "Location", .IdTypeEvenement = 1, .DateDebut = debut, .DateFin = debut.AddHours(8)}))
+            LienItemAccessoireEventData.Insert(New LienItemAccessoireChantierEtapeEvent() With {.IdAccessoire = idAcc, .IdEvenement = id})
+        Next
+        Dim rdata As New RapportData() With {.PeriodeDebutRapport = jour.Date, .PeriodeFinRapport = jour.Date.AddDays(1)}
+        Dim helper As New RapportHelper() With {.AppContext = New ParametrageGeneral()}
+
+        If livraisons Then helper.CompleteInfosRapport_ListeLivraison(rdata) Else helper.CompleteInfosRapport_ListeLocation(rdata)
+
+        Assert.Equal(2, rdata.ListeLigneRapport.Count)
+        Assert.All(rdata.ListeLigneRapport, Sub(l) Assert.EndsWith("Harnais antichute", If(livraisons, l.strAccessoireALivrer, l.InfosAccessoireLouer)))
+    End Sub
+
+    ''' <summary>
     ''' Opens the block rules of the contract printer to the tests.
     ''' </summary>
     Private Class Imprimeur
