@@ -1175,7 +1175,7 @@ Public Class ObjetAttributData
 
             cmd.ExecuteNonQuery()
             'recuperer l'id
-            value.IdGroupe = GetLastInsertEnteteId(conn)
+            value.IdGroupe = CInt(cmd.LastInsertedId)
 
             Return value.IdGroupe
         Catch m_ErrSQL As MySql.Data.MySqlClient.MySqlException

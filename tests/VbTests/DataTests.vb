@@ -178,6 +178,12 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub AttributeGroupInsertedWithItsOwnIdKeepsIt()
+        Dim groupe As New ObjetAttributGroupe() With {.IdGroupe = 500, .Libelle = "Hydraulique"}
+        Assert.Equal({500, 500}, {ObjetAttributData.InsertGroupeWithId(groupe), groupe.IdGroupe})
+    End Sub
+
+    <Fact>
     Public Sub LocalLightConnectionIsReadFromTheSettingsFile()
         Dim avant As String = File.ReadAllText(db.SettingsFile)
         File.WriteAllText(db.SettingsFile, avant.Replace("</userSettings>", "<MysqlConnectionStringLightLocal>" &
