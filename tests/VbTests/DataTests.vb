@@ -164,6 +164,12 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub RentalInsertedWhileAnotherUserInsertsAnEventKeepsItsOwnId()
+        Dim loc As New Location() With {.Libelle = "Chantier Gerland", .IdTypeEvenement = 1}
+        InvoicingJobsTests.AjoutPendantCeluiDUnAutre("evenement", "ID_EVT", Function() LocationData.Insert(loc))
+    End Sub
+
+    <Fact>
     Public Sub ContractInsertedWhileAnotherIsPendingGetsItsOwnId()
         ' Another user's contract, inserted and not yet committed.
         Using autre = Connexion(), tx = autre.BeginTransaction()
