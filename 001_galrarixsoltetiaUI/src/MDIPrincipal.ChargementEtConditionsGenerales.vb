@@ -388,7 +388,7 @@ Partial Public Class MDIPrincipal
             MessageBox.Show(ex.ToString)
         End Try
 
-        Return True
+        Return False
     End Function
 
     Private Function CheckIfMajNonVerrouilleeForCurrentUser() As Boolean

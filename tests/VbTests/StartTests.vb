@@ -72,6 +72,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCheckThatCannotReadItsSettingAsksForNoUpdate()
+        ' The tests' settings file has no BlockMaj, as a file written before that setting: the check fails and says so.
+        Dim mdi As New MDIPrincipal()
+        Dim verifie = GetType(MDIPrincipal).GetMethod("GereVersionLogicielNonClickOnce", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim maj As Boolean = True
+        Try
+            Assert.Equal("", m_svc.GetGenericXMLChampString("BlockMaj"))
+            Assert.StartsWith("System.InvalidCastException", Fenetres.Suivre(Sub() maj = CBool(verifie.Invoke(mdi, {New VersionLogiciel()}))).Single())
+            ' True would make MDIPrincipal_Load download an update and close the program.
+            Assert.False(maj)
+        Finally
+            mdi.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShippedSettingsFileReadsAsTheFirstStartNeedsIt()
         Dim avant = File.ReadAllText(m_base.SettingsFile)
         Try
