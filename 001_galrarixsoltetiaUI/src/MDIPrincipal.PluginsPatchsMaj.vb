@@ -351,6 +351,10 @@ Partial Public Class MDIPrincipal
       If Not Me.CtrlProgressBarBgw_MajLogiciel Is Nothing Then
          Me.CtrlProgressBarBgw_MajLogiciel.ActualiseProgress(100, 100)
       End If
+      ' Téléchargement en erreur ou annulé : le fichier absent ou partiel n'est pas donné au programme de mise à jour
+      If e.Error IsNot Nothing OrElse e.Cancelled Then
+         Me.m_TmpLocalPathWhereMAJLogicielIsDownloaded = ""
+      End If
       Me.m_DownlodedFinish = True
    End Sub
 

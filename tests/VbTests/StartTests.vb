@@ -88,6 +88,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UpdateDownloadThatFailsLeavesNoFileForTheUpdater()
+        ' Nothing answers at the update's address: the download ends in error.
+        Dim mdi As New MDIPrincipal()
+        Dim fichier = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LocaPlanning_v5", "LocaPlanningSetup.exe")
+        Try
+            GetType(MDIPrincipal).GetField("CtrlProgressBarBgw_MajLogiciel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mdi, New galrarix.soltetia.UiLibForm.CtrlProgressBarBgw())
+            Dim telecharge = GetType(MDIPrincipal).GetMethod("BgwDoWorkDownloadLogiciel", BindingFlags.Instance Or BindingFlags.NonPublic)
+            ' On a worker thread, as the progress control's worker runs it: the download reports its end there.
+            Assert.True(Task.Run(Sub() telecharge.Invoke(mdi, {Nothing, New ComponentModel.DoWorkEventArgs(New VersionLogiciel() With {.UrlDownload = "http://127.0.0.1:9/maj/LocaPlanningSetup.exe"})})).Wait(60000))
+            ' MDIPrincipal_Load hands the file to the updater when it exists, else reports the failed download.
+            Assert.False(File.Exists(CStr(GetType(MDIPrincipal).GetField("m_TmpLocalPathWhereMAJLogicielIsDownloaded", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mdi))))
+        Finally
+            File.Delete(fichier)
+            mdi.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShippedSettingsFileReadsAsTheFirstStartNeedsIt()
         Dim avant = File.ReadAllText(m_base.SettingsFile)
         Try
