@@ -443,9 +443,9 @@ namespace galrarix.soltetia.ServiceStd
             {
                 // Last item takes the remainder, so the parts add up exactly to the flat total.
                 // Example: 100 HT over 3 items gives 33.33 for items 1 and 2; here
-                // truncate(33.333… * 2 * 100) / 100 = 66.66, and 100 - 66.66 = 33.34.
+                // truncate(33.333… * 100) / 100 * 2 = 66.66, and 100 - 66.66 = 33.34.
                 decimal col_After = _contrat.Tarification_2018.TarificationLocationAuto.TotalFixeHT / nbItem;
-                decimal col_Before = (Math.Truncate((col_After * (nbItem - 1)) * 100)) / 100;
+                decimal col_Before = (Math.Truncate(col_After * 100)) / 100 * (nbItem - 1);
                 decimal montantForfaitHt = _contrat.Tarification_2018.TarificationLocationAuto.TotalFixeHT - col_Before;
                 calculDecoupage = montantForfaitHt;
             }
@@ -554,7 +554,7 @@ namespace galrarix.soltetia.ServiceStd
                 // before multiplying by the number of days. Example: 50 HT per day over 3 items
                 // gives 16.66, 16.66 and 16.68.
                 decimal col_After = _contrat.Tarification_2018.TarificationLocationAuto.TotalFixeJournalierHT / nbItem;
-                decimal col_Before = (Math.Truncate((col_After * (nbItem - 1)) * 100)) / 100;
+                decimal col_Before = (Math.Truncate(col_After * 100)) / 100 * (nbItem - 1);
                 decimal montantForfaitHt = _contrat.Tarification_2018.TarificationLocationAuto.TotalFixeJournalierHT - col_Before;
                 calculDecoupage = montantForfaitHt;
             }

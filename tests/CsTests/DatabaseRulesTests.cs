@@ -69,6 +69,23 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void FlatAndDailyTotalsSplitOverSevenItemsAddUpToTheTotal()
+        {
+            foreach (short typeTotal in new[] { (short)EnumTypeTotalTarification.TotalFixe, (short)EnumTypeTotalTarification.TotalFixeJournalier })
+            {
+                MasterContratLocation mc = MasterForfait(505 + typeTotal);
+                ContratLocation c = mc.lstContratLoc[0];
+                c.Tarification_2018.TarificationLocationAuto.TypeTotal = typeTotal;
+                c.Tarification_2018.TarificationLocationAuto.TotalFixeJournalierHT = 100m;
+                c.ListItemLouer = Enumerable.Range(1, 7).Select(i => new Item { IdItem = i, Libelle = "Nacelle" }).ToList();
+                RapportData r = new ContratLocation2018Helper().PreparePrintableContratLoc(mc, new StringBuilder(), 0, new OptionsPrinting { ForcerQtyJourLoc1 = true });
+
+                // Six items at 14.28, the last one 14.32.
+                Assert.Equal(100m, r.ListLigneContratLoc_Location.Skip(1).Take(7).Sum(l => l.TotalLigneHT));
+            }
+        }
+
+        [Fact]
         public void ManualLinesCountInTheTotalsWhenPricesAreHidden()
         {
             MasterContratLocation mc = MasterForfait(503);
