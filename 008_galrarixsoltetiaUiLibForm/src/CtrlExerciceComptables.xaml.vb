@@ -449,7 +449,7 @@ Public Class CtrlExerciceComptables
         Try
             Dim checkBox As CheckBox = TryCast(sender, CheckBox)
             If checkBox IsNot Nothing Then
-                Dim tmpExerciceComptable As ExerciceComptable = TryCast(DataGridView1.SelectedItem, ExerciceComptable)
+                Dim tmpExerciceComptable As ExerciceComptable = TryCast(checkBox.DataContext, ExerciceComptable)
                 If tmpExerciceComptable IsNot Nothing Then
                     Dim EstExerciceCourant As Boolean? = checkBox.IsChecked
                     ' Only a check is saved; the two-way binding has already set the row's flag
