@@ -292,24 +292,35 @@ Public Class InvoicingJobsTests
         Return ServiceFactory.CreateServiceFacture2018().GetFactEntete2018List().First(Function(f) f.Id = id)
     End Function
 
+    ''' <summary>An invoice of 120 TTC (100 HT), nothing paid yet; returns its id.</summary>
+    Private Shared Function FactureARegler(numero As String) As Integer
+        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = numero, .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
+            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
+        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Return idEntete
+    End Function
+
+    ''' <summary>The payment form: a down payment of 50 on the invoice, then OK.</summary>
+    Private Shared Function AcompteDe50(idEntete As Integer) As Action(Of Form)
+        Return Valider(Of CtrlReglement)(
+            Sub(c)
+                Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
+                Texte(c, "txtLibelle", "Acompte")
+                Texte(c, "txtMontant", "50")
+            End Sub)
+    End Function
+
     <Fact>
     Public Sub PaymentIsAddedEditedAndDeletedAndTheInvoiceBalanceFollows()
         Dim svc = ServiceFactory.CreateServiceFacture2018()
-        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0200", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
-            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
-        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Dim idEntete = FactureARegler("F-0200")
         ' The payment is posted on the bank account and journal of its mode.
         Dim compte = Facture2018Data.InsertCompteComptable(New CompteComptable() With {.CodeComptable = "51200000", .Libelle = "Banque"})
         Dim journal = Facture2018Data.InsertJournalComptable(New JournalComptable() With {.Libelle = "Banque", .CodeJournal = "BQ"})
         Facture2018Data.InsertModeReglement(New ModeReglement() With {.Libelle = "Chèque", .LibelleCourt = "CHQ", .IdCompteComptable = compte, .IdJournalComptable = journal})
         Dim liste As New CtrlReglements With {.TitreFormulaire = "Gestion des Règlements ...", .AppContext = New ParametrageGeneral()}
         liste.ShowReglements()
-        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlReglement)(
-            Sub(c)
-                Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
-                Texte(c, "txtLibelle", "Acompte")
-                Texte(c, "txtMontant", "50")
-            End Sub)))
+        Assert.Equal({"FrmContainer"}, Fenetres.Suivre(AddressOf liste.Ajouter, AcompteDe50(idEntete)))
         Assert.Equal(50D, Assert.Single(svc.GetReglementList()).Montant)
         Assert.Equal(70D, Entete(idEntete).RestantARegler)
         liste.ShowReglements()
@@ -326,28 +337,19 @@ Public Class InvoicingJobsTests
 
     <Fact>
     Public Sub PaymentAddedWhileAnotherUserAddsOneKeepsItsOwnId()
-        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0220", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
-            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
-        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Dim idEntete = FactureARegler("F-0220")
         Dim liste As New CtrlReglements With {.AppContext = New ParametrageGeneral()}
         liste.ShowReglements()
         AjoutPendantCeluiDUnAutre("fact2018_reglement", "ID_REGLEMENT",
             Function()
-                Fenetres.Suivre(AddressOf liste.Ajouter, Valider(Of CtrlReglement)(
-                    Sub(c)
-                        Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
-                        Texte(c, "txtLibelle", "Acompte")
-                        Texte(c, "txtMontant", "50")
-                    End Sub))
+                Fenetres.Suivre(AddressOf liste.Ajouter, AcompteDe50(idEntete))
                 Return CInt(Lignes(liste).Cast(Of Object)().Last().IdReglement)
             End Function)
     End Sub
 
     <Fact>
     Public Sub PaymentAddedFromTheInvoiceListWhileAnotherUserAddsOneIsPostedUnderItsOwnId()
-        Dim idEntete = Facture2018Data.InsertFactEntete(New FactEntete2018() With {.NumFacture = "F-0230", .TypeFacture = FactureTypeEnum.Facture, .Statut = 1,
-            .DateCreation = Date.Today, .DateEcheance = Date.Today, .MontantFacture = 120D, .RestantARegler = 120D, .NetAPayer = 120D})
-        Facture2018Data.InsertFactPied(New FactPied2018() With {.IdFactEntete = idEntete, .TotalHT = 100D, .TotalTTC = 120D, .NetAPayer = 120D})
+        Dim idEntete = FactureARegler("F-0230")
         Dim liste As New CtrlFactures With {.TypeFacture = FactureTypeEnum.Facture, .AppContext = New ParametrageGeneral()}
         liste.Performload()
         Dim svc = ServiceFactory.CreateServiceFacture2018()
@@ -355,12 +357,7 @@ Public Class InvoicingJobsTests
         Try
             AjoutPendantCeluiDUnAutre("fact2018_reglement", "ID_REGLEMENT",
                 Function()
-                    Fenetres.Suivre(Sub() liste.AddReglement(Entete(idEntete)), Valider(Of CtrlReglement)(
-                        Sub(c)
-                            Membre(c, "CboFactEntete1").SelectFactEntete2018ById(idEntete)
-                            Texte(c, "txtLibelle", "Acompte")
-                            Texte(c, "txtMontant", "50")
-                        End Sub))
+                    Fenetres.Suivre(Sub() liste.AddReglement(Entete(idEntete)), AcompteDe50(idEntete))
                     ' The payment id its accounting entries were posted under (the entry list does
                     ' not read it back).
                     Using c As New MySqlConnection(TestDatabase.Light & "database=" & TestDatabase.Base)
