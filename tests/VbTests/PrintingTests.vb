@@ -241,11 +241,7 @@ Public Class PrintingTests
         Using g = XGraphics.FromPdfPage(doc.AddPage()), police As New Font("Arial", 7, FontStyle.Regular, GraphicsUnit.World)
             Assert.Equal(New SizeF(150, 50), New BlocSignatureRenderer(b, police, New PdfTools()).Render(g, False).Size)
         End Using
-        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_signature.pdf")
-        doc.Save(fichier)
-        Dim texte As String = Nothing
-        Pdf.Lit(fichier, texte)
-        Assert.DoesNotContain("Signature client", texte)
+        Assert.DoesNotContain("Signature client", Pdf.Texte(doc, "_signature"))
     End Sub
 
     ''' <summary>
@@ -258,11 +254,7 @@ Public Class PrintingTests
         Using g = XGraphics.FromPdfPage(doc.AddPage()), police As New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.World)
             Assert.Equal(555, New BlocTitreRenderer(b, police, police, police, police, New PdfTools()).Render(g, False).Width)
         End Using
-        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_titre.pdf")
-        doc.Save(fichier)
-        Dim texte As String = Nothing
-        Pdf.Lit(fichier, texte)
-        Assert.DoesNotContain("Contrat de location", texte)
+        Assert.DoesNotContain("Contrat de location", Pdf.Texte(doc, "_titre"))
     End Sub
 
     ''' <summary>
@@ -276,11 +268,7 @@ Public Class PrintingTests
         Using g = XGraphics.FromPdfPage(doc.Pages(0))
             outil.DessineText(g, "Page 1 / 1", -80, -30, 60, 12)
         End Using
-        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_texte.pdf")
-        doc.Save(fichier)
-        Dim texte As String = Nothing
-        Pdf.Lit(fichier, texte)
-        Assert.Contains("Page 1 / 1", texte)
+        Assert.Contains("Page 1 / 1", Pdf.Texte(doc, "_texte"))
     End Sub
 
     ''' <summary>
@@ -428,5 +416,17 @@ Public Class Pdf
             texte = sb.ToString()
             Return doc.PageCount
         End Using
+    End Function
+
+    ''' <summary>
+    ''' The text that a document built in the test draws, once saved as a temporary file named
+    ''' after the test database and the given suffix.
+    ''' </summary>
+    Public Shared Function Texte(doc As PdfDocument, suffixe As String) As String
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & suffixe & ".pdf")
+        doc.Save(fichier)
+        Dim lu As String = Nothing
+        Lit(fichier, lu)
+        Return lu
     End Function
 End Class
