@@ -327,13 +327,13 @@ Public Class CtrlExerciceComptables
                     If tb IsNot Nothing Then
                         If tb.Text <> "" Then
                             Try
-                                ' The cell text is converted to a Long and read as a tick count.
+                                ' The cell text is read in the displayed dd/MM/yyyy form.
                                 ' Text that does not convert throws, and the inner Catch leaves
                                 ' DateDebut unchanged without any message.
-                                Dim tempDateValue = New Date(CType(tb.Text, Long))
+                                Dim tempDateValue = Date.ParseExact(tb.Text, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
 
-                                ' New Date is zero ticks (01/01/0001), so the input "0" is ignored
-                                ' rather than stored.
+                                ' New Date is 01/01/0001, so that input is ignored rather than
+                                ' stored.
                                 If tempDateValue <> New Date Then
                                     ' A start date is kept only if it is strictly before DateFin.
                                     ' A value equal to or after DateFin is dropped silently, which
