@@ -357,7 +357,7 @@ Public Class CtrlExerciceComptables
                     If tb IsNot Nothing Then
                         If tb.Text <> "" Then
                             Try
-                                Dim tempDateValue = New Date(CType(tb.Text, Long))
+                                Dim tempDateValue = Date.ParseExact(tb.Text, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
 
                                 If tempDateValue <> New Date Then
                                     ' This mirrors the start-date rule: DateFin must be strictly
