@@ -263,9 +263,17 @@ Partial Public Class CtrlCommonDataGrid
             If Not tmpItmFactEntete Is Nothing Then
                 If (System.Windows.Forms.MessageBox.Show("Etes vous certain de vouloir supprimer la facture : " & tmpItmFactEntete.NumFacture, "", System.Windows.Forms.MessageBoxButtons.OKCancel) = DialogResult.OK) Then
                     If (Not tmpItmFactEntete Is Nothing) Then
-                        ' The row is removed from the displayed collection only; no service call
-                        ' is made here.
-                        m_lstCollectionEntetes.Remove(tmpItmFactEntete)
+                        ' As in CtrlFactures, the deletion is checked first; a refusal shows the
+                        ' reasons and keeps the row. The cached list loses the row too, so a
+                        ' rebuild of the grid does not bring it back.
+                        Dim rapport As New Text.StringBuilder
+                        If m_helperFact2018.CheckIfSuppressionFacturePossible(tmpItmFactEntete.Id, rapport) Then
+                            m_helperFact2018.DeleteFactureByIdEntete(tmpItmFactEntete.Id)
+                            m_allEntetes.Remove(tmpItmFactEntete)
+                            m_lstCollectionEntetes.Remove(tmpItmFactEntete)
+                        Else
+                            System.Windows.Forms.MessageBox.Show(rapport.ToString(), "Suppression impossible")
+                        End If
                     End If
                 End If
             End If
