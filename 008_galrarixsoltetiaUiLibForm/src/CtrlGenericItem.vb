@@ -114,8 +114,21 @@ Public Class CtrlGenericItem
         ' And is used rather than AndAlso so every check runs and sets its own error, even after
         ' an earlier check fails.
         Result = Result And ChekLibelle()
+        Result = Result And ChekMontant(txt1erLoyer)
+        Result = Result And ChekMontant(txtLoyerSuivant)
+        Result = Result And ChekMontant(txtOptionAchat)
 
         Return Result
+    End Function
+
+    ''' <summary>
+    ''' Reads the box as the GetTarifLLD getters do, whose CDec would throw on the save. An empty
+    ''' box passes.
+    ''' </summary>
+    Private Function ChekMontant(_txt As TextBox) As Boolean
+        Dim result As Boolean = _txt.Text = "" OrElse IsNumeric(_txt.Text.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))
+        ErrorProvider1.SetError(_txt, If(result, String.Empty, "Le format saisi est incorrect"))
+        Return result
     End Function
 
     Private Function ChekLibelle() As Boolean

@@ -206,6 +206,16 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
+    Public Sub GenericItemWithALeaseAmountThatIsNoNumberIsRefused()
+        Dim ecran As New CtrlGenericItem
+        ecran.Controls.Find("txtLibelle", True)(0).Text = "Tente 3x3"
+        Dim loyer = ecran.Controls.Find("txt1erLoyer", True)(0)
+        loyer.Text = "douze"
+        Assert.False(ecran.PerformOK())
+        Assert.Equal("Le format saisi est incorrect", ErreurDe(loyer))
+    End Sub
+
+    <Fact>
     Public Sub LocationWithoutAgencyOrItemIsRefused()
         ' With no agency or item to pick, both lists stay empty and OK keeps the window open.
         Dim ecran As New CtrlItemEmplacement()
