@@ -114,6 +114,7 @@ Public Class CtrlGenericItem
         ' And is used rather than AndAlso so every check runs and sets its own error, even after
         ' an earlier check fails.
         Result = Result And ChekLibelle()
+        Result = Result And CtrlItemTarif1.CheckFormatTarif()
         Result = Result And ChekMontant(txt1erLoyer)
         Result = Result And ChekMontant(txtLoyerSuivant)
         Result = Result And ChekMontant(txtOptionAchat)

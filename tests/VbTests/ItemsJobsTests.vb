@@ -216,6 +216,14 @@ Public Class ItemsJobsTests
     End Sub
 
     <Fact>
+    Public Sub GenericItemWithARateThatIsNoNumberIsRefused()
+        Dim ecran As New CtrlGenericItem
+        ecran.Controls.Find("txtLibelle", True)(0).Text = "Tente 3x3"
+        ecran.Controls.Find("TxtTarifJ_A", True)(0).Text = "douze"
+        Assert.False(ecran.PerformOK())
+    End Sub
+
+    <Fact>
     Public Sub LocationWithoutAgencyOrItemIsRefused()
         ' With no agency or item to pick, both lists stay empty and OK keeps the window open.
         Dim ecran As New CtrlItemEmplacement()
