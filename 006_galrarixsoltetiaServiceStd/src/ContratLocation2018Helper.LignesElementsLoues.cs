@@ -117,11 +117,11 @@ namespace galrarix.soltetia.ServiceStd
                 ligne.CodeArticle = _lt.Article.CodeArticle;
             }
 
-            // The contract's unit amount is spread over its rented items, so ListItemLouer must be
-            // non-empty here or the division throws. Example: 90 HT, 3 items, quantity 2 gives 90
-            // / 3 * 2 = 60 HT for this line.
+            // The contract's unit amount is spread over its rented items; a contract without
+            // rented items keeps the whole amount. Example: 90 HT, 3 items, quantity 2 gives 90
+            // / 3 * 2 = 60 HT for this line, and 180 HT without items.
             ligne.TotalLigneHT = lge.MontantBaseForLigneContrat /
-                                _contrat.ListItemLouer.Count *
+                                (_contrat.ListItemLouer != null && _contrat.ListItemLouer.Count > 0 ? _contrat.ListItemLouer.Count : 1) *
                                 lge.QtyForLigneContrat;
             // A discount applies only when strictly between 0 and 100; 0, 100 or more leaves the
             // full amount. Example: 60 HT with 10 % gives 54 HT.

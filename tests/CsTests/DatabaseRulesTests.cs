@@ -86,6 +86,18 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void FreePricedLinesOfAContractWithoutRentedItemsKeepTheirWholeAmount()
+        {
+            MasterContratLocation mc = MasterForfait(504);
+            ContratLocation c = mc.lstContratLoc[0];
+            c.Tarification_2018.ModeTarification = (short)Tarification2018ModeEnum.TarificationLibre;
+            c.Tarification_2018.TarificationLignes = new Tarification2018LigneList { new Tarification2018Ligne { LibelleLigne = "Prestation", MontantUnitaireHT = 90m, Quantite = 2m } };
+            c.ListItemLouer = new List<Item>();
+            new ContratLocation2018Helper().PreparePrintableContratLoc(mc, new StringBuilder(), 0, new OptionsPrinting());
+            Assert.Equal(180m, mc.TotalHTTarificationLibre);
+        }
+
+        [Fact]
         public void ManualLinesCountInTheTotalsWhenPricesAreHidden()
         {
             MasterContratLocation mc = MasterForfait(503);
