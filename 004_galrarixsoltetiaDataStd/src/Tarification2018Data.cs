@@ -1315,8 +1315,7 @@ namespace galrarix.soltetia.DataStd
             return result.ToString();
         }
         /// <summary>
-        /// Maps a pricing row. The master id column is not read here, so IdMasterTarificationMaitre
-        /// is left as the new object sets it. Null when there are no rows.
+        /// Maps a pricing row, its master id included. Null when there are no rows.
         /// </summary>
         private static Tarification2018 CreateSingleTarification(MySqlDataReader _dr)
         {
@@ -1330,6 +1329,7 @@ namespace galrarix.soltetia.DataStd
                         singleTarification = new Tarification2018();
                         singleTarification.IdTarification2018 = ConnectManager.GetSafeIntegerNullValue(_dr, "ID_TARIFICATION");
                         singleTarification.AppliquerTarification = ConnectManager.GetSafeBooleanNullValue(_dr, "APPLIQUER_TARIFICATION");
+                        singleTarification.IdMasterTarificationMaitre = ConnectManager.GetSafeIntegerNullValue(_dr, "ID_MASTER_TARIFICATION");
                         singleTarification.EstGererParTarificationParent = ConnectManager.GetSafeBooleanNullValue(_dr, "EST_GERER_PAR_PARENT");
                         singleTarification.ModeTarification = ConnectManager.GetSafeShortNullValue(_dr, "MODE_TARIFICATION");
                         singleTarification.PorteeTarification = ConnectManager.GetSafeShortNullValue(_dr, "PORTEE_TARIFICATION");
@@ -1369,6 +1369,7 @@ namespace galrarix.soltetia.DataStd
                         singleTarification = new Tarification2018();
                         singleTarification.IdTarification2018 = ConnectManager.GetSafeIntegerNullValue(_dr, "ID_TARIFICATION");
                         singleTarification.AppliquerTarification = ConnectManager.GetSafeBooleanNullValue(_dr, "APPLIQUER_TARIFICATION");
+                        singleTarification.IdMasterTarificationMaitre = ConnectManager.GetSafeIntegerNullValue(_dr, "ID_MASTER_TARIFICATION");
                         singleTarification.EstGererParTarificationParent = ConnectManager.GetSafeBooleanNullValue(_dr, "EST_GERER_PAR_PARENT");
                         singleTarification.ModeTarification = ConnectManager.GetSafeShortNullValue(_dr, "MODE_TARIFICATION");
                         singleTarification.PorteeTarification = ConnectManager.GetSafeShortNullValue(_dr, "PORTEE_TARIFICATION");
@@ -1482,7 +1483,7 @@ namespace galrarix.soltetia.DataStd
         #region Update
         /// <summary>
         /// Rewrites every column of one pricing, chosen by IdTarification2018. This includes the
-        /// master id from IdMasterTarificationMaitre, which the readers do not fill. Without a
+        /// master id from IdMasterTarificationMaitre, as the readers fill it. Without a
         /// positive id nothing runs. Always returns 0.
         /// </summary>
         public static int UpdateTarification(Tarification2018 _value, string _connectionString)

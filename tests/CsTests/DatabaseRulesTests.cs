@@ -217,6 +217,21 @@ namespace galrarix.soltetia.Tests
         }
 
         [Fact]
+        public void UpdatingAReadTarificationKeepsItsMaster()
+        {
+            var helper = new Tarification2018Helper();
+            int evt = db.Exec("INSERT INTO evenement (LIBELLE, ID_TYPE_EVT) VALUES ('tarif maitre', 1)");
+            var tarif = new Tarification2018 { IdEvt = evt, ModeTarification = (short)Tarification2018ModeEnum.TarificationLibre };
+            int idMaster = helper.CreateMasterTarification(tarif, null).IdMasterTarification;
+            helper.CreateTarification2018(tarif);
+
+            Tarification2018 lu = helper.GetTarification2018ByIdEvt(evt);
+            lu.Remarque1 = "modifiée";
+            helper.UpdateTarification2018(lu, lu.IdTarification2018, lu.IdTarificationAuto_Loc);
+            Assert.Equal(idMaster, helper.GetTarification2018ByIdEvt(evt).IdMasterTarificationMaitre);
+        }
+
+        [Fact]
         public void DisplayItemGroupMaxIdIsReadFromItsOwnTable()
         {
             IServiceDisplayItemGroup svc = ServiceFactory.CreateServiceDisplayItemGroup();
