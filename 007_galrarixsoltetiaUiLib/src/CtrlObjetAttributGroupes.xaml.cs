@@ -304,9 +304,16 @@ namespace galrarix.soltetia.UiLib
                                     // the commit completes.
                                     m_CurrentObjetAttributGroupe.Libelle = tb.Text;
                                     // Saving happens on every committed cell, with no check that
-                                    // the text changed and no handling of a service failure, so an
-                                    // exception here leaves the edited text in the row.
-                                    m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                    // the text changed; a service failure is shown and leaves the
+                                    // edited text in the row.
+                                    try
+                                    {
+                                        m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                        MessageBox.Show("Erreur lors de la mise à jour de l'élément :" + ex.Message);
+                                    }
                                 }
                             }
                         }
@@ -330,7 +337,14 @@ namespace galrarix.soltetia.UiLib
                                 if (m_CurrentObjetAttributGroupe != null)
                                 {
                                     m_CurrentObjetAttributGroupe.Description = tb.Text;
-                                    m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                    try
+                                    {
+                                        m_SvcObjetAttribut.UpdateGroupeAttribut(m_CurrentObjetAttributGroupe);
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                        MessageBox.Show("Erreur lors de la mise à jour de l'élément :" + ex.Message);
+                                    }
                                 }
                             }
                         }
