@@ -398,7 +398,15 @@ namespace galrarix.soltetia.UiLib
                             this.m_CurrentObjetAttribut.Libelle = textBox.Text;
                             if (this.m_EstEditionModelObjetAttributDeBase)
                             {
-                                this.m_SvcObjetAttribut.UpdateObjetAttributBase(this.m_CurrentObjetAttribut);
+                                try
+                                {
+                                    this.m_SvcObjetAttribut.UpdateObjetAttributBase(this.m_CurrentObjetAttribut);
+                                }
+                                catch (Exception exception)
+                                {
+                                    string message = "Erreur lors de la mise à jour de l'élément :" + exception.Message;
+                                    MessageBox.Show(message);
+                                }
                             }
                         }
                     }
@@ -421,7 +429,15 @@ namespace galrarix.soltetia.UiLib
                             this.m_CurrentObjetAttribut.Valeur = textBox2.Text;
                             if (this.m_EstEditionModelObjetAttributDeBase)
                             {
-                                this.m_SvcObjetAttribut.UpdateObjetAttributBase(this.m_CurrentObjetAttribut);
+                                try
+                                {
+                                    this.m_SvcObjetAttribut.UpdateObjetAttributBase(this.m_CurrentObjetAttribut);
+                                }
+                                catch (Exception exception)
+                                {
+                                    string message = "Erreur lors de la mise à jour de l'élément :" + exception.Message;
+                                    MessageBox.Show(message);
+                                }
                             }
                         }
                     }
