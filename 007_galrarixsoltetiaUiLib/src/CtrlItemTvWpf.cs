@@ -1608,10 +1608,11 @@ namespace galrarix.soltetia.UiLib
 
 
         /// <summary>
-        /// Chooses the reader by tree shape. Both three-level modes pass (false, true): a worksite
-        /// ticked alone yields nothing, and an item ticked without accessories yields one row. For
-        /// a mode not listed the result stays null, and the Get…CheckedInTV methods then return an
-        /// empty list.
+        /// Chooses the reader by tree shape. The worksite modes pass (false, true): a worksite
+        /// ticked alone yields nothing, and an item ticked without accessories yields one row;
+        /// ChantierAndItem has worksite roots like the three-level modes, only without accessories.
+        /// For a mode not listed the result stays null, and the Get…CheckedInTV methods then
+        /// return an empty list.
         /// </summary>
         public List<CustomNodeItemTreeViewValue> GetSelectedNode()
         {
@@ -1623,8 +1624,7 @@ namespace galrarix.soltetia.UiLib
             {
                 l_lstValueNodeSelected = GetSelectedNode_1LevelNode();
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem ||
-                     this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ItemAndAccessoire)
             {
                 l_lstValueNodeSelected = GetSelectedNode_2LevelNode();
             }
@@ -1632,7 +1632,8 @@ namespace galrarix.soltetia.UiLib
             {
                 l_lstValueNodeSelected = GetSelectedNode_3LevelNode(false, true);
             }
-            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire)
+            else if (this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItemAndAccessoire ||
+                     this.ModeAffichageItemTreeView == ModeAffichageItemTreeView.ChantierAndItem)
             {
                 l_lstValueNodeSelected = GetSelectedNode_3LevelNode(false, true);
             }
