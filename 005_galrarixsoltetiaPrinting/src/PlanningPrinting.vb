@@ -2703,7 +2703,7 @@ Public Class PlanningPrinting
     ''' Cuts the calendar image into strips, one per PDF page, at 100 px per inch. The page bitmap
     ''' is about 1169 × 827 px. Each strip is 1149 px wide and 747 px high, taken from column 0 and
     ''' row y1 of the image. It is drawn at (20, 20) on a fresh page bitmap, and that bitmap is
-    ''' drawn on the page at (20, 0). Pages are cut only vertically, so every page shows the same
+    ''' drawn over the whole page. Pages are cut only vertically, so every page shows the same
     ''' 1149 leftmost columns.
     ''' </summary>
     Private Sub DecoupeImageForMultiplePage()
@@ -2731,8 +2731,9 @@ Public Class PlanningPrinting
             Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
                 g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
                 ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
-                ' here, before AddPage below moves m_gfx to the next page.
-                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New PdfSharp.Drawing.XPoint(20, 0))
+                ' here, before AddPage below moves m_gfx to the next page. The bitmap is the page
+                ' at 100 px per inch, so it is drawn at the page's size.
+                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
                 ' A page is added after every strip but the last.
                 If NumPage < DernierePage Then
                     AddPage()

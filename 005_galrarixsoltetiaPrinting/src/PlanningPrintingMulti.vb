@@ -3747,9 +3747,9 @@ Public Class PlanningPrintingMulti
 
             Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
                 g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
-                ' The page bitmap is placed on the PDF page 20 units from the left, through the
-                ' current page's XGraphics.
-                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), New XPoint(20, 0))
+                ' The page bitmap is the page at 100 px per inch, so it is drawn over the whole
+                ' PDF page, through the current page's XGraphics.
+                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
 
                 ' A page is added after every strip but the last: with 1.6, after strip 0 but not
                 ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip

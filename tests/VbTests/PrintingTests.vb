@@ -153,6 +153,33 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The page bitmap of the planning is the page at 100 px per inch, so it covers the page:
+    ''' drawn at one point a pixel, the calendar's last days fell off the page's right edge.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanningImageIsDrawnAtThePageSize()
+        Using doc As PdfDocument = PdfReader.Open(ImprimePlanning("Nacelle ciseaux 10 m", 1), PdfDocumentOpenMode.Import)
+            Assert.Contains("842 0 0 595 0 0 cm", Encoding.ASCII.GetString(doc.Pages(0).Contents.CreateSingleContent().Stream.UnfilteredValue))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The planning of March 2026 with the given number of calendars, showing one new item of
+    ''' worksite 1; returns the PDF saved.
+    ''' </summary>
+    Private Shared Function ImprimePlanning(libelle As String, calendriers As Integer) As String
+        Dim it As New Item() With {.Libelle = libelle, .IdItemGroup = 1, .StockQty = 1}
+        ItemData.Insert(it)
+        LienChantierItemData.Insert(New LienChantierItem() With {.IdChantier = 1, .IdItem = it.IdItem})
+        Dim planning As New PlanningPrinting() With {.AppContext = New ParametrageGeneral() With {.DisplayedIdtemGroupList = New List(Of Integer) From {1}},
+                                                     .CalendarSelectionStart = New Date(2026, 3, 1), .NbPlanningAAfficher = calendriers,
+                                                     .RestrictionAffichageMotCle = libelle, .ListChantierAvecItem = New ChantierList()}
+        Dim fichier As String = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "_planning" & calendriers & ".pdf")
+        Assert.Equal(fichier, Dialogues.Repond(fichier, AddressOf planning.ImprimePlanning))
+        Return fichier
+    End Function
+
+    ''' <summary>
     ''' A day rate bills the rental's span in days (2.5 from Monday 08:00 to Wednesday 20:00),
     ''' rounded up to whole days only when the settings ask for it.
     ''' </summary>
