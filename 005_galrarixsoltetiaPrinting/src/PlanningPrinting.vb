@@ -2701,10 +2701,10 @@ Public Class PlanningPrinting
 
     ''' <summary>
     ''' Cuts the calendar image into strips, one per PDF page, at 100 px per inch. The page bitmap
-    ''' is about 1169 × 827 px. Each strip is 1149 px wide and 747 px high, taken from column 0 and
-    ''' row y1 of the image. It is drawn at (20, 20) on a fresh page bitmap, and that bitmap is
-    ''' drawn over the whole page. Pages are cut only vertically, so every page shows the same
-    ''' 1149 leftmost columns.
+    ''' is about 1169 × 827 px. Each strip is 1149 px wide and 747 px high, taken from row y1 of the
+    ''' image. It is drawn at (20, 20) on a fresh page bitmap, and that bitmap is drawn over the
+    ''' whole page. An image wider than a strip (two calendars, about 1510 px) is also cut across:
+    ''' each band of rows gives a page per 1149 columns, from column 0 rightwards.
     ''' </summary>
     Private Sub DecoupeImageForMultiplePage()
         Dim srcR As Rectangle
@@ -2717,6 +2717,8 @@ Public Class PlanningPrinting
         ' before, by the 727 px step. An image 2000 px high gives 2.7, rounded up to 3 strips:
         ' 0, 1 and 2.
         Dim DernierePage As Integer = Math.Ceiling(NbPage) - 1
+        ' One calendar (about 900 px) fits in one strip's 1149 columns; two (about 1510 px) need two.
+        Dim DerniereColonne As Integer = CInt(Math.Ceiling(m_ImageCalendrierVierge.Width / (m_ImagePageVierge.Width - 20))) - 1
         For NumPage As Integer = 0 To DernierePage
             If NumPage > 0 Then
                 ' Each later strip starts 727 px (827 - 100) below the previous one but is 747 px
@@ -2724,21 +2726,23 @@ Public Class PlanningPrinting
                 ' example, strips start at rows 0, 727 and 1454.
                 y1 += m_ImagePageVierge.Height - 100
             End If
-            srcR = New Rectangle(0, y1, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
-            destR = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
-            ' AddPage replaced m_ImagePageVierge with a new transparent bitmap, so rows below the
-            ' end of the calendar image stay empty instead of showing the previous strip.
-            Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
-                g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
-                ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
-                ' here, before AddPage below moves m_gfx to the next page. The bitmap is the page
-                ' at 100 px per inch, so it is drawn at the page's size.
-                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
-                ' A page is added after every strip but the last.
-                If NumPage < DernierePage Then
-                    AddPage()
-                End If
-            End Using
+            For NumColonne As Integer = 0 To DerniereColonne
+                srcR = New Rectangle(NumColonne * (m_ImagePageVierge.Width - 20), y1, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
+                destR = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
+                ' AddPage replaced m_ImagePageVierge with a new transparent bitmap, so rows below the
+                ' end of the calendar image stay empty instead of showing the previous strip.
+                Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
+                    g.DrawImage(m_ImageCalendrierVierge, destR, srcR, GraphicsUnit.Pixel)
+                    ' m_gfx belongs to the page most recently added. The strip must therefore be drawn
+                    ' here, before AddPage below moves m_gfx to the next page. The bitmap is the page
+                    ' at 100 px per inch, so it is drawn at the page's size.
+                    m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
+                    ' A page is added after every strip but the last.
+                    If NumPage < DernierePage OrElse NumColonne < DerniereColonne Then
+                        AddPage()
+                    End If
+                End Using
+            Next
         Next
     End Sub
 

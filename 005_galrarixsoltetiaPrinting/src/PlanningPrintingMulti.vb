@@ -3715,7 +3715,8 @@ Public Class PlanningPrintingMulti
     Private Sub DecoupeImageForMultiplePage()
 
         ' Cuts the assembled image into horizontal strips, one per PDF page. Each strip goes
-        ' through the page-sized bitmap of the current page.
+        ' through the page-sized bitmap of the current page. An image wider than a strip (two
+        ' plannings, about 1510 px) is also cut across, a page per Width - 20 columns.
 
         ''... Determine la capacité à stocker l'ensemble du calendrier en une page
         ''... la copie est fortement liée au format de page, dans notre cas, nous somme en impression format A4
@@ -3731,6 +3732,7 @@ Public Class PlanningPrintingMulti
         Dim rectSource As Rectangle
         Dim rectDest As Rectangle
         Dim yBegin As Integer = 0
+        Dim derniereColonne As Integer = CInt(Math.Ceiling(m_ImageCalendrierVierge.Width / (m_ImagePageVierge.Width - 20))) - 1
 
         ' pas is the ratio rounded up, less one, and the loop runs pas + 1 times. With 1.6,
         ' pas is 1 and two strips are drawn.
@@ -3741,21 +3743,23 @@ Public Class PlanningPrintingMulti
                 ' that means steps of 727 and strips of 747.
                 yBegin = yBegin + (m_ImagePageVierge.Height - 100)
             End If
-            rectSource = New Rectangle(0, yBegin, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
-            ' The strip lands 20 pixels in from the left and top of the page bitmap.
-            rectDest = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
+            For colonne As Integer = 0 To derniereColonne
+                rectSource = New Rectangle(colonne * (m_ImagePageVierge.Width - 20), yBegin, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
+                ' The strip lands 20 pixels in from the left and top of the page bitmap.
+                rectDest = New Rectangle(20, 20, m_ImagePageVierge.Width - 20, m_ImagePageVierge.Height - 80)
 
-            Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
-                g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
-                ' The page bitmap is the page at 100 px per inch, so it is drawn over the whole
-                ' PDF page, through the current page's XGraphics.
-                m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
+                Using g As Graphics = Graphics.FromImage(m_ImagePageVierge)
+                    g.DrawImage(m_ImageCalendrierVierge, rectDest, rectSource, GraphicsUnit.Pixel)
+                    ' The page bitmap is the page at 100 px per inch, so it is drawn over the whole
+                    ' PDF page, through the current page's XGraphics.
+                    m_gfx.DrawImage(PdfTools.ToXImage(m_ImagePageVierge), 0, 0, m_page.Width.Point, m_page.Height.Point)
 
-                ' A page is added after every strip but the last: with 1.6, after strip 0 but not
-                ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip
-                ' uses.
-                If i < pas Then AddPage()
-            End Using
+                    ' A page is added after every strip but the last: with 1.6, after strip 0 but not
+                    ' after strip 1. AddPage swaps in the page, XGraphics and bitmap that the next strip
+                    ' uses.
+                    If i < pas OrElse colonne < derniereColonne Then AddPage()
+                End Using
+            Next
         Next
 
     End Sub

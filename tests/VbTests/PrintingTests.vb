@@ -164,6 +164,16 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' Two calendars side by side are wider than a page: the second one's right part goes on a
+    ''' page of its own instead of being left out.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanningWithTwoCalendarsGoesOnOverASecondPage()
+        Dim texte As String = Nothing
+        Assert.Equal(2, Pdf.Lit(ImprimePlanning("Nacelle ciseaux 8 m", 2), texte))
+    End Sub
+
+    ''' <summary>
     ''' The planning of March 2026 with the given number of calendars, showing one new item of
     ''' worksite 1; returns the PDF saved.
     ''' </summary>
