@@ -222,9 +222,11 @@ Public Class CtrlSuiviSofts
             aMessage.Subject = "Un signalement de bug vient d'être envoyer du logiciel"
             aMessage.IsBodyHtml = True
             aMessage.Body = "Ceci est le descriptif de la demande"
-            ' Attachment opens the file when it is created, so a missing file throws here, before
-            ' any server is contacted, and the error is shown in the catch.
-            aMessage.Attachments.Add(New System.Net.Mail.Attachment(LaPieceJointe))
+            ' Attachment opens the file when it is created, so the file is attached only when it
+            ' exists, as EnvoiBugTracking does; without it the message goes without the file.
+            If System.IO.File.Exists(LaPieceJointe) Then
+                aMessage.Attachments.Add(New System.Net.Mail.Attachment(LaPieceJointe))
+            End If
 
             Dim paramMail As ServeurSmtp = New ServeurSmtp
 

@@ -147,6 +147,24 @@ Public Class ToolsJobsTests
         Assert.False(New EmailHelper().EnvoiEmail(mail, New ServeurSmtp()))
     End Sub
 
+    ''' <summary>
+    ''' The mail button of the follow-up list sends its report on a machine that lacks the file
+    ''' it names as attachment.
+    ''' </summary>
+    <Fact>
+    Public Sub FollowUpListMailIsSentWithoutItsAttachmentFile()
+        Dim bouton = DirectCast(Membre(New CtrlSuiviSofts(), "btnMail"), Button)
+        Dim dossier = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "-smtp")
+        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
+        Try
+            Threading.Thread.Sleep(2000)
+            Process.Start("cert-sync", $"--user ""{Path.Combine(dossier, "cert.pem")}""").WaitForExit()
+            Assert.Equal({"Message envoyé"}, Fenetres.Suivre(AddressOf bouton.PerformClick))
+        Finally
+            standIn.Kill()
+        End Try
+    End Sub
+
     Private Shared Function OuvreParametrage() As CtrlOngletParametrageGeneral
         Dim ecran As New CtrlOngletParametrageGeneral
         ecran.PerformLoad()
