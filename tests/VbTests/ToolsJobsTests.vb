@@ -129,11 +129,8 @@ Public Class ToolsJobsTests
         ' The setting (App.config) sends it to this machine, where the stand-in keeps it.
         Assert.Equal("localhost", New ServeurSmtp().SmtpHost)
         Dim dossier = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "-smtp")
-        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
+        Dim standIn = LanceSmtp(dossier)
         Try
-            Threading.Thread.Sleep(2000)
-            ' The login goes to the server only over TLS, so Mono must trust the stand-in's certificate (README).
-            Process.Start("cert-sync", $"--user ""{Path.Combine(dossier, "cert.pem")}""").WaitForExit()
             Assert.True(New EmailHelper().EnvoiEmail(mail, New ServeurSmtp()))
         Finally
             standIn.Kill()
@@ -155,15 +152,24 @@ Public Class ToolsJobsTests
     Public Sub FollowUpListMailIsSentWithoutItsAttachmentFile()
         Dim bouton = DirectCast(Membre(New CtrlSuiviSofts(), "btnMail"), Button)
         Dim dossier = Path.Combine(Path.GetTempPath(), TestDatabase.Base & "-smtp")
-        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
+        Dim standIn = LanceSmtp(dossier)
         Try
-            Threading.Thread.Sleep(2000)
-            Process.Start("cert-sync", $"--user ""{Path.Combine(dossier, "cert.pem")}""").WaitForExit()
             Assert.Equal({"Message envoyé"}, Fenetres.Suivre(AddressOf bouton.PerformClick))
         Finally
             standIn.Kill()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Starts the SMTP stand-in on port 2587, keeping its mails in the folder, and has Mono trust its
+    ''' certificate: the login goes to the server only over TLS (README).
+    ''' </summary>
+    Private Shared Function LanceSmtp(dossier As String) As Process
+        Dim standIn = Process.Start(New ProcessStartInfo("python3", $"""{Path.Combine(Racine, "stubs", "SmtpStandIn", "smtp_standin.py")}"" ""{dossier}"" 2587") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(2000)
+        Process.Start("cert-sync", $"--user ""{Path.Combine(dossier, "cert.pem")}""").WaitForExit()
+        Return standIn
+    End Function
 
     Private Shared Function OuvreParametrage() As CtrlOngletParametrageGeneral
         Dim ecran As New CtrlOngletParametrageGeneral
